@@ -1,0 +1,8 @@
+Imports LANTERIXApi
+
+''' <summary>
+''' Empty, and not marked serializable.
+''' </summary>
+Public Class AJEBFeatureLineRegionStyle
+
+End Class

@@ -1,0 +1,58 @@
+<Serializable()>
+Public Class AJEBSubModelManager
+
+    Public Shared subModelList As New List(Of AJEBSubModel)
+
+
+    Public Sub New()
+
+    End Sub
+
+    Public Shared Function GetSubModelGUID(GUID As String) As AJEBSubModel
+        For Each curModel As AJEBSubModel In subModelList
+            If curModel.GUID = GUID Then
+                Return curModel
+            End If
+        Next
+        Return Nothing
+    End Function
+
+
+    Public Shared Function GetSubModel(name As String) As AJEBSubModel
+        For Each curModel As AJEBSubModel In subModelList
+            If curModel.ModelName = name Then
+                Return curModel
+            End If
+        Next
+        Return Nothing
+    End Function
+
+End Class
+
+Public Class AJEBSubModelsIO
+
+    Public Shared Sub Write(ByVal filePath As String, ByVal curDataStore As List(Of AJEBSubModel))
+        Dim binaryFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+        Using s As New System.IO.FileStream(filePath, System.IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
+            Try
+                binaryFormatter.Serialize(s, curDataStore)
+            Catch ex As Exception
+            End Try
+        End Using
+    End Sub
+
+    Public Shared Function Read(ByVal filePath As String) As List(Of AJEBSubModel)
+        Dim curDataStore As New List(Of AJEBSubModel)
+        If (Not IO.File.Exists(filePath)) Then Return curDataStore
+        Dim binaryFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+        binaryFormatter.Binder = New SearchAssembliesBinder(System.Reflection.Assembly.GetExecutingAssembly, True)
+        Using s As New System.IO.FileStream(filePath, System.IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.None)
+            Try
+                curDataStore = CType(binaryFormatter.Deserialize(s), List(Of AJEBSubModel))
+            Catch ex As Exception
+            End Try
+        End Using
+        Return curDataStore
+    End Function
+
+End Class

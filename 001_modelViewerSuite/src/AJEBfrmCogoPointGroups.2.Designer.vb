@@ -1,0 +1,54 @@
+Partial Class AJEBfrmCogoPointGroups
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents btnDelete As System.Windows.Forms.Button
+    Friend WithEvents btnAdd As System.Windows.Forms.Button
+    Friend WithEvents lstPointGroups As System.Windows.Forms.ListBox
+    Friend WithEvents btnClose As System.Windows.Forms.Button
+    Friend WithEvents grpTabs As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtName As System.Windows.Forms.TextBox
+    Friend WithEvents grpDetails1 As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvPointList As System.Windows.Forms.DataGridView
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvIncludeConditions As System.Windows.Forms.DataGridView
+    Friend WithEvents btnDeleteInclude As System.Windows.Forms.Button
+    Friend WithEvents btnAddInclude As System.Windows.Forms.Button
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents btnDeleteExclude As System.Windows.Forms.Button
+    Friend WithEvents btnAddExclude As System.Windows.Forms.Button
+    Friend WithEvents btnOutputTable1 As System.Windows.Forms.Button
+    Friend WithEvents btnExportCSV1 As System.Windows.Forms.Button
+    Friend WithEvents btnSelectPtsInclude As System.Windows.Forms.Button
+    Friend WithEvents btnSelectPtsExclude As System.Windows.Forms.Button
+    Friend WithEvents dgvExcludeConditions As System.Windows.Forms.DataGridView
+    Friend WithEvents Column7 As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents Column6 As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents Column8 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column9 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumn1 As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumn2 As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumn3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents chkIncludeAllPoints As CheckBox
+    Friend WithEvents grpDetails2 As GroupBox
+    Friend WithEvents chkCreateSurface As CheckBox
+    Friend WithEvents txtSurfaceName As TextBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Column1 As DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As DataGridViewTextBoxColumn
+    Friend WithEvents Column5 As DataGridViewTextBoxColumn
+    Friend WithEvents Column10 As DataGridViewTextBoxColumn
+    Friend WithEvents btnRefresh As Button
+    Friend WithEvents btnSetAsGlobal As Button
+    Friend WithEvents SaveFileDialog1 As SaveFileDialog
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkUsePropertyList As System.Windows.Forms.CheckBox
+    Friend WithEvents btnPropertyList As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,51 @@
+Partial Class AJEBfrmSubgradeEditor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SplitContainer1 As SplitContainer
+    Public WithEvents Ribbon1 As Ribbon
+    Friend WithEvents SplitContainer2 As SplitContainer
+    Friend WithEvents Model1 As BELVETECModel
+    Friend WithEvents RibbonTab1 As RibbonTab
+    Friend WithEvents RibbonTab2 As RibbonTab
+    Friend WithEvents RibbonTab3 As RibbonTab
+    Friend WithEvents RibbonPanel1 As RibbonPanel
+    Friend WithEvents ribBtnStyleManager As RibbonButton
+    Friend WithEvents RibbonTab4 As RibbonTab
+    Friend WithEvents RibbonTab5 As RibbonTab
+    Friend WithEvents RibbonPanel2 As RibbonPanel
+    Friend WithEvents ribBtnRefresh As RibbonButton
+    Friend WithEvents RibbonPanel3 As RibbonPanel
+    Friend WithEvents RibbonPanel4 As RibbonPanel
+    Friend WithEvents ribCboSubModelList As RibbonComboBox
+    Friend WithEvents RibbonSeparator1 As RibbonSeparator
+    Friend WithEvents ribBtnAddSubModel As RibbonButton
+    Friend WithEvents ribBtnModelProperties As RibbonButton
+    Friend WithEvents RibbonSeparator2 As RibbonSeparator
+    Friend WithEvents ribChkDynamicUpdate As RibbonCheckBox
+    Public WithEvents ribChkShowSubgradeSurface As RibbonCheckBox
+    Public WithEvents ribChkShowChainageLabels As RibbonCheckBox
+    Public WithEvents ribChkShowSectionLabels As RibbonCheckBox
+    Public WithEvents ribCboVisualStyle As RibbonComboBox
+    Public WithEvents ribChkShowRegions As RibbonCheckBox
+    Public WithEvents ribChkShowSectionalBreaklines As RibbonCheckBox
+    Public WithEvents ribChkShowLinearBreaklines As RibbonCheckBox
+    Public WithEvents ribChkShowOmittedBreaklines As RibbonCheckBox
+    Public WithEvents ribChkShowExistingSurface As RibbonCheckBox
+    Friend WithEvents RibbonButton1 As RibbonButton
+    Friend WithEvents RibbonButton2 As RibbonButton
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents VerticalGradingEditorToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DisplayCrossSectionToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem8 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip2 As ContextMenuStrip
+    Friend WithEvents WaterDropToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SubgradeVariationEditorToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ribBtnSubgradeSectionStyles As RibbonButton
+    Friend WithEvents RibbonTab6 As RibbonTab
+    Friend WithEvents RibbonPanel5 As RibbonPanel
+    Friend WithEvents ribBtnResetAllStringsBottomDatum As RibbonButton
+    Friend WithEvents RibbonSeparator4 As RibbonSeparator
+End Class

@@ -1,0 +1,639 @@
+Imports LANTERIX.General
+Imports devDept.Eyeshot
+Imports devDept.Eyeshot.Entities
+Imports devDept.Serialization
+Imports devDept.Geometry
+Imports System.Drawing
+Imports System.Linq
+Imports devDept.Graphics
+Imports System.Collections.Generic
+Imports System.Math
+Imports System.IO
+Imports LANTERIX.LANTERIX_Tools
+Imports LANTERIX.LANTERIX_Tools._CADTools
+Imports devDept.Eyeshot.Translators
+Imports Multithreading
+
+Partial Public Class AJEBfrmVisualisation
+    Inherits Form
+
+#Region "Subs"
+
+    ''' <summary>
+    ''' Reloads settings when needed and rebuilds the model. AutoUpdate marks a refresh that was
+    ''' triggered automatically rather than by the user.
+    ''' </summary>
+    Public Sub Refresh(ByVal AutoUpdate As Boolean)
+        ' No refresh is started once the form has begun closing.
+        If formIsClosing = True Then Exit Sub
+        If Me.InvokeRequired = True Then
+            ' Invoke re-runs this method on the UI thread with the same argument and blocks the
+            ' caller until it finishes.
+            Me.Invoke(New Action(Sub() Refresh(AutoUpdate)))
+        Else
+            'subs
+            Dim processVis As Boolean = True
+            Dim progress As Integer = 0
+            Dim refreshZoomFit As Boolean = False
+            Dim currenterProgress As Integer
+            'math
+            Dim i As Integer
+
+            ' Both flags block a refresh. This early exit happens before refreshing is set, so the
+            ' flag is left as the running refresh or animation set it, and the wait cursor is
+            ' never turned on.
+            If animating = True Or refreshing = True Then
+                ToolStripStatusLabel1.Text = "Stop animation before refresh." : Exit Sub
+            End If
+
+            Try
+                refreshing = True
+                stopAnimation() '6.1.10
+                ' The log and error flag are cleared so that the errors label reflects only this
+                ' refresh.
+                AJEBVisLocalMVSettings.refreshLog.Clear()
+                AJEBVisLocalMVSettings.errorsFound = False
+                tsErrorsFound.Visible = False
+                Me.UpdateStatusBar(0, "Refreshing...")
+                eyeVisualisation.UseWaitCursor = True
+
+                Dim filePath As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "modelViewer.dat"
+                AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refreshing model - " & filePath)
+
+
+                If File.Exists(filePath) = True Then
+                    ' When the data folder path changes, the viewer is reset and a full reload is
+                    ' forced, so one project's settings are not mixed with another's.
+                    If filePath <> AJEBVisualisation.RefreshFilePath Then
+                        AJEBVisualisation.RefreshFilePath = filePath
+                        FirstTimeLoad = True
+                        Reset()
+                    End If
+                    ' The settings files and manager lists are read only on the first load or
+                    ' after the file path changes. Later refreshes reuse what is already in
+                    ' memory.
+                    If FirstTimeLoad = True Then
+                        AJEBVisualisation.LoadRefreshSettings(AJEBVisualisation.RefreshFilePath, Ribbon1) '6.6.2
+                        AJEBclsModelStyle.LoadMaterialGroups(eyeVisualisation) '6.6
+                        AJEBsightTableManager.loadSightStyles()
+                        AJEBsightTableManager.read() 'load the surveyor sight table
+                        AJEBVisLaneStyleManager.read()
+                        AJEBVisMarkingOverrideManager.read()
+                        AJEBVisObjectGroupManager.read(True)
+                        AJEBclsVisObjects.blockLibrary.Clear()
+                        AJEBVisCADManager.read()
+                        AJEBPointToObjectMVManager.read()
+                        AJEBLoftManager.Read()
+                        AJEBBRepManager.Read()
+                        AJEBSurfaceAnalysisManager.Read()
+                        AJEBVisualisation.profileAndSectionAnalysis = AJEBProfileAndSectionAnalysis.Read()
+                        viewerSettings.read()
+                    End If
+
+                    ' A refresh triggered automatically is skipped when the saved AutoUpdate
+                    ' setting is off. A manual refresh (AutoUpdate = False) always goes ahead.
+                    If AutoUpdate = True Then
+                        If AJEBVisLocalMVSettings.AutoUpdate = False Then
+                            processVis = False
+                        End If
+                    End If
+
+                Else
+                    ' Without the settings file, nothing is built, but the cursor and status are
+                    ' still reset below.
+                    processVis = False
+                End If
+
+            Catch ex As Exception
+                AJEBVisLocalMVSettings.errorsFound = True
+                AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error initialising refresh: " & ex.Message)
+            End Try
+
+            If processVis = True Then
+                Try
+                    ' The status "Computing" is written to the settings file before any work
+                    ' starts. "Complete" is written only near the end, so an interrupted run
+                    ' leaves "Computing" in the file.
+                    AJEBVisLocalMVSettings.status = "Computing"
+                    AJEBVisLocalMVSettings.write(AJEBVisualisation.RefreshFilePath)
+
+                    '6.1.1
+                    AJEBclsModelStyle.setUniqueCoding()
+                    ' Meshes from the previous refresh are cleared because allMesh drives the
+                    ' zoom-to-fit below.
+                    allMesh.Clear()
+                    AJEBVisualisation.BoundarySegments.Clear()
+                    AJEBVisualisation.HolePoints.Clear()
+                    AJEBVisualisation.C3DSurfaceBoundaries.Clear()
+                    BaseSurfaceExistsinMV = AJEBVisualisation.BaseSurfaceCreated(eyeVisualisation)
+
+                    Dim processBaseSurface As Boolean = True
+                    Dim printBaseSurface As Boolean = AJEBVisLocalMVSettings.baseSurface.imageDrape
+
+                    ' With both Fast Refresh and Cache Mode on, the base surface is rebuilt only
+                    ' when it does not already exist in the viewer.
+                    If AJEBVisLocalMVSettings.fastRefresh = True And AJEBVisLocalMVSettings.useCacheMode = True Then
+                        AJEBVisLocalMVSettings.refreshLog.Add("Note: Using 'Fast Refresh' and 'Cache Mode'")
+                        Dim processDrapeImage As Boolean = True
+                        processBaseSurface = False
+
+                        If BaseSurfaceExistsinMV = False Then
+                            processBaseSurface = True
+                            processDrapeImage = False
+                        End If
+                        If AJEBVisLocalMVSettings.useCacheMode = False Then
+                            If processDrapeImage = True Then
+                                If printBaseSurface = True Then
+                                    Dim baseSurface As Mesh = AJEBVisualisation.getBaseSurface(eyeVisualisation)
+                                    AJEBVisualisation.DrapeImage(baseSurface, eyeVisualisation, baseSurface)
+                                End If
+
+                            End If
+                        End If
+                    End If
+
+                    ' The Kato item list is cleared on every refresh. A new base Kato surface is
+                    ' created only when the base surface is being rebuilt.
+                    If AJEBVisLocalMVSettings.useKatoSurface = True Then
+                        AJEBVisLocalMVSettings.refreshLog.Add("Note: Using 'Kato' surface for trimming")
+                        katoSurfaceManager.items.Clear()
+                        If processBaseSurface = True Then
+                            ' iniitalise the kato surface manager
+                            Dim useOpenGL As Boolean = False
+                            ' The point method and OpenGL are mutually exclusive: OpenGL is used
+                            ' exactly when the point method is off.
+                            If AJEBVisLocalMVSettings.usePointMethod = True Then
+                                useOpenGL = False
+                            Else
+                                useOpenGL = True
+                            End If
+
+                            Dim surfaceAnalysis As Boolean = False
+                            If AJEBVisLocalMVSettings.baseSurface.Style = "Surface Analysis" Then
+                                surfaceAnalysis = True
+                            End If
+
+                            katoSurfaceManager.baseSurface = New katoSurface(True, AJEBVisLocalMVSettings.allBoundariesHide, useOpenGL, surfaceAnalysis)
+                            katoSurfaceManager.baseSurface.surfaceName = AJEBVisLocalMVSettings.baseSurface.SurfaceName
+                            If surfaceAnalysis = True Then
+                                katoSurfaceManager.baseSurface.surfaceAnalysis = AJEBSurfaceAnalysisManager.GetSurfaceAnalysis(AJEBVisLocalMVSettings.baseSurface.SurfaceName)
+                            End If
+                        End If
+
+                    End If
+
+                    ' Area totals are set to zero here so that this refresh's surface build starts
+                    ' from zero.
+                    If AJEBVisualisation.CalculateAreas = True Then
+                        AJEBclsModelStyle.NoneMateralGroup.Area = 0
+                        For Each materialGroup As AJEBMaterialGroup In AJEBclsModelStyle.MaterialGroups
+                            materialGroup.Area = 0
+                            materialGroup.Area3D = 0
+                        Next
+                    End If
+
+                    ' This count covers the additional surfaces plus the primary and base
+                    ' surfaces. For example, 3 additional surfaces give 5. VB "/" divides as
+                    ' floating point and the result is rounded when stored in the Integer, so 1 /
+                    ' 3 * 80 = 26.67 gives 27.
+                    Dim numberOfSurfaces As Integer = AJEBVisLocalMVSettings.additionalSurfaces.Count + 2
+
+
+                    'process surfaces
+                    progress = currenterProgress / numberOfSurfaces * 80
+
+                    loadVisSurface(AJEBVisLocalMVSettings.primarySurface, progress, False)
+
+                    '6.0.3
+                    For Each additionalSurface As VisSurface In AJEBVisLocalMVSettings.additionalSurfaces
+                        loadVisSurface(additionalSurface, progress, True)
+                    Next
+
+                    ' The base surface is loaded after the primary and additional surfaces, with a
+                    ' fixed progress value of 70.
+                    If processBaseSurface = True Then loadVisSurface(AJEBVisLocalMVSettings.baseSurface, 70, False)
+
+
+                Catch ex As Exception
+                    AJEBVisLocalMVSettings.errorsFound = True
+                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error building surfaces: " & ex.Message)
+                End Try
+
+
+                ' Each stage has its own Try, so a failure is logged and later stages still run.
+                Try
+                    UpdateStatusBar(50, "Displaying...")
+                    UpdateDisplay()
+
+                Catch ex As Exception
+                    AJEBVisLocalMVSettings.errorsFound = True
+                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error updating display: " & ex.Message)
+                End Try
+
+
+                Try
+                    'process models
+                    If FirstTimeLoad = True Then
+
+                        refreshZoomFit = True
+                        'display model type compbox on teh ribbon
+                        SetRibbonLabelStatus()
+                        SetRibbonObjectStatus()
+                        SetRibbonTreeStatus()
+                        SetRibbonLineMarkingtatus()
+                        SetRibbonExtrusionsStatus()
+                        SetRibbonLoftsStatus()
+                        '6.5.8
+
+                        AJEBSolidsModelViewer.SetBRepRibbon()
+                        AJEBModelViewerSurvey.updateToRibbon()
+
+                        If AJEBVisLocalMVSettings.showModelStrings = True Then
+                            AJEBVisualisation.showModelStrings(eyeVisualisation, AJEBVisLocalMVSettings.modelStringsName, AJEBVisLocalMVSettings.modelLineWeight)
+                        End If
+
+                        If AJEBVisualisation.profileAndSectionAnalysis.UseVerticalProfileAnalysis = True Then AJEBVisualisation.ShowVerticalGradingAnalysis(eyeVisualisation)
+                        If AJEBVisualisation.profileAndSectionAnalysis.UseCrossSectionAnalysis = True Then AJEBVisualisation.ShowCrossSectionAnalysis(eyeVisualisation)
+
+                        ' On first load, objects are loaded in full. The display-only path only
+                        ' re-adds point-group objects and updates positions.
+                        If AJEBVisLocalMVSettings.ShowObjects = True Then
+                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating objects...")
+                            UpdateStatusBar(65, "Loading objects...")
+                            AJEBclsVisObjects.LoadObjects(eyeVisualisation)
+
+
+                        End If
+                        If AJEBVisLocalMVSettings.ShowTrees = True Then
+                            Me.UpdateStatusBar(70, "Creating cut-outs...")
+                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating cut-outs...")
+                            AJEBclsVisTrees.LoadList(eyeVisualisation) '6.2
+                        End If
+
+                        'survey
+                        If AJEBVisLocalMVSettings.surveyPointGroup <> "" Then
+                            Me.UpdateStatusBar(72, "Loading survey...") 'flag
+
+                            Dim surveyPointGroup As AJEBCogoPointGroup = AJEBCogoPointManager.returnPointGroup(AJEBVisLocalMVSettings.surveyPointGroup)
+                            Dim labelStyle As AJEBVisLabelStyle = AJEBVisLabelStyle.returnStyle(AJEBVisLocalMVSettings.surveyPointLabelStyle)
+                            If Not surveyPointGroup Is Nothing Then
+                                If AJEBVisLocalMVSettings.showSurveyLines = True Then
+                                    AJEBModelViewerSurvey.showSurveyLines(eyeVisualisation, surveyPointGroup)
+                                End If
+                                'refresh label status...
+
+                                AJEBModelViewerSurvey.labelList.Clear()
+                                If AJEBVisLocalMVSettings.showSurveyPointLabels = True And Not labelStyle Is Nothing Then
+                                    AJEBModelViewerSurvey.showSurveyPointLabels(surveyPointGroup, labelStyle, AJEBVisLocalMVSettings.showSurveyPointLabels_pn, AJEBVisLocalMVSettings.showSurveyPointLabels_elevation, AJEBVisLocalMVSettings.showSurveyPointLabels_code)
+                                End If
+
+                                If AJEBVisLocalMVSettings.showSurveyPointObjects = True Then
+                                    Dim objectSize As Double
+                                    ' objectSize stays 0 if surveyPointSize matches none of these
+                                    ' three cases.
+                                    Select Case AJEBVisLocalMVSettings.surveyPointSize
+                                        Case AJEBEnums.surveyPointSize.small
+                                            objectSize = 0.05
+                                        Case AJEBEnums.surveyPointSize.standard
+                                            objectSize = 0.1
+                                        Case AJEBEnums.surveyPointSize.large
+                                            objectSize = 0.25
+                                    End Select
+                                    AJEBModelViewerSurvey.showPointObjects(eyeVisualisation, surveyPointGroup, objectSize, Color.Orange)
+                                End If
+
+                                If AJEBVisLocalMVSettings.showPointGroupObjects = True Then
+                                    AJEBPointToObjectMVManager.addUpdateObjects(eyeVisualisation, surveyPointGroup)
+                                    ' Objects are added from the point group before their
+                                    ' positions are updated, so newly added objects are positioned
+                                    ' too.
+                                    AJEBPointToObjectMVManager.addObjectsFromPointGroup(eyeVisualisation)
+                                    AJEBclsVisObjects.UpdateObjectPositions(eyeVisualisation)
+                                Else
+                                    ' When point-group objects are turned off, all previously
+                                    ' added ones are removed, not just hidden.
+                                    AJEBPointToObjectMVManager.removeAllObjects(eyeVisualisation)
+                                End If
+                            End If
+                        End If
+
+
+                        'pipes & pits
+                        UpdateStatusBar(75, "Loading pipe/pit data...")
+                        ' Pipes and pits are rebuilt on every refresh, whether first load or
+                        ' display-only.
+                        AJEBPipePitManager.buildAll(True, eyeVisualisation, AJEBEnums.eyeshotModelType.modelViewer)
+
+                        ' Extrusions and lofts are skipped under Fast Refresh in both branches.
+                        If AJEBVisLocalMVSettings.ShowExtrusions = True And _
+                            AJEBVisLocalMVSettings.fastRefresh = False Then
+                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating extrusions...")
+                            UpdateStatusBar(85, "Creating extrusions...")
+                            ' Extrusion definitions are re-read from file only on first load. The
+                            ' display-only path reuses them.
+                            AJEBVisPolylineExtrudeManager.read()
+                            AJEBVisPolylineExtrudeManager.createAllExtrusions(eyeVisualisation)
+                        End If
+
+                        If AJEBBRepManager.BRepDisplay.ShowBRep = True Then
+                            AJEBSolidsModelViewer.ReadBRep()
+                        End If
+
+                        If AJEBLoftManager.loftManager.ShowLofts = True And _
+                                AJEBVisLocalMVSettings.fastRefresh = False Then
+                            AJEBLoftManager.BuildLofts(eyeVisualisation)
+
+                        End If
+
+                        If AJEBVisLocalMVSettings.ShowLabels = True Then
+                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating user labels...")
+                            AJEBclsVisLabels.LoadList()
+                        End If
+                        ' All label sources are collected before one DrawLabels call, so every Add
+                        ' must run before the draw.
+                        AJEBclsVisLabels.AddPipeNetworkLabels(AJEBEnums.eyeshotModelType.modelViewer) '6.5.3
+                        AJEBclsVisLabels.AddRoadNameLabels()
+                        AJEBclsVisLabels.AddDesignDataLabels()
+                        AJEBclsVisLabels.AddSurveyPointLabels()
+                        AJEBclsVisLabels.DrawLabels(eyeVisualisation, AJEBEnums.eyeshotModelType.modelViewer)
+
+                        ' FirstTimeLoad is cleared only here. If an exception stops the full build
+                        ' before this line, the next refresh repeats the full reload. Anything
+                        ' that fails after this line, such as line-marking or CAD output, does not
+                        ' trigger a reload.
+                        FirstTimeLoad = False
+                        progress = 95
+
+                        ' On first load, line-marking is drawn even under Fast Refresh. The
+                        ' display-only path skips it when Fast Refresh is on.
+                        If AJEBVisLocalMVSettings.ShowLineMarking = True Then
+                            UpdateStatusBar(95, "Updating line-marking...")
+                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating line-marking...")
+                            AJEBVisLinemarking.LoadList(eyeVisualisation)
+
+
+                            ' Lane lines and layers must be read before ranges are created from
+                            ' the layers.
+                            AJEBVisLinemarking.readLaneLines(True, True) '5.9.13
+                            AJEBVisLinemarking.loadLayerList(False, "") '5.9.13
+                            AJEBVisLinemarking.createRangesfromLayers(eyeVisualisation)
+
+                            AJEBVisLinemarking.UpdateAll()
+                            AJEBVisLinemarking.Draw(eyeVisualisation)
+                        End If
+
+                        Dim cadFilepath As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "VisCAD.txt"
+
+                        ' CAD output is processed on first load only when VisCAD.txt exists in the
+                        ' data folder.
+                        If File.Exists(cadFilepath) = True Then
+                            AJEBCADUtilities.loadCAD(False, "")
+
+                            ' Entities that no longer exist are pruned only when the loaded list
+                            ' is non-empty.
+                            If AJEBCADUtilities.CADEntities.Count > 0 Then
+                                AJEBCADUtilities.deleteNotFoundCADEnts()
+                            End If
+                            If AJEBCADUtilities.AutoUpdate = True Then
+                                AJEBCADUtilities.setupEntities(True)
+                                AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating CAD output...")
+                                AJEBCADUtilities.drawEntities(False, False, "SightDistance")
+                                AJEBCADUtilities.saveCAD(False, "") 'flag
+                            End If
+                        End If
+
+                    Else
+                        'display only
+                        UpdateStatusBar(70, "Displaying...")
+                        If AJEBVisLocalMVSettings.showModelStrings = True Then
+                            AJEBVisualisation.showModelStrings(eyeVisualisation, AJEBVisLocalMVSettings.modelStringsName, AJEBVisLocalMVSettings.modelLineWeight)
+                        End If
+
+                        If AJEBVisualisation.profileAndSectionAnalysis.UseVerticalProfileAnalysis = True Then AJEBVisualisation.ShowVerticalGradingAnalysis(eyeVisualisation)
+                        If AJEBVisualisation.profileAndSectionAnalysis.UseCrossSectionAnalysis = True Then AJEBVisualisation.ShowCrossSectionAnalysis(eyeVisualisation)
+
+                        If AJEBVisLocalMVSettings.surveyPointGroup <> "" Then
+                            Me.UpdateStatusBar(72, "Loading survey...") 'flag
+
+                            Dim surveyPointGroup As AJEBCogoPointGroup = AJEBCogoPointManager.returnPointGroup(AJEBVisLocalMVSettings.surveyPointGroup)
+                            Dim labelStyle As AJEBVisLabelStyle = AJEBVisLabelStyle.returnStyle(AJEBVisLocalMVSettings.surveyPointLabelStyle)
+                            If Not surveyPointGroup Is Nothing Then
+                                If AJEBVisLocalMVSettings.showSurveyLines = True Then
+                                    AJEBModelViewerSurvey.showSurveyLines(eyeVisualisation, surveyPointGroup)
+                                End If
+                                'refresh label status...
+
+                                AJEBModelViewerSurvey.labelList.Clear()
+                                If AJEBVisLocalMVSettings.showSurveyPointLabels = True And Not labelStyle Is Nothing Then
+                                    AJEBModelViewerSurvey.showSurveyPointLabels(surveyPointGroup, labelStyle, AJEBVisLocalMVSettings.showSurveyPointLabels_pn, AJEBVisLocalMVSettings.showSurveyPointLabels_elevation, AJEBVisLocalMVSettings.showSurveyPointLabels_code)
+                                End If
+
+                                If AJEBVisLocalMVSettings.showSurveyPointObjects = True Then
+                                    Dim objectSize As Double
+                                    Select Case AJEBVisLocalMVSettings.surveyPointSize
+                                        Case AJEBEnums.surveyPointSize.small
+                                            objectSize = 0.05
+                                        Case AJEBEnums.surveyPointSize.standard
+                                            objectSize = 0.1
+                                        Case AJEBEnums.surveyPointSize.large
+                                            objectSize = 0.25
+                                    End Select
+                                    AJEBModelViewerSurvey.showPointObjects(eyeVisualisation, surveyPointGroup, objectSize, Color.Orange)
+                                End If
+                                If AJEBVisLocalMVSettings.showPointGroupObjects = True Then
+                                    AJEBPointToObjectMVManager.addUpdateObjects(eyeVisualisation, surveyPointGroup)
+                                Else
+                                    AJEBPointToObjectMVManager.removeAllObjects(eyeVisualisation)
+                                End If
+
+                            End If
+                        End If
+
+                        'objects
+                        If AJEBVisLocalMVSettings.ShowObjects = True Then
+                            Me.UpdateStatusBar(75, "Loading objects...")
+                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating objects...")
+                            AJEBPointToObjectMVManager.addObjectsFromPointGroup(eyeVisualisation)
+                            AJEBclsVisObjects.UpdateObjectPositions(eyeVisualisation)
+
+                        End If
+
+                        'pipes & pits
+                        UpdateStatusBar(80, "Loading pipe/pit data...")
+                        AJEBPipePitManager.buildAll(True, eyeVisualisation, AJEBEnums.eyeshotModelType.modelViewer)
+
+                        If AJEBVisLocalMVSettings.ShowLabels = True Then
+                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating user-labels...")
+                            AJEBclsVisLabels.UpdateUserLabels()
+                        End If
+
+                        If AJEBVisLocalMVSettings.ShowExtrusions = True And _
+                            AJEBVisLocalMVSettings.fastRefresh = False Then
+                            UpdateStatusBar(85, "Creating extrusions...")
+                            AJEBVisPolylineExtrudeManager.createAllExtrusions(eyeVisualisation)
+                        End If
+
+                        If AJEBLoftManager.loftManager.ShowLofts = True And _
+                                AJEBVisLocalMVSettings.fastRefresh = False Then
+                            AJEBLoftManager.BuildLofts(eyeVisualisation)
+                        End If
+
+                        AJEBclsVisLabels.AddPipeNetworkLabels(AJEBEnums.eyeshotModelType.modelViewer) '6.5.3
+                        AJEBclsVisLabels.AddRoadNameLabels()
+                        AJEBclsVisLabels.AddDesignDataLabels()
+
+                        AJEBclsVisLabels.AddSurveyPointLabels()
+
+                        AJEBclsVisLabels.DrawLabels(eyeVisualisation, AJEBEnums.eyeshotModelType.modelViewer)
+
+                        'trees
+                        If AJEBVisLocalMVSettings.ShowTrees = True Then
+                            Me.UpdateStatusBar(90, "Loading cut-outs...")
+                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating cut-outs...")
+                            ' When cut-outs are turned off, they are deleted from the model rather
+                            ' than left in place.
+                            AJEBclsVisTrees.RegenTrees(eyeVisualisation, True)
+                        Else
+                            AJEBclsVisTrees.DeleteALL(eyeVisualisation)
+                        End If
+
+                        'line marking
+                        If AJEBVisLocalMVSettings.ShowLineMarking = True And _
+                               AJEBVisLocalMVSettings.fastRefresh = False Then
+                            UpdateStatusBar(95, "Updating line-marking...")
+                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating line-marking...")
+                            AJEBVisLinemarking.createRangesfromLayers(eyeVisualisation)
+
+                            AJEBVisLinemarking.UpdateAll() '6.0.1
+
+                            AJEBVisLinemarking.Draw(eyeVisualisation) '6.0.1
+
+                        End If
+
+                        'if autoupdate
+                        If AJEBCADUtilities.AutoUpdate = True Then
+                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating CAD Output...")
+                            AJEBCADUtilities.setupEntities(True)
+                            AJEBCADUtilities.drawEntities(False, False, "SightDistance")
+                            AJEBCADUtilities.saveCAD(False, "") 'flag
+
+                        End If
+                    End If
+
+
+                Catch ex As Exception
+                    AJEBVisLocalMVSettings.errorsFound = True
+                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refresh error: " & ex.Message)
+                End Try
+                Try '5.6.1
+
+                    UpdateStatusBar(95, "Displaying Contours...")
+                    Dim surfaceContours As New List(Of VisSurface)
+                    surfaceContours = AJEBVisToggleDisplay.loadDataSurfaceContours
+                    AJEBVisualisation.DisplaySurfaceContours(surfaceContours, eyeVisualisation)
+                Catch ex As Exception
+                    AJEBVisLocalMVSettings.errorsFound = True
+                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error displaying contours: " & ex.Message)
+                End Try
+
+                Try 'sightdistance
+                    UpdateStatusBar(100, "Displaying...")
+
+                    ' The inner Try lets sight distance and the final status write still run if
+                    ' the graphics regen fails.
+                    Try
+                        eyeVisualisation.Entities.Regen()
+                        eyeVisualisation.Refresh()
+                        eyeVisualisation.Update()
+                    Catch ex As Exception
+                        AJEBVisLocalMVSettings.errorsFound = True
+                        AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error updating graphics engine: " & ex.Message)
+                    End Try
+                    '5.9.10
+                    For i = 0 To Ribbon1.Tabs.Count - 1
+                        If Ribbon1.Tabs(i).Text = "Sight Distance" Then
+                            UpdateStatusBar(100, "Calculating sight-distance...")
+                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Calculating sight distance...")
+
+                            RefreshSightDistance()
+                        End If
+                    Next
+
+                    ' "Complete" and the ribbon state are saved only when this block gets this
+                    ' far. A refresh with processVis False saves neither.
+                    AJEBVisLocalMVSettings.status = "Complete"
+                    AJEBVisLocalMVSettings.write(AJEBVisualisation.RefreshFilePath)
+
+                    AJEBVisualisation.SaveRefreshSettings(AJEBVisualisation.RefreshFilePath, Ribbon1) '6.6.2
+                    UpdateStatusBar(0, "Refresh complete.")
+                    ' The errors label shows if any earlier stage flagged errors during this
+                    ' refresh.
+                    If AJEBVisLocalMVSettings.errorsFound = True Then
+                        tsErrorsFound.Visible = True
+                    End If
+                    AJEBVisLocalMVSettings.refreshLog.Add("Model Viewer File Format: v" & AJEBVisLocalMVSettings.modelViewerVersion)
+                    AJEBVisLocalMVSettings.refreshLog.Add("X Transform: " & FormatNumber(AJEBVisLocalMVSettings.XTransform, 2))
+                    AJEBVisLocalMVSettings.refreshLog.Add("Y Transform: " & FormatNumber(AJEBVisLocalMVSettings.YTransform, 2))
+                    AJEBVisLocalMVSettings.refreshLog.Add("Z Base: " & FormatNumber(AJEBVisLocalMVSettings.ExaggerationBase, 2))
+                    AJEBVisLocalMVSettings.refreshLog.Add("Run Locally: " & AJEBVisLocalMVSettings.RunLocally)
+                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refresh completed.")
+
+                Catch ex As Exception
+                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refresh error: " & ex.Message)
+                End Try
+
+            End If
+
+            ' The refreshing flag is cleared on every path that reaches here, including when
+            ' nothing was processed.
+            refreshing = False
+            ' Zoom-to-fit runs only after a first load, and only when meshes were collected.
+            ' Eyeshot exceptions from the view change are ignored.
+            If refreshZoomFit = True Then
+                Try
+                    If allMesh.Count > 0 Then
+                        eyeVisualisation.SetView(viewType.Trimetric)
+                        eyeVisualisation.ZoomFit(allMesh, False)
+                    End If
+                Catch ex As devDept.EyeshotException
+
+                End Try
+
+            End If
+
+            ' The cursor and progress bar are reset on every path, and the status reads "Refresh
+            ' complete." even when no build ran.
+            eyeVisualisation.UseWaitCursor = False
+            eyeVisualisation.Cursor = Cursors.Default
+            '5.0.11
+            eyeVisualisation.myProgr.Visible = False
+            ToolStripStatusLabel1.Text = "Refresh complete."
+        End If
+    End Sub
+
+    Public Sub CutOutImport()
+        ' Import is refused while cut-outs are toggled off, and a message tells the user how to
+        ' turn them on.
+        If AJEBVisLocalMVSettings.ShowTrees = False Then
+            Dim tMsg As String
+            tMsg = MsgBox("Toggle ON Cut-outs via the Objects Tab on the Ribbon before importing Cut-outs", MsgBoxStyle.Information, "Cut-outs")
+            Exit Sub
+        End If
+        ' The window is restored to normal before AutoCAD shows the modal import dialog.
+        Me.WindowState = FormWindowState.Normal
+
+        Dim ty As New AJEBfrmVisImportTrees(False, 0, 0, 3, 5, "", 0, "", 0, 0)
+
+        ' ShowModalDialog blocks until the import dialog closes.
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModalDialog(ty)
+    End Sub
+
+
+    Public Sub ShowCatchmentAnalysis()
+        Dim form = New AJEBfrmCatchmentAnalysis
+        ' ShowModelessDialog returns at once, leaving the catchment dialog open alongside AutoCAD.
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(form)
+    End Sub
+#End Region
+
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Model1 As devDept.Eyeshot.Control.Model
+    Friend WithEvents grpStrings As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvStrings As System.Windows.Forms.DataGridView
+    Friend WithEvents grpPointGroups As System.Windows.Forms.GroupBox
+    Friend WithEvents cboPointGroups As System.Windows.Forms.ComboBox
+    Friend WithEvents btnShowPointGroup As System.Windows.Forms.Button
+    Friend WithEvents grpPoints As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvPoints As System.Windows.Forms.DataGridView
+    Friend WithEvents grpStringSetTable As System.Windows.Forms.GroupBox
+    Friend WithEvents btnSurveySetTable As System.Windows.Forms.Button
+    Friend WithEvents cboStringSetTable As System.Windows.Forms.ComboBox
+    Friend WithEvents RibbonTab1 As System.Windows.Forms.RibbonTab
+    Public WithEvents Ribbon1 As System.Windows.Forms.Ribbon
+    Friend WithEvents RibbonTab2 As System.Windows.Forms.RibbonTab
+    Friend WithEvents btnMovePointDown As System.Windows.Forms.Button
+    Friend WithEvents btnMovePointUp As System.Windows.Forms.Button
+    Friend WithEvents ribPnlStringEdit As System.Windows.Forms.RibbonTab
+    Friend WithEvents RibbonPanel1 As System.Windows.Forms.RibbonPanel
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ComputeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OrderByPointNumberToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OrderByDistanceToNextToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents UseAIToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents StringProperitesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OrderByManualSelectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteSegmentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitBySegmentDistanceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitByIntersectionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RenumberPointsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EditPointToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ribBtnRefresh As System.Windows.Forms.RibbonButton
+    Friend WithEvents RibbonSeparator1 As System.Windows.Forms.RibbonSeparator
+    Friend WithEvents btnStringDisplay As Button
+    Friend WithEvents cmdPrompt As Label
+    Friend WithEvents ResetToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents ParametersToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AddArcToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AddLineToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AddToolStripMenuItem As ToolStripMenuItem
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CloseStringToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SurfaceExcludeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RemoveParameterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShowStringIntersectsAllStringsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
+    Friend WithEvents EditCodeToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MatchCodeToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents JoinStringsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CreateStringBetweenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SwapPointNumbersToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RibbonPanel2 As RibbonPanel
+    Friend WithEvents ribChkLiveOutput As RibbonCheckBox
+    Friend WithEvents ribChkShowPointNumber As RibbonCheckBox
+    Friend WithEvents ribChkShowElevation As RibbonCheckBox
+    Friend WithEvents ribChkShowCode As RibbonCheckBox
+    Friend WithEvents RibbonPanel3 As RibbonPanel
+    Friend WithEvents ribChkShowStrings As RibbonCheckBox
+    Friend WithEvents ribCboStringThickness As RibbonComboBox
+    Friend WithEvents RibbonPanel4 As RibbonPanel
+    Friend WithEvents ribChkShowContours As RibbonCheckBox
+    Friend WithEvents ribChkShowTriangles As RibbonCheckBox
+    Friend WithEvents ribPnlPointEdit As RibbonTab
+    Friend WithEvents RibbonPanel5 As RibbonPanel
+    Friend WithEvents ribBtnCrossingBreaklinesReport As RibbonButton
+    Friend WithEvents RibbonPanel6 As RibbonPanel
+    Friend WithEvents ribStringUtils As RibbonButton
+    Friend WithEvents RibbonButton7 As RibbonButton
+    Friend WithEvents RibbonButton8 As RibbonButton
+    Friend WithEvents RibbonButton9 As RibbonButton
+    Friend WithEvents RibbonPanel7 As RibbonPanel
+    Friend WithEvents ribBtnOrderByDistanceToNext As RibbonButton
+    Friend WithEvents ribBtnOrderByPointNumber As RibbonButton
+    Friend WithEvents ribBtnOrderByManualSelect As RibbonButton
+    Friend WithEvents ribBtnAISolver As RibbonButton
+    Friend WithEvents RibbonPanel8 As RibbonPanel
+    Friend WithEvents ribBtnDeleteSegment As RibbonButton
+    Friend WithEvents ribBtnSplitByDistance As RibbonButton
+    Friend WithEvents ribBtnJoinStrings As RibbonButton
+    Friend WithEvents ribBtnJoinStringsCreate As RibbonButton
+    Friend WithEvents ribBtnReset As RibbonButton
+    Friend WithEvents RibbonPanel9 As RibbonPanel
+    Friend WithEvents ribBtnEditCode As RibbonButton
+End Class
