@@ -1,0 +1,1 @@
+' Replacement of DotSpatial.Projections handing on to ProjNET.

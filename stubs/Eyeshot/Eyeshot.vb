@@ -1,0 +1,1 @@
+' Stand-in of devDept Eyeshot: real geometry and files, a plain renderer control.

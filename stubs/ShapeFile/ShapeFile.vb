@@ -1,0 +1,1 @@
+' Replacement of NetTopologySuite.IO.ShapeFile handing on to NetTopologySuite.IO.Esri.Shapefile.

@@ -1,0 +1,1 @@
+' Small working replacement of SharpAvi: an AVI (RIFF) writer.

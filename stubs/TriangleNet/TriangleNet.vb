@@ -1,0 +1,1 @@
+' Replacement of Triangle.NET handing on to NetTopologySuite's triangulation.

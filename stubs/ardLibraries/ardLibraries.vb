@@ -1,0 +1,1 @@
+' Stand-in of the maker's library ardLibraries (also spelled torriRia, rallavioLibraries).
