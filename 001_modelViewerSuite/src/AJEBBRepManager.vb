@@ -63,7 +63,7 @@ Imports System.Runtime.Serialization.Formatters.Binary
     ''' not be saved.
     ''' </summary>
     Public Shared Sub Write()
-        Dim filePath As String = torriRia.modPublics.zdat.filePaths.datafolder & "visBRepDisplayData.dat"
+        Dim filePath As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "visBRepDisplayData.dat"
 
         ' Serialize a simple object tree.
         Try
@@ -77,7 +77,7 @@ Imports System.Runtime.Serialization.Formatters.Binary
 
     End Sub
     Public Shared Sub Read()
-        Dim filePath As String = torriRia.modPublics.zdat.filePaths.datafolder & "visBRepDisplayData.dat"
+        Dim filePath As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "visBRepDisplayData.dat"
 
         Try
 

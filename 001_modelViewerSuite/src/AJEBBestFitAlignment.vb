@@ -3,18 +3,18 @@
 ''' GetAlignment works on the list passed to it, not on the list stored by the constructor.
 ''' </summary>
 Public Class AJEBBestFitAlignment
-    Private ReadOnly _points As List(Of torriRia.AJEBGeom.point)
+    Private ReadOnly _points As List(Of ardLibraries.AJEBGeom.point)
     Private ReadOnly _radii As List(Of Double)
 
     ''' <summary>
     ''' Both lists are kept by reference, and radii may be Nothing.
     ''' </summary>
-    Public Sub New(ByVal points As List(Of torriRia.AJEBGeom.point), Optional ByVal radii As List(Of Double) = Nothing)
+    Public Sub New(ByVal points As List(Of ardLibraries.AJEBGeom.point), Optional ByVal radii As List(Of Double) = Nothing)
         _points = points
         _radii = radii
     End Sub
 
-    Private Function FitPolynomial(ByVal points As List(Of torriRia.AJEBGeom.point), ByVal degree As Integer) As Double()
+    Private Function FitPolynomial(ByVal points As List(Of ardLibraries.AJEBGeom.point), ByVal degree As Integer) As Double()
         Dim n As Integer = points.Count
         Dim A(n - 1, degree) As Double
         Dim b(n - 1, 0) As Double
@@ -87,7 +87,7 @@ Public Class AJEBBestFitAlignment
     ''' Returns Count - 1 plan (XY) distances, so Z is ignored. A list of zero or one point gives an
     ''' empty list. For (0,0) to (3,4) the length is 5.
     ''' </summary>
-    Private Function GetSegmentLengths(ByVal points As List(Of torriRia.AJEBGeom.point)) As List(Of Double)
+    Private Function GetSegmentLengths(ByVal points As List(Of ardLibraries.AJEBGeom.point)) As List(Of Double)
         Dim segmentLengths As New List(Of Double)()
         For i As Integer = 1 To points.Count - 1
             Dim length As Double = Math.Sqrt(Math.Pow(points(i).X - points(i - 1).X, 2) + Math.Pow(points(i).Y - points(i - 1).Y, 2))
@@ -112,7 +112,7 @@ Public Class AJEBBestFitAlignment
     ''' Coincident points give d = 0 and a NaN result. For p1 = (0,0) and p2 = (2,0), alpha is pi/2
     ''' and beta is 0, so the result is the midpoint (1,0) whatever r is.
     ''' </summary>
-    Private Function GetCircleCenter(ByVal p1 As torriRia.AJEBGeom.point, ByVal p2 As torriRia.AJEBGeom.point, ByVal r As Double) As torriRia.AJEBGeom.point
+    Private Function GetCircleCenter(ByVal p1 As ardLibraries.AJEBGeom.point, ByVal p2 As ardLibraries.AJEBGeom.point, ByVal r As Double) As ardLibraries.AJEBGeom.point
         Dim dx As Double = p2.X - p1.X
         Dim dy As Double = p2.Y - p1.Y
         Dim d As Double = Math.Sqrt(Math.Pow(dx, 2) + Math.Pow(dy, 2))
@@ -120,7 +120,7 @@ Public Class AJEBBestFitAlignment
         Dim beta As Double = r * Math.Tan((Math.PI / 2) - alpha)
         Dim cx As Double = p1.X + dx / 2 - beta * dy / d
         Dim cy As Double = p1.Y + dy / 2 + beta * dx / d
-        Return New torriRia.AJEBGeom.point(cx, cy)
+        Return New ardLibraries.AJEBGeom.point(cx, cy)
 
     End Function
     ''' <summary>
@@ -268,7 +268,7 @@ Public Class AJEBBestFitAlignment
     ''' Fits y as a polynomial of degree n in X. Row i of A is 1, x, x^2, and so on, so for n = 2
     ''' and x = 3 the row is 1, 3, 9. Needs at least n + 1 points.
     ''' </summary>
-    Private Function LeastSquaresFit(ByVal points As List(Of torriRia.AJEBGeom.point), ByVal n As Integer) As Double()
+    Private Function LeastSquaresFit(ByVal points As List(Of ardLibraries.AJEBGeom.point), ByVal n As Integer) As Double()
         Dim m As Integer = points.Count
         Dim A(m - 1, n) As Double
         Dim b(m - 1) As Double
@@ -321,7 +321,7 @@ Public Class AJEBBestFitAlignment
     ''' <summary>
     ''' Produces one IP for each consecutive pair of points, in input order.
     ''' </summary>
-    Public Function GetAlignment(points As List(Of torriRia.AJEBGeom.point)) As List(Of IP)
+    Public Function GetAlignment(points As List(Of ardLibraries.AJEBGeom.point)) As List(Of IP)
         ' Calculate the segment lengths
         Dim segmentLengths = GetSegmentLengths(points)
 
@@ -391,7 +391,7 @@ Public Class IP
     Public Property Type As IPType
     Public Property Length As Double
     Public Property Radius As Double?
-    Public Property StartPoint As torriRia.AJEBGeom.point
-    Public Property EndPoint As torriRia.AJEBGeom.point
+    Public Property StartPoint As ardLibraries.AJEBGeom.point
+    Public Property EndPoint As ardLibraries.AJEBGeom.point
 
 End Class

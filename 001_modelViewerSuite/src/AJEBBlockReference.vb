@@ -50,7 +50,7 @@ Public Class AJEBBlockReference
             ' Converts speed per hour to a per-second rate (1 km/h = 0.277778 m/s, 1 mph = 1.46667
             ' ft/s), then scales it by 0.033 for each step. For example, 60 km/h gives about 0.55
             ' m per step.
-            Dim incAmount As Double = If(torriRia.modPublics.zdat.myDefaults.isMetric(), myObject.animationSpeed * 0.277778 * 0.033, myObject.animationSpeed * 1.46667 * 0.033)
+            Dim incAmount As Double = If(ardLibraries.modPublics.zdat.myDefaults.isMetric(), myObject.animationSpeed * 0.277778 * 0.033, myObject.animationSpeed * 1.46667 * 0.033)
             Dim startChainage As Double = myObject.position.horizontal.returnStartChainage()
             Dim endchainage As Double = myObject.position.horizontal.returnEndChainage()
             If Not myObject.animateReverse Then
@@ -82,7 +82,7 @@ Public Class AJEBBlockReference
                                                                                 myObject.position.horizontal.pointLocation.Y - AJEBVisLocalMVSettings.YTransform,
                                                                                 myObject.position.vertical.elevation)
             movefrom = New devDept.Geometry.Point3D(myObject.InsertionX, myObject.InsertionY, myObject.InsertionZ)
-            Dim furtherPoint As torriRia.AJEBGeom.point = myObject.position.horizontal.returnPoint(curChainage, 5)
+            Dim furtherPoint As ardLibraries.AJEBGeom.point = myObject.position.horizontal.returnPoint(curChainage, 5)
             If firstOne Then
                 ' The grade axis is fixed on the first step. Both of its ends are at InsertionZ,
                 ' so the axis is horizontal along the initial direction.
@@ -104,7 +104,7 @@ Public Class AJEBBlockReference
             nextPos.horizontal.pointLocation.Y -= AJEBVisLocalMVSettings.YTransform
             ' In reverse the argument order is swapped, so the grade is measured along the
             ' direction of travel.
-            rotateAngleAxisX = If(myObject.animateReverse, getAngleRad(New torriRia.AJEBGeom.point(nextPos.horizontal.pointLocation.X, nextPos.horizontal.pointLocation.Y, nextPos.vertical.elevation), New torriRia.AJEBGeom.point(moveToPos.X, moveToPos.Y, moveToPos.Z)), getAngleRad(New torriRia.AJEBGeom.point(moveToPos.X, moveToPos.Y, moveToPos.Z), New torriRia.AJEBGeom.point(nextPos.horizontal.pointLocation.X, nextPos.horizontal.pointLocation.Y, nextPos.vertical.elevation)))
+            rotateAngleAxisX = If(myObject.animateReverse, getAngleRad(New ardLibraries.AJEBGeom.point(nextPos.horizontal.pointLocation.X, nextPos.horizontal.pointLocation.Y, nextPos.vertical.elevation), New ardLibraries.AJEBGeom.point(moveToPos.X, moveToPos.Y, moveToPos.Z)), getAngleRad(New ardLibraries.AJEBGeom.point(moveToPos.X, moveToPos.Y, moveToPos.Z), New ardLibraries.AJEBGeom.point(nextPos.horizontal.pointLocation.X, nextPos.horizontal.pointLocation.Y, nextPos.vertical.elevation)))
             delta = devDept.Geometry.Vector3D.Subtract(moveToPos, movefrom)
             newAngleasRadians = devDept.Geometry.Utility.DegToRad(myObject.position.horizontal.rotation)
             Me.Visible = myObject.position.vertical.elevation >= -100 AndAlso myObject.visible
@@ -190,7 +190,7 @@ Public Class AJEBBlockReference
     ''' Grade angle taking the horizontal run as 1 unit, which matches the 1-unit look-ahead. A rise
     ''' of 0.05 gives about 0.04996 rad.
     ''' </summary>
-    Private Function getAngleRad(ByVal p1 As torriRia.AJEBGeom.point, ByVal p2 As torriRia.AJEBGeom.point) As Double
+    Private Function getAngleRad(ByVal p1 As ardLibraries.AJEBGeom.point, ByVal p2 As ardLibraries.AJEBGeom.point) As Double
 
         Return Math.Atan2(p2.Z - p1.Z, 1)
         End Function

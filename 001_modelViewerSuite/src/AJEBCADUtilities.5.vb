@@ -2,7 +2,7 @@ Option Explicit On
 Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.Geometry
-Imports torriRia.BELVETECGeom
+Imports ardLibraries.BELVETECGeom
 
 Partial Public Class AJEBCADUtilities
 

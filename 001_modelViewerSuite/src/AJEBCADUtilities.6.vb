@@ -2,7 +2,7 @@ Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.Geometry
 Imports devDept.Eyeshot
-Imports torriRia.BELVETECGeom
+Imports ardLibraries.BELVETECGeom
 
 Partial Public Class AJEBCADUtilities
 

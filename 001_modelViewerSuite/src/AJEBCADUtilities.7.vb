@@ -28,7 +28,7 @@ Partial Public Class AJEBCADUtilities
 
                     Dim count As Integer = 0
                     Using plView_Extent As New Polyline
-                        For Each curPoint As torriRia.BELVETECGeom.point In curEntity._PointList
+                        For Each curPoint As ardLibraries.BELVETECGeom.point In curEntity._PointList
                             ' Zero bulge and widths give straight, zero-width segments, and count
                             ' keeps vertices in list order.
                             plView_Extent.AddVertexAt(count, New Point2d(curPoint.X, curPoint.Y), 0, 0, 0)
@@ -291,7 +291,7 @@ Partial Public Class AJEBCADUtilities
     Public Shared Sub saveCAD(ByVal SettingsOnly As Boolean, Optional fileName As String = "")
         ' For a full save the given fileName is ignored and the fixed data-folder file is used.
         ' Only a settings-only save writes to the caller's path.
-        If SettingsOnly = False Then fileName = torriRia.modPublics.zdat.filePaths.datafolder + "VisCAD2.txt"
+        If SettingsOnly = False Then fileName = ardLibraries.modPublics.zdat.filePaths.datafolder + "VisCAD2.txt"
 
         Dim sw_OutputFile As New IO.StreamWriter(fileName)
         Try

@@ -1,4 +1,4 @@
-Imports torriRia
+Imports ardLibraries
 
 ''' <summary>
 ''' No properties or constructor, so every field keeps its default.

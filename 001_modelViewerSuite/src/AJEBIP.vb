@@ -1,4 +1,4 @@
-Imports torriRia
+Imports ardLibraries
 
 ''' <summary>
 ''' An insertion point is either a plain XYZ point or the start of an arc with its end, radius,

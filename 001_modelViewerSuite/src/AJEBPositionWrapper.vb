@@ -1,4 +1,4 @@
-Imports torriRia
+Imports ardLibraries
 
 ''' <summary>
 ''' A position is split into a horizontal part and a vertical part. Both start as new instances, so

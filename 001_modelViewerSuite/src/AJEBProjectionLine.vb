@@ -1,4 +1,4 @@
-Imports torriRia
+Imports ardLibraries
 
 ''' <summary>
 ''' A line that gives a calculated point from a source position, source id, angle and reference

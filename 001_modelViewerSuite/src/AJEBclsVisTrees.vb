@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement.Tab
-Imports torriRia
+Imports ardLibraries
 Imports devDept
 Imports devDept.Eyeshot
 Imports devDept.Eyeshot.Entities

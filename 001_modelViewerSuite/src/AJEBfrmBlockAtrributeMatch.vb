@@ -1,4 +1,4 @@
-Imports torriRia
+Imports ardLibraries
 
 Public Class AJEBfrmBlockAtrributeMatch
     Public curPointStyle As BELVETECCogoPointStyle

@@ -9,10 +9,10 @@ Imports Autodesk.AutoCAD.Geometry
 Imports Autodesk.Civil.DatabaseServices
 
 #End If
-Imports modelViewerSuite.ardLibraries.BELVETECCogoPointManager
-Imports modelViewerSuite.ardLibraries.AJEBDPIScaling
-Imports modelViewerSuite.ardLibraries.demComponents
-Imports modelViewerSuite.ardLibraries.modPublics
+Imports ardLibraries.BELVETECCogoPointManager
+Imports ardLibraries.AJEBDPIScaling
+Imports ardLibraries.demComponents
+Imports ardLibraries.modPublics
 Imports Fill = System.Drawing.Drawing2D.FillMode
 
 Public Class AJEBfrmCodeList

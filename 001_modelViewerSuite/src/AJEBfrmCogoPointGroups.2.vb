@@ -1,6 +1,6 @@
-Imports torriRia.modPublics
-Imports torriRia.TaggingManager
-Imports torriRia.BELVETECPointGroupTagging.PGVars
+Imports ardLibraries.modPublics
+Imports ardLibraries.TaggingManager
+Imports ardLibraries.BELVETECPointGroupTagging.PGVars
 Partial Public Class AJEBfrmCogoPointGroups
     Inherits System.Windows.Forms.Form
 
@@ -181,9 +181,9 @@ Partial Public Class AJEBfrmCogoPointGroups
     End Sub
 
     Private Sub AJEBfrmCogoPointGroups_Load(sender As Object, e As EventArgs)
-        lstPointGroups.Height = torriRia.AJEBDPIScaling.ScaleValue(482)
-        torriRia.AJEBDPIScaling.RescaleButtonImages(Me)
-        torriRia.AJEBDPIScaling.FixWrongScalingInGroupBoxes(Me)
+        lstPointGroups.Height = ardLibraries.AJEBDPIScaling.ScaleValue(482)
+        ardLibraries.AJEBDPIScaling.RescaleButtonImages(Me)
+        ardLibraries.AJEBDPIScaling.FixWrongScalingInGroupBoxes(Me)
         ' Keeps the change handlers from writing to a group while the form is being set up.
         loading = True
         Call belvetecTrans.evaluateForm(Me)

@@ -1,6 +1,6 @@
 Imports System.Text
 Imports LANTERIXApi
-Imports torriRia
+Imports ardLibraries
 Public Class AJEBfrmCogoPointInquiryTool
     ''' <summary>
     ''' Stays True until the form's Load handler runs, so the point-number TextChanged handlers do

@@ -1,4 +1,4 @@
-Imports torriRia
+Imports ardLibraries
 Imports devDept.Eyeshot.Entities
 
 Public Class AJEBfrmLoftManager
@@ -20,7 +20,7 @@ Public Class AJEBfrmLoftManager
         LANTERIXApi.PopulateControls.PopulateCodeListCombo(cboCode)
         AJEBclsModelStyle.PopulateMaterialGroupList(cboMaterial, False, False)
 
-        BELVETECLoftManager.loftManager = BELVETECLoftManagerIO.Read(torriRia.modPublics.zdat.filePaths.datafolder & "VisLofts.dat")
+        BELVETECLoftManager.loftManager = BELVETECLoftManagerIO.Read(ardLibraries.modPublics.zdat.filePaths.datafolder & "VisLofts.dat")
         BELVETECLoftManager.LoadList(lstLoftGroups)
         chkShowLofts.Checked = BELVETECLoftManager.loftManager.ShowLofts
         If lstLoftGroups.Items.Count > 0 Then
@@ -52,7 +52,7 @@ Public Class AJEBfrmLoftManager
     End Sub
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         BELVETECLoftManager.loftManager.ShowLofts = chkShowLofts.Checked
-        Call BELVETECLoftManagerIO.Write(torriRia.modPublics.zdat.filePaths.datafolder & "VisLofts.dat", BELVETECLoftManager.loftManager)
+        Call BELVETECLoftManagerIO.Write(ardLibraries.modPublics.zdat.filePaths.datafolder & "VisLofts.dat", BELVETECLoftManager.loftManager)
         Me.Close()
     End Sub
     Private Sub btnAddGroup_Click(sender As Object, e As EventArgs) Handles btnAddGroup.Click
@@ -60,7 +60,7 @@ Public Class AJEBfrmLoftManager
         clearDetails()
         ' These defaults match clearDetails and the designer: chainage -1000 to 10000, offset and
         ' elevation 0.
-        curLoft = New BELVETECLoftedSolid("", cboString.Text, "C.L.", "-1000", "10000", "", New torriRia.BELVETECGeom.point(0, 0), "None", 0, 0)
+        curLoft = New BELVETECLoftedSolid("", cboString.Text, "C.L.", "-1000", "10000", "", New ardLibraries.BELVETECGeom.point(0, 0), "None", 0, 0)
         BELVETECLoftManager.loftManager.LoftList.Add(curLoft)
         grpDetails.Enabled = True
         curLoft.Name = BELVETECLoftManager.setUniqueName("Unnamed Loft Group")
@@ -124,7 +124,7 @@ Public Class AJEBfrmLoftManager
                 ' edits are kept when another group is selected.
                 If curLoft IsNot Nothing Then
                     Call BELVETECLoftManager.SetFromForm(Me, curLoft.GUID)
-                    BELVETECLoftManagerIO.Write(torriRia.modPublics.zdat.filePaths.datafolder & "VisLofts.dat", BELVETECLoftManager.loftManager)
+                    BELVETECLoftManagerIO.Write(ardLibraries.modPublics.zdat.filePaths.datafolder & "VisLofts.dat", BELVETECLoftManager.loftManager)
                 End If
                 curLoft = BELVETECLoftManager.GetLoft(lstLoftGroups.SelectedItem.ToString)
                 Call BELVETECLoftManager.SetToForm(Me, lstLoftGroups.SelectedItem.ToString)
@@ -164,7 +164,7 @@ Public Class AJEBfrmLoftManager
     End Sub
     Private Sub btnPickBasePoint_Click(sender As Object, e As EventArgs) Handles btnPickBasePoint.Click
         Try
-            Dim pnt As torriRia.BELVETECGeom.point = LANTERIXApi.onScreenPick.pick2dPoint("Select Base Point: ")
+            Dim pnt As ardLibraries.BELVETECGeom.point = LANTERIXApi.onScreenPick.pick2dPoint("Select Base Point: ")
             ' The base point is stored as "X|Y", for example "12.5|40".
             txtBasePoint.Text = pnt.X & "|" & pnt.Y
         Catch ex As Exception

@@ -1,7 +1,7 @@
 Imports TermReplacer
-Imports torriRia
-Imports torriRia.AJEBDPIScaling
-Imports torriRia.modPublics
+Imports ardLibraries
+Imports ardLibraries.AJEBDPIScaling
+Imports ardLibraries.modPublics
 Imports LANTERIXApi
 Imports Autodesk.AutoCAD.ApplicationServices.Application
 ''' <summary>

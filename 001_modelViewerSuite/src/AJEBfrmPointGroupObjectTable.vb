@@ -1,5 +1,5 @@
-Imports torriRia
-Imports torriRia.modPublics
+Imports ardLibraries
+Imports ardLibraries.modPublics
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports Autodesk.AutoCAD.ApplicationServices
 Imports TermReplacer

@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports torriRia.modPublics
+Imports ardLibraries.modPublics
 
 ''' <summary>
 ''' This form edits curPointStyle.PropertyList in place. Adds, deletes and moves change the style at
@@ -258,8 +258,8 @@ Public Class AJEBfrmPointPropertyList
         cboKnownProperty.Items.Add("Added Level")
 
         ' 227 is the designer height at 96 DPI, matching AutoScaleDimensions.
-        lstPropertyList.Height = torriRia.AJEBDPIScaling.ScaleValue(227)
-        torriRia.AJEBDPIScaling.RescaleButtonImages(Me)
+        lstPropertyList.Height = ardLibraries.AJEBDPIScaling.ScaleValue(227)
+        ardLibraries.AJEBDPIScaling.RescaleButtonImages(Me)
 
         belvetecTrans.evaluateForm(Me)
 

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports torriRia.modPublics
+Imports ardLibraries.modPublics
 
 Partial Public Class AJEBfrmSectionalStringVolumes
     Inherits System.Windows.Forms.Form

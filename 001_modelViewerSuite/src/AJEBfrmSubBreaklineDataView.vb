@@ -1,4 +1,4 @@
-Imports torriRia
+Imports ardLibraries
 
 Public Class AJEBfrmSubBreaklineDataView
     Private curSubBreakline As BELVETECSubBreakline

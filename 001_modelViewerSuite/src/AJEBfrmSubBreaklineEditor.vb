@@ -1,6 +1,6 @@
 Imports Autodesk.AutoCAD.Windows
 Imports TermReplacer
-Imports torriRia
+Imports ardLibraries
 Public Class AJEBfrmSubBreaklineEditor
 
     ''' <summary>

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports torriRia
+Imports ardLibraries
 
 Public Class AJEBfrmSurfaceSectionalVolumes
 

@@ -1,5 +1,5 @@
 Imports Autodesk.AutoCAD.ApplicationServices
-Imports rallavioLibraries
+Imports ardLibraries
 
 Public Class AJEBfrmVIsLMSightDist
     ''' <summary>

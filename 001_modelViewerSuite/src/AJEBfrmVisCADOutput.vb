@@ -1,9 +1,9 @@
 Imports System.ComponentModel
 Imports System.IO
-Imports torriRia
-Imports torriRia.AJEBDPIScaling
-Imports torriRia.modPublics
-Imports torriRia.modStandardRoutines
+Imports ardLibraries
+Imports ardLibraries.AJEBDPIScaling
+Imports ardLibraries.modPublics
+Imports ardLibraries.modStandardRoutines
 
 Public Class AJEBfrmVisCADOutput
 

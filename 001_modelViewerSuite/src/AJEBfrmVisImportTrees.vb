@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 Imports System.IO
-Imports torriRia
+Imports ardLibraries
 Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.EditorInput
 
@@ -251,8 +251,8 @@ Public Class AJEBfrmVisImportTrees
 
         If rdoEnclosedArea.Checked = True Then
           Try
-            Dim bPline As New List(Of torriRia.BELVETECGeom.point)
-            Dim bPBounding As New List(Of torriRia.BELVETECGeom.point)
+            Dim bPline As New List(Of ardLibraries.BELVETECGeom.point)
+            Dim bPBounding As New List(Of ardLibraries.BELVETECGeom.point)
             ListPolylineVertices(bPline)
             getBoundingofPoints(bPline, bPBounding)
             Dim ImageWidth As Integer
@@ -263,7 +263,7 @@ Public Class AJEBfrmVisImportTrees
             ' zero or less places none.
             For Index As Integer = 1 To txtTreeCount.Text
               Dim isInside As Boolean = False
-              Dim trPt As New torriRia.BELVETECGeom.point
+              Dim trPt As New ardLibraries.BELVETECGeom.point
 
               returnRandomPointinPolygon(bPBounding, bPline, trPt, isInside)
               If isInside = True Then

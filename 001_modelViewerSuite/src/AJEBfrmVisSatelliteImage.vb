@@ -3,7 +3,7 @@ Imports GMap.NET.MapProviders
 Imports GMap.NET.WindowsForms
 Imports GMap.NET.WindowsForms.Markers
 Imports devDept.Geometry
-Imports torriRia
+Imports ardLibraries
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
 Imports System.IO

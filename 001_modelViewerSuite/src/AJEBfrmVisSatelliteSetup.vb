@@ -3,8 +3,8 @@ Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.Geometry
 Imports Autodesk.AutoCAD.EditorInput
-Imports torriRia
-Imports torriRia.BELVETECGeom
+Imports ardLibraries
+Imports ardLibraries.BELVETECGeom
 Imports DotSpatial.Projections
 ''' <summary>
 ''' Collects the projection, surface colour, transparency, elevation datum shift and start point,
@@ -119,7 +119,7 @@ Public Class AJEBfrmVisSatelliteSetup
     ''' </summary>
     Private Sub AJEBfrmVisSatelliteImageSetup_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        torriRia.AJEBDPIScaling.RescaleButtonImages(Me)
+        ardLibraries.AJEBDPIScaling.RescaleButtonImages(Me)
 
         Dim projections As New ProjectedSystems()
         For I = 0 To projections.Names.Length - 1
@@ -466,7 +466,7 @@ Public Class AJEBfrmVisSatelliteSetup
             Else
                 ' Stays at (0,0) when neither the reference surface option nor a start point
                 ' supplies a corner.
-                Dim surfaceCorner As New torriRia.BELVETECGeom.point(0, 0)
+                Dim surfaceCorner As New ardLibraries.BELVETECGeom.point(0, 0)
                 Dim errorOccured As Boolean
 
                 If rdoNoShift.Checked Then
@@ -491,7 +491,7 @@ Public Class AJEBfrmVisSatelliteSetup
                 End If
 
                 If topLeftX <> 0 And topLeftY <> 0 Then
-                    surfaceCorner = New torriRia.BELVETECGeom.point(topLeftX, topLeftY)
+                    surfaceCorner = New ardLibraries.BELVETECGeom.point(topLeftX, topLeftY)
                 End If
                 Dim surfaceData As New AJEBfrmVisSatelliteSurface(lblFilename.Text, zdat.filePaths.commonFolder & "Visualisation\", txtTransparency.Text, btnColour.BackColor.R, btnColour.BackColor.G, btnColour.BackColor.B, elevationShift, surfaceCorner.X, surfaceCorner.Y, useStartPoint, rdoMetres.Checked, rdoPRJ.Checked, cboCategory.Text, cboSystem.Text)
 

@@ -6,7 +6,7 @@ Imports System.Runtime.InteropServices
 Imports GMap.NET.WindowsForms
 Imports DotSpatial.Projections
 Imports GMap.NET.WindowsForms.Markers
-Imports torriRia
+Imports ardLibraries
 Imports System.Text.Json
 Imports GMap.NET.ObjectModel
 Imports devDept.Geometry

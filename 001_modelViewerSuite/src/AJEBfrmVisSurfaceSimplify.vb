@@ -1,5 +1,5 @@
 Imports TermReplacer
-Imports torriRia
+Imports ardLibraries
 Public Class AJEBfrmVisSurfaceSimplify
 
     ''' <summary>

@@ -1,7 +1,7 @@
 Imports System.IO
-Imports torriRia.BELVETECGeom
-Imports torriRia.modPublics
-Imports torriRia.modStandardRoutines
+Imports ardLibraries.BELVETECGeom
+Imports ardLibraries.modPublics
+Imports ardLibraries.modStandardRoutines
 Imports Autodesk.AutoCAD.ApplicationServices
 
 Partial Public Class AJEBfrmVisToggleDisplay

@@ -1,8 +1,8 @@
-Imports torriRia
-Imports torriRia.AJEBBVESupport
-Imports torriRia.BELVETECGeom
-Imports torriRia.BELVETECTerrainModel
-Imports torriRia.BELVETECUtilities
+Imports ardLibraries
+Imports ardLibraries.AJEBBVESupport
+Imports ardLibraries.BELVETECGeom
+Imports ardLibraries.BELVETECTerrainModel
+Imports ardLibraries.BELVETECUtilities
 Imports BitMiracle.LibTiff.Classic
 Imports LANTERIX.API
 Imports LANTERIX.Common

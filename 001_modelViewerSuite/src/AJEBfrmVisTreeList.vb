@@ -1,11 +1,11 @@
-Imports torriRia.modPublics
-Imports torriRia
+Imports ardLibraries.modPublics
+Imports ardLibraries
 
 Public Class AJEBfrmVisTreeList
 
     Private Sub AJEBfrmVisTreeList_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        torriRia.AJEBDPIScaling.RescaleButtonImages(Me)
-        torriRia.AJEBDPIScaling.rescaleDataGridViewColumsInForm(Me)
+        ardLibraries.AJEBDPIScaling.RescaleButtonImages(Me)
+        ardLibraries.AJEBDPIScaling.rescaleDataGridViewColumsInForm(Me)
     End Sub
 
     Public Sub Init()

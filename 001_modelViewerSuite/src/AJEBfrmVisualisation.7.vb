@@ -4,8 +4,8 @@ Imports devDept.Eyeshot.Control
 Imports devDept.Geometry
 Imports System.Runtime.InteropServices
 Imports System.IO
-Imports modelViewerSuite.ardLibraries
-Imports modelViewerSuite.ardLibraries.modPublics
+Imports ardLibraries
+Imports ardLibraries.modPublics
 Imports LANTERIX.API.ToolTipApi
 
 Partial Public Class AJEBfrmVisualisation

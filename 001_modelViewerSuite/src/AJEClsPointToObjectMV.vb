@@ -266,9 +266,9 @@ Public Class BELVETECPointToObjectMVManager
     ''' when a file exists, otherwise the current list is kept.
     ''' </summary>
     Public Shared Sub read()
-        Dim filePath As String = rallavioLibraries.modPublics.zdat.filePaths.datafolder & "pointsToObjects.dat"
+        Dim filePath As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "pointsToObjects.dat"
         If Not System.IO.File.Exists(filePath) Then
-            filePath = rallavioLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation\pointsToObjects.dat"
+            filePath = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation\pointsToObjects.dat"
         End If
         If System.IO.File.Exists(filePath) Then
             pointToObjectList.Clear()
@@ -537,7 +537,7 @@ Friend Class BELVETECQuadrantBearing
         Dim newEasting As Double = refEasting + deltaEasting
         Dim newNorthing As Double = refNorthing + deltaNorthing
         Dim newPoint As New BELVETECCogoPoint()
-        newPoint.pointDetails = New rallavioLibraries.BELVETECGeom.point(newEasting, newNorthing, elevation)
+        newPoint.pointDetails = New ardLibraries.BELVETECGeom.point(newEasting, newNorthing, elevation)
         newPoint.codeString = code
         newPoint.pointDetails.code = code
 
@@ -553,7 +553,7 @@ Friend Class BELVETECQuadrantBearing
             pointGroup.update(Nothing, True)
         Next
 
-        Dim filePath As String = rallavioLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat"
+        Dim filePath As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat"
         BELVETECCogoPointManager.writePoints(filePath, Nothing, False)
         Return newPoint
     End Function

@@ -5,7 +5,7 @@ Imports Autodesk.AutoCAD.Geometry
 Imports Autodesk.AutoCAD.GraphicsInterface
 Imports Autodesk.AutoCAD.Runtime
 Imports devDept.Serialization
-Imports torriRia
+Imports ardLibraries
 Imports modelViewerSuite.eventArgs
 Imports modelViewerSuite.styles
 Imports modelViewerSuite.supportClasses

@@ -3,15 +3,15 @@ Imports System.IO
 Imports System.ComponentModel
 Imports DotSpatial.Projections
 Imports System.CodeDom
-Imports torriRia.modPublics
-Imports torriRia.BELVETECGeom
-Imports torriRia.modCurves
+Imports ardLibraries.modPublics
+Imports ardLibraries.BELVETECGeom
+Imports ardLibraries.modCurves
 Imports System.Math
 Imports System.Collections.Generic
 Imports System.Reflection.Emit
 Imports Eyeshot.Blocks
 Imports LANTERIX.AcadAPI
-Imports torriRia
+Imports ardLibraries
 
 
 Public Class BELVETECCogoPointTypes
@@ -45,7 +45,7 @@ Public Class BELVETECCogoPointTypes
         ''' <summary>
         ''' ByRef so the new X and Y reach the caller even if point is a value type.
         ''' </summary>
-        Sub reProjectPoints(ByRef curPoint As torriRia.BELVETECGeom.point)
+        Sub reProjectPoints(ByRef curPoint As ardLibraries.BELVETECGeom.point)
             ' X and Y are interleaved in one array, as ReprojectPoints expects.
             Dim temp(1) As Double
             ' ReprojectPoints needs one height slot per point; it is not read back, so the point's

@@ -3,7 +3,7 @@ Imports devDept.Geometry
 Imports devDept.Eyeshot.Control
 Imports devDept.Eyeshot.Entities
 Imports devDept.Eyeshot.Translators
-Imports torriRia
+Imports ardLibraries
 
 ''' <summary>
 ''' Eyeshot design control that adds subgrade section labels to the overlay when modelType is

@@ -1,6 +1,6 @@
 Imports System.IO
-Imports torriRia.BELVETECGeom
-Imports torriRia.modPublics
+Imports ardLibraries.BELVETECGeom
+Imports ardLibraries.modPublics
 
 ''' <summary>
 ''' Holds every paste group in memory and stores them in pastedSurfaces.txt in the data folder.

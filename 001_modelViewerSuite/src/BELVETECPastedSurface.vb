@@ -1,5 +1,5 @@
-Imports torriRia.BELVETECGeom
-Imports torriRia.modPublics
+Imports ardLibraries.BELVETECGeom
+Imports ardLibraries.modPublics
 
 ''' <summary>
 ''' One paste group: its options, the ordered names of the source surfaces, the show points and

@@ -360,7 +360,7 @@ Public Class BELVETECPointGroupColumnStyle
                    ByVal headingAlign As BELVETECTextAlign,
                    ByVal LineStyleScale As Double)
 
-        Me.Width = torriRia.AJEBDPIScaling.ScaleValue(CInt(width))
+        Me.Width = ardLibraries.AJEBDPIScaling.ScaleValue(CInt(width))
         Me.Height = height
         Me.TextStyle = textStyle
         Me.TextHeight = textHeight

@@ -1,10 +1,10 @@
-Imports torriRia.BELVETECGeom
+Imports ardLibraries.BELVETECGeom
 Public Class BELVETECPointGroupUtilities
     Public Shared Sub deleteDuplicateCogoPoints(ByVal duplicatePointList As List(Of BELVETECCogoPoint), ByVal tolerance As Double, ByVal keepLowestElevation As Boolean)
         Dim deleteList As New List(Of String)
         Dim pList As New List(Of point)
         For Each curPoint In duplicatePointList
-            Dim curIPoint As torriRia.BELVETECGeom.point = New torriRia.BELVETECGeom.point(curPoint.pointDetails.X, curPoint.pointDetails.Y, curPoint.pointDetails.Z, curPoint.GUID)
+            Dim curIPoint As ardLibraries.BELVETECGeom.point = New ardLibraries.BELVETECGeom.point(curPoint.pointDetails.X, curPoint.pointDetails.Y, curPoint.pointDetails.Z, curPoint.GUID)
             pList.Add(curIPoint)
         Next
         BELVETECUtilities.addPointsToKDTree(pList, False)
@@ -64,8 +64,8 @@ Public Class BELVETECPointGroupUtilities
         Return Nothing
     End Function
     Public Shared Sub createUpdateCivil3DPointGroups(Optional updatePointsList As Boolean = False)
-        torriRia.AJEBC3DCogoPointUtils.updateAllPointGroups()
-        Dim pgList As List(Of String) = torriRia.AJEBC3DCogoPointUtils.getPointGroups
+        ardLibraries.AJEBC3DCogoPointUtils.updateAllPointGroups()
+        Dim pgList As List(Of String) = ardLibraries.AJEBC3DCogoPointUtils.getPointGroups
         If pgList Is Nothing Then
         Else
             For Each curPGName As String In pgList

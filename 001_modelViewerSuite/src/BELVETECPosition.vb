@@ -1,4 +1,4 @@
-Imports torriRia.BELVETECGeom
+Imports ardLibraries.BELVETECGeom
 
 ''' <summary>
 ''' Represents a position for the actor, combination of horizontal reference and a vertical reference

@@ -1,11 +1,11 @@
 Option Infer On
 Option Explicit On
-Imports torriRia.BELVETECGeom
-Imports torriRia.AJEBop
-Imports torriRia.AJEBmath
+Imports ardLibraries.BELVETECGeom
+Imports ardLibraries.AJEBop
+Imports ardLibraries.AJEBmath
 Imports devDept.Geometry
 Imports NetTopologySuite.Geometries
-Imports torriRia
+Imports ardLibraries
 Imports devDept.Eyeshot
 Imports devDept.Eyeshot.Entities
 

@@ -1,4 +1,4 @@
-Imports torriRia
+Imports ardLibraries
 Imports NetTopologySuite.Geometries
 
 ''' <summary>

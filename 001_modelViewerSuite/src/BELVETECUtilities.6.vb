@@ -1,5 +1,5 @@
 Imports devDept.Geometry
-Imports torriRia
+Imports ardLibraries
 
 Partial Public Class BELVETECUtilities
 

@@ -12,8 +12,8 @@ Imports Accord.Math
 Imports Accord.Statistics.Links
 Imports GMap.NET.Projections
 Imports System.Runtime
-Imports torriRia.modStandardRoutines
-Imports torriRia.modPublics
+Imports ardLibraries.modStandardRoutines
+Imports ardLibraries.modPublics
 
 
 ''' <summary>

@@ -1,6 +1,6 @@
-Imports torriRia
+Imports ardLibraries
 Imports System.IO
-Imports torriRia.BELVETECGeom
+Imports ardLibraries.BELVETECGeom
 Imports devDept.Eyeshot
 Imports devDept.Geometry
 

@@ -1,4 +1,4 @@
-Imports torriRia.BELVETECGeom
+Imports ardLibraries.BELVETECGeom
 Imports devDept.Geometry
 
 Public Class DEMTools

@@ -168,7 +168,7 @@ Public Class LEICAXMLReader
     Public Shared Sub ImportPointsAsCivil3D(points As List(Of XMLPoint))
         Dim pointNumber As Integer = 0
         Dim foundNamedPoint As Boolean = False
-        Dim workingpoints As List(Of torriRia.BELVETECGeom.point) = New List(Of torriRia.BELVETECGeom.point)
+        Dim workingpoints As List(Of ardLibraries.BELVETECGeom.point) = New List(Of ardLibraries.BELVETECGeom.point)
 
         ' Iterate over each XMLPoint and create a new COGO point.
         For Each xmlPoint As XMLPoint In points
@@ -194,7 +194,7 @@ Public Class LEICAXMLReader
 
                 ' Create a new COGO point.
                 If Double.IsNaN(north) = True Then Continue For
-                Dim newPoint As torriRia.BELVETECGeom.point = New torriRia.BELVETECGeom.point(north, east, elevation, code)
+                Dim newPoint As ardLibraries.BELVETECGeom.point = New ardLibraries.BELVETECGeom.point(north, east, elevation, code)
                 newPoint.pointNumber = tryPointNumber
                 newPoint.data = xmlPoint.Name
                 workingpoints.Add(newPoint)
@@ -204,7 +204,7 @@ Public Class LEICAXMLReader
         Next
         ' Points are collected first and created in one batch. A point that throws while being
         ' built is skipped without a message.
-        torriRia.AJEBC3DCogoPointUtils.createCivil3DPoints(workingpoints, False, False)
+        ardLibraries.AJEBC3DCogoPointUtils.createCivil3DPoints(workingpoints, False, False)
         BELVETECPointGroupUtilities.createUpdateCivil3DPointGroups(False)
         '  Now we put the new CivilPoints into the Style.PropertyList.
         For Each xmlPoint As BELVETECCogoPoint In BELVETECCogoPointManager.pointList
@@ -220,7 +220,7 @@ Public Class LEICAXMLReader
 
         Next
         ' -- write the cogo points...
-        Dim filename As String = torriRia.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat"
+        Dim filename As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat"
         Dim cogopoints As List(Of BELVETECCogoPoint) = Nothing
         BELVETECCogoPointManager.writePoints(filename, cogopoints, False)
 
@@ -334,7 +334,7 @@ Public Class LEICAXMLReader
 
                 cogoPoints.Add(newPoint)
             Catch ex As Exception
-                torriRia.modStandardRoutines.debugPrintException(ex)
+                ardLibraries.modStandardRoutines.debugPrintException(ex)
             End Try
         Next
         ' -- write the cogo points...
@@ -342,12 +342,12 @@ Public Class LEICAXMLReader
             ' Drawing and saving happen once, after all points are built. A failure here is logged
             ' and cogoPoints keeps its contents.
             BELVETECCogoPointManager.drawCOGOPoints()
-            Dim filename As String = torriRia.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat"
+            Dim filename As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat"
             Dim savedPoints As List(Of BELVETECCogoPoint) = Nothing
             BELVETECCogoPointManager.writePoints(filename, savedPoints, False)
 
         Catch ex As Exception
-            torriRia.modStandardRoutines.debugPrintException(ex)
+            ardLibraries.modStandardRoutines.debugPrintException(ex)
         End Try
 
     End Sub

@@ -1,4 +1,4 @@
-Imports torriRia
+Imports ardLibraries
 
 Public Class SightStyle
     Public StyleName As String

@@ -67,8 +67,8 @@ Public Class Traverse
                 ' Parses the enum name exactly as SaveToFile writes it. Each line needs at least
                 ' 12 fields or the indexing throws.
                 leg.InputType = [Enum].Parse(GetType(LegInputType), fields(0))
-                leg.StartPoint = New torriRia.BELVETECGeom.point(Double.Parse(fields(1)), Double.Parse(fields(2)), Double.Parse(fields(3)))
-                leg.EndPoint = New torriRia.BELVETECGeom.point(Double.Parse(fields(4)), Double.Parse(fields(5)), Double.Parse(fields(6)))
+                leg.StartPoint = New ardLibraries.BELVETECGeom.point(Double.Parse(fields(1)), Double.Parse(fields(2)), Double.Parse(fields(3)))
+                leg.EndPoint = New ardLibraries.BELVETECGeom.point(Double.Parse(fields(4)), Double.Parse(fields(5)), Double.Parse(fields(6)))
                 leg.Direction = Double.Parse(fields(7))
                 leg.Distance = Double.Parse(fields(8))
                 leg.IsStartPointFixed = Boolean.Parse(fields(9))
@@ -97,7 +97,7 @@ Public Class Traverse
     ''' An omitted start point chains the leg onto the last leg's end. The first leg has nothing to
     ''' chain from, so it must supply a start point.
     ''' </summary>
-    Public Sub AddLeg(ByVal direction As Double, ByVal distance As Double, Optional ByVal startPoint As torriRia.BELVETECGeom.point = Nothing)
+    Public Sub AddLeg(ByVal direction As Double, ByVal distance As Double, Optional ByVal startPoint As ardLibraries.BELVETECGeom.point = Nothing)
         ' If no start point is provided, and legs exist, use the end point of the last leg
         If startPoint Is Nothing Then
             If legs.Count > 0 Then
@@ -111,7 +111,7 @@ Public Class Traverse
         legs.Add(leg)
     End Sub
 
-    Public Sub AddLeg(ByVal startPoint As torriRia.BELVETECGeom.point, ByVal endPoint As torriRia.BELVETECGeom.point)
+    Public Sub AddLeg(ByVal startPoint As ardLibraries.BELVETECGeom.point, ByVal endPoint As ardLibraries.BELVETECGeom.point)
         Dim leg As New TraverseLeg(startPoint, endPoint)
         legs.Add(leg)
     End Sub
@@ -120,14 +120,14 @@ Public Class Traverse
     ''' n points give n-1 legs. These are appended after any existing legs without checking that
     ''' they join.
     ''' </summary>
-    Public Sub AddLegsFromPoints(ByVal points As List(Of torriRia.BELVETECGeom.point))
+    Public Sub AddLegsFromPoints(ByVal points As List(Of ardLibraries.BELVETECGeom.point))
         If points.Count < 2 Then
             Throw New ArgumentException("At least two points are required to form a leg.")
         End If
 
         For i As Integer = 0 To points.Count - 2
-            Dim startPoint As torriRia.BELVETECGeom.point = points(i)
-            Dim endPoint As torriRia.BELVETECGeom.point = points(i + 1)
+            Dim startPoint As ardLibraries.BELVETECGeom.point = points(i)
+            Dim endPoint As ardLibraries.BELVETECGeom.point = points(i + 1)
             Dim leg As New TraverseLeg(startPoint, endPoint)
             legs.Add(leg)
         Next
@@ -209,8 +209,8 @@ Public Class Traverse
     ''' n legs give n+1 points, and no legs give an empty list. Only the first start point is taken,
     ''' so each leg is assumed to begin at the previous end.
     ''' </summary>
-    Function GetPoints() As List(Of torriRia.BELVETECGeom.point)
-        Dim points As New List(Of torriRia.BELVETECGeom.point)
+    Function GetPoints() As List(Of ardLibraries.BELVETECGeom.point)
+        Dim points As New List(Of ardLibraries.BELVETECGeom.point)
 
         ' Add starting point of the first leg (if there are any legs)
         If legs.Count > 0 Then
@@ -236,12 +236,12 @@ Public Class Traverse
         If optionsForm.cboTraverseLayer.Text = "" Then optionsForm.cboTraverseLayer.Text = "0"
         If Not IsNumeric(optionsForm.txtLabelOffset.Text) Then optionsForm.txtLabelOffset.Text = 2
 
-        Dim creator As New torriRia.AJEBCADEntityCreator()
-        Dim ents As New List(Of torriRia.iAJEBCADEntity)
+        Dim creator As New ardLibraries.AJEBCADEntityCreator()
+        Dim ents As New List(Of ardLibraries.iAJEBCADEntity)
 
 
         ' Create the polyline entity
-        Dim points As New List(Of torriRia.BELVETECGeom.point)
+        Dim points As New List(Of ardLibraries.BELVETECGeom.point)
         For Each leg In Legs
             points.Add(leg.StartPoint)
         Next
@@ -249,14 +249,14 @@ Public Class Traverse
             points.Add(Legs.Last.EndPoint) ' Add the final endpoint
         End If
 
-        Dim polyline As New torriRia.AJEBCADEntity_Polyline(points, optionsForm.cboTraverseLayer.Text, "")
+        Dim polyline As New ardLibraries.AJEBCADEntity_Polyline(points, optionsForm.cboTraverseLayer.Text, "")
         ents.Add(polyline)
 
         ' Create labels for each leg
         For Each leg In Legs
 
             ' Calculate the midpoint for the label position
-            Dim midPoint As New torriRia.BELVETECGeom.point((leg.StartPoint.X + leg.EndPoint.X) / 2, (leg.StartPoint.Y + leg.EndPoint.Y) / 2)
+            Dim midPoint As New ardLibraries.BELVETECGeom.point((leg.StartPoint.X + leg.EndPoint.X) / 2, (leg.StartPoint.Y + leg.EndPoint.Y) / 2)
 
             ' Calculate the angle of the leg relative to the positive X-axis
             Dim deltaX As Double = leg.EndPoint.X - leg.StartPoint.X
@@ -280,9 +280,9 @@ Public Class Traverse
             End If
 
             ' Calculate text positions
-            Dim bearingTextPosition As New torriRia.BELVETECGeom.point(midPoint.X + labelOffset * Math.Cos(perpendicularAngle),
+            Dim bearingTextPosition As New ardLibraries.BELVETECGeom.point(midPoint.X + labelOffset * Math.Cos(perpendicularAngle),
                                                       midPoint.Y + labelOffset * Math.Sin(perpendicularAngle))
-            Dim distanceTextPosition As New torriRia.BELVETECGeom.point(midPoint.X + labelOffset * Math.Cos(perpendicularAngle + Math.PI),
+            Dim distanceTextPosition As New ardLibraries.BELVETECGeom.point(midPoint.X + labelOffset * Math.Cos(perpendicularAngle + Math.PI),
                                                        midPoint.Y + labelOffset * Math.Sin(perpendicularAngle + Math.PI))
 
 
@@ -293,8 +293,8 @@ Public Class Traverse
             Dim distance As String = leg.Distance.ToString(distanceFormatString)
 
             ' Create text entities
-            Dim bearingText As New torriRia.AJEBCADEntity_Text(bearingTextPosition, bearing, textRotation, True, CDbl(optionsForm.txtTextHeight.Text) * scaleFactor, optionsForm.cboTextLayer.Text, "")
-            Dim distanceText As New torriRia.AJEBCADEntity_Text(distanceTextPosition, distance, textRotation, True, CDbl(optionsForm.txtTextHeight.Text) * scaleFactor, optionsForm.cboTextLayer.Text, "")
+            Dim bearingText As New ardLibraries.AJEBCADEntity_Text(bearingTextPosition, bearing, textRotation, True, CDbl(optionsForm.txtTextHeight.Text) * scaleFactor, optionsForm.cboTextLayer.Text, "")
+            Dim distanceText As New ardLibraries.AJEBCADEntity_Text(distanceTextPosition, distance, textRotation, True, CDbl(optionsForm.txtTextHeight.Text) * scaleFactor, optionsForm.cboTextLayer.Text, "")
             bearingText.centerJustify = True
             distanceText.centerJustify = True
             bearingText.Style = optionsForm.cboTextStyle.Text
@@ -558,7 +558,7 @@ Public Class Traverse
         Return angleInDegrees
     End Function
 
-    Private Function CalculateTextPosition(startPoint As torriRia.BELVETECGeom.point, endPoint As torriRia.BELVETECGeom.point) As devDept.Geometry.Point3D
+    Private Function CalculateTextPosition(startPoint As ardLibraries.BELVETECGeom.point, endPoint As ardLibraries.BELVETECGeom.point) As devDept.Geometry.Point3D
         ' Calculate the midpoint of the line
         Dim midpointX = (startPoint.X + endPoint.X) / 2
         Dim midpointY = (startPoint.Y + endPoint.Y) / 2
@@ -568,7 +568,7 @@ Public Class Traverse
 
 #End Region
 #Region "Adjustments"
-    Public Function GetAdjustedTraverse(ByVal method As AdjustmentMethod, Optional ByVal endPoint As torriRia.BELVETECGeom.point = Nothing) As Traverse
+    Public Function GetAdjustedTraverse(ByVal method As AdjustmentMethod, Optional ByVal endPoint As ardLibraries.BELVETECGeom.point = Nothing) As Traverse
         Dim adjusted As Traverse = Nothing
         ' With two legs or fewer nothing is adjusted and Nothing is returned. Bowditch and Compass
         ' share one path. LeastSquares has no case and reaches the exception.
@@ -609,8 +609,8 @@ Public Class Traverse
     ''' </summary>
     Private Function CalculateMisclose() As Double
         ' Calculate the misclose of the traverse
-        Dim firstPoint As torriRia.BELVETECGeom.point = Legs(0).StartPoint
-        Dim lastPoint As torriRia.BELVETECGeom.point = Legs(Legs.Count - 1).EndPoint
+        Dim firstPoint As ardLibraries.BELVETECGeom.point = Legs(0).StartPoint
+        Dim lastPoint As ardLibraries.BELVETECGeom.point = Legs(Legs.Count - 1).EndPoint
         ' Linear Misclose
         Dim deltaX As Double = lastPoint.X - firstPoint.X
         Dim deltaY As Double = lastPoint.Y - firstPoint.Y
@@ -633,7 +633,7 @@ Public Class Traverse
     ''' Returns {deltaX, deltaY, computed distance, obs minus computed}. For (0,0) to (3,4) with obs
     ''' 5.02, that is {3, 4, 5, 0.02}.
     ''' </summary>
-    Private Function distanceEqn(ByVal pi As torriRia.BELVETECGeom.point, ByVal pj As torriRia.BELVETECGeom.point, ByVal obs As Double) As List(Of Double)
+    Private Function distanceEqn(ByVal pi As ardLibraries.BELVETECGeom.point, ByVal pj As ardLibraries.BELVETECGeom.point, ByVal obs As Double) As List(Of Double)
         ' Calculate the distance between two points and create the observation equation for the least squares adjustment method.
         Dim deltaX = pj.X - pi.X
         Dim deltaY = pj.Y - pi.Y
@@ -644,7 +644,7 @@ Public Class Traverse
         Return New List(Of Double) From {deltaX, deltaY, distance, vi}
     End Function
 
-    Private Function CalculateDirectionCoefficient(ByVal startPoint As torriRia.BELVETECGeom.point, ByVal endPoint As torriRia.BELVETECGeom.point) As Double
+    Private Function CalculateDirectionCoefficient(ByVal startPoint As ardLibraries.BELVETECGeom.point, ByVal endPoint As ardLibraries.BELVETECGeom.point) As Double
         Dim deltaX As Double = endPoint.X - startPoint.X
         Dim deltaY As Double = endPoint.Y - startPoint.Y
         Dim bearing As Double = Math.Atan2(deltaY, deltaX)
@@ -652,7 +652,7 @@ Public Class Traverse
         Return Math.Cos(bearing)
     End Function
 
-    Private Function CalculateDistanceCoefficient(ByVal startPoint As torriRia.BELVETECGeom.point, ByVal endPoint As torriRia.BELVETECGeom.point) As Double
+    Private Function CalculateDistanceCoefficient(ByVal startPoint As ardLibraries.BELVETECGeom.point, ByVal endPoint As ardLibraries.BELVETECGeom.point) As Double
         Dim deltaX As Double = endPoint.X - startPoint.X
         Dim deltaY As Double = endPoint.Y - startPoint.Y
         Dim distance As Double = Math.Sqrt(deltaX * deltaX + deltaY * deltaY)
@@ -661,13 +661,13 @@ Public Class Traverse
         Return 1.0 / distance
     End Function
 
-    Private Function CalculateDirection(ByVal startPoint As torriRia.BELVETECGeom.point, ByVal endPoint As torriRia.BELVETECGeom.point) As Double
+    Private Function CalculateDirection(ByVal startPoint As ardLibraries.BELVETECGeom.point, ByVal endPoint As ardLibraries.BELVETECGeom.point) As Double
         Dim deltaY = endPoint.Y - startPoint.Y
         Dim deltaX = endPoint.X - startPoint.X
         Return Math.Atan2(deltaY, deltaX)
     End Function
 
-    Private Function CalculateDistance(ByVal startPoint As torriRia.BELVETECGeom.point, ByVal endPoint As torriRia.BELVETECGeom.point) As Double
+    Private Function CalculateDistance(ByVal startPoint As ardLibraries.BELVETECGeom.point, ByVal endPoint As ardLibraries.BELVETECGeom.point) As Double
         Dim deltaY = endPoint.Y - startPoint.Y
         Dim deltaX = endPoint.X - startPoint.X
         Return Math.Sqrt(deltaX * deltaX + deltaY * deltaY)
@@ -682,8 +682,8 @@ Public Class Traverse
     ''' </summary>
     Public Sub CalculateErrors(ByRef errorEast As Double, ByRef errorNorth As Double)
         ' Calculate the errors in the East and North coordinates
-        Dim firstPoint As torriRia.BELVETECGeom.point = Legs(0).StartPoint
-        Dim lastPoint As torriRia.BELVETECGeom.point = Legs(Legs.Count - 1).EndPoint
+        Dim firstPoint As ardLibraries.BELVETECGeom.point = Legs(0).StartPoint
+        Dim lastPoint As ardLibraries.BELVETECGeom.point = Legs(Legs.Count - 1).EndPoint
         errorEast = firstPoint.X - lastPoint.X
         errorNorth = firstPoint.Y - lastPoint.Y
     End Sub
@@ -695,7 +695,7 @@ Public Class Traverse
         Dim initialStartPoint = Legs(0).StartPoint
         Dim adjustedTraverse As Traverse
         ' Calculate the initial end point using initial bearing and distance
-        Dim currentPoint As torriRia.BELVETECGeom.point = Legs(0).StartPoint
+        Dim currentPoint As ardLibraries.BELVETECGeom.point = Legs(0).StartPoint
         For Each leg In Legs
             currentPoint = CalculateNewPoint(currentPoint, leg.Direction, leg.Distance)
         Next
@@ -711,7 +711,7 @@ Public Class Traverse
         ' Objective function: squared closing error of the traverse for the given distances
         Dim errorFunction As Func(Of Double(), Double) =
             Function(distances As Double()) As Double
-                Dim trialPoint As torriRia.BELVETECGeom.point = initialStartPoint
+                Dim trialPoint As ardLibraries.BELVETECGeom.point = initialStartPoint
                 For legIndex As Integer = 0 To n - 1
                     trialPoint = CalculateNewPoint(trialPoint, Legs(legIndex).Direction, distances(legIndex))
                 Next
@@ -740,10 +740,10 @@ Public Class Traverse
             Dim calculatedAdjustedTraverse As New Traverse()
 
             ' Recreate the legs of adjustedTraverse adjustedTraverse with the optimized distances
-            Dim currentPointRevised As torriRia.BELVETECGeom.point = Legs(0).StartPoint
+            Dim currentPointRevised As ardLibraries.BELVETECGeom.point = Legs(0).StartPoint
             For i As Integer = 0 To n - 1
                 ' Calculate the new point based on the optimized distance
-                Dim newPoint As torriRia.BELVETECGeom.point = CalculateNewPoint(currentPointRevised, Legs(i).Direction, optimizedDistances(i))
+                Dim newPoint As ardLibraries.BELVETECGeom.point = CalculateNewPoint(currentPointRevised, Legs(i).Direction, optimizedDistances(i))
 
                 ' Add a new leg to adjustedTraverse adjustedTraverse
                 calculatedAdjustedTraverse.AddLeg(New TraverseLeg(currentPointRevised, newPoint))
@@ -811,8 +811,8 @@ Public Class Traverse
 
     Private Function ComputeTotalDistanceError() As Double
         ' Difference between the direct distance from the first to the last point and the total distance of the traverse
-        Dim firstPoint As New torriRia.BELVETECGeom.point(Legs(0).StartPoint.X, Legs(0).StartPoint.Y)
-        Dim lastPoint As New torriRia.BELVETECGeom.point(Legs(Legs.Count - 1).EndPoint.X, Legs(Legs.Count - 1).EndPoint.Y)
+        Dim firstPoint As New ardLibraries.BELVETECGeom.point(Legs(0).StartPoint.X, Legs(0).StartPoint.Y)
+        Dim lastPoint As New ardLibraries.BELVETECGeom.point(Legs(Legs.Count - 1).EndPoint.X, Legs(Legs.Count - 1).EndPoint.Y)
 
         Dim deltaX As Double = lastPoint.X - firstPoint.X
         Dim deltaY As Double = lastPoint.Y - firstPoint.Y
@@ -828,15 +828,15 @@ Public Class Traverse
     ''' 10 gives (15,5), and direction π/2 gives (5,15). Z is never assigned here, so callers get
     ''' the point type's default Z.
     ''' </summary>
-    Private Function CalculateNewPoint(ByVal startPoint As torriRia.BELVETECGeom.point, ByVal direction As Double, ByVal distance As Double) As torriRia.BELVETECGeom.point
-        Dim newPoint As New torriRia.BELVETECGeom.point()
+    Private Function CalculateNewPoint(ByVal startPoint As ardLibraries.BELVETECGeom.point, ByVal direction As Double, ByVal distance As Double) As ardLibraries.BELVETECGeom.point
+        Dim newPoint As New ardLibraries.BELVETECGeom.point()
         ' Calculate the new coordinates based on the direction angle and distance
         newPoint.X = startPoint.X + distance * Math.Cos(direction)
         newPoint.Y = startPoint.Y + distance * Math.Sin(direction)
         Return newPoint
     End Function
 
-    Private Function CalculateGeometricClosingDistance(ByVal initialStartPoint As torriRia.BELVETECGeom.point, ByVal finalEndPoint As torriRia.BELVETECGeom.point) As Double
+    Private Function CalculateGeometricClosingDistance(ByVal initialStartPoint As ardLibraries.BELVETECGeom.point, ByVal finalEndPoint As ardLibraries.BELVETECGeom.point) As Double
         ' Calculate the distance between the initial starting point and the final end point.
         Return Math.Sqrt((finalEndPoint.X - initialStartPoint.X) ^ 2 + (finalEndPoint.Y - initialStartPoint.Y) ^ 2)
     End Function
@@ -863,8 +863,8 @@ Public Class Traverse
         Dim transitTraverse As New Traverse()
 
         ' Define start and end points of the traverse
-        Dim startPoint As torriRia.BELVETECGeom.point = Legs(0).StartPoint
-        Dim endPoint As torriRia.BELVETECGeom.point = Legs.Last().EndPoint
+        Dim startPoint As ardLibraries.BELVETECGeom.point = Legs(0).StartPoint
+        Dim endPoint As ardLibraries.BELVETECGeom.point = Legs.Last().EndPoint
 
         ' Calculate total Easting (E) and Northing (N) differences
         Dim totalEasting = endPoint.Y - startPoint.Y
@@ -875,7 +875,7 @@ Public Class Traverse
         Dim totalVerticalDistance = Legs.Sum(Function(leg) Math.Abs(leg.EndPoint.X - leg.StartPoint.X))
 
         ' Initialize the adjusted starting point for the traverse
-        Dim currentStartPoint As torriRia.BELVETECGeom.point = startPoint
+        Dim currentStartPoint As ardLibraries.BELVETECGeom.point = startPoint
 
         ' Initialize adjustment trackers for distances
         Dim totalEastingAdjustments As Double = 0
@@ -903,7 +903,7 @@ Public Class Traverse
             ' Calculate the new adjusted endpoint for the traverse leg
             Dim correctedNorthing As Double = leg.EndPoint.Y - totalEastingAdjustments
             Dim correctedEasting As Double = leg.EndPoint.X - totalNorthingAdjustments
-            Dim adjustedEndPoint As New torriRia.BELVETECGeom.point(correctedEasting, correctedNorthing, leg.EndPoint.Z)
+            Dim adjustedEndPoint As New ardLibraries.BELVETECGeom.point(correctedEasting, correctedNorthing, leg.EndPoint.Z)
 
             ' Add the adjusted leg to the transit traverse
             transitTraverse.AddLeg(New TraverseLeg(currentStartPoint, adjustedEndPoint))
@@ -920,8 +920,8 @@ Public Class Traverse
     Private Function CalculateTotalErrorEasting(legs As List(Of TraverseLeg)) As Double
         ' Calculate the total error in Easting (E) as the Easting difference
         ' between the last end point and the first start point.
-        Dim firstPoint As torriRia.BELVETECGeom.point = legs.First().StartPoint
-        Dim lastPoint As torriRia.BELVETECGeom.point = legs.Last().EndPoint
+        Dim firstPoint As ardLibraries.BELVETECGeom.point = legs.First().StartPoint
+        Dim lastPoint As ardLibraries.BELVETECGeom.point = legs.Last().EndPoint
         ' Linear Misclose
         Dim deltaX As Double = lastPoint.X - firstPoint.X
         Return deltaX
@@ -930,16 +930,16 @@ Public Class Traverse
     Private Function CalculateTotalErrorNorthing(legs As List(Of TraverseLeg)) As Double
         ' Calculate the total error in Northing (N) as the Northing difference
         ' between the last end point and the first start point.
-        Dim firstPoint As torriRia.BELVETECGeom.point = legs.First().StartPoint
-        Dim lastPoint As torriRia.BELVETECGeom.point = legs.Last().EndPoint
+        Dim firstPoint As ardLibraries.BELVETECGeom.point = legs.First().StartPoint
+        Dim lastPoint As ardLibraries.BELVETECGeom.point = legs.Last().EndPoint
         ' Linear Misclose
         Dim deltaY As Double = lastPoint.Y - firstPoint.Y
         Return deltaY
     End Function
 
-    Private Function CalculateEndPointFromEastingNorthing(ByVal correctedEasting As Double, ByVal correctedNorthing As Double, ByVal startPoint As torriRia.BELVETECGeom.point) As torriRia.BELVETECGeom.point
+    Private Function CalculateEndPointFromEastingNorthing(ByVal correctedEasting As Double, ByVal correctedNorthing As Double, ByVal startPoint As ardLibraries.BELVETECGeom.point) As ardLibraries.BELVETECGeom.point
         ' Calculate the end point of a traverse leg based on the corrected Easting and Northing components and the start point.
-        Dim newPoint As New torriRia.BELVETECGeom.point()
+        Dim newPoint As New ardLibraries.BELVETECGeom.point()
         ' Calculate the new coordinates based on the corrected Easting and Northing components and the start point
         newPoint.X = startPoint.X + correctedEasting
         newPoint.Y = startPoint.Y + correctedNorthing
@@ -948,7 +948,7 @@ Public Class Traverse
         Return newPoint
     End Function
 
-    Private Function CalculateAdjustedDirection(ByVal previousPoint As torriRia.BELVETECGeom.point, ByVal currentPoint As torriRia.BELVETECGeom.point, ByVal distance As Double) As Double
+    Private Function CalculateAdjustedDirection(ByVal previousPoint As ardLibraries.BELVETECGeom.point, ByVal currentPoint As ardLibraries.BELVETECGeom.point, ByVal distance As Double) As Double
         ' Calculate the adjusted direction for a traverse leg based on the previous and current points and the distance.
         Dim deltaX As Double = currentPoint.X - previousPoint.X
         Dim deltaY As Double = currentPoint.Y - previousPoint.Y
@@ -970,7 +970,7 @@ Public Class Traverse
 #End Region
 #End Region
 #Region "GrandLine"
-    Public Function ApplyGrantLine(ByVal targetEndPoint As torriRia.BELVETECGeom.point) As Traverse
+    Public Function ApplyGrantLine(ByVal targetEndPoint As ardLibraries.BELVETECGeom.point) As Traverse
         ' Adjust the traverse using the Grant Line method.
         Dim adjustedTraverse As New Traverse()
 
@@ -978,8 +978,8 @@ Public Class Traverse
         Dim numLegs = Legs.Count
 
         ' Calculate the initial start and end points of the traverse
-        Dim initialStartPoint As torriRia.BELVETECGeom.point = Legs(0).StartPoint
-        Dim initialEndPoint As torriRia.BELVETECGeom.point = initialStartPoint ' Start with the initial start point
+        Dim initialStartPoint As ardLibraries.BELVETECGeom.point = Legs(0).StartPoint
+        Dim initialEndPoint As ardLibraries.BELVETECGeom.point = initialStartPoint ' Start with the initial start point
         For Each leg In Legs
             initialEndPoint = CalculateNewPoint(initialEndPoint, leg.Direction, leg.Distance)
         Next
@@ -997,14 +997,14 @@ Public Class Traverse
         Dim directionAdjustment As Double = targetDirection - initialDirection
 
         ' Step 3: Apply Adjustments to Each Leg
-        Dim currentPoint As torriRia.BELVETECGeom.point = initialStartPoint
+        Dim currentPoint As ardLibraries.BELVETECGeom.point = initialStartPoint
         For Each leg In Legs
             ' Adjust direction and distance of each leg
             Dim adjustedDirection As Double = NormalizeAngle(leg.Direction + directionAdjustment)
             Dim adjustedDistance As Double = leg.Distance * distanceAdjustmentFactor
 
             ' Calculate new point based on the adjusted direction and distance
-            Dim newPoint As torriRia.BELVETECGeom.point = CalculateNewPoint(currentPoint, adjustedDirection, adjustedDistance)
+            Dim newPoint As ardLibraries.BELVETECGeom.point = CalculateNewPoint(currentPoint, adjustedDirection, adjustedDistance)
 
             ' Add the adjusted leg to adjuted traverse object
             Dim adjustedLeg As New TraverseLeg(currentPoint, adjustedDirection, adjustedDistance)
@@ -1050,7 +1050,7 @@ Public Class Traverse
             Dim adjustedDistance As Double = Math.Sqrt(Math.Pow(adjustedDeltaX, 2) + Math.Pow(adjustedDeltaY, 2))
 
             ' Use the endpoint of the last leg as the start point of the new leg
-            Dim newStartPoint As torriRia.BELVETECGeom.point = If(bowditchTraverse.Legs.Count > 0, bowditchTraverse.Legs.Last().EndPoint, leg.StartPoint)
+            Dim newStartPoint As ardLibraries.BELVETECGeom.point = If(bowditchTraverse.Legs.Count > 0, bowditchTraverse.Legs.Last().EndPoint, leg.StartPoint)
 
             ' Add the adjusted leg to the Bowditch traverse
             bowditchTraverse.AddLeg(adjustedDirection, adjustedDistance, newStartPoint)
@@ -1213,8 +1213,8 @@ Public Class Traverse
     ''' <param name="legs">The traverse legs.</param>
     ''' <returns>The misclose distance.</returns>
     Private Function CalculateMisclose(ByVal legs As List(Of TraverseLeg)) As Double
-        Dim firstPoint As torriRia.BELVETECGeom.point = legs(0).StartPoint
-        Dim lastPoint As torriRia.BELVETECGeom.point = legs(legs.Count - 1).EndPoint
+        Dim firstPoint As ardLibraries.BELVETECGeom.point = legs(0).StartPoint
+        Dim lastPoint As ardLibraries.BELVETECGeom.point = legs(legs.Count - 1).EndPoint
 
         Dim deltaX As Double = lastPoint.X - firstPoint.X
         Dim deltaY As Double = lastPoint.Y - firstPoint.Y

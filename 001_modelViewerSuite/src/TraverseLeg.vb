@@ -1,4 +1,4 @@
-Imports torriRia
+Imports ardLibraries
 
 ''' <summary>
 ''' A leg stores both its end points and its direction/distance. Each constructor derives whichever

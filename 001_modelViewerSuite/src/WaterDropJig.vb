@@ -2,7 +2,7 @@ Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.EditorInput
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.Geometry
-Imports torriRia.BELVETECGeom
+Imports ardLibraries.BELVETECGeom
 
 ''' <summary>
 ''' Drags a 2D polyline preview of the water drop path from the cursor position over the given

@@ -248,7 +248,7 @@ Public Class frmEditCode
     Private Sub frmEditCode_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         ' Runs before the Templates item is added, so it sees only the designer-built menu items.
-        torriRia.modPublics.belvetecTrans.evaluateForm(Me, True)
+        ardLibraries.modPublics.belvetecTrans.evaluateForm(Me, True)
 
         Dim templateMenuItem As ToolStripMenuItem = Me.getTemplateMenuItem
         If Not templateMenuItem Is Nothing Then

@@ -1,5 +1,5 @@
-Imports torriRia
-Imports torriRia.BELVETECGeom
+Imports ardLibraries
+Imports ardLibraries.BELVETECGeom
 Imports LANTERIX.Common
 Public Class frmGlobalEditor
     Private pointGroup As BELVETECCogoPointGroup

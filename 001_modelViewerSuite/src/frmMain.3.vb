@@ -378,7 +378,7 @@ Partial Public Class frmMain
                         ' The zoom target is the first point moved by the viewer transform. An
                         ' empty PointList makes First throw, which is caught, and then no zoom
                         ' happens.
-                        viewerUtils.zoomToPoint(New torriRia.BELVETECGeom.point(curSurveyString.PointList.First.pointDetails.X - viewerSettings.xTransform, curSurveyString.PointList.First.pointDetails.Y - viewerSettings.yTransform), formManager.frmStringTheory.Model1)
+                        viewerUtils.zoomToPoint(New ardLibraries.BELVETECGeom.point(curSurveyString.PointList.First.pointDetails.X - viewerSettings.xTransform, curSurveyString.PointList.First.pointDetails.Y - viewerSettings.yTransform), formManager.frmStringTheory.Model1)
                     Catch ex As Exception
 
                     End Try
@@ -495,7 +495,7 @@ Partial Public Class frmMain
         End If
         ' Settings and point groups are written before reset.
         Call viewerSettings.write()
-        BELVETECCogoPointManager.writePointGroups(torriRia.modPublics.zdat.filePaths.datafolder & "cogoPointGroups.dat", False)
+        BELVETECCogoPointManager.writePointGroups(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPointGroups.dat", False)
         SurveyStringManager.reset()
     End Sub
     Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -185,7 +185,7 @@ Partial Public Class frmMain
         LANTERIXApi.Utilities.updateToolspaces()
         ' Both paths end here, so every refresh rewrites cogoPoints.dat in the data folder,
         ' whether or not live output is on.
-        BELVETECCogoPointManager.writePoints(torriRia.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False)
+        BELVETECCogoPointManager.writePoints(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False)
         loading = False
     End Sub
 
@@ -221,7 +221,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ShowStringIntersectsAllStringsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowStringIntersectsAllStringsToolStripMenuItem.Click
-        Dim allIntersectionPoints As New List(Of torriRia.BELVETECGeom.point)
+        Dim allIntersectionPoints As New List(Of ardLibraries.BELVETECGeom.point)
         If curSurveyString IsNot Nothing Then
             For Each curstring As BELVETECSurveyString In SurveyStringManager.curPointGroup.surveyStringsList
                 ' Comparing by GUID keeps the current string from being tested against itself.

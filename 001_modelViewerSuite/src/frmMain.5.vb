@@ -1,6 +1,6 @@
 Imports Autodesk.AutoCAD.EditorInput
 
-Imports torriRia.BELVETECGeom
+Imports ardLibraries.BELVETECGeom
 Imports System.Text.Json
 Imports devDept.Eyeshot.Entities
 Imports devDept.Eyeshot.Control

@@ -1,4 +1,4 @@
-Imports torriRia
+Imports ardLibraries
 Imports System.Drawing.Drawing2D
 Imports System.Net.Mail
 Imports System.Text.Json
@@ -65,7 +65,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' System.Drawing.Point is a structure of integer pixels, so this field is never Nothing and
-    ''' reads (0, 0) before the first mouse position is stored. curMouseLocation holds a torriRia
+    ''' reads (0, 0) before the first mouse position is stored. curMouseLocation holds an ardLibraries
     ''' point instead, and the two are separate fields that are not kept in step automatically.
     ''' </summary>
     Dim curMouseLocationScreen As System.Drawing.Point

@@ -10,7 +10,7 @@ Public Class frmStandardsCheck
     Private Sub frmStandardsCheck_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Runs on Load, after InitializeComponent has added every column to both grids with fixed
         ' pixel widths.
-        torriRia.AJEBDPIScaling.rescaleDataGridViewColumsInForm(Me)
+        ardLibraries.AJEBDPIScaling.rescaleDataGridViewColumsInForm(Me)
 
     End Sub
 

@@ -1,5 +1,5 @@
-Imports torriRia.AJEBDPIScaling
-Imports torriRia.modPublics
+Imports ardLibraries.AJEBDPIScaling
+Imports ardLibraries.modPublics
 Imports LiteDB
 Imports System.Runtime.InteropServices
 

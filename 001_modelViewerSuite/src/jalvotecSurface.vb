@@ -18,7 +18,7 @@ Public Class jalvotecSurface
     Public status As jalvotecEnums.status = jalvotecEnums.status.good
 
     'Surface Mesh Creation
-    Public boundarySegments As New List(Of torriRia.BELVETECGeom.segment)
+    Public boundarySegments As New List(Of ardLibraries.BELVETECGeom.segment)
     Public OriginalPointList As New List(Of devDept.Geometry.Point3D)
     Public OriginalTriangleList As New List(Of devDept.Geometry.IndexTriangle)
     Public simplifiedPointList As New List(Of devDept.Geometry.Point3D)
@@ -54,9 +54,9 @@ Public Class jalvotecSurface
     ''' <summary>
     ''' Keyed "low|high" by vertex index and filled by updateSTRTreeEdges.
     ''' </summary>
-    Public edgeDictionary As New Dictionary(Of String, torriRia.BELVETECGeom.edge)
+    Public edgeDictionary As New Dictionary(Of String, ardLibraries.BELVETECGeom.edge)
     Public surfaceSTRTreeBoundaries As New NetTopologySuite.Index.Strtree.STRtree(Of NetTopologySuite.Geometries.LineString)
-    Public checkTriangleList As New List(Of torriRia.BELVETECGeom.triangle)
+    Public checkTriangleList As New List(Of ardLibraries.BELVETECGeom.triangle)
 
 
     Public searchPolygons As New List(Of BELVETECBoundary)
@@ -67,7 +67,7 @@ Public Class jalvotecSurface
     ''' </summary>
     Public longestEdge As Double = 100
 
-    Public showPoints As New List(Of torriRia.BELVETECGeom.point)
+    Public showPoints As New List(Of ardLibraries.BELVETECGeom.point)
 
     Public allBoundariesHide As Boolean = False
     Public calcCombinedSurfaces As Boolean = True
@@ -213,14 +213,14 @@ Public Class jalvotecSurface
     ''' Clears both lists and copies the Original data in the same order, so the triangle indices
     ''' still refer to the copied points.
     ''' </summary>
-    Public Sub getBELVETECGeomData(ByRef pointList As List(Of torriRia.BELVETECGeom.point), ByRef triangleList As List(Of torriRia.BELVETECGeom.triangle))
+    Public Sub getBELVETECGeomData(ByRef pointList As List(Of ardLibraries.BELVETECGeom.point), ByRef triangleList As List(Of ardLibraries.BELVETECGeom.triangle))
         pointList.Clear()
         triangleList.Clear()
         For Each curPoint In OriginalPointList
-            pointList.Add(New torriRia.BELVETECGeom.point(curPoint.X, curPoint.Y, curPoint.Z))
+            pointList.Add(New ardLibraries.BELVETECGeom.point(curPoint.X, curPoint.Y, curPoint.Z))
         Next
         For Each curIndexTriangle In OriginalTriangleList
-            triangleList.Add(New torriRia.BELVETECGeom.triangle(curIndexTriangle.V1, curIndexTriangle.V2, curIndexTriangle.V3))
+            triangleList.Add(New ardLibraries.BELVETECGeom.triangle(curIndexTriangle.V1, curIndexTriangle.V2, curIndexTriangle.V3))
         Next
     End Sub
     Public Sub compute(ByVal pointList As List(Of devDept.Geometry.Point3D),
@@ -273,11 +273,11 @@ Public Class jalvotecSurface
             Dim pointTuple = dem.ConvertXYZToRowCol(selectedPoint.X - BELVETECVisLocalMVSettings.XTransform, selectedPoint.Y - BELVETECVisLocalMVSettings.YTransform)
             row = pointTuple.Item1
             col = pointTuple.Item2
-            Dim cellPointList As New List(Of torriRia.BELVETECGeom.point)
+            Dim cellPointList As New List(Of ardLibraries.BELVETECGeom.point)
             dem.HighlightPondingCells(col, row, 0)
 
 
-            Dim expandTriList As New List(Of torriRia.BELVETECGeom.point)
+            Dim expandTriList As New List(Of ardLibraries.BELVETECGeom.point)
 
             For rowID = 0 To dem.Rows - 1
                 For colID = 0 To dem.Columns - 1
@@ -394,16 +394,16 @@ Public Class jalvotecSurface
                     Do While foundIntersectEdge = False
                         curTri = triangleList(triFoundIndex)
                         Dim edgeNameList As List(Of String) = jalvotecSurfaceUtilities.returnEdgeNames(curTri)
-                        Dim edgeList As New List(Of torriRia.BELVETECGeom.edge)
+                        Dim edgeList As New List(Of ardLibraries.BELVETECGeom.edge)
                         For Each triEdge In edgeNameList
                             ' The edge just crossed is skipped, so the walk cannot bounce straight
                             ' back into the triangle it came from.
                             If triEdge <> ignoreEdge Then
-                                Dim triEdgeToAdd As torriRia.BELVETECGeom.edge = Me.edgeDictionary(triEdge)
+                                Dim triEdgeToAdd As ardLibraries.BELVETECGeom.edge = Me.edgeDictionary(triEdge)
                                 edgeList.Add(triEdgeToAdd)
                             End If
                         Next
-                        Dim retEdge As torriRia.BELVETECGeom.edge
+                        Dim retEdge As ardLibraries.BELVETECGeom.edge
                         Dim intersectionPoint As devDept.Geometry.Point3D
                         Dim edgeFound As Boolean = False
 
@@ -465,7 +465,7 @@ Public Class jalvotecSurface
                 Dim p1Index As Integer = surfaceTri.V1
                 Dim p2Index As Integer = surfaceTri.V2
                 Dim p3Index As Integer = surfaceTri.V3
-                Dim curCalcTriangle As New torriRia.BELVETECGeom.triangle(p1Index, p2Index, p3Index)
+                Dim curCalcTriangle As New ardLibraries.BELVETECGeom.triangle(p1Index, p2Index, p3Index)
                 curCalcTriangle.index = triIndex
                 checkTriangleList.Add(curCalcTriangle)
                 Dim p1p2Key = ""
@@ -486,16 +486,16 @@ Public Class jalvotecSurface
                 Else
                     p2p3Key = p3Index & "|" & p2Index
                 End If
-                Dim edge12 As torriRia.BELVETECGeom.edge
-                Dim edge13 As torriRia.BELVETECGeom.edge
-                Dim edge23 As torriRia.BELVETECGeom.edge
+                Dim edge12 As ardLibraries.BELVETECGeom.edge
+                Dim edge13 As ardLibraries.BELVETECGeom.edge
+                Dim edge23 As ardLibraries.BELVETECGeom.edge
                 If edgeDictionary.ContainsKey(p1p2Key) = True Then
                     edgeDictionary.TryGetValue(p1p2Key, edge12)
                     edge12.Tri2 = triIndex
                     curCalcTriangle.edgeList.Add(edge12)
                 Else
                     'create an edge object
-                    Dim newEdge12 As New torriRia.BELVETECGeom.edge(p1p2Key)
+                    Dim newEdge12 As New ardLibraries.BELVETECGeom.edge(p1p2Key)
                     newEdge12.Tri1 = triIndex
                     edgeDictionary.Add(p1p2Key, newEdge12)
                     curCalcTriangle.edgeList.Add(newEdge12)
@@ -507,7 +507,7 @@ Public Class jalvotecSurface
                     curCalcTriangle.edgeList.Add(edge13)
                 Else
                     'create an edge object
-                    Dim newEdge13 As New torriRia.BELVETECGeom.edge(p1p3Key)
+                    Dim newEdge13 As New ardLibraries.BELVETECGeom.edge(p1p3Key)
                     newEdge13.Tri1 = triIndex
                     edgeDictionary.Add(p1p3Key, newEdge13)
                     curCalcTriangle.edgeList.Add(newEdge13)
@@ -519,7 +519,7 @@ Public Class jalvotecSurface
                     curCalcTriangle.edgeList.Add(edge23)
                 Else
                     'create an edge object
-                    Dim newEdge23 As New torriRia.BELVETECGeom.edge(p2p3Key)
+                    Dim newEdge23 As New ardLibraries.BELVETECGeom.edge(p2p3Key)
                     newEdge23.Tri1 = triIndex
                     edgeDictionary.Add(p2p3Key, newEdge23)
                     curCalcTriangle.edgeList.Add(newEdge23)
@@ -570,7 +570,7 @@ Public Class jalvotecSurface
     ''' Leaves edgeInsideEnvelope as passed in when there is no envelope or when the envelope fully
     ''' covers the edge. Otherwise the flag is True only if the edge at least overlaps the envelope.
     ''' </summary>
-    Private Sub checkEdgeAgainstEnvelope(ByVal edge As torriRia.BELVETECGeom.edge, ByVal pointListCalc As List(Of devDept.Geometry.Point3D), ByRef edgeInsideEnvelope As Boolean, ByVal extentsEnvelope As NetTopologySuite.Geometries.Envelope)
+    Private Sub checkEdgeAgainstEnvelope(ByVal edge As ardLibraries.BELVETECGeom.edge, ByVal pointListCalc As List(Of devDept.Geometry.Point3D), ByRef edgeInsideEnvelope As Boolean, ByVal extentsEnvelope As NetTopologySuite.Geometries.Envelope)
         Dim centreP1 As New devDept.Geometry.Point3D
         Dim centreP2 As New devDept.Geometry.Point3D
         centreP1 = pointListCalc(edge.V1)
@@ -967,7 +967,7 @@ Public Class jalvotecSurface
         Call jalvotecSurfaceUtilities.computeMesh(pointList, triangleList, Me, False, Nothing)
 
     End Sub
-    Public Function returnOtherTriFromFromEdge(ByVal triIndex As Integer, ByVal curEdge As torriRia.BELVETECGeom.edge) As Integer
+    Public Function returnOtherTriFromFromEdge(ByVal triIndex As Integer, ByVal curEdge As ardLibraries.BELVETECGeom.edge) As Integer
         If triIndex = curEdge.Tri1 Then
             Return curEdge.Tri2
         Else
@@ -978,10 +978,10 @@ Public Class jalvotecSurface
     ''' Keys are stored "low|high", so a key given the other way round is tried reversed. The key
     ''' must contain "|". If neither order matches, the result is Nothing.
     ''' </summary>
-    Public Function returnEdge(ByVal edgeKey As String) As torriRia.BELVETECGeom.edge
+    Public Function returnEdge(ByVal edgeKey As String) As ardLibraries.BELVETECGeom.edge
         'find edge using given edgekey
 
-        Dim retEdge As torriRia.BELVETECGeom.edge
+        Dim retEdge As ardLibraries.BELVETECGeom.edge
         If edgeDictionary.TryGetValue(edgeKey, retEdge) = False Then
             'if cant get using key, create edge key to reverse order
             Dim splitEdgekeyString = edgeKey.Split("|")
@@ -996,8 +996,8 @@ Public Class jalvotecSurface
     ''' Scans every edge, so the cost grows with the surface size. The result is Nothing when the
     ''' triangle has no edge with that key.
     ''' </summary>
-    Public Function returnEdgeFromTri(ByVal triIndex As Integer, ByVal edgeKey As String) As torriRia.BELVETECGeom.edge
-        Dim retEdge As torriRia.BELVETECGeom.edge
+    Public Function returnEdgeFromTri(ByVal triIndex As Integer, ByVal edgeKey As String) As ardLibraries.BELVETECGeom.edge
+        Dim retEdge As ardLibraries.BELVETECGeom.edge
         For Each curKeyPair In edgeDictionary
             If curKeyPair.Value.Tri1 = triIndex Or curKeyPair.Value.Tri2 = triIndex Then
                 'check if edge key equals search key
@@ -1037,14 +1037,14 @@ Public Class jalvotecSurface
     'this function returns the lowest edge from a point given a specific edge
     Public Function returnLowestEdgeFromPoint(ByRef curSurface As jalvotecSurface,
                                               ByVal setByPointIndex As Integer,
-                                              ByVal curEdge As torriRia.BELVETECGeom.edge,
-                                              ByRef lowestPoint As torriRia.BELVETECGeom.point,
-                                              Optional ByRef lowestPointIndex As Integer = -1) As torriRia.BELVETECGeom.edge
+                                              ByVal curEdge As ardLibraries.BELVETECGeom.edge,
+                                              ByRef lowestPoint As ardLibraries.BELVETECGeom.point,
+                                              Optional ByRef lowestPointIndex As Integer = -1) As ardLibraries.BELVETECGeom.edge
         'get setBy point
         Dim setByPoint As devDept.Geometry.Point3D = curSurface.pointList(setByPointIndex)
 
         'get all possible edges that contains setByPoint
-        Dim returnedEdges As New List(Of torriRia.BELVETECGeom.edge)
+        Dim returnedEdges As New List(Of ardLibraries.BELVETECGeom.edge)
         Dim startEdgeKey As String = jalvotecSurfaceUtilities.returnEdgeKey(curEdge.V1, curEdge.V2)
         Dim retList As System.Collections.Generic.IList(Of NetTopologySuite.Geometries.LineString)
         Dim returnCount As Integer = 0
@@ -1055,7 +1055,7 @@ Public Class jalvotecSurface
 
         Dim edgeList As List(Of NetTopologySuite.GeometriesGraph.Edge) = jalvotecSurfaceUtilities.convertToGraphEdge(retList)
         For Each curFoundEdge In edgeList
-            Dim matchedEdge As torriRia.BELVETECGeom.edge = curSurface.edgeDictionary(curFoundEdge.Name)
+            Dim matchedEdge As ardLibraries.BELVETECGeom.edge = curSurface.edgeDictionary(curFoundEdge.Name)
             If matchedEdge.V1 = setByPointIndex Or matchedEdge.V2 = setByPointIndex Then
                 Dim curReturnEdgeKey As String = jalvotecSurfaceUtilities.returnEdgeKey(matchedEdge.V1, matchedEdge.V2)
                 'dont add edge if its the current edge
@@ -1067,21 +1067,21 @@ Public Class jalvotecSurface
 
 
         'find lowest point from set
-        Dim retLowest As torriRia.BELVETECGeom.edge
+        Dim retLowest As ardLibraries.BELVETECGeom.edge
         Dim retLowestElev As Double = 100000000
         For Each curReturnEdge In returnedEdges
             Dim curElev As Double
-            Dim curLowestPoint As torriRia.BELVETECGeom.point
+            Dim curLowestPoint As ardLibraries.BELVETECGeom.point
             Dim returnPointIndex As Integer
             If setByPointIndex = curReturnEdge.V2 Then
                 ' Elevation is read from pointList, but the returned point comes from
                 ' OriginalPointList. Both lists must index the same vertices.
                 curElev = curSurface.pointList(curReturnEdge.V1).Z
-                curLowestPoint = New torriRia.BELVETECGeom.point(curSurface.OriginalPointList(curReturnEdge.V1).X, curSurface.OriginalPointList(curReturnEdge.V1).Y, curSurface.OriginalPointList(curReturnEdge.V1).Z)
+                curLowestPoint = New ardLibraries.BELVETECGeom.point(curSurface.OriginalPointList(curReturnEdge.V1).X, curSurface.OriginalPointList(curReturnEdge.V1).Y, curSurface.OriginalPointList(curReturnEdge.V1).Z)
                 returnPointIndex = curReturnEdge.V1
             Else
                 curElev = curSurface.pointList(curReturnEdge.V2).Z
-                curLowestPoint = New torriRia.BELVETECGeom.point(curSurface.OriginalPointList(curReturnEdge.V2).X, curSurface.OriginalPointList(curReturnEdge.V2).Y, curSurface.OriginalPointList(curReturnEdge.V2).Z)
+                curLowestPoint = New ardLibraries.BELVETECGeom.point(curSurface.OriginalPointList(curReturnEdge.V2).X, curSurface.OriginalPointList(curReturnEdge.V2).Y, curSurface.OriginalPointList(curReturnEdge.V2).Z)
                 returnPointIndex = curReturnEdge.V2
             End If
             If curElev <= retLowestElev Then
@@ -1126,9 +1126,9 @@ Public Class jalvotecSurface
 
         waterDropManager.intChecks = 0
         Dim firstTriIndex As Integer = -1
-        Dim firstPoint As torriRia.BELVETECGeom.point = Nothing
-        Dim sEdge As torriRia.BELVETECGeom.point = Nothing
-        Dim endPoint As torriRia.BELVETECGeom.point = Nothing
+        Dim firstPoint As ardLibraries.BELVETECGeom.point = Nothing
+        Dim sEdge As ardLibraries.BELVETECGeom.point = Nothing
+        Dim endPoint As ardLibraries.BELVETECGeom.point = Nothing
 
         If curWaterDrop.TriIndex = -1 Then
             firstTriIndex = jalvotecSurfaceUtilities.returnTriangleIndex(Me, curWaterDrop.StartPoint.X, curWaterDrop.StartPoint.Y, False)
@@ -1142,11 +1142,11 @@ Public Class jalvotecSurface
         Dim foundPoint As Boolean = False
         Dim setByType As String = "SetByPoint"
         Dim lastSetByType As String = "SetByPoint"
-        Dim cursetByEdge As torriRia.BELVETECGeom.edge
+        Dim cursetByEdge As ardLibraries.BELVETECGeom.edge
         Dim triList As New List(Of Integer)
         Dim usedTrianglesList As New List(Of Integer)
         Dim iterationCounter As Integer = 0
-        Dim newLowestPoint As torriRia.BELVETECGeom.point
+        Dim newLowestPoint As ardLibraries.BELVETECGeom.point
 
         'check if triangle was found
         If firstTriIndex <> -1 Then
@@ -1175,7 +1175,7 @@ Public Class jalvotecSurface
                             End If
                             'check sEdge is viable
                             If sEdge.Z <= firstPoint.Z + 0.001 And firstPoint.Z <> -9999 Then
-                                Dim segToAdd As New torriRia.BELVETECGeom.segment(New torriRia.BELVETECGeom.point(firstPoint.X, firstPoint.Y, firstPoint.Z), sEdge)
+                                Dim segToAdd As New ardLibraries.BELVETECGeom.segment(New ardLibraries.BELVETECGeom.point(firstPoint.X, firstPoint.Y, firstPoint.Z), sEdge)
                                 curWaterDrop.SegmentList.Add(segToAdd)
                                 Dim order As Double = 0.0000001
                                 ' Visited triangles are recorded, so returnTriangleFromPossible
@@ -1188,17 +1188,17 @@ Public Class jalvotecSurface
                                 If setByType = "SetByPoint" Then
                                     firstPoint = sEdge
                                     cursetByEdge = returnEdge(setByEdge)
-                                    Dim lowestEdgeFromPoint As torriRia.BELVETECGeom.edge
+                                    Dim lowestEdgeFromPoint As ardLibraries.BELVETECGeom.edge
                                     'switch to slope to point instead anywhere along edge
                                     lowestEdgeFromPoint = returnLowestEdgeFromPoint(Me, setByPointIndex, cursetByEdge, newLowestPoint, -1)
                                     ' In vertex mode, the midpoint between the exit vertex and V2
                                     ' of the lowest edge is used. It picks which of that edge's
                                     ' two triangles to enter next.
-                                    Dim lowestPoint As New torriRia.BELVETECGeom.point(Me.OriginalPointList(lowestEdgeFromPoint.V2).X, Me.OriginalPointList(lowestEdgeFromPoint.V2).Y)
-                                    Dim exitSegment As New torriRia.BELVETECGeom.segment(sEdge, lowestPoint)
+                                    Dim lowestPoint As New ardLibraries.BELVETECGeom.point(Me.OriginalPointList(lowestEdgeFromPoint.V2).X, Me.OriginalPointList(lowestEdgeFromPoint.V2).Y)
+                                    Dim exitSegment As New ardLibraries.BELVETECGeom.segment(sEdge, lowestPoint)
 
                                     Dim midPoint = exitSegment.getMidPoint
-                                    endPoint = New torriRia.BELVETECGeom.point(midPoint.X, midPoint.Y)
+                                    endPoint = New ardLibraries.BELVETECGeom.point(midPoint.X, midPoint.Y)
 
                                     triList.Add(lowestEdgeFromPoint.Tri1)
                                     triList.Add(lowestEdgeFromPoint.Tri2)
@@ -1207,8 +1207,8 @@ Public Class jalvotecSurface
                                     ' In edge mode, the point is pushed a tiny distance (order
                                     ' 1e-7) along its path, so it sits just over the crossed edge
                                     ' and not on it.
-                                    Dim extSegment As torriRia.BELVETECGeom.segment = jalvotecSurfaceUtilities.returnExtendedSegment(sEdge, extendDist, order)
-                                    firstPoint = New torriRia.BELVETECGeom.point(extSegment.P1.X, extSegment.P1.Y, sEdge.Z)
+                                    Dim extSegment As ardLibraries.BELVETECGeom.segment = jalvotecSurfaceUtilities.returnExtendedSegment(sEdge, extendDist, order)
+                                    firstPoint = New ardLibraries.BELVETECGeom.point(extSegment.P1.X, extSegment.P1.Y, sEdge.Z)
                                 End If
                                 If setByType <> "SetByPoint" Then
                                     triList.Clear()
@@ -1256,7 +1256,7 @@ Public Class jalvotecSurface
     ''' </summary>
     Public Sub updateCombinedSurface(Optional ByVal fromPasteSurfaceCommand As Boolean = False, Optional stackedMode As Boolean = True)
         Dim baseSurfaceUpdated As Boolean = True
-        Dim baseSurfaceBoundarySegments As New List(Of torriRia.BELVETECGeom.segment)
+        Dim baseSurfaceBoundarySegments As New List(Of ardLibraries.BELVETECGeom.segment)
         Dim combinedSurfacePointList As New List(Of devDept.Geometry.Point2D)
         Dim combinedSurfacePolygonList As New List(Of devDept.Geometry.Polygon2D)
         Dim showSegments As New List(Of devDept.Geometry.Segment3D)

@@ -2,10 +2,10 @@ Option Strict On
 Imports LANTERIXCommon
 Imports netDxf
 Imports netDxf.Entities
-Imports torriRia.modStandardRoutines
-Imports torriRia.BELVETECGeom
+Imports ardLibraries.modStandardRoutines
+Imports ardLibraries.BELVETECGeom
 Imports netDxf.Blocks
-Imports torriRia.AJEBCSDEXPORT
+Imports ardLibraries.AJEBCSDEXPORT
 Imports NetTopologySuite.Geometries
 Imports STRtree = NetTopologySuite.Index.Strtree
 Imports TriangleNet.Geometry
@@ -14,7 +14,7 @@ Imports devDept.Graphics
 Imports netDxf.Collections
 Imports netDxf.Objects
 Imports devDept.Geometry
-Imports torriRia
+Imports ardLibraries
 Imports NetTopologySuite
 Imports NetTopologySuite.Geometries.Implementation
 Imports NetTopologySuite.GeometriesGraph

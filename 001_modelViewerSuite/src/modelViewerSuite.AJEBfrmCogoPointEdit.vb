@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.IO
 Imports Autodesk.AutoCAD.ApplicationServices
 Imports TermReplacer
-Imports modelViewerSuite.ardLibraries
+Imports ardLibraries
 Imports modelViewerSuite.BELVETECCogoPointTypes
 
 Public Class AJEBfrmCogoPointEdit

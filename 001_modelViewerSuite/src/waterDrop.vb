@@ -1,5 +1,5 @@
-Imports torriRia.modPublics
-Imports torriRia.BELVETECGeom
+Imports ardLibraries.modPublics
+Imports ardLibraries.BELVETECGeom
 Imports devDept.Geometry
 Imports devDept.Eyeshot.Entities
 Imports Autodesk.AutoCAD.ApplicationServices
@@ -14,11 +14,11 @@ Public Class waterDrop
     ''' Shared by all instances; the jig overwrites it with the cursor position on every update,
     ''' keeping only X and Y.
     ''' </summary>
-    Public Shared curPoint As torriRia.BELVETECGeom.point
+    Public Shared curPoint As ardLibraries.BELVETECGeom.point
     Private _polyID As String
     Private _markerID As String
     Private _is3dPoly As Boolean = True
-    Private _startPoint As torriRia.BELVETECGeom.point
+    Private _startPoint As ardLibraries.BELVETECGeom.point
     Private _surfaceName As String
     Private _inModelViewer As Boolean = False
     Private _triIndex As Integer = -1
@@ -34,7 +34,7 @@ Public Class waterDrop
     ''' </summary>
     Public Shared maxIterationsForJig As Double = 5000
 
-    Public Sub New(startPoint As torriRia.BELVETECGeom.point, surfaceName As String, Optional ByVal layerName As String = "0", Optional waterDropStyle As jalvotecEnums.waterDropStyle = jalvotecEnums.waterDropStyle.none, Optional inModelViewer As Boolean = False)
+    Public Sub New(startPoint As ardLibraries.BELVETECGeom.point, surfaceName As String, Optional ByVal layerName As String = "0", Optional waterDropStyle As jalvotecEnums.waterDropStyle = jalvotecEnums.waterDropStyle.none, Optional inModelViewer As Boolean = False)
         Me.InModelViewer = inModelViewer
         Me.SurfaceName = surfaceName
         Me.StartPoint = startPoint
@@ -89,11 +89,11 @@ Public Class waterDrop
         End Set
     End Property
 
-    Public Property StartPoint As torriRia.BELVETECGeom.point
+    Public Property StartPoint As ardLibraries.BELVETECGeom.point
         Get
             Return _startPoint
         End Get
-        Set(value As torriRia.BELVETECGeom.point)
+        Set(value As ardLibraries.BELVETECGeom.point)
             _startPoint = value
         End Set
     End Property
