@@ -2,12 +2,12 @@ Imports System.Drawing.Text
 Imports System.IO
 Imports ardLibraries
 Imports ardLibraries.BELVETECGeom
-Imports LANTERIX.Common.Classes
+Imports LANTERIXCommon.Classes
 Imports devDept.Eyeshot
 Imports devDept.Eyeshot.Entities
 Imports devDept.Eyeshot.Labels
 Imports devDept.Geometry
-Imports modelViewerSuite.LANTERIXApi
+Imports LANTERIXApi
 Imports modelViewerSuite.BELVETECSolidsModelViewer
 Imports NetTopologySuite.IO
 Imports Accord.IO

@@ -6,7 +6,7 @@ Imports Autodesk.AutoCAD.EditorInput
 Imports Autodesk.AutoCAD.Geometry
 Imports System.IO
 Imports LANTERIX.Communicator
-Imports LANTERIX.Common
+Imports LANTERIXCommon
 
 Partial Public Class AJEBCogoPointManager
     Public Shared pointList As List(Of AJEBCogoPoint)

@@ -3,7 +3,7 @@ Imports Autodesk.AutoCAD.Runtime
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports ardLibraries
 Imports cadEyeshotStandardRoutines
-Imports LANTERIX.Common
+Imports LANTERIXCommon
 Imports devDept.Graphics
 
 Public Class AJEBfrmCodeSetTable

@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports ardLibraries
 Imports ardLibraries.BELVETECGeom
 Imports CADimport
-Imports LANTERIX.Common
+Imports LANTERIXCommon
 Imports devDept.Eyeshot.Entities
 Imports devDept.Geometry
 Imports DotSpatial.Projections

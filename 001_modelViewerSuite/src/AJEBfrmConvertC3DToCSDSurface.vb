@@ -10,7 +10,7 @@ Public Class AJEBfrmConvertC3DToCSDSurface
         zDat.mySurface.makeSUrfaceList()
 
         Dim surfaces As New List(Of String)
-        CSDApi.Lists.returnSurfaceList(surfaces, False)
+        LANTERIXApi.Lists.returnSurfaceList(surfaces, False)
         For Each s As String In surfaces
             Dim nsh As Integer = zDat.mySurface.findSurface(s)
             If zDat.mySurface.isCivil3D(nsh) Then
@@ -50,7 +50,7 @@ Public Class AJEBfrmConvertC3DToCSDSurface
                             p.Add(New point(p3.X + BELVETECVisLocalMVSettings.XTransform, p3.Y + BELVETECVisLocalMVSettings.YTransform, p3.Z))
                         Next
                         Dim failFlag As Boolean
-                        CSDApi.Utilities.CreateCSDSurface("CSD-", CStr(r.Cells(1).Value), p, False, False, failFlag, "Standard", Nothing, Nothing, Nothing)
+                        LANTERIXApi.Utilities.CreateLANTERIXSurface("CSD-", CStr(r.Cells(1).Value), p, False, False, failFlag, "Standard", Nothing, Nothing, Nothing)
                     End If
                 End If
             Next

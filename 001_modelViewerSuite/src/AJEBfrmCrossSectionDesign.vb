@@ -49,7 +49,7 @@ Public Class AJEBfrmCrossSectionDesign
         setGrading()
 
         ' The chainage list feeds the next and previous section buttons.
-        chainageList = CSDApi.Strings.returnChainageList(stringName)
+        chainageList = LANTERIXApi.Strings.returnChainageList(stringName)
 
         ' FormatNumber returns text rounded to three decimals, which is then converted back to
         ' Double. For example, 100.12345 becomes 100.123.
@@ -57,7 +57,7 @@ Public Class AJEBfrmCrossSectionDesign
         pickedOffset = FormatNumber(_offset, 3)
         ' The nearest code is looked up with the offset as passed in, not the rounded
         ' pickedOffset.
-        pickedCode = CSDApi.Strings.returnNearestAtChainage(stringName, chainage, _offset)
+        pickedCode = LANTERIXApi.Strings.returnNearestAtChainage(stringName, chainage, _offset)
         designDataType = _designDataType
         ' In creating mode the form edits one new item and closes after Apply.
         creatingNew = True
@@ -92,7 +92,7 @@ Public Class AJEBfrmCrossSectionDesign
                 isGrading = True
             End If
         End If
-        chainageList = CSDApi.Strings.returnChainageList(stringName)
+        chainageList = LANTERIXApi.Strings.returnChainageList(stringName)
         chainage = FormatNumber(_chainage, 3)
         Call prepareDesignData()
         Call displayDesignData()
@@ -178,7 +178,7 @@ Public Class AJEBfrmCrossSectionDesign
                 stringName = roadBridge.GUIDForGradingName(stringName)
             End If
         End If
-        chainageList = CSDApi.Strings.returnChainageList(stringName)
+        chainageList = LANTERIXApi.Strings.returnChainageList(stringName)
         ' This rounding to three decimals must match the constructors, because next and previous
         ' compare chainages for exact equality.
         chainage = FormatNumber(_chainage, 3)
@@ -206,22 +206,22 @@ Public Class AJEBfrmCrossSectionDesign
             templateData = New List(Of ardLibraries.IAJEBDesignData)
             ' The shared code, alignment, string and surface lists are refreshed on every reload,
             ' not only when the form opens.
-            CSDApi.Lists.returnCodeList(AJEBCSDLists.codeList, True)
-            CSDApi.Lists.returnAlignmentList(AJEBCSDLists.alignmentList, True)
-            CSDApi.Lists.returnStringList(AJEBCSDLists.stringList, True)
-            CSDApi.Lists.returnSurfaceList(AJEBCSDLists.surfaceList, True)
+            LANTERIXApi.Lists.returnCodeList(AJEBCSDLists.codeList, True)
+            LANTERIXApi.Lists.returnAlignmentList(AJEBCSDLists.alignmentList, True)
+            LANTERIXApi.Lists.returnStringList(AJEBCSDLists.stringList, True)
+            LANTERIXApi.Lists.returnSurfaceList(AJEBCSDLists.surfaceList, True)
 
-            subgradeVariations = CSDApi.Strings.returnSubgradeVariationData(stringName)
+            subgradeVariations = LANTERIXApi.Strings.returnSubgradeVariationData(stringName)
             ' The local template list is stored in shared state, not on the form.
-            AJEBCSDLists.templateList = CSDApi.Strings.returnLocalTemplate(stringName)
+            AJEBCSDLists.templateList = LANTERIXApi.Strings.returnLocalTemplate(stringName)
             batterData.Clear()
-            batterData = CSDApi.Strings.returnBatterData(stringName)
+            batterData = LANTERIXApi.Strings.returnBatterData(stringName)
 
             variationData.Clear()
-            variationData = CSDApi.Strings.returnVariationData(stringName)
+            variationData = LANTERIXApi.Strings.returnVariationData(stringName)
 
             templateData.Clear()
-            templateData = CSDApi.Strings.returnTemplateData(stringName)
+            templateData = LANTERIXApi.Strings.returnTemplateData(stringName)
         Catch ex As Exception
 
         End Try
@@ -430,8 +430,8 @@ Public Class AJEBfrmCrossSectionDesign
     ''' Picks the start chainage, then the end chainage, on screen for this string.
     ''' </summary>
     Private Sub pickStartEndChainage(ByRef startChainage As Double, ByRef endChainage As Double)
-        startChainage = CSDApi.onScreenPick.pickChainage(stringName, "Select start chainage:")
-        endChainage = CSDApi.onScreenPick.pickChainage(stringName, "Select end chainage:")
+        startChainage = LANTERIXApi.onScreenPick.pickChainage(stringName, "Select start chainage:")
+        endChainage = LANTERIXApi.onScreenPick.pickChainage(stringName, "Select end chainage:")
     End Sub
 
     ''' <summary>
@@ -442,14 +442,14 @@ Public Class AJEBfrmCrossSectionDesign
         ' The region is chosen by comparing the combo text with the three item strings. Those
         ' strings must match the ones added in Load exactly.
         If cboRegionType.Text = "Alignment extents" Then
-            startChainage = CSDApi.Alignments.returnStartChainage(stringName)
+            startChainage = LANTERIXApi.Alignments.returnStartChainage(stringName)
             ' The end chainage is rounded up to a whole number. For example, an alignment ending
             ' at 1234.2 gives 1235.
-            endChainage = Math.Ceiling(CSDApi.Alignments.returnEndChainage(stringName))
+            endChainage = Math.Ceiling(LANTERIXApi.Alignments.returnEndChainage(stringName))
         End If
         If cboRegionType.Text = "Current chainage to alignment end" Then
             startChainage = chainage
-            endChainage = Math.Ceiling(CSDApi.Alignments.returnEndChainage(stringName))
+            endChainage = Math.Ceiling(LANTERIXApi.Alignments.returnEndChainage(stringName))
         End If
         If cboRegionType.Text = "Current chainage only" Then
             startChainage = chainage
@@ -746,27 +746,27 @@ Public Class AJEBfrmCrossSectionDesign
             ' Subgrade variations are saved as the whole list. New or removed entries in
             ' subgradeVariations are written out together.
             If currentEditType = BELVETECEnums.designDataEditType.subgradeVary Then
-                CSDApi.Strings.setSubgradeVariationData(stringName, subgradeVariations)
+                LANTERIXApi.Strings.setSubgradeVariationData(stringName, subgradeVariations)
             Else
 
                 If currentEditType = BELVETECEnums.designDataEditType.template Then
                     ' Templates are saved from curTemplate. All other edit types are saved from
                     ' curData.
-                    CSDApi.Strings.addDesignData(curTemplate, stringName, chkInsertSections.Checked)
+                    LANTERIXApi.Strings.addDesignData(curTemplate, stringName, chkInsertSections.Checked)
                 Else
-                    CSDApi.Strings.addDesignData(curData, stringName, chkInsertSections.Checked)
+                    LANTERIXApi.Strings.addDesignData(curData, stringName, chkInsertSections.Checked)
                 End If
 
             End If
 
             ' The string is recomputed before models are rebuilt and windows refreshed, so those
             ' steps see the new design.
-            CSDApi.Strings.computeString(stringName)
+            LANTERIXApi.Strings.computeString(stringName)
             If chkRebuildModels.Checked = True Then
-                CSDApi.Utilities.rebuildModels(True, False)
+                LANTERIXApi.Utilities.rebuildModels(True, False)
             End If
 
-            CSDApi.Utilities.upDateXSectWindows()
+            LANTERIXApi.Utilities.upDateXSectWindows()
 
             Call prepareDesignData()
             Call displayDesignData()
@@ -774,7 +774,7 @@ Public Class AJEBfrmCrossSectionDesign
             chainageList.Clear()
             ' Chainages can change after a recompute, for example when sections are inserted, so
             ' the navigation list is reloaded.
-            chainageList = CSDApi.Strings.returnChainageList(stringName)
+            chainageList = LANTERIXApi.Strings.returnChainageList(stringName)
 
             Try
                 ' The shared design form is moved to this string and chainage. That form may be
@@ -907,7 +907,7 @@ Public Class AJEBfrmCrossSectionDesign
             offset = -1
         End If
 
-        Dim templateCodes As List(Of String) = CSDApi.Strings.returnTemplateCodes(templateName)
+        Dim templateCodes As List(Of String) = LANTERIXApi.Strings.returnTemplateCodes(templateName)
         If templateCodes IsNot Nothing Then
             ' The loop skips the first and last entries, so i + 1 and i - 1 always stay in range.
             ' A code found only at either end is not matched.
@@ -1267,17 +1267,17 @@ Public Class AJEBfrmCrossSectionDesign
                     Try
                         ' Deletes by the store index of the last selected variation, not by list
                         ' position.
-                        CSDApi.Strings.deleteVariation(curData.index, stringName)
+                        LANTERIXApi.Strings.deleteVariation(curData.index, stringName)
                     Catch ex As Exception
 
                     End Try
 
-                    CSDApi.Strings.computeString(stringName)
+                    LANTERIXApi.Strings.computeString(stringName)
                     If chkRebuildModels.Checked = True Then
-                        CSDApi.Utilities.rebuildModels(True, False)
+                        LANTERIXApi.Utilities.rebuildModels(True, False)
                     End If
 
-                    CSDApi.Utilities.upDateXSectWindows()
+                    LANTERIXApi.Utilities.upDateXSectWindows()
 
                     Call prepareDesignData()
                     Call displayDesignData()
@@ -1311,17 +1311,17 @@ Public Class AJEBfrmCrossSectionDesign
                     Try
                         ' Deletes by the store index of the last selected batter, not by list
                         ' position.
-                        CSDApi.Strings.deleteBatter(curData.index, stringName)
+                        LANTERIXApi.Strings.deleteBatter(curData.index, stringName)
                     Catch ex As Exception
 
                     End Try
 
-                    CSDApi.Strings.computeString(stringName)
+                    LANTERIXApi.Strings.computeString(stringName)
                     If chkRebuildModels.Checked = True Then
-                        CSDApi.Utilities.rebuildModels(True, False)
+                        LANTERIXApi.Utilities.rebuildModels(True, False)
                     End If
 
-                    CSDApi.Utilities.upDateXSectWindows()
+                    LANTERIXApi.Utilities.upDateXSectWindows()
 
                     Call prepareDesignData()
                     Call displayDesignData()
@@ -1419,7 +1419,7 @@ Public Class AJEBfrmCrossSectionDesign
 
 
     Private Sub lblChainage_Click(sender As Object, e As EventArgs) Handles lblChainage.Click
-        CSDApi.OpenCSDCommand.openCrossSectionViewer(stringName, chainage)
+        LANTERIXApi.OpenLANTERIXCommand.openCrossSectionViewer(stringName, chainage)
     End Sub
 
     ''' <summary>
@@ -1464,8 +1464,8 @@ Public Class AJEBfrmCrossSectionDesign
         ' The flag and both picks must be set before regenData, because setStartEndChainage reads
         ' them during that call.
         userPickedRegion = True
-        pickedStartChainage = CSDApi.onScreenPick.pickChainage(stringName, "Select start chainage:")
-        pickedEndChainage = CSDApi.onScreenPick.pickChainage(stringName, "Select end chainage:")
+        pickedStartChainage = LANTERIXApi.onScreenPick.pickChainage(stringName, "Select start chainage:")
+        pickedEndChainage = LANTERIXApi.onScreenPick.pickChainage(stringName, "Select end chainage:")
         Call regenData
         ' This text is set after regenData and matches none of the combo items. Later calls to
         ' setStartEndChainage then assign nothing, so the item keeps the region that was picked.
@@ -1538,12 +1538,12 @@ Public Class AJEBfrmCrossSectionDesign
 
                         End Try
 
-                        CSDApi.Strings.computeString(stringName)
+                        LANTERIXApi.Strings.computeString(stringName)
                         If chkRebuildModels.Checked = True Then
-                            CSDApi.Utilities.rebuildModels(True, False)
+                            LANTERIXApi.Utilities.rebuildModels(True, False)
                         End If
 
-                        CSDApi.Utilities.upDateXSectWindows()
+                        LANTERIXApi.Utilities.upDateXSectWindows()
 
                         Call prepareDesignData()
                         Call displayDesignData()
@@ -1554,7 +1554,7 @@ Public Class AJEBfrmCrossSectionDesign
                         chkRebuildModels.Visible = False
                         btrnPickChainages.Visible = False
                         lblHeading.Text = ""
-                        CSDApi.Strings.setSubgradeVariationData(stringName, subgradeVariations)
+                        LANTERIXApi.Strings.setSubgradeVariationData(stringName, subgradeVariations)
                     Catch ex As Exception
 
                     End Try

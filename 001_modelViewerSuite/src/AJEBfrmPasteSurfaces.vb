@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports ardLibraries
 Imports TermReplacer
 Imports ardLibraries.BELVETECGeom
-Imports CSDApi
+Imports LANTERIXApi
 
 Public Class AJEBfrmPasteSurfaces
 
@@ -103,7 +103,7 @@ Public Class AJEBfrmPasteSurfaces
 		' Groups are saved after the build, and the viewer is refreshed after the save.
 		BELVETECPasteSurfaceManager.write()
 
-		CSDApi.Utilities.refreshModelViewer()
+		LANTERIXApi.Utilities.refreshModelViewer()
 
 
 		If BELVETECVisLocalMVSettings.errorsFound = True Then
@@ -115,7 +115,7 @@ Public Class AJEBfrmPasteSurfaces
 		btnBuild.Text = "         Build/Update Surface"
 		btnBuild.Enabled = True
 
-		CSDApi.Utilities.updateToolspaces()
+		LANTERIXApi.Utilities.updateToolspaces()
 
 	End Sub
 
@@ -285,7 +285,7 @@ Public Class AJEBfrmPasteSurfaces
         btnRebuildAll.Text = "      Rebuild All"
         btnRebuildAll.Enabled = True
 
-        CSDApi.Utilities.refreshModelViewer()
+        LANTERIXApi.Utilities.refreshModelViewer()
     End Sub
 
     Private Sub AJEBfrmPasteSurfaces_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
@@ -371,7 +371,7 @@ Public Class AJEBfrmPasteSurfaces
 		boundaryPoints.Add(New point(8965.4016, 28518.9943, 0))
 		boundaryPoints.Add(New point(8982.1755, 28605.9198, 0))
 
-		CSDApi.Utilities.CreateCSDSurface("STR-", "test", boundaryPoints, True, False, doHide, "Standard", Nothing, segs, Nothing)
+		LANTERIXApi.Utilities.CreateLANTERIXSurface("STR-", "test", boundaryPoints, True, False, doHide, "Standard", Nothing, segs, Nothing)
 
 	End Sub
 

@@ -1,8 +1,8 @@
 Imports Accord.MachineLearning
-Imports LANTERIX.API
+Imports LANTERIXApi
 Imports LANTERIX.BIM.BELVETEC
 Imports LANTERIX.BIM.IO.modBELVETEC
-Imports LANTERIX.Common.Interop.modInterop
+Imports LANTERIXCommon.Interop.modInterop
 Imports devDept.Eyeshot
 Imports devDept.Eyeshot.Entities
 Imports devDept.Eyeshot.Translators

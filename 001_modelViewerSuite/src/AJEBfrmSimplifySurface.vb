@@ -8,7 +8,7 @@ Public Class AJEBfrmSimplifySurface
         ardLibraries.AJEBDPIScaling.FixWrongScalingInGroupBoxes(Me)
 
         Dim list As New List(Of String)
-        Call CSDApi.Lists.returnSurfaceList(list, False)
+        Call LANTERIXApi.Lists.returnSurfaceList(list, False)
         For Each txt As String In list
             ' Only names longer than four characters that start with "MOD-" are hidden, so copies
             ' made by this form are not offered again; a name that is exactly "MOD-" still
@@ -131,7 +131,7 @@ Public Class AJEBfrmSimplifySurface
                     Dim interpolatedPoints As Boolean
                     ' An empty prefix makes CreateCSDSurface write to the selected surface's own
                     ' name.
-                    Call CSDApi.Utilities.CreateCSDSurface(prefix, surfaceName, pointList, True, False, interpolatedPoints, "Standard", segList, Nothing, Nothing)
+                    Call LANTERIXApi.Utilities.CreateLANTERIXSurface(prefix, surfaceName, pointList, True, False, interpolatedPoints, "Standard", segList, Nothing, Nothing)
                 End If
 
             End If

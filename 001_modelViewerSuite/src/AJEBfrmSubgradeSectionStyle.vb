@@ -212,16 +212,16 @@ Public Class AJEBfrmSubgradeSectionStyle
             modelLayerOnly = True
         End If
 
-        CSDApi.Model.setupSubgradeData(True, False)
+        LANTERIXApi.Model.setupSubgradeData(True, False)
 
-        Dim featureLines = CSDApi.Model.returnModelStringsAsFeatureLines(modelName, False)
+        Dim featureLines = LANTERIXApi.Model.returnModelStringsAsFeatureLines(modelName, False)
         Dim includedStrings As List(Of String) = BELVETECSubUtils.GetIncludedCSDStrings(featureLines, modelLayerOnly)
 
         For Each curString In includedStrings
-            Dim chainages = CSDApi.Strings.returnChainageListAll(curString)
+            Dim chainages = LANTERIXApi.Strings.returnChainageListAll(curString)
             For Each chain In chainages
                 'Retrieve subgrade data for current string/chainage
-                Dim modelLayers As List(Of ardLibraries.BELVETECSectionLayer) = CSDApi.Strings.returnSubgradeData(curString, chain)
+                Dim modelLayers As List(Of ardLibraries.BELVETECSectionLayer) = LANTERIXApi.Strings.returnSubgradeData(curString, chain)
                 ' Chainages with no subgrade data are skipped.
                 If modelLayers Is Nothing Then
                     Continue For

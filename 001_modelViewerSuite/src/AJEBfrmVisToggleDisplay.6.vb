@@ -4,8 +4,8 @@ Imports ardLibraries.BELVETECGeom
 Imports ardLibraries.BELVETECTerrainModel
 Imports ardLibraries.BELVETECUtilities
 Imports BitMiracle.LibTiff.Classic
-Imports LANTERIX.API
-Imports LANTERIX.Common
+Imports LANTERIXApi
+Imports LANTERIXCommon
 Imports Devdept.Eyeshot.Entities
 Imports Devdept.Geometry
 Imports LiteDB

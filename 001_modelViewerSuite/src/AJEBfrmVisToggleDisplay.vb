@@ -1,6 +1,6 @@
 Imports Accord.MachineLearning
-Imports LANTERIX.API
-Imports LANTERIX.Common
+Imports LANTERIXApi
+Imports LANTERIXCommon
 Imports devDept.Eyeshot
 Imports Microsoft.Win32
 Imports modelViewerSuite.geometryEngine

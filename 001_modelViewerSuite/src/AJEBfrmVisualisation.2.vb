@@ -18,12 +18,11 @@ Imports devDept.Graphics
 Imports LANTERIX.BIM
 Imports ARDLibraries.BELVETECGeom
 Imports devDept.CommonControls
-Imports LANTERIX_Common
 Imports devDept.Geometry
-Imports LANTERIX.API
+Imports LANTERIXApi
 Imports LANTERIX.GeometricDesign
 Imports LANTERIX.Visualisation
-Imports LANTERIX.Common
+Imports LANTERIXCommon
 Partial Public Class AJEBfrmVisualisation
     Inherits System.Windows.Forms.Form
 

@@ -6,7 +6,7 @@ Imports System.Runtime.InteropServices
 Imports System.IO
 Imports ardLibraries
 Imports ardLibraries.modPublics
-Imports LANTERIX.API.ToolTipApi
+Imports LANTERIXApi.ToolTipApi
 
 Partial Public Class AJEBfrmVisualisation
     Inherits System.Windows.Forms.Form

@@ -1,6 +1,6 @@
-Imports LANTERIX.API
+Imports LANTERIXApi
 Imports LANTERIX.CORE
-Imports LANTERIX.COMMON
+Imports LANTERIXCommon
 Imports devDept.Eyeshot
 Imports devDept.Eyeshot.Entities
 

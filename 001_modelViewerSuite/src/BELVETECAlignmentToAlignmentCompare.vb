@@ -1,5 +1,5 @@
 Imports devDept.Eyeshot.Entities
-Imports modelViewerSuite.LANTERIXApi
+Imports LANTERIXApi
 
 ''' <summary>
 ''' Each instance owns its own panel form. Calculate rebuilds the shared grid from scratch and

@@ -1,5 +1,5 @@
 Imports devDept.Eyeshot.Entities
-Imports modelViewerSuite.LANTERIXApi
+Imports LANTERIXApi
 
 
 Public Class BELVETECAlignmentToAlignmentSectionCompare

@@ -6,7 +6,7 @@ Imports Autodesk.AutoCAD.Geometry
 Imports Autodesk.AutoCAD.Runtime
 Imports Autodesk.AutoCAD.EditorInput
 
-Imports CSDCommon
+Imports LANTERIXCommon
 Imports ardLibraries
 
 Partial Public Class BELVETECCogoPointManager
@@ -255,7 +255,7 @@ Partial Public Class BELVETECCogoPointManager
                 Call BELVETECVisualisation.visform.Refresh(True)
             End If
         End If
-        CSDApi.Utilities.updateToolspaces()
+        LANTERIXApi.Utilities.updateToolspaces()
 
         'Save PointGroups so we don't lose all the work form for auditing for sharedPoints
         writePointGroups(zdat.filePaths.datafolder & "cogoPointGroups.dat", False)

@@ -1,5 +1,5 @@
 Imports ardLibraries
-Imports CSDApi
+Imports LANTERIXApi
 Imports devDept.Eyeshot
 Imports devDept.Eyeshot.Control
 Imports devDept.Eyeshot.Entities
@@ -359,7 +359,7 @@ Public Class BELVETECSolidsModelViewer
     Public Shared Sub PopulateCSDModels(ByRef curCombo As System.Windows.Forms.RibbonComboBox)
         curCombo.DropDownItems.Clear()
         Dim myModels As List(Of String) = New List(Of String)
-        CSDApi.Lists.returnModelList(myModels, False)
+        LANTERIXApi.Lists.returnModelList(myModels, False)
         Dim lst_btn1 As System.Windows.Forms.RibbonButton = New System.Windows.Forms.RibbonButton
         ' TotalModel is always listed first and preselected, ahead of the models returned by the
         ' API.

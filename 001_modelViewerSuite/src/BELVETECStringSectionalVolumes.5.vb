@@ -6,7 +6,7 @@ Imports ardLibraries.BELVETECSubdivision
 Imports devDept.Eyeshot.Entities
 Imports devDept.Geometry
 Imports devDept.Graphics
-Imports modelViewerSuite.LANTERIXApi
+Imports LANTERIXApi
 
 Imports modelViewerSuite.clsSurfaceStyle
 

@@ -1,7 +1,7 @@
 Imports ardLibraries
 Imports ardLibraries.BELVETECGeom
-Imports LANTERIX.API
-Imports LANTERIX.API.Alignments
+Imports LANTERIXApi
+Imports LANTERIXApi.Alignments
 
 ''' <summary>
 ''' Shared command handlers for survey strings. Each one works on the first point group that has

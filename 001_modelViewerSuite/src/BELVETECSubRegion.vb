@@ -1,4 +1,4 @@
-Imports CSDApi
+Imports LANTERIXApi
 Imports Eyeshot = devDept.Eyeshot
 Imports Geometry = devDept.Geometry
 Imports System.Linq
@@ -296,10 +296,10 @@ Public Class BELVETECSubRegion
 
         Dim n As Double
         Dim e As Double
-        CSDApi.Strings.returnCodeDetails(Me.ParentSection.StringName, Me.Code1, FormatNumber(Me.ParentSection.Chainage, 3), n, e)
+        LANTERIXApi.Strings.returnCodeDetails(Me.ParentSection.StringName, Me.Code1, FormatNumber(Me.ParentSection.Chainage, 3), n, e)
 
         Dim pResult As ardLibraries.BELVETECGeom.point
-        CSDApi.Alignments.returnPoint(Me.ParentSection.StringName, FormatNumber(Me.ParentSection.Chainage, 3), e, pResult)
+        LANTERIXApi.Alignments.returnPoint(Me.ParentSection.StringName, FormatNumber(Me.ParentSection.Chainage, 3), e, pResult)
         pResult.Z = n
         pResult.code = Me.Code1
         Return pResult
@@ -310,10 +310,10 @@ Public Class BELVETECSubRegion
 
         Dim n As Double
         Dim e As Double
-        CSDApi.Strings.returnCodeDetails(Me.ParentSection.StringName, Me.Code2, FormatNumber(Me.ParentSection.Chainage, 3), n, e)
+        LANTERIXApi.Strings.returnCodeDetails(Me.ParentSection.StringName, Me.Code2, FormatNumber(Me.ParentSection.Chainage, 3), n, e)
 
         Dim pResult As ardLibraries.BELVETECGeom.point
-        CSDApi.Alignments.returnPoint(Me.ParentSection.StringName, FormatNumber(Me.ParentSection.Chainage, 3), e, pResult)
+        LANTERIXApi.Alignments.returnPoint(Me.ParentSection.StringName, FormatNumber(Me.ParentSection.Chainage, 3), e, pResult)
         pResult.Z = n
         pResult.code = Me.Code2
         Return pResult

@@ -2,7 +2,7 @@ Imports ardLibraries
 Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.EditorInput
-Imports LANTERIX.API
+Imports LANTERIXApi
 Imports devDept.Geometry
 Imports System.IO
 

@@ -188,7 +188,7 @@ Public Class BELVETECVisRibbon
             Dim startRoad As String = Nothing
             Dim tempRoad As String
             Dim tempRoadList As New List(Of String)
-            CSDApi.Lists.returnRoadList(tempRoadList, False)
+            LANTERIXApi.Lists.returnRoadList(tempRoadList, False)
             For Each tempRoad In tempRoadList
                 Dim Menu As New Windows.Forms.RibbonButton
                 Menu.Text = tempRoad

@@ -1,7 +1,7 @@
 Imports ardLibraries
 Imports ardLibraries.modSC
 Imports modelViewerSuite.ardSettings
-Imports modelViewerSuite.CSDApi
+Imports LANTERIXApi
 
 ''' <summary>
 ''' Shows the design settings of one road as rows in flexPanel and builds the editor for a chosen

@@ -1,6 +1,6 @@
 Imports ardLibraries
 Imports ardLibraries.BELVETECGeom
-Imports LANTERIX.Common
+Imports LANTERIXCommon
 Public Class frmGlobalEditor
     Private pointGroup As BELVETECCogoPointGroup
     ''' <summary>

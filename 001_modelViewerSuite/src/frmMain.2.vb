@@ -2,8 +2,8 @@ Imports System.Threading
 Imports ardLibraries.BELVETECGeom
 Imports ardLibraries.modPublics
 Imports ardLibraries.modPublics.zdat
-Imports LANTERIX.API
-Imports LANTERIX.Common
+Imports LANTERIXApi
+Imports LANTERIXCommon
 Imports devDept.Eyeshot
 Imports devDept.Eyeshot.Control
 Imports TermReplacer

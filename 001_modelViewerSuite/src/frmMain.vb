@@ -17,7 +17,7 @@ Imports TermReplacer
 Imports modelViewerSuite.globalModule
 Imports modelViewerSuite.Enums
 Imports modelViewerSuite.LANTERIXSettings
-Imports LANTERIX.API
+Imports LANTERIXApi
 Imports Accord.Math
 Imports System.Windows.Forms.Design
 

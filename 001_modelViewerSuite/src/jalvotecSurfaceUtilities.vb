@@ -1,5 +1,5 @@
 Imports Accord.MachineLearning
-Imports LANTERIX_BIM.Corridor
+Imports LANTERIX.BIM.Corridor
 Imports devDept.Eyeshot.Entities
 Imports devDept.Geometry
 Imports TriangleNet

@@ -1,6 +1,6 @@
 Imports ardLibraries
 Imports ardLibraries.modPublics
-Imports CSD.API
+Imports LANTERIXApi
 Imports EPPlus.Core.Extensions
 Imports System.Security.Cryptography
 Imports ardLibraries.modPublics.database
@@ -78,10 +78,10 @@ Public Class mlDataCollection
         Dim templateList As New List(Of String)
         Dim templateList1 As New List(Of String)
         Dim listName As String
-        CSDApi.Lists.returnStringList(templateList, False)
+        LANTERIXApi.Lists.returnStringList(templateList, False)
         If templateList.Count > 0 Then
             listName = templateList(0)
-            templateList1 = CSDApi.Strings.returnLocalTemplate(listName)
+            templateList1 = LANTERIXApi.Strings.returnLocalTemplate(listName)
             For Each curString In templateList1
                 curDGV.Rows.Add(curString)
                 Dim curRow As DataGridViewRow = curDGV.Rows.Item(curDGV.RowCount - 1)
@@ -221,7 +221,7 @@ Public Class mlDataCollection
             Else
 
 
-                Call CSDApi.Alignments.returnAlignmentDetails(curName, chainage, northing, easting, roadKm)
+                Call LANTERIXApi.Alignments.returnAlignmentDetails(curName, chainage, northing, easting, roadKm)
 
 
                 Dim curLine As String = ""
@@ -269,13 +269,13 @@ Public Class mlDataCollection
         alignmentsThatControlFP.Clear()
         alignmentsThatControlSawCut.Clear()
 
-        CSDApi.Lists.returnStringList(alignmentList, False)
+        LANTERIXApi.Lists.returnStringList(alignmentList, False)
 
         assumedEBCode = ebCode
         assumedFPCode = fpCode
         For Each alignmentName In alignmentList
             Dim dsnData As New List(Of IAJEBDesignData)
-            dsnData = CSDApi.Strings.returnVariationData(alignmentName)
+            dsnData = LANTERIXApi.Strings.returnVariationData(alignmentName)
             ' Nothing means the alignment has no variation data.
             If dsnData IsNot Nothing Then
                 For Each curDsnDataItem In dsnData
@@ -344,11 +344,11 @@ Public Class mlDataCollection
     Public Shared Sub populateAlignmentData(curAlignmentDGV As DataGridView, curTemplateDGV As DataGridView)
         'In this sub curAlignmentDGV is presumed to have only one column
         Dim alignmentList As New List(Of String)
-        CSDApi.Lists.returnAlignmentList(alignmentList, False)
+        LANTERIXApi.Lists.returnAlignmentList(alignmentList, False)
         curAlignmentDGV.Rows.Clear()
 
         For Each curAlignment In alignmentList
-            Dim curAlignmentType As String = CStr(CSDApi.Strings.returnStringType(curAlignment))
+            Dim curAlignmentType As String = CStr(LANTERIXApi.Strings.returnStringType(curAlignment))
             Dim alignmentValid As Boolean = True
             ' The string is converted to a number for this comparison, so types 3 and above are
             ' dropped. A non-numeric type would throw InvalidCastException.
@@ -402,7 +402,7 @@ Public Class mlDataCollection
     ''' </summary>
     Public Shared Function returnAlignmentType(alignmentName As String, curTemplateDGV As DataGridView) As String
         'checks against template data % EB data % FP data
-        Dim curAlignmentType As String = CStr(CSDApi.Strings.returnStringType(alignmentName))
+        Dim curAlignmentType As String = CStr(LANTERIXApi.Strings.returnStringType(alignmentName))
         Dim amendedTemplateDesignCode = mlDataCollection.returnTemplateTypeApplied(alignmentName, curTemplateDGV)
 
         If curAlignmentType = "1" And amendedTemplateDesignCode = "A" Then 'Urban
@@ -454,7 +454,7 @@ Public Class mlDataCollection
         Dim curTemplateName As String = ""
         Dim templateType As String = "-"
         dsnDataList.Clear()
-        dsnDataList = CSDApi.Strings.returnTemplateData(alignmentName)
+        dsnDataList = LANTERIXApi.Strings.returnTemplateData(alignmentName)
 
         If dsnDataList IsNot Nothing Then
             If dsnDataList.Count > 0 Then
