@@ -217,4 +217,9 @@ Public Enum MVSType
     MVSPen
     MVSMeasurement
     MVSExaggeration
+    ' The names the stand-alone viewer (part 002) gives the same four mark-up types.
+    EXAGGERATION = MVSExaggeration
+    LABEL = MVSLabel
+    MEASUREMENT = MVSMeasurement
+    INK = MVSPen
 End Enum
