@@ -1,0 +1,57 @@
+' Checks of the small outside libraries' replacements (issue 8), each on small input.
+Imports Accord.Genetic
+Imports TriangleNet.Geometry
+
+Public Class SmallLibrariesTests
+
+    Private Class SortedOrder
+        Implements IFitnessFunction
+        Public ReadOnly List As Integer() = {42, 7, 19, 3, 88, 25, 61, 12}
+        ' Fewer inversions of the list read in the chromosome's order is fitter; sorted gives 1.
+        Public Function Evaluate(c As IChromosome) As Double Implements IFitnessFunction.Evaluate
+            Dim v = CType(c, PermutationChromosome).Value
+            Dim inversions = Aggregate i In Enumerable.Range(0, v.Length), j In Enumerable.Range(0, v.Length)
+                             Where i < j AndAlso List(v(i)) > List(v(j)) Into Count()
+            Return 1 / (1 + inversions)
+        End Function
+        Public Function Translate(c As IChromosome) As Object Implements IFitnessFunction.Translate
+            Return c.ToString()
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub GeneticSearchSortsAShuffledList()
+        Dim f As New SortedOrder()
+        Dim p As New Population(40, New PermutationChromosome(f.List.Length), f, New EliteSelection())
+        For i = 1 To 2000
+            p.RunEpoch()
+            If p.BestChromosome.Fitness = 1 Then Exit For
+        Next
+        Dim best = CType(p.BestChromosome, PermutationChromosome).Value
+        Assert.Equal({3, 7, 12, 19, 25, 42, 61, 88}, best.Select(Function(k) f.List(k)).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub TriangulatesASquareWithAConstrainedDiagonal()
+        Dim poly As New Polygon()
+        For Each xy In {(0, 0, 0), (1, 0, 1), (1, 1, 2), (0, 1, 1)}
+            poly.Points.Add(New Vertex(xy.Item1, xy.Item2) With {.Z = xy.Item3})
+        Next
+        ' The outline is segments too, otherwise triangles are eaten away from the hull.
+        For i = 0 To 3 : poly.Segments.Add(New Segment(poly.Points(i), poly.Points((i + 1) Mod 4), 4)) : Next
+        poly.Segments.Add(New Segment(poly.Points(0), poly.Points(2), 1))
+        Dim mesh = New TriangleNet.Meshing.GenericMesher(New TriangleNet.Meshing.Algorithm.Dwyer()).Triangulate(poly, New TriangleNet.Meshing.ConstraintOptions())
+        Dim side = Function(v As Vertex) Math.Sign(v.Y - v.X)
+        Dim area = 0.0
+        For Each t In mesh.Triangles
+            Dim a = t.GetVertex(0), b = t.GetVertex(1), c = t.GetVertex(2)
+            area += Math.Abs((b.X - a.X) * (c.Y - a.Y) - (c.X - a.X) * (b.Y - a.Y)) / 2
+            ' No triangle reaches across the constraint.
+            Assert.False({a, b, c}.Any(Function(v) side(v) > 0) AndAlso {a, b, c}.Any(Function(v) side(v) < 0))
+        Next
+        Assert.Equal(1.0, area, 9)
+        ' Heights carry over, also onto any point added on the constraint.
+        Assert.All(mesh.Vertices, Sub(v) Assert.Equal(v.X + v.Y, v.Z, 9))
+    End Sub
+
+End Class
