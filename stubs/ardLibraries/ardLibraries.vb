@@ -1,1 +1,0 @@
-' Stand-in of the maker's library ardLibraries (also spelled torriRia, rallavioLibraries).
