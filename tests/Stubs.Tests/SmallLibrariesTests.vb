@@ -1,6 +1,7 @@
 ' Checks of the small outside libraries' replacements (issue 8), each on small input.
 Imports Accord.Genetic
 Imports TriangleNet.Geometry
+Imports DotSpatial.Projections
 
 Public Class SmallLibrariesTests
 
@@ -52,6 +53,18 @@ Public Class SmallLibrariesTests
         Assert.Equal(1.0, area, 9)
         ' Heights carry over, also onto any point added on the constraint.
         Assert.All(mesh.Vertices, Sub(v) Assert.Equal(v.X + v.Y, v.Z, 9))
+    End Sub
+
+    <Fact>
+    Public Sub ReprojectsFlindersPeakToMgaZone55AndBack()
+        ' The GDA technical manual's example: 37°57'03.7203"S 144°25'29.5244"E is E 273741.297 N 5796489.777.
+        Dim mga = New ProjectedSystems().GetCategory("NationalGridsAustralia").GetProjection("GDA1994MGAZone55")
+        Dim xy = {144 + 25 / 60 + 29.5244 / 3600, -(37 + 57 / 60 + 3.7203 / 3600)}, lonLat = xy.ToArray()
+        Reproject.ReprojectPoints(xy, {0.0}, KnownCoordinateSystems.Geographic.World.WGS1984, mga, 0, 1)
+        Assert.Equal(273741.297, xy(0), 0.01)
+        Assert.Equal(5796489.777, xy(1), 0.01)
+        Reproject.ReprojectPoints(xy, {0.0}, mga, KnownCoordinateSystems.Geographic.World.WGS1984, 0, 1)
+        Assert.Equal(lonLat(1), xy(1), 0.0000002)
     End Sub
 
 End Class
