@@ -107,6 +107,27 @@ Namespace System.Windows.Forms
                 If c.Parent IsNot parent Then parent.Controls.Add(c)
             Next
         End Sub
+        Private ReadOnly scaledImages As New Runtime.CompilerServices.ConditionalWeakTable(Of Image, Image)
+
+        ''' <summary>The image at most size pixels high, as a ribbon draws it.</summary>
+        Function Scaled(img As Image, size As Integer) As Image
+            If img Is Nothing OrElse img.Height <= size Then Return img
+            Return scaledImages.GetValue(img, Function(i) New Bitmap(i, Math.Max(1, i.Width * size \ i.Height), size))
+        End Function
+
+        ''' <summary>The drop-down shown last.</summary>
+        Friend DropDown As ContextMenuStrip
+
+        ''' <summary>Shows items under a control as a menu; a click on an entry hands its item to pick.</summary>
+        Sub ShowDropDown(under As Control, items As IEnumerable(Of RibbonItem), pick As Action(Of RibbonItem))
+            If under Is Nothing OrElse Not under.IsHandleCreated Then Return
+            DropDown = New ContextMenuStrip With {.Font = Ribbon.ItemFont}
+            For Each it In items
+                If it.Visible Then DropDown.Items.Add(it.CreateMenuItem(pick))
+            Next
+            DropDown.Show(under, New Point(0, under.Height))
+        End Sub
+
         Sub Changed(o As Object)
             Dim r = FindRibbon(o)
             If r IsNot Nothing Then r.LayoutRibbon()
@@ -257,10 +278,10 @@ Namespace System.Windows.Forms
             If resized Then RibbonTree.Changed(Me)
         End Sub
 
-        ''' <summary>A menu entry for the item inside a drop-down.</summary>
-        Friend Overridable Function CreateMenuItem() As ToolStripItem
-            Dim m As New ToolStripMenuItem(_text, _image) With {.Enabled = _enabled, .Checked = _checked, .ToolTipText = _toolTip}
-            AddHandler m.Click, Sub() PerformClick()
+        ''' <summary>A menu entry for the item inside a drop-down; a click on it hands the item to pick.</summary>
+        Friend Overridable Function CreateMenuItem(pick As Action(Of RibbonItem)) As ToolStripItem
+            Dim m As New ToolStripMenuItem(_text, RibbonTree.Scaled(_image, 16)) With {.Enabled = _enabled, .Checked = _checked, .ToolTipText = _toolTip}
+            AddHandler m.Click, Sub() pick(Me)
             Return m
         End Function
     End Class
@@ -307,13 +328,7 @@ Namespace System.Windows.Forms
             If Not Enabled Then Return
             If CheckOnClick Then Checked = Not Checked
             MyBase.PerformClick()
-            If DropDownItems.Count > 0 AndAlso Host IsNot Nothing AndAlso Host.IsHandleCreated Then
-                Dim menu As New ContextMenuStrip()
-                For Each it In DropDownItems
-                    If it.Visible Then menu.Items.Add(it.CreateMenuItem())
-                Next
-                menu.Show(Host, New Point(0, Host.Height))
-            End If
+            If DropDownItems.Count > 0 Then RibbonTree.ShowDropDown(Host, DropDownItems, Sub(i) i.PerformClick())
         End Sub
 
         Friend Overrides ReadOnly Property IsLarge As Boolean
@@ -324,10 +339,7 @@ Namespace System.Windows.Forms
         End Property
 
         Private Function ShownImage() As Image
-            If IsLarge Then Return If(_large, Image)
-            Dim img = If(_small, Image)
-            If img IsNot Nothing AndAlso img.Height > 16 Then img = New Bitmap(img, 16, 16)
-            Return img
+            Return If(IsLarge, RibbonTree.Scaled(If(_large, Image), 32), RibbonTree.Scaled(If(_small, Image), 16))
         End Function
 
         Protected Overrides Function CreateHost() As Control
@@ -361,11 +373,11 @@ Namespace System.Windows.Forms
             Return New Size(w, rowHeight)
         End Function
 
-        Friend Overrides Function CreateMenuItem() As ToolStripItem
-            Dim m = DirectCast(MyBase.CreateMenuItem(), ToolStripMenuItem)
-            m.Image = If(_small, Image)
+        Friend Overrides Function CreateMenuItem(pick As Action(Of RibbonItem)) As ToolStripItem
+            Dim m = DirectCast(MyBase.CreateMenuItem(pick), ToolStripMenuItem)
+            m.Image = RibbonTree.Scaled(If(_small, Image), 16)
             For Each it In DropDownItems
-                If it.Visible Then m.DropDownItems.Add(it.CreateMenuItem())
+                If it.Visible Then m.DropDownItems.Add(it.CreateMenuItem(Sub(i) i.PerformClick()))
             Next
             Return m
         End Function
@@ -432,6 +444,10 @@ Namespace System.Windows.Forms
         Friend Overrides Function Measure(rowHeight As Integer) As Size
             Return New Size(2, rowHeight)
         End Function
+
+        Friend Overrides Function CreateMenuItem(pick As Action(Of RibbonItem)) As ToolStripItem
+            Return New ToolStripSeparator
+        End Function
     End Class
 
     ''' <summary>Items shown side by side in one row.</summary>
@@ -483,18 +499,13 @@ Namespace System.Windows.Forms
             End Set
         End Property
 
-        Protected Overridable Function CreateBox() As Control
-            Return New TextBox With {.Font = Ribbon.ItemFont}
-        End Function
-
         Protected Overrides Function CreateHost() As Control
             Dim p As New Panel
-            Dim box = CreateBox()
+            Dim box As New TextBox With {.Font = Ribbon.ItemFont}
             p.Controls.Add(New Label With {.Font = Ribbon.ItemFont, .TextAlign = ContentAlignment.MiddleLeft, .AutoEllipsis = True})
             p.Controls.Add(box)
-            AddHandler box.TextChanged, Sub() If AllowTextEdit OrElse TypeOf box Is TextBox Then TextBoxText = box.Text
+            AddHandler box.TextChanged, Sub() TextBoxText = box.Text
             AddHandler box.KeyDown, Sub(s, e) RaiseEvent TextBoxKeyDown(Me, e)
-            AddHandler box.KeyPress, Sub(s, e) e.Handled = Not AllowTextEdit
             AddHandler p.Resize, Sub() ArrangeHost()
             Return p
         End Function
@@ -504,10 +515,14 @@ Namespace System.Windows.Forms
             Return If(LabelWidth > 0, LabelWidth, TextRenderer.MeasureText(Text, Ribbon.ItemFont).Width + 6)
         End Function
 
+        ''' <summary>Caption, then the text box, then (for a combo box) its drop-down arrow.</summary>
         Private Sub ArrangeHost()
+            If Host Is Nothing OrElse Host.Controls.Count < 2 Then Return
             Dim lbl = Host.Controls(0), box = Host.Controls(1)
+            Dim arrowW = If(Host.Controls.Count > 2, Host.Controls(2).Width, 0)
             lbl.SetBounds(0, 0, CaptionWidth(), Host.Height)
-            box.SetBounds(lbl.Width, Math.Max(0, (Host.Height - box.Height) \ 2), Math.Max(20, Host.Width - lbl.Width - 2), box.Height)
+            box.SetBounds(lbl.Width, Math.Max(0, (Host.Height - box.Height) \ 2), Math.Max(20, Host.Width - lbl.Width - arrowW - 2), box.Height)
+            If arrowW > 0 Then Host.Controls(2).SetBounds(box.Right, box.Top, arrowW, box.Height)
         End Sub
 
         Protected Overrides Sub SyncHost()
@@ -515,7 +530,7 @@ Namespace System.Windows.Forms
             Host.Controls(0).Text = Text
             Dim box = Host.Controls(1)
             If box.Text <> _textBoxText Then box.Text = _textBoxText
-            If TypeOf box Is TextBox Then DirectCast(box, TextBox).ReadOnly = Not AllowTextEdit
+            DirectCast(box, TextBox).ReadOnly = Not AllowTextEdit
             ArrangeHost()
         End Sub
 
@@ -562,18 +577,14 @@ Namespace System.Windows.Forms
             RaiseEvent DropDownItemClicked(Me, New RibbonItemEventArgs(item))
         End Sub
 
-        Protected Overrides Function CreateBox() As Control
-            Dim c As New ComboBox With {.Font = Ribbon.ItemFont, .DropDownStyle = ComboBoxStyle.DropDown}
-            Dim shown As New List(Of RibbonItem)
-            AddHandler c.DropDown, Sub()
-                                       shown = DropDownItems.Where(Function(i) i.Visible AndAlso Not TypeOf i Is RibbonSeparator).ToList()
-                                       c.Items.Clear()
-                                       c.Items.AddRange(shown.Select(Function(i) CObj(i.Text)).ToArray())
-                                   End Sub
-            AddHandler c.SelectionChangeCommitted, Sub()
-                                                       If c.SelectedIndex >= 0 AndAlso c.SelectedIndex < shown.Count Then Pick(shown(c.SelectedIndex))
-                                                   End Sub
-            Return c
+        Protected Overrides Function CreateHost() As Control
+            Dim p = MyBase.CreateHost()
+            Dim arrow As New Button With {.Text = "▾", .FlatStyle = FlatStyle.Flat, .Font = Ribbon.ItemFont, .Width = 18}
+            arrow.FlatAppearance.BorderSize = 0
+            AddHandler arrow.Click, Sub() RibbonTree.ShowDropDown(p.Controls(1), DropDownItems, AddressOf Pick)
+            AddHandler p.Controls(1).Click, Sub() If Not AllowTextEdit Then arrow.PerformClick()
+            p.Controls.Add(arrow)
+            Return p
         End Function
     End Class
 
