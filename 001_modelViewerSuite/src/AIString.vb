@@ -14,7 +14,7 @@ Imports NTSEvaluator
 Imports ardLibraries
 Imports ardLibraries.AJEBGeom
 Public Class AIString
-    Public pointList As New List(Of AJEBCogoPoint)
+    Public pointList As New List(Of BELVETECCogoPoint)
     Public fitnessValue As Double
     Public stringLength As Double
     Public isClosed As Boolean = False
@@ -29,7 +29,7 @@ Public Class AIString
     Private edgesThatCausedIntersections As New List(Of Edge)
 
     Const uShortPointStop As UShort = 65534
-    Public Sub New(ByVal chromosome() As UInt16, ByVal sourcePointList As List(Of AJEBCogoPoint), Optional ByVal startIndex As Integer = 0)
+    Public Sub New(ByVal chromosome() As UInt16, ByVal sourcePointList As List(Of BELVETECCogoPoint), Optional ByVal startIndex As Integer = 0)
 
         startingIndex = startIndex
         Dim segInstruction As Boolean = True
@@ -45,26 +45,26 @@ Public Class AIString
                         'geneDecision and geneConstraint in the point
                     ElseIf segInstruction = True Then
                         'Segment instructions (point numbers)
-                        Dim newPoint As AJEBCogoPoint = returnCogoPointFromSource(curBit, sourcePointList)
+                        Dim newPoint As BELVETECCogoPoint = returnCogoPointFromSource(curBit, sourcePointList)
                         pointList.Add(newPoint)
                     Else
                         'Gene instructions
-                        Dim geneDecision As AJEBCogoPoint.enumGeneDecision = AJEBCogoPoint.enumGeneDecision.notSet
-                        Dim geneConstraint As AJEBCogoPoint.enumGeneDecision = AJEBCogoPoint.enumGeneDecision.randomRemaining
+                        Dim geneDecision As BELVETECCogoPoint.enumGeneDecision = BELVETECCogoPoint.enumGeneDecision.notSet
+                        Dim geneConstraint As BELVETECCogoPoint.enumGeneDecision = BELVETECCogoPoint.enumGeneDecision.randomRemaining
 
                         'Series of conditional statements that sets values for geneDecision and geneConstraint when passing a genetic string back to the point
                         Dim geneCode As String = curBit.ToString
-                        If geneCode.First = "1" Then geneDecision = AJEBCogoPoint.enumGeneDecision.closest
-                        If geneCode.First = "2" Then geneDecision = AJEBCogoPoint.enumGeneDecision.secondClosest
-                        If geneCode.First = "3" Then geneDecision = AJEBCogoPoint.enumGeneDecision.thirdClosest
-                        If geneCode.First = "4" Then geneDecision = AJEBCogoPoint.enumGeneDecision.nextPointNumber
-                        If geneCode.First = "5" Then geneDecision = AJEBCogoPoint.enumGeneDecision.randomRemaining
-                        If geneCode.First = "6" Then geneDecision = AJEBCogoPoint.enumGeneDecision.notSet
-                        If geneCode.Last = "1" Then geneConstraint = AJEBCogoPoint.enumGeneDecision.secondClosest
-                        If geneCode.Last = "2" Then geneConstraint = AJEBCogoPoint.enumGeneDecision.closest
-                        If geneCode.Last = "3" Then geneConstraint = AJEBCogoPoint.enumGeneDecision.thirdClosest
-                        If geneCode.Last = "4" Then geneConstraint = AJEBCogoPoint.enumGeneDecision.nextPointNumber
-                        If geneCode.Last = "5" Then geneConstraint = AJEBCogoPoint.enumGeneDecision.randomRemaining
+                        If geneCode.First = "1" Then geneDecision = BELVETECCogoPoint.enumGeneDecision.closest
+                        If geneCode.First = "2" Then geneDecision = BELVETECCogoPoint.enumGeneDecision.secondClosest
+                        If geneCode.First = "3" Then geneDecision = BELVETECCogoPoint.enumGeneDecision.thirdClosest
+                        If geneCode.First = "4" Then geneDecision = BELVETECCogoPoint.enumGeneDecision.nextPointNumber
+                        If geneCode.First = "5" Then geneDecision = BELVETECCogoPoint.enumGeneDecision.randomRemaining
+                        If geneCode.First = "6" Then geneDecision = BELVETECCogoPoint.enumGeneDecision.notSet
+                        If geneCode.Last = "1" Then geneConstraint = BELVETECCogoPoint.enumGeneDecision.secondClosest
+                        If geneCode.Last = "2" Then geneConstraint = BELVETECCogoPoint.enumGeneDecision.closest
+                        If geneCode.Last = "3" Then geneConstraint = BELVETECCogoPoint.enumGeneDecision.thirdClosest
+                        If geneCode.Last = "4" Then geneConstraint = BELVETECCogoPoint.enumGeneDecision.nextPointNumber
+                        If geneCode.Last = "5" Then geneConstraint = BELVETECCogoPoint.enumGeneDecision.randomRemaining
                         'Assign values to the geneDecision and geneConstraint variables in each point upon reading a genetic string
                         pointList.Item(i).geneDecision = geneDecision
                         pointList.Item(i).geneStatus = geneConstraint
@@ -83,18 +83,18 @@ Public Class AIString
 
         End Try
     End Sub
-    Public Sub New(ByVal pointListFromString As List(Of AJEBCogoPoint), Optional ByVal startIndex As Integer = 0, Optional ByVal frmCrossOver As Boolean = False)
+    Public Sub New(ByVal pointListFromString As List(Of BELVETECCogoPoint), Optional ByVal startIndex As Integer = 0, Optional ByVal frmCrossOver As Boolean = False)
         startingIndex = startIndex
         pointList.Clear()
         If pointListFromString.Count > 2 Then
-            For Each curPoint As AJEBCogoPoint In pointListFromString
+            For Each curPoint As BELVETECCogoPoint In pointListFromString
                 If curPoint Is Nothing Then
                     'Do nothing
                 Else
-                    Dim newPoint As New AJEBCogoPoint(curPoint.pointDetails.X, curPoint.pointDetails.Y, 0, AJEBCogoPointStyleManager.returnDefaultPointStyle, False)
+                    Dim newPoint As New BELVETECCogoPoint(curPoint.pointDetails.X, curPoint.pointDetails.Y, 0, BELVETECCogoPointStyleManager.returnDefaultPointStyle, False)
                     newPoint.pointNumber = curPoint.pointNumber
-                    If curPoint.geneDecision = AJEBCogoPoint.enumGeneDecision.notSet Then
-                        newPoint.geneDecision = AJEBCogoPoint.enumGeneDecision.nextPointNumber
+                    If curPoint.geneDecision = BELVETECCogoPoint.enumGeneDecision.notSet Then
+                        newPoint.geneDecision = BELVETECCogoPoint.enumGeneDecision.nextPointNumber
                     Else
                     End If
                     pointList.Add(newPoint)
@@ -108,9 +108,9 @@ Public Class AIString
 
     End Sub
 
-    Private Function returnCogoPointFromSource(ByVal pointNumber As Integer, ByVal sourcePointList As List(Of AJEBCogoPoint)) As AJEBCogoPoint
+    Private Function returnCogoPointFromSource(ByVal pointNumber As Integer, ByVal sourcePointList As List(Of BELVETECCogoPoint)) As BELVETECCogoPoint
         'First look for the point
-        For Each curPoint As AJEBCogoPoint In sourcePointList
+        For Each curPoint As BELVETECCogoPoint In sourcePointList
             If curPoint.pointNumber = pointNumber Then
                 'First, just look though pointlist
                 Return curPoint
@@ -118,9 +118,9 @@ Public Class AIString
         Next
         Return Nothing
     End Function
-    Private Function returnCogoPoint(ByVal pointNumber As Integer) As AJEBCogoPoint
+    Private Function returnCogoPoint(ByVal pointNumber As Integer) As BELVETECCogoPoint
         'First look for the point
-        For Each curPoint As AJEBCogoPoint In pointList
+        For Each curPoint As BELVETECCogoPoint In pointList
             If curPoint.pointNumber = pointNumber Then
                 'First, just look though pointlist
                 Return curPoint
@@ -134,9 +134,9 @@ Public Class AIString
         secondPointIndex = names(1)
 
     End Sub
-    Private Sub addEdge(ByVal curIndex As Integer, ByRef curPoint As AJEBCogoPoint, ByVal checkIntersections As Boolean, Optional ByRef newEdgeIntersects As Boolean = False)
+    Private Sub addEdge(ByVal curIndex As Integer, ByRef curPoint As BELVETECCogoPoint, ByVal checkIntersections As Boolean, Optional ByRef newEdgeIntersects As Boolean = False)
         Dim tmpArray As New List(Of Coordinate)
-        Dim prevCogo As AJEBCogoPoint = pointList.Item(curIndex - 1)
+        Dim prevCogo As BELVETECCogoPoint = pointList.Item(curIndex - 1)
         Dim coordPrev As New Coordinate(prevCogo.pointDetails.X, prevCogo.pointDetails.Y)
         Dim coordCur As New Coordinate(curPoint.pointDetails.X, curPoint.pointDetails.Y)
         tmpArray.Add(coordPrev)
@@ -194,18 +194,18 @@ Public Class AIString
                 'Try this to highlight area where intersections are
                 For i As Integer = 0 To curIndex - 1
                     If i = minIndexOfIntersect Then
-                        pointList.Item(i).geneStatus = AJEBCogoPoint.enumGeneStatus.wasStartOfPoorSegmentRegion
+                        pointList.Item(i).geneStatus = BELVETECCogoPoint.enumGeneStatus.wasStartOfPoorSegmentRegion
                     End If
                     If (i > minIndexOfIntersect) And (i <= lastIntersectIndex) Then
-                        If pointList.Item(i).geneStatus <> AJEBCogoPoint.enumGeneStatus.causedIntersect And pointList.Item(i).geneStatus <> AJEBCogoPoint.enumGeneStatus.wasStartOfPoorSegmentRegion Then
-                            pointList.Item(i).geneStatus = AJEBCogoPoint.enumGeneStatus.wasIntersectedByOtherSegment
+                        If pointList.Item(i).geneStatus <> BELVETECCogoPoint.enumGeneStatus.causedIntersect And pointList.Item(i).geneStatus <> BELVETECCogoPoint.enumGeneStatus.wasStartOfPoorSegmentRegion Then
+                            pointList.Item(i).geneStatus = BELVETECCogoPoint.enumGeneStatus.wasIntersectedByOtherSegment
                         End If
                     End If
                 Next
 
                 intersectionCount += 1
 
-                pointList.Last.geneStatus = AJEBCogoPoint.enumGeneStatus.causedIntersect
+                pointList.Last.geneStatus = BELVETECCogoPoint.enumGeneStatus.causedIntersect
                 edgesThatCausedIntersections.Add(newEdge)
 
             End If
@@ -216,7 +216,7 @@ Public Class AIString
 
     End Sub
 
-    Private Sub addSegment(ByVal index As Integer, ByRef curPoint As AJEBCogoPoint, ByRef newSegmentIntersectsString As Boolean)
+    Private Sub addSegment(ByVal index As Integer, ByRef curPoint As BELVETECCogoPoint, ByRef newSegmentIntersectsString As Boolean)
         newSegmentIntersectsString = False
         If index > 2 Then
             addEdge(index, curPoint, True, newSegmentIntersectsString)
@@ -229,8 +229,8 @@ Public Class AIString
     Public Sub evaluate()
         For i As Integer = 1 To pointList.Count - 1
             Dim newSegmentIntersectsString As Boolean = False
-            Dim curPoint As AJEBCogoPoint = pointList.Item(i)
-            curPoint.geneStatus = AJEBCogoPoint.enumGeneStatus.good
+            Dim curPoint As BELVETECCogoPoint = pointList.Item(i)
+            curPoint.geneStatus = BELVETECCogoPoint.enumGeneStatus.good
             addSegment(i, curPoint, newSegmentIntersectsString)
 
         Next
@@ -241,7 +241,7 @@ Public Class AIString
     End Sub
     Public Sub updateStringGeom()
         Dim tmpArray As New List(Of Coordinate)
-        For Each pt As AJEBCogoPoint In pointList
+        For Each pt As BELVETECCogoPoint In pointList
             Dim coordNew As New Coordinate(pt.pointDetails.X, pt.pointDetails.Y)
 
             tmpArray.Add(coordNew)
@@ -270,11 +270,11 @@ Public Class AIString
     Public Function returnChromosome() As UInt16()
         Try
             Dim retList As New List(Of UInt16)
-            For Each curPoint As AJEBCogoPoint In pointList
+            For Each curPoint As BELVETECCogoPoint In pointList
                 retList.Add(Convert.ToUInt16(curPoint.pointNumber))
             Next
             retList.Add(uShortPointStop)
-            For Each curPoint As AJEBCogoPoint In pointList
+            For Each curPoint As BELVETECCogoPoint In pointList
                 Dim tmpChromosome As String = ""
                 returnGeneDetails(curPoint, tmpChromosome)
                 retList.Add(Convert.ToUInt16(tmpChromosome))
@@ -285,18 +285,18 @@ Public Class AIString
 
         End Try
     End Function
-    Private Sub returnGeneDetails(ByVal curPoint As AJEBCogoPoint, ByRef retChromosome As String)
-        If curPoint.geneDecision = AJEBCogoPoint.enumGeneDecision.closest Then retChromosome = retChromosome & "1"
-        If curPoint.geneDecision = AJEBCogoPoint.enumGeneDecision.secondClosest Then retChromosome = retChromosome & "2"
-        If curPoint.geneDecision = AJEBCogoPoint.enumGeneDecision.thirdClosest Then retChromosome = retChromosome & "3"
-        If curPoint.geneDecision = AJEBCogoPoint.enumGeneDecision.nextPointNumber Then retChromosome = retChromosome & "4"
-        If curPoint.geneDecision = AJEBCogoPoint.enumGeneDecision.randomRemaining Then retChromosome = retChromosome & "5"
-        If curPoint.geneDecision = AJEBCogoPoint.enumGeneDecision.notSet Then retChromosome = retChromosome & "6"
-        If curPoint.geneStatus = AJEBCogoPoint.enumGeneStatus.causedIntersect Then retChromosome = retChromosome & "1"
-        If curPoint.geneStatus = AJEBCogoPoint.enumGeneStatus.good Then retChromosome = retChromosome & "2"
-        If curPoint.geneStatus = AJEBCogoPoint.enumGeneStatus.wasIntersectedByOtherSegment Then retChromosome = retChromosome & "3"
-        If curPoint.geneStatus = AJEBCogoPoint.enumGeneStatus.wasStartOfPoorSegmentRegion Then retChromosome = retChromosome & "4"
-        If curPoint.geneStatus = AJEBCogoPoint.enumGeneStatus.notSet Then retChromosome = retChromosome & "5"
+    Private Sub returnGeneDetails(ByVal curPoint As BELVETECCogoPoint, ByRef retChromosome As String)
+        If curPoint.geneDecision = BELVETECCogoPoint.enumGeneDecision.closest Then retChromosome = retChromosome & "1"
+        If curPoint.geneDecision = BELVETECCogoPoint.enumGeneDecision.secondClosest Then retChromosome = retChromosome & "2"
+        If curPoint.geneDecision = BELVETECCogoPoint.enumGeneDecision.thirdClosest Then retChromosome = retChromosome & "3"
+        If curPoint.geneDecision = BELVETECCogoPoint.enumGeneDecision.nextPointNumber Then retChromosome = retChromosome & "4"
+        If curPoint.geneDecision = BELVETECCogoPoint.enumGeneDecision.randomRemaining Then retChromosome = retChromosome & "5"
+        If curPoint.geneDecision = BELVETECCogoPoint.enumGeneDecision.notSet Then retChromosome = retChromosome & "6"
+        If curPoint.geneStatus = BELVETECCogoPoint.enumGeneStatus.causedIntersect Then retChromosome = retChromosome & "1"
+        If curPoint.geneStatus = BELVETECCogoPoint.enumGeneStatus.good Then retChromosome = retChromosome & "2"
+        If curPoint.geneStatus = BELVETECCogoPoint.enumGeneStatus.wasIntersectedByOtherSegment Then retChromosome = retChromosome & "3"
+        If curPoint.geneStatus = BELVETECCogoPoint.enumGeneStatus.wasStartOfPoorSegmentRegion Then retChromosome = retChromosome & "4"
+        If curPoint.geneStatus = BELVETECCogoPoint.enumGeneStatus.notSet Then retChromosome = retChromosome & "5"
     End Sub
     Public Function chromosomeString() As String
 

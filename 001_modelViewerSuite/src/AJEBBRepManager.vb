@@ -13,7 +13,7 @@ Imports System.Runtime.Serialization.Formatters.Binary
         ' A key is a pipe-separated string with at least five fields. Fields 1 and 2 are rejoined
         ' as the section, and field 3 must parse as an Integer. Existing entries are kept, and new
         ' ones start out displayed.
-        For Each l As String In AJEBSolidsModelViewer.brepLayers
+        For Each l As String In BELVETECSolidsModelViewer.brepLayers
             Dim layer As AJEBBRepLayer = Nothing
             If Not BRepDisplay.BRepLayers.TryGetValue(l, layer) Then
 

@@ -2,7 +2,7 @@
 ''' Block moved along its object's alignment. Animate computes the next pose for each frame, and
 ''' MoveTo applies it as a model-view transform when drawing.
 ''' </summary>
-Public Class AJEBBlockReference
+Public Class BELVETECBlockReference
     Inherits devDept.Eyeshot.Entities.BlockReference
     Public startOrientation As devDept.Geometry.Quaternion
     Public finalOrientation As devDept.Geometry.Quaternion
@@ -78,19 +78,19 @@ Public Class AJEBBlockReference
 
             ' Alignment coordinates are shifted into the model's local frame. furtherPoint and
             ' nextPos get the same offsets so that all points share one frame.
-            moveToPos = New devDept.Geometry.Point3D(myObject.position.horizontal.pointLocation.X - AJEBVisLocalMVSettings.XTransform,
-                                                                                myObject.position.horizontal.pointLocation.Y - AJEBVisLocalMVSettings.YTransform,
+            moveToPos = New devDept.Geometry.Point3D(myObject.position.horizontal.pointLocation.X - BELVETECVisLocalMVSettings.XTransform,
+                                                                                myObject.position.horizontal.pointLocation.Y - BELVETECVisLocalMVSettings.YTransform,
                                                                                 myObject.position.vertical.elevation)
             movefrom = New devDept.Geometry.Point3D(myObject.InsertionX, myObject.InsertionY, myObject.InsertionZ)
             Dim furtherPoint As ardLibraries.AJEBGeom.point = myObject.position.horizontal.returnPoint(curChainage, 5)
             If firstOne Then
                 ' The grade axis is fixed on the first step. Both of its ends are at InsertionZ,
                 ' so the axis is horizontal along the initial direction.
-                rotationAxisGrade = New devDept.Geometry.Vector3D(New devDept.Geometry.Point3D(moveToPos.X, moveToPos.Y, myObject.InsertionZ), New devDept.Geometry.Point3D(furtherPoint.X - AJEBVisLocalMVSettings.XTransform, furtherPoint.Y - AJEBVisLocalMVSettings.YTransform, myObject.InsertionZ))
+                rotationAxisGrade = New devDept.Geometry.Vector3D(New devDept.Geometry.Point3D(moveToPos.X, moveToPos.Y, myObject.InsertionZ), New devDept.Geometry.Point3D(furtherPoint.X - BELVETECVisLocalMVSettings.XTransform, furtherPoint.Y - BELVETECVisLocalMVSettings.YTransform, myObject.InsertionZ))
             End If
 
 
-            Dim nextPos As AJEBPosition = New AJEBPosition()
+            Dim nextPos As BELVETECPosition = New BELVETECPosition()
             myObject.position.clone(nextPos)
             If Not myObject.animateReverse Then
                 ' Looks ahead 1 unit of chainage, kept 0.01 inside the ends of the alignment.
@@ -100,8 +100,8 @@ Public Class AJEBBlockReference
             End If
             nextPos.updateReference()
 
-            nextPos.horizontal.pointLocation.X -= AJEBVisLocalMVSettings.XTransform
-            nextPos.horizontal.pointLocation.Y -= AJEBVisLocalMVSettings.YTransform
+            nextPos.horizontal.pointLocation.X -= BELVETECVisLocalMVSettings.XTransform
+            nextPos.horizontal.pointLocation.Y -= BELVETECVisLocalMVSettings.YTransform
             ' In reverse the argument order is swapped, so the grade is measured along the
             ' direction of travel.
             rotateAngleAxisX = If(myObject.animateReverse, getAngleRad(New ardLibraries.AJEBGeom.point(nextPos.horizontal.pointLocation.X, nextPos.horizontal.pointLocation.Y, nextPos.vertical.elevation), New ardLibraries.AJEBGeom.point(moveToPos.X, moveToPos.Y, moveToPos.Z)), getAngleRad(New ardLibraries.AJEBGeom.point(moveToPos.X, moveToPos.Y, moveToPos.Z), New ardLibraries.AJEBGeom.point(nextPos.horizontal.pointLocation.X, nextPos.horizontal.pointLocation.Y, nextPos.vertical.elevation)))
@@ -122,26 +122,26 @@ Public Class AJEBBlockReference
     ''' </summary>
     Protected Overrides Sub Animate(ByVal frameNumber As Integer)
         Try
-            If Not AJEBVisualisation.visform.recordingVideo AndAlso Not AJEBVisAVI.updatingFrame AndAlso Not AJEBVisualisation.visform.refreshing Then
-                If Not AJEBVisualisation.visform.blockRefCameraControlSet Then
+            If Not BELVETECVisualisation.visform.recordingVideo AndAlso Not BELVETECVisAVI.updatingFrame AndAlso Not BELVETECVisualisation.visform.refreshing Then
+                If Not BELVETECVisualisation.visform.blockRefCameraControlSet Then
                     controlsCamera = True
-                    AJEBVisualisation.visform.blockRefCameraControlSet = True
+                    BELVETECVisualisation.visform.blockRefCameraControlSet = True
                 End If
 
                 If controlsCamera Then
-                    If AJEBVisualisation.visform.DriveRunning Then
+                    If BELVETECVisualisation.visform.DriveRunning Then
                         ' The timer is stopped and its tick is called directly, so the drive
                         ' advances once per animation frame.
-                        AJEBTimers.stopDriveTimer()
-                        AJEBVisualisation.visform.driveTimer_Tick(Nothing, Nothing)
-                    ElseIf AJEBVisualisation.visform.cameraAnimating Then
+                        BELVETECTimers.stopDriveTimer()
+                        BELVETECVisualisation.visform.driveTimer_Tick(Nothing, Nothing)
+                    ElseIf BELVETECVisualisation.visform.cameraAnimating Then
                         Try
-                            AJEBVisualisation.visform.recordVideoForm.Timer1.Stop()
+                            BELVETECVisualisation.visform.recordVideoForm.Timer1.Stop()
                         Catch ex As Exception
 
                         End Try
-                        AJEBVisualisation.visform.recordVideoForm.incrementVideoFrame()
-                        AJEBVisualisation.visform.eyeVisualisation.Update()
+                        BELVETECVisualisation.visform.recordVideoForm.incrementVideoFrame()
+                        BELVETECVisualisation.visform.eyeVisualisation.Update()
                     End If
 
                 End If

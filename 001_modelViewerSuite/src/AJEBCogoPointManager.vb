@@ -8,21 +8,7 @@ Imports System.IO
 Imports LANTERIX.Communicator
 Imports LANTERIXCommon
 
-Partial Public Class AJEBCogoPointManager
-    Public Shared pointList As List(Of AJEBCogoPoint)
-    Public Shared pointsToBeCreated As List(Of AJEBCogoPoint)
-    Public Shared blockReferenceLibrary As List(Of BlockReference)
-    ''' <summary>
-    ''' Set to True while the methods below modify blocks. initialiseCOGOPoints, rotateCOGOPoint and
-    ''' both update methods skip their work while it is True.
-    ''' </summary>
-    Public Shared loading As Boolean
-    ''' <summary>
-    ''' Counts log writes. displayErrors stops writing once this reaches 3, and nothing shown resets
-    ''' it.
-    ''' </summary>
-    Public Shared userNotifiedOfErrorsCount As Integer
-    Public Shared errorList As List(Of String)
+Partial Public Class BELVETECCogoPointManager
 
     ''' <summary>
     ''' Writes pending messages to CogoPointLog.log in the data folder and then empties the list.
@@ -105,7 +91,7 @@ Partial Public Class AJEBCogoPointManager
     ''' change handlers, and recovers points whose block is gone.
     ''' </summary>
     Public Shared Sub initialiseCOGOPoints()
-        Dim removalList As New List(Of AJEBCogoPoint)
+        Dim removalList As New List(Of BELVETECCogoPoint)
 
         ' Skipped while a block edit is in progress. The removal and logging below still run, but
         ' with an empty removal list.
@@ -228,7 +214,7 @@ Partial Public Class AJEBCogoPointManager
         displayErrors()
     End Sub
 
-    Public Shared Sub rotateCOGOPoint(curPoint As AJEBCogoPoint, rotation As Double)
+    Public Shared Sub rotateCOGOPoint(curPoint As BELVETECCogoPoint, rotation As Double)
         If loading = False Then
             ' Set around the write so rotations and updates do not overlap.
             loading = True
@@ -261,7 +247,7 @@ Partial Public Class AJEBCogoPointManager
     ''' <summary>
     ''' Scales the symbol about its insertion point while keeping its attribute text the same size.
     ''' </summary>
-    Public Shared Sub scaleCOGOPoint(curPoint As AJEBCogoPoint, scale As Double)
+    Public Shared Sub scaleCOGOPoint(curPoint As BELVETECCogoPoint, scale As Double)
         If IsNumeric(scale) Then
             Dim doc As Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
             Dim db As Database = doc.Database
@@ -303,7 +289,7 @@ Partial Public Class AJEBCogoPointManager
     ''' Applies the current annotation scale, dynamic rotation and stored position to one point's
     ''' block and CAD point.
     ''' </summary>
-    Public Shared Sub updateCOGOPointScaleAndPosition(curPoint As AJEBCogoPoint)
+    Public Shared Sub updateCOGOPointScaleAndPosition(curPoint As BELVETECCogoPoint)
         If loading = False Then
             loading = True
             Dim doc As Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
@@ -379,7 +365,7 @@ Partial Public Class AJEBCogoPointManager
         End If
     End Sub
 
-    Public Shared Sub updateCOGOPointScaleAndPosition(Optional pointsToEdit As List(Of AJEBCogoPoint) = Nothing)
+    Public Shared Sub updateCOGOPointScaleAndPosition(Optional pointsToEdit As List(Of BELVETECCogoPoint) = Nothing)
         ' Nothing means every point in pointList, which is iterated directly.
         If pointsToEdit Is Nothing Then pointsToEdit = pointList
         If loading = False Then
@@ -395,14 +381,14 @@ Partial Public Class AJEBCogoPointManager
             Using doc.LockDocument
                 Using tr As Transaction = db.TransactionManager.StartTransaction()
                     Try
-                        For Each pnt As AJEBCogoPoint In pointsToEdit
+                        For Each pnt As BELVETECCogoPoint In pointsToEdit
                             ' A failure on one point skips only that point. All points that
                             ' succeed are committed together in one transaction.
                             Try
                                 Dim lBlk As BlockReference = tr.GetObject(pnt.objectIDBlock, OpenMode.ForWrite)
                                 ' Visibility is reapplied from the point's GUID on every pass, not
                                 ' only when the scale changes.
-                                lBlk.Visible = AJEBCogoPointUtilities.isPointVisible(pnt.GUID)
+                                lBlk.Visible = BELVETECCogoPointUtilities.isPointVisible(pnt.GUID)
                                 If pnt.style.fixedSize = False Then
                                     lBlk.TransformBy(Matrix3d.Scaling(1 / pnt.scale, lBlk.Position))
                                     lBlk.TransformBy(Matrix3d.Scaling(scale, lBlk.Position))

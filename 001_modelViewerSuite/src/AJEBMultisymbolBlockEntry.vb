@@ -2,7 +2,7 @@
 ''' Represents an entry in the list of multi-symbol blocks.
 ''' </summary>
 <Serializable>
-Public Class AJEBMultiSymbolBlockEntry
+Public Class BELVETECMultiSymbolBlockEntry
 
     'Variables
     Private _paramCount As Integer          'Parameter count

@@ -60,7 +60,7 @@ Public Class AJEBPipeNetwork
         pipeLabelStyle = "Standard"
         showClashDetection = False
         Me.guid = guid
-        Dim networkCount As Integer = AJEBPipePitManager.networkCollection.Count + 1
+        Dim networkCount As Integer = BELVETECPipePitManager.networkCollection.Count + 1
         name = "Network" & networkCount
     End Sub
     ''' <summary>
@@ -71,7 +71,7 @@ Public Class AJEBPipeNetwork
     Public Sub setFromForm(ByVal curForm As AJEBfrmVisPipePitDisplay)
         Try
             If name <> "" Then
-                name = AJEBPipePitManager.setUniqueName(curForm.txtNetworkName.Text, guid)
+                name = BELVETECPipePitManager.setUniqueName(curForm.txtNetworkName.Text, guid)
                 displayed = curForm.rdoDisplayOn.Checked
                 displayColour = curForm.btnSetColour.BackColor
                 cubeStructure = curForm.rdoCube.Checked
@@ -116,24 +116,24 @@ Public Class AJEBPipeNetwork
     End Sub
 
     ''' <summary>
-    ''' Meshes are collected in AJEBPipePitManager.meshToBeAdded. A missing pipe or pit mesh is
+    ''' Meshes are collected in BELVETECPipePitManager.meshToBeAdded. A missing pipe or pit mesh is
     ''' logged, but a missing outlet pit mesh is not.
     ''' </summary>
     Public Sub create()
         For Each curEntity In elementList
             curEntity.createMesh(Me)
             If IsNothing(curEntity.displayMeshPipe) = False Then
-                AJEBPipePitManager.meshToBeAdded.Add(curEntity.displayMeshPipe)
+                BELVETECPipePitManager.meshToBeAdded.Add(curEntity.displayMeshPipe)
             Else
-                AJEBVisLocalMVSettings.refreshLog.Add("Issue adding pipe: Try opening VGE for the pipe network.")
+                BELVETECVisLocalMVSettings.refreshLog.Add("Issue adding pipe: Try opening VGE for the pipe network.")
             End If
             If IsNothing(curEntity.displayMeshPit) = False Then
-                AJEBPipePitManager.meshToBeAdded.Add(curEntity.displayMeshPit)
+                BELVETECPipePitManager.meshToBeAdded.Add(curEntity.displayMeshPit)
             Else
-                AJEBVisLocalMVSettings.refreshLog.Add("Issue adding pit: Try opening VGE for the pipe network.")
+                BELVETECVisLocalMVSettings.refreshLog.Add("Issue adding pit: Try opening VGE for the pipe network.")
             End If
             If IsNothing(curEntity.displayMeshOutletPit) = False Then
-                AJEBPipePitManager.meshToBeAdded.Add(curEntity.displayMeshOutletPit)
+                BELVETECPipePitManager.meshToBeAdded.Add(curEntity.displayMeshOutletPit)
             End If
         Next
     End Sub

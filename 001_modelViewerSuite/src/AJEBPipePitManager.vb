@@ -5,13 +5,13 @@ Imports RoadsDrainsCommunicator
 ''' Shared state for all pipe networks. initialise and buildAll repopulate it, so references held
 ''' elsewhere go stale after a refresh.
 ''' </summary>
-Public Class AJEBPipePitManager
+Public Class BELVETECPipePitManager
     Public Shared pipesCollection As New Dictionary(Of String, clsCommonPipe)
     Public Shared pitsCollection As New Dictionary(Of String, clsCommonPit)
     Public Shared networkCollection As New List(Of AJEBPipeNetwork)
     Public Shared displayed As Boolean = False
     Public Shared meshToBeAdded As New List(Of devDept.Eyeshot.Entities.Mesh)
-    Public Shared labelList As New List(Of AJEBVisLabel)
+    Public Shared labelList As New List(Of BELVETECVisLabel)
 
     ''' <summary>
     ''' Returns name, or name with " (n)" added if a network with a different guid already uses it.
@@ -55,14 +55,14 @@ Public Class AJEBPipePitManager
             read()
             setupNetworks()
         Catch ex As Exception
-            AJEBVisLocalMVSettings.errorsFound = True
-            AJEBVisLocalMVSettings.refreshLog.Add("Error initialising pipe networks: " & ex.Message)
+            BELVETECVisLocalMVSettings.errorsFound = True
+            BELVETECVisLocalMVSettings.refreshLog.Add("Error initialising pipe networks: " & ex.Message)
         End Try
     End Sub
 
     Public Shared Sub buildAll(ByVal showInViewer As Boolean,
                                ByVal myVP As devDept.Eyeshot.Control.Design,
-                               Optional modelViewType As AJEBEnums.eyeshotModelType = AJEBEnums.eyeshotModelType.modelViewer)
+                               Optional modelViewType As BELVETECEnums.eyeshotModelType = BELVETECEnums.eyeshotModelType.modelViewer)
         Try
             ' Reads the file only to get the global displayed flag. initialise reads it again.
             read()
@@ -78,30 +78,30 @@ Public Class AJEBPipePitManager
                         Try
                             curNetwork.create()
                         Catch ex As Exception
-                            AJEBVisLocalMVSettings.errorsFound = True
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Unable to display data for " & curNetwork.name)
+                            BELVETECVisLocalMVSettings.errorsFound = True
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Unable to display data for " & curNetwork.name)
                         End Try
                     End If
                 Next
                 If showInViewer Then
                     ' Only the subgrade editor tags each mesh with a new certificate and layer.
-                    If modelViewType = AJEBEnums.eyeshotModelType.subgradeEditor Then
+                    If modelViewType = BELVETECEnums.eyeshotModelType.subgradeEditor Then
                         For Each curMesh In meshToBeAdded
-                            curMesh.EntityData = New AJEBEntityCertificate(AJEBUtilities.GenerateGUID(), AJEBSubEnums.entityType.pipeNetwork, "")
+                            curMesh.EntityData = New BELVETECEntityCertificate(BELVETECUtilities.GenerateGUID(), AJEBSubEnums.entityType.pipeNetwork, "")
                             curMesh.LayerName = "pipeNetworks"
                         Next
                     End If
                     myVP.Entities.AddRange(meshToBeAdded)
                     If meshToBeAdded.Count > 0 Then
-                        AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Loading pipe/pit data...")
+                        BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Loading pipe/pit data...")
                     End If
 
 
                 End If
             End If
         Catch ex As Exception
-            AJEBVisLocalMVSettings.errorsFound = True
-            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error loading pipe/pit data: " & ex.Message)
+            BELVETECVisLocalMVSettings.errorsFound = True
+            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error loading pipe/pit data: " & ex.Message)
         End Try
     End Sub
 

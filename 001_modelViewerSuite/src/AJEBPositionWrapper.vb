@@ -42,7 +42,7 @@ Public Class AJEBVerticalPositionWrapper
     ''' <summary>
     ''' staticZ is the default, so a wrapper that is never set up uses Elevation as it stands.
     ''' </summary>
-    Private _elevationType As AJEBEnums.elevationReferenceType = AJEBEnums.elevationReferenceType.staticZ
+    Private _elevationType As BELVETECEnums.elevationReferenceType = BELVETECEnums.elevationReferenceType.staticZ
 
     Private _addedElevation As Double
     Private _referenceSurface As String
@@ -65,12 +65,12 @@ Public Class AJEBVerticalPositionWrapper
     Public Sub New()
         ' These assignments repeat the field defaults.
         Me.Elevation = 0
-        Me.ElevationType = AJEBEnums.elevationReferenceType.staticZ
+        Me.ElevationType = BELVETECEnums.elevationReferenceType.staticZ
     End Sub
 
     Public Sub New(elevation As Double)
         Me.Elevation = elevation
-        Me.ElevationType = AJEBEnums.elevationReferenceType.staticZ
+        Me.ElevationType = BELVETECEnums.elevationReferenceType.staticZ
     End Sub
 
     ''' <summary>
@@ -78,13 +78,13 @@ Public Class AJEBVerticalPositionWrapper
     ''' ReferenceSurface, and fromString puts it into ReferenceString. For any other refType,
     ''' reference and addedElevation are dropped and ElevationType stays staticZ.
     ''' </summary>
-    Public Sub New(reference As String, addedElevation As Double, refType As AJEBEnums.elevationReferenceType)
-        If refType = AJEBEnums.elevationReferenceType.fromSurface Then
+    Public Sub New(reference As String, addedElevation As Double, refType As BELVETECEnums.elevationReferenceType)
+        If refType = BELVETECEnums.elevationReferenceType.fromSurface Then
             Me.ReferenceSurface = reference
             Me.AddedElevation = addedElevation
             Me.ElevationType = refType
         End If
-        If refType = AJEBEnums.elevationReferenceType.fromString Then
+        If refType = BELVETECEnums.elevationReferenceType.fromString Then
             Me.ReferenceString = reference
             Me.AddedElevation = addedElevation
             Me.ElevationType = refType
@@ -101,7 +101,7 @@ Public Class AJEBVerticalPositionWrapper
         Me.ReferenceCode = referenceCode
         Me.AddedElevation = addedElevation
         Me.Chainage = Me.Chainage
-        Me.ElevationType = AJEBEnums.elevationReferenceType.fromStringCode
+        Me.ElevationType = BELVETECEnums.elevationReferenceType.fromStringCode
     End Sub
 
     ''' <summary>
@@ -111,7 +111,7 @@ Public Class AJEBVerticalPositionWrapper
     Public Sub New(referenceString As String, Optional addedElevation As Double = 0)
         Me.ReferenceString = referenceString
         Me.AddedElevation = addedElevation
-        Me.ElevationType = AJEBEnums.elevationReferenceType.fromDesignXSect
+        Me.ElevationType = BELVETECEnums.elevationReferenceType.fromDesignXSect
     End Sub
 
 
@@ -121,7 +121,7 @@ Public Class AJEBVerticalPositionWrapper
         ' src.update() must run before pointLocation and elevation are read. Afterwards Z and
         ' Elevation hold the same value. Between calls to Update, setting one does not change the
         ' other.
-        Dim src As AJEBVerticalReference = New AJEBVerticalReference(Me)
+        Dim src As BELVETECVerticalReference = New BELVETECVerticalReference(Me)
         src.update()
         Me.X = src.pointLocation.X
         Me.Y = src.pointLocation.Y
@@ -162,11 +162,11 @@ Public Class AJEBVerticalPositionWrapper
             _elevation = value
         End Set
     End Property
-    Property ElevationType As AJEBEnums.elevationReferenceType
+    Property ElevationType As BELVETECEnums.elevationReferenceType
         Get
             Return _elevationType
         End Get
-        Set(value As AJEBEnums.elevationReferenceType)
+        Set(value As BELVETECEnums.elevationReferenceType)
             _elevationType = value
         End Set
     End Property
@@ -260,7 +260,7 @@ End Class
 Public Class AJEBHorizontalPositionWrapper
     Private _x As Double
     Private _y As Double
-    Private _positiontype As AJEBEnums.positionReferenceType = AJEBEnums.positionReferenceType.staticXY
+    Private _positiontype As BELVETECEnums.positionReferenceType = BELVETECEnums.positionReferenceType.staticXY
     Private _offset As Double
     Private _chainage As Double
     ''' <summary>
@@ -288,7 +288,7 @@ Public Class AJEBHorizontalPositionWrapper
     ' Constructors
     Public Sub New()
         ' Repeats the field default, staticXY.
-        Me.Positiontype = AJEBEnums.positionReferenceType.staticXY
+        Me.Positiontype = BELVETECEnums.positionReferenceType.staticXY
     End Sub
 
     ''' <summary>
@@ -298,7 +298,7 @@ Public Class AJEBHorizontalPositionWrapper
     Public Sub New(X As Double, Y As Double, referenceAlignment As String, addedAngle As Double, Optional useAlignmentRotation As Boolean = True)
         _x = X
         _y = Y
-        Me.Positiontype = AJEBEnums.positionReferenceType.staticXY
+        Me.Positiontype = BELVETECEnums.positionReferenceType.staticXY
         Me.Referencealignment = referenceAlignment
         Me.Usealignmentrotation = useAlignmentRotation
         Me.Addedrotation = addedAngle
@@ -315,7 +315,7 @@ Public Class AJEBHorizontalPositionWrapper
         Me.Offset = offset
         Me.Usealignmentrotation = useAlignmentRotation
         Me.Addedrotation = addedRotation
-        Me.Positiontype = AJEBEnums.positionReferenceType.fromAlignment
+        Me.Positiontype = BELVETECEnums.positionReferenceType.fromAlignment
     End Sub
 
     ''' <summary>
@@ -331,7 +331,7 @@ Public Class AJEBHorizontalPositionWrapper
         Me.Addedoffset = addedOffset
         Me.Addedrotation = addedRotation
         Me.Usealignmentrotation = useAlignmentRotation
-        Me.Positiontype = AJEBEnums.positionReferenceType.fromTwoAlignments
+        Me.Positiontype = BELVETECEnums.positionReferenceType.fromTwoAlignments
     End Sub
 
     ''' <summary>
@@ -348,7 +348,7 @@ Public Class AJEBHorizontalPositionWrapper
         Me.Addedoffset = addedOffset
         Me.Usealignmentrotation = useAlignmentRotation
         Me.Addedrotation = addedRotation
-        Me.Positiontype = AJEBEnums.positionReferenceType.fromStringCode
+        Me.Positiontype = BELVETECEnums.positionReferenceType.fromStringCode
     End Sub
 
     ''' <summary>
@@ -366,7 +366,7 @@ Public Class AJEBHorizontalPositionWrapper
         Me.Addedoffset = addedoffset
         Me.Usealignmentrotation = useAlignmentRotation
         Me.Addedrotation = addedRotation
-        Me.Positiontype = AJEBEnums.positionReferenceType.fromTwoStringCodes
+        Me.Positiontype = BELVETECEnums.positionReferenceType.fromTwoStringCodes
     End Sub
 
     ''' <summary>
@@ -388,7 +388,7 @@ Public Class AJEBHorizontalPositionWrapper
     Public Sub update()
         ' Only X and Y are written back from src. Rotation, Chainage and Offset keep their stored
         ' values.
-        Dim src As AJEBHorizontalReference = New AJEBHorizontalReference(Me)
+        Dim src As BELVETECHorizontalReference = New BELVETECHorizontalReference(Me)
         src.update()
         Me.X = src.pointLocation.X
         Me.Y = src.pointLocation.Y
@@ -410,11 +410,11 @@ Public Class AJEBHorizontalPositionWrapper
             _y = value
         End Set
     End Property
-    Property Positiontype As AJEBEnums.positionReferenceType
+    Property Positiontype As BELVETECEnums.positionReferenceType
         Get
             Return _positiontype
         End Get
-        Set(value As AJEBEnums.positionReferenceType)
+        Set(value As BELVETECEnums.positionReferenceType)
             _positiontype = value
         End Set
     End Property

@@ -1,15 +1,15 @@
 <Serializable()>
-Public Class AJEBSubModelManager
+Public Class BELVETECSubModelManager
 
-    Public Shared subModelList As New List(Of AJEBSubModel)
+    Public Shared subModelList As New List(Of BELVETECSubModel)
 
 
     Public Sub New()
 
     End Sub
 
-    Public Shared Function GetSubModelGUID(GUID As String) As AJEBSubModel
-        For Each curModel As AJEBSubModel In subModelList
+    Public Shared Function GetSubModelGUID(GUID As String) As BELVETECSubModel
+        For Each curModel As BELVETECSubModel In subModelList
             If curModel.GUID = GUID Then
                 Return curModel
             End If
@@ -18,8 +18,8 @@ Public Class AJEBSubModelManager
     End Function
 
 
-    Public Shared Function GetSubModel(name As String) As AJEBSubModel
-        For Each curModel As AJEBSubModel In subModelList
+    Public Shared Function GetSubModel(name As String) As BELVETECSubModel
+        For Each curModel As BELVETECSubModel In subModelList
             If curModel.ModelName = name Then
                 Return curModel
             End If
@@ -29,9 +29,9 @@ Public Class AJEBSubModelManager
 
 End Class
 
-Public Class AJEBSubModelsIO
+Public Class BELVETECSubModelsIO
 
-    Public Shared Sub Write(ByVal filePath As String, ByVal curDataStore As List(Of AJEBSubModel))
+    Public Shared Sub Write(ByVal filePath As String, ByVal curDataStore As List(Of BELVETECSubModel))
         Dim binaryFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
         Using s As New System.IO.FileStream(filePath, System.IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
             Try
@@ -41,14 +41,14 @@ Public Class AJEBSubModelsIO
         End Using
     End Sub
 
-    Public Shared Function Read(ByVal filePath As String) As List(Of AJEBSubModel)
-        Dim curDataStore As New List(Of AJEBSubModel)
+    Public Shared Function Read(ByVal filePath As String) As List(Of BELVETECSubModel)
+        Dim curDataStore As New List(Of BELVETECSubModel)
         If (Not IO.File.Exists(filePath)) Then Return curDataStore
         Dim binaryFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
         binaryFormatter.Binder = New SearchAssembliesBinder(System.Reflection.Assembly.GetExecutingAssembly, True)
         Using s As New System.IO.FileStream(filePath, System.IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.None)
             Try
-                curDataStore = CType(binaryFormatter.Deserialize(s), List(Of AJEBSubModel))
+                curDataStore = CType(binaryFormatter.Deserialize(s), List(Of BELVETECSubModel))
             Catch ex As Exception
             End Try
         End Using

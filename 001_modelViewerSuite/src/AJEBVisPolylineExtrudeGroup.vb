@@ -1,4 +1,4 @@
-Public Class AJEBVisPolylineExtrudeGroup
+Public Class BELVETECVisPolylineExtrudeGroup
 
 	Public name As String
 	Public guid As String
@@ -7,8 +7,8 @@ Public Class AJEBVisPolylineExtrudeGroup
 	Public materialName As String
 	Public materialTopName As String
 
-	Public elevationPosition As New AJEBPosition
-	Public topPosition As New AJEBPosition
+	Public elevationPosition As New BELVETECPosition
+	Public topPosition As New BELVETECPosition
 	Public usePolylineElevation As Boolean = True
 	Public useMaximumHeight As Boolean = True
 
@@ -18,7 +18,7 @@ Public Class AJEBVisPolylineExtrudeGroup
 	''' Each new group gets its own generated guid.
 	''' </summary>
 	Public Sub New()
-		guid = AJEBUtilities.GenerateGUID()
+		guid = BELVETECUtilities.GenerateGUID()
 	End Sub
 
 	Public Sub setToForm(ByRef curForm As AJEBfrmVisExtrusions)

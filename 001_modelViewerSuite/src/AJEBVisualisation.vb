@@ -13,14 +13,14 @@ Imports devDept.Graphics
 ''' to every instance. Instance fields hold the triangle arrays of the surface this instance last
 ''' loaded.
 ''' </summary>
-Public Class AJEBVisualisation
+Public Class BELVETECVisualisation
 
     Public Shared visform As AJEBfrmVisualisation = Nothing
     Public Shared RefreshFilePath As String
     Public Shared stringerMode As Boolean = False
     Public Shared currentPointCloud As MyFastPointCloud
     Public Shared curAnimatedSightLine As animatedSightLine
-    Public Shared profileAndSectionAnalysis As AJEBProfileAndSectionAnalysis
+    Public Shared profileAndSectionAnalysis As BELVETECProfileAndSectionAnalysis
 
     Public Shared Loading As Boolean = False
     Public Shared CodeType As String = "Urban"
@@ -74,7 +74,7 @@ Public Class AJEBVisualisation
     ''' order and the first match wins, with max widened by 0.000001 to catch values on the
     ''' boundary. No match gives White, which callers treat as no colour. An empty list throws.
     ''' </summary>
-    Public Shared Function returnColorFromRange(ByVal value As Single, analysisList As List(Of katoAnalysisRange)) As System.Drawing.Color
+    Public Shared Function returnColorFromRange(ByVal value As Single, analysisList As List(Of jalvotecAnalysisRange)) As System.Drawing.Color
         If analysisList.First.useAbsoluteValue = True Then value = Math.Abs(value)
         For Each myItem In analysisList
             If value >= myItem.min And value <= myItem.max + 0.000001 Then
@@ -130,12 +130,12 @@ Public Class AJEBVisualisation
                             Dim CrossfallL As Double = LANTERIXApi.Strings.returnCrossfall(LcurAlignment, LeftCrossfallCode, pointL.X, pointL.Y)
                             Dim CrossfallR As Double = LANTERIXApi.Strings.returnCrossfall(LcurAlignment, RightCrossFallCode, pointR.X, pointR.Y)
 
-                            pointC.X -= AJEBVisLocalMVSettings.XTransform
-                            pointC.Y -= AJEBVisLocalMVSettings.YTransform
+                            pointC.X -= BELVETECVisLocalMVSettings.XTransform
+                            pointC.Y -= BELVETECVisLocalMVSettings.YTransform
                             If pointC.isValid And pointL.isValid Then
 
-                                pointL.X -= AJEBVisLocalMVSettings.XTransform
-                                pointL.Y -= AJEBVisLocalMVSettings.YTransform
+                                pointL.X -= BELVETECVisLocalMVSettings.XTransform
+                                pointL.Y -= BELVETECVisLocalMVSettings.YTransform
                                 Dim plPath As New List(Of Point3D)
                                 ' Lifted 0.025 above the exaggerated elevation so the line draws
                                 ' above the surface it lies on.
@@ -154,8 +154,8 @@ Public Class AJEBVisualisation
                             End If
 
                             If pointC.isValid And pointR.isValid Then
-                                pointR.X -= AJEBVisLocalMVSettings.XTransform
-                                pointR.Y -= AJEBVisLocalMVSettings.YTransform
+                                pointR.X -= BELVETECVisLocalMVSettings.XTransform
+                                pointR.Y -= BELVETECVisLocalMVSettings.YTransform
                                 Dim plPath As New List(Of Point3D)
                                 plPath.Add(New devDept.Geometry.Point3D(pointC.X, pointC.Y, returnExaggeratedZ(MyElevation) + 0.025))
                                 plPath.Add(New devDept.Geometry.Point3D(pointR.X, pointR.Y, returnExaggeratedZ(KerbElevationR) + 0.025))
@@ -209,10 +209,10 @@ Public Class AJEBVisualisation
                         AJEBCSD.returnPoint(LcurAlignment, AlignmentChainages(chainageCount + 1), 0.0, pointE)
                         If pointS.isValid And pointE.isValid Then
 
-                            pointS.X -= AJEBVisLocalMVSettings.XTransform
-                            pointS.Y -= AJEBVisLocalMVSettings.YTransform
-                            pointE.X -= AJEBVisLocalMVSettings.XTransform
-                            pointE.Y -= AJEBVisLocalMVSettings.YTransform
+                            pointS.X -= BELVETECVisLocalMVSettings.XTransform
+                            pointS.Y -= BELVETECVisLocalMVSettings.YTransform
+                            pointE.X -= BELVETECVisLocalMVSettings.XTransform
+                            pointE.Y -= BELVETECVisLocalMVSettings.YTransform
 
                             pointS.Z = AJEBCSD.returnStringElevation(LcurAlignment, AlignmentChainages(chainageCount))
                             pointE.Z = AJEBCSD.returnStringElevation(LcurAlignment, AlignmentChainages(chainageCount + 1))
@@ -254,92 +254,92 @@ Public Class AJEBVisualisation
             If visform Is Nothing = False Then
 
 
-                visform.eyeVisualisation.ActiveViewport.Camera.NearPlaneDistanceFactor = AJEBVisLocalMVSettings.clippingPlaneRate
+                visform.eyeVisualisation.ActiveViewport.Camera.NearPlaneDistanceFactor = BELVETECVisLocalMVSettings.clippingPlaneRate
 
-                If AJEBVisLocalMVSettings.antiAliasing = True Then
+                If BELVETECVisLocalMVSettings.antiAliasing = True Then
                     visform.eyeVisualisation.AntiAliasing = True
                 Else
                     visform.eyeVisualisation.AntiAliasing = False
                 End If
 
-                If AJEBVisLocalMVSettings.antiAliasingRate = AJEBEnums.antiAliasing.x4 Then
+                If BELVETECVisLocalMVSettings.antiAliasingRate = BELVETECEnums.antiAliasing.x4 Then
                     visform.eyeVisualisation.AntiAliasingSamples = devDept.Graphics.antialiasingSamplesNumberType.x4
                 End If
-                If AJEBVisLocalMVSettings.antiAliasingRate = AJEBEnums.antiAliasing.x8 Then
+                If BELVETECVisLocalMVSettings.antiAliasingRate = BELVETECEnums.antiAliasing.x8 Then
                     visform.eyeVisualisation.AntiAliasingSamples = devDept.Graphics.antialiasingSamplesNumberType.x16
                 End If
-                If AJEBVisLocalMVSettings.antiAliasingRate = AJEBEnums.antiAliasing.x16 Then
+                If BELVETECVisLocalMVSettings.antiAliasingRate = BELVETECEnums.antiAliasing.x16 Then
                     visform.eyeVisualisation.AntiAliasingSamples = devDept.Graphics.antialiasingSamplesNumberType.x16
                 End If
 
-                visform.eyeVisualisation.Light1.Active = AJEBVisLocalMVSettings.light1.active
-                visform.eyeVisualisation.Light1.Stationary = AJEBVisLocalMVSettings.light1.stationary
-                If AJEBVisLocalMVSettings.light1.type = AJEBEnums.lightType.directional Then
+                visform.eyeVisualisation.Light1.Active = BELVETECVisLocalMVSettings.light1.active
+                visform.eyeVisualisation.Light1.Stationary = BELVETECVisLocalMVSettings.light1.stationary
+                If BELVETECVisLocalMVSettings.light1.type = BELVETECEnums.lightType.directional Then
                     visform.eyeVisualisation.Light1.Type = devDept.Graphics.lightType.Directional
                 End If
-                If AJEBVisLocalMVSettings.light1.type = AJEBEnums.lightType.point Then
+                If BELVETECVisLocalMVSettings.light1.type = BELVETECEnums.lightType.point Then
                     visform.eyeVisualisation.Light1.Type = devDept.Graphics.lightType.Point
                 End If
-                If AJEBVisLocalMVSettings.light1.type = AJEBEnums.lightType.spot Then
+                If BELVETECVisLocalMVSettings.light1.type = BELVETECEnums.lightType.spot Then
                     visform.eyeVisualisation.Light1.Type = devDept.Graphics.lightType.Spot
                 End If
-                visform.eyeVisualisation.Light1.Position = New Point3D(AJEBVisLocalMVSettings.light1.posX, AJEBVisLocalMVSettings.light1.posY, AJEBVisLocalMVSettings.light1.posZ)
-                visform.eyeVisualisation.Light1.Direction = New Vector3D(AJEBVisLocalMVSettings.light1.dirX, AJEBVisLocalMVSettings.light1.dirY, AJEBVisLocalMVSettings.light1.dirZ)
+                visform.eyeVisualisation.Light1.Position = New Point3D(BELVETECVisLocalMVSettings.light1.posX, BELVETECVisLocalMVSettings.light1.posY, BELVETECVisLocalMVSettings.light1.posZ)
+                visform.eyeVisualisation.Light1.Direction = New Vector3D(BELVETECVisLocalMVSettings.light1.dirX, BELVETECVisLocalMVSettings.light1.dirY, BELVETECVisLocalMVSettings.light1.dirZ)
 
-                visform.eyeVisualisation.Light2.Active = AJEBVisLocalMVSettings.light2.active
-                visform.eyeVisualisation.Light2.Stationary = AJEBVisLocalMVSettings.light2.stationary
-                If AJEBVisLocalMVSettings.light2.type = AJEBEnums.lightType.directional Then
+                visform.eyeVisualisation.Light2.Active = BELVETECVisLocalMVSettings.light2.active
+                visform.eyeVisualisation.Light2.Stationary = BELVETECVisLocalMVSettings.light2.stationary
+                If BELVETECVisLocalMVSettings.light2.type = BELVETECEnums.lightType.directional Then
                     visform.eyeVisualisation.Light2.Type = devDept.Graphics.lightType.Directional
                 End If
-                If AJEBVisLocalMVSettings.light2.type = AJEBEnums.lightType.point Then
+                If BELVETECVisLocalMVSettings.light2.type = BELVETECEnums.lightType.point Then
                     visform.eyeVisualisation.Light2.Type = devDept.Graphics.lightType.Point
                 End If
-                If AJEBVisLocalMVSettings.light2.type = AJEBEnums.lightType.spot Then
+                If BELVETECVisLocalMVSettings.light2.type = BELVETECEnums.lightType.spot Then
                     visform.eyeVisualisation.Light2.Type = devDept.Graphics.lightType.Spot
                 End If
-                visform.eyeVisualisation.Light2.Position = New Point3D(AJEBVisLocalMVSettings.light2.posX, AJEBVisLocalMVSettings.light2.posY, AJEBVisLocalMVSettings.light2.posZ)
-                visform.eyeVisualisation.Light2.Direction = New Vector3D(AJEBVisLocalMVSettings.light2.dirX, AJEBVisLocalMVSettings.light2.dirY, AJEBVisLocalMVSettings.light2.dirZ)
+                visform.eyeVisualisation.Light2.Position = New Point3D(BELVETECVisLocalMVSettings.light2.posX, BELVETECVisLocalMVSettings.light2.posY, BELVETECVisLocalMVSettings.light2.posZ)
+                visform.eyeVisualisation.Light2.Direction = New Vector3D(BELVETECVisLocalMVSettings.light2.dirX, BELVETECVisLocalMVSettings.light2.dirY, BELVETECVisLocalMVSettings.light2.dirZ)
 
-                visform.eyeVisualisation.Light3.Active = AJEBVisLocalMVSettings.light3.active
-                visform.eyeVisualisation.Light3.Stationary = AJEBVisLocalMVSettings.light3.stationary
-                If AJEBVisLocalMVSettings.light3.type = AJEBEnums.lightType.directional Then
+                visform.eyeVisualisation.Light3.Active = BELVETECVisLocalMVSettings.light3.active
+                visform.eyeVisualisation.Light3.Stationary = BELVETECVisLocalMVSettings.light3.stationary
+                If BELVETECVisLocalMVSettings.light3.type = BELVETECEnums.lightType.directional Then
                     visform.eyeVisualisation.Light3.Type = devDept.Graphics.lightType.Directional
                 End If
-                If AJEBVisLocalMVSettings.light3.type = AJEBEnums.lightType.point Then
+                If BELVETECVisLocalMVSettings.light3.type = BELVETECEnums.lightType.point Then
                     visform.eyeVisualisation.Light3.Type = devDept.Graphics.lightType.Point
                 End If
-                If AJEBVisLocalMVSettings.light3.type = AJEBEnums.lightType.spot Then
+                If BELVETECVisLocalMVSettings.light3.type = BELVETECEnums.lightType.spot Then
                     visform.eyeVisualisation.Light3.Type = devDept.Graphics.lightType.Spot
                 End If
-                visform.eyeVisualisation.Light3.Position = New Point3D(AJEBVisLocalMVSettings.light3.posX, AJEBVisLocalMVSettings.light3.posY, AJEBVisLocalMVSettings.light3.posZ)
-                visform.eyeVisualisation.Light3.Direction = New Vector3D(AJEBVisLocalMVSettings.light3.dirX, AJEBVisLocalMVSettings.light3.dirY, AJEBVisLocalMVSettings.light3.dirZ)
+                visform.eyeVisualisation.Light3.Position = New Point3D(BELVETECVisLocalMVSettings.light3.posX, BELVETECVisLocalMVSettings.light3.posY, BELVETECVisLocalMVSettings.light3.posZ)
+                visform.eyeVisualisation.Light3.Direction = New Vector3D(BELVETECVisLocalMVSettings.light3.dirX, BELVETECVisLocalMVSettings.light3.dirY, BELVETECVisLocalMVSettings.light3.dirZ)
 
-                visform.eyeVisualisation.Light4.Active = AJEBVisLocalMVSettings.light4.active
-                visform.eyeVisualisation.Light4.Stationary = AJEBVisLocalMVSettings.light4.stationary
-                If AJEBVisLocalMVSettings.light4.type = AJEBEnums.lightType.directional Then
+                visform.eyeVisualisation.Light4.Active = BELVETECVisLocalMVSettings.light4.active
+                visform.eyeVisualisation.Light4.Stationary = BELVETECVisLocalMVSettings.light4.stationary
+                If BELVETECVisLocalMVSettings.light4.type = BELVETECEnums.lightType.directional Then
                     visform.eyeVisualisation.Light4.Type = devDept.Graphics.lightType.Directional
                 End If
-                If AJEBVisLocalMVSettings.light4.type = AJEBEnums.lightType.point Then
+                If BELVETECVisLocalMVSettings.light4.type = BELVETECEnums.lightType.point Then
                     visform.eyeVisualisation.Light4.Type = devDept.Graphics.lightType.Point
                 End If
-                If AJEBVisLocalMVSettings.light4.type = AJEBEnums.lightType.spot Then
+                If BELVETECVisLocalMVSettings.light4.type = BELVETECEnums.lightType.spot Then
                     visform.eyeVisualisation.Light4.Type = devDept.Graphics.lightType.Spot
                 End If
-                visform.eyeVisualisation.Light4.Position = New Point3D(AJEBVisLocalMVSettings.light4.posX, AJEBVisLocalMVSettings.light4.posY, AJEBVisLocalMVSettings.light4.posZ)
-                visform.eyeVisualisation.Light4.Direction = New Vector3D(AJEBVisLocalMVSettings.light4.dirX, AJEBVisLocalMVSettings.light4.dirY, AJEBVisLocalMVSettings.light4.dirZ)
+                visform.eyeVisualisation.Light4.Position = New Point3D(BELVETECVisLocalMVSettings.light4.posX, BELVETECVisLocalMVSettings.light4.posY, BELVETECVisLocalMVSettings.light4.posZ)
+                visform.eyeVisualisation.Light4.Direction = New Vector3D(BELVETECVisLocalMVSettings.light4.dirX, BELVETECVisLocalMVSettings.light4.dirY, BELVETECVisLocalMVSettings.light4.dirZ)
 
-                If AJEBVisLocalMVSettings.shadowMode = AJEBEnums.shadowQuality.low Then
+                If BELVETECVisLocalMVSettings.shadowMode = BELVETECEnums.shadowQuality.low Then
                     visform.eyeVisualisation.Rendered.RealisticShadowQuality = devDept.Graphics.realisticShadowQualityType.Low
                 End If
-                If AJEBVisLocalMVSettings.shadowMode = AJEBEnums.shadowQuality.medium Then
+                If BELVETECVisLocalMVSettings.shadowMode = BELVETECEnums.shadowQuality.medium Then
                     visform.eyeVisualisation.Rendered.RealisticShadowQuality = devDept.Graphics.realisticShadowQualityType.Medium
                 End If
-                If AJEBVisLocalMVSettings.shadowMode = AJEBEnums.shadowQuality.high Then
+                If BELVETECVisLocalMVSettings.shadowMode = BELVETECEnums.shadowQuality.high Then
                     visform.eyeVisualisation.Rendered.RealisticShadowQuality = devDept.Graphics.realisticShadowQualityType.High
                 End If
 
 
-                If AJEBVisLocalMVSettings.displayShadows = True Then
+                If BELVETECVisLocalMVSettings.displayShadows = True Then
                     visform.eyeVisualisation.Rendered.ShadowMode = devDept.Graphics.shadowType.Realistic
                 Else
                     visform.eyeVisualisation.Rendered.ShadowMode = devDept.Graphics.shadowType.None
@@ -360,7 +360,7 @@ Public Class AJEBVisualisation
     ''' Each removal has its own handler, so one missing material does not stop the rest.
     ''' </summary>
     Shared Sub ClearMaterials(myVP As devDept.Eyeshot.Control.Design)
-        For Each _material As AJEBMaterialGroup In AJEBclsModelStyle.MaterialGroups
+        For Each _material As BELVETECMaterialGroup In AJEBclsModelStyle.MaterialGroups
             Try
                 myVP.Materials.Remove(_material.curMaterial)
             Catch ex As Exception
@@ -520,8 +520,8 @@ Public Class AJEBVisualisation
             SetPointCloudColours_ImageDrape(ColorArray, PointArray, MyImage, SourceBitmap, addTransform)
             SourceBitmap.Dispose()
         Catch ex As Exception
-            AJEBVisLocalMVSettings.errorsFound = True
-            AJEBVisLocalMVSettings.refreshLog.Add("Error draping image: " & ex.Message)
+            BELVETECVisLocalMVSettings.errorsFound = True
+            BELVETECVisLocalMVSettings.refreshLog.Add("Error draping image: " & ex.Message)
             Call ardLibraries.modStandardRoutines.debugPrintException(ex)
 
         End Try
@@ -556,30 +556,30 @@ Public Class AJEBVisualisation
             Dim scaleY As Double
 
             Dim SourceBitmap As New Drawing.Bitmap(20000, 20000)
-            Dim myTransparency As Integer = AJEBVisLocalMVSettings.baseSurface.transparency
+            Dim myTransparency As Integer = BELVETECVisLocalMVSettings.baseSurface.transparency
             ' Converts a transparency percentage to alpha; for example, 40 gives 255 - 102 = 153.
             myTransparency = 255 - (255 * (myTransparency / 100))
 
             If NSMesh Is Nothing = False Then
-                NSMesh.Color = System.Drawing.Color.FromArgb(myTransparency, AJEBVisLocalMVSettings.baseSurface.colourR, AJEBVisLocalMVSettings.baseSurface.colourG, AJEBVisLocalMVSettings.baseSurface.colourB)
+                NSMesh.Color = System.Drawing.Color.FromArgb(myTransparency, BELVETECVisLocalMVSettings.baseSurface.colourR, BELVETECVisLocalMVSettings.baseSurface.colourG, BELVETECVisLocalMVSettings.baseSurface.colourB)
                 NSMesh.ColorMethod = colorMethodType.byEntity
             End If
 
             Dim myImage As New CADImage
-            myImage.Path = AJEBVisLocalMVSettings.baseSurface.imagePath
+            myImage.Path = BELVETECVisLocalMVSettings.baseSurface.imagePath
             ' If the image file is missing, it is looked for under the same file name in the
             ' current drawing's folder.
             If System.IO.File.Exists(myImage.Path) = False Then
                 Dim filename As String = System.IO.Path.GetFileName(myImage.Path)
-                myImage.Path = AJEBUtilities.returnCurrentDWGDirectory() & filename
+                myImage.Path = BELVETECUtilities.returnCurrentDWGDirectory() & filename
             End If
 
 
-            myImage.Width = AJEBVisLocalMVSettings.baseSurface.width
-            myImage.Height = AJEBVisLocalMVSettings.baseSurface.height
-            myImage.X = AJEBVisLocalMVSettings.baseSurface.X
-            myImage.Y = AJEBVisLocalMVSettings.baseSurface.Y
-            myImage.Rotation = AJEBVisLocalMVSettings.baseSurface.rotation
+            myImage.Width = BELVETECVisLocalMVSettings.baseSurface.width
+            myImage.Height = BELVETECVisLocalMVSettings.baseSurface.height
+            myImage.X = BELVETECVisLocalMVSettings.baseSurface.X
+            myImage.Y = BELVETECVisLocalMVSettings.baseSurface.Y
+            myImage.Rotation = BELVETECVisLocalMVSettings.baseSurface.rotation
 
 
             Dim AerialPhotoMat As devDept.Eyeshot.Material = Nothing
@@ -614,7 +614,7 @@ Public Class AJEBVisualisation
 
                     ' The rotated image gets a GUID name in the drawing folder, so successive
                     ' refreshes do not overwrite one another.
-                    Dim newImagePath As String = AJEBUtilities.returnCurrentDWGDirectory() & "rotatedAerial_" & AJEBUtilities.GenerateGUID() & " .jpg"
+                    Dim newImagePath As String = BELVETECUtilities.returnCurrentDWGDirectory() & "rotatedAerial_" & BELVETECUtilities.GenerateGUID() & " .jpg"
                     SourceBitmap.Save(newImagePath, System.Drawing.Imaging.ImageFormat.Bmp)
                     myMaterial.TextureImage = ConvertToBytes(Drawing.Image.FromFile(newImagePath))
 
@@ -623,25 +623,25 @@ Public Class AJEBVisualisation
                     ' loads that file directly instead of rotating again. Width and height return
                     ' to drawing units here: RotateImage left pixel sizes, and they are multiplied
                     ' by the scale.
-                    AJEBVisLocalMVSettings.baseSurface.rotation = 0
-                    AJEBVisLocalMVSettings.baseSurface.imagePath = newImagePath
-                    AJEBVisLocalMVSettings.baseSurface.X = myImage.X
-                    AJEBVisLocalMVSettings.baseSurface.Y = myImage.Y
-                    AJEBVisLocalMVSettings.baseSurface.width = myImage.Width * scaleX
-                    AJEBVisLocalMVSettings.baseSurface.height = myImage.Height * scaleY
-                    myImage.Width = AJEBVisLocalMVSettings.baseSurface.width
-                    myImage.Height = AJEBVisLocalMVSettings.baseSurface.height
-                    myImage.Rotation = AJEBVisLocalMVSettings.baseSurface.rotation
-                    AJEBVisLocalMVSettings.refreshLog.Add(DateTime.Now.ToShortTimeString & ": Creating new image file for rotated aerial imagery.")
+                    BELVETECVisLocalMVSettings.baseSurface.rotation = 0
+                    BELVETECVisLocalMVSettings.baseSurface.imagePath = newImagePath
+                    BELVETECVisLocalMVSettings.baseSurface.X = myImage.X
+                    BELVETECVisLocalMVSettings.baseSurface.Y = myImage.Y
+                    BELVETECVisLocalMVSettings.baseSurface.width = myImage.Width * scaleX
+                    BELVETECVisLocalMVSettings.baseSurface.height = myImage.Height * scaleY
+                    myImage.Width = BELVETECVisLocalMVSettings.baseSurface.width
+                    myImage.Height = BELVETECVisLocalMVSettings.baseSurface.height
+                    myImage.Rotation = BELVETECVisLocalMVSettings.baseSurface.rotation
+                    BELVETECVisLocalMVSettings.refreshLog.Add(DateTime.Now.ToShortTimeString & ": Creating new image file for rotated aerial imagery.")
                 Else
                     myMaterial.TextureImage = ConvertToBytes(Drawing.Image.FromFile(myImage.Path))
                 End If
 
-                Dim currentTransparency As Integer = AJEBVisLocalMVSettings.baseSurface.transparency
+                Dim currentTransparency As Integer = BELVETECVisLocalMVSettings.baseSurface.transparency
                 ' Fast refresh without cache mode uses the global transparencyValue instead of the
                 ' surface's own value.
-                If AJEBVisLocalMVSettings.fastRefresh = True And AJEBVisLocalMVSettings.useCacheMode = False Then
-                    currentTransparency = AJEBVisLocalMVSettings.transparencyValue
+                If BELVETECVisLocalMVSettings.fastRefresh = True And BELVETECVisLocalMVSettings.useCacheMode = False Then
+                    currentTransparency = BELVETECVisLocalMVSettings.transparencyValue
                 End If
 
                 ' Zero transparency leaves Diffuse unset, keeping the material's default.
@@ -659,8 +659,8 @@ Public Class AJEBVisualisation
                     myVP.Materials.Add(myMaterial)
                 End If
             Catch ex As Exception
-                AJEBVisLocalMVSettings.errorsFound = True
-                AJEBVisLocalMVSettings.refreshLog.Add(DateTime.Now.ToShortTimeString & ": Error draping aerial image (preparing material): " & ex.Message)
+                BELVETECVisLocalMVSettings.errorsFound = True
+                BELVETECVisLocalMVSettings.refreshLog.Add(DateTime.Now.ToShortTimeString & ": Error draping aerial image (preparing material): " & ex.Message)
             End Try
 
 
@@ -671,12 +671,12 @@ Public Class AJEBVisualisation
                 SetTextureCoords_ImageDrape(MyMesh.Triangles, MyMesh.Vertices, MyMesh.TextureCoords, myImage)
                 If SourceBitmap Is Nothing = False Then SourceBitmap.Dispose()
             Else
-                AJEBVisLocalMVSettings.errorsFound = True
-                AJEBVisLocalMVSettings.refreshLog.Add(DateTime.Now.ToShortTimeString & ": Error draping aerial image: " & myImage.Path & " not found.")
+                BELVETECVisLocalMVSettings.errorsFound = True
+                BELVETECVisLocalMVSettings.refreshLog.Add(DateTime.Now.ToShortTimeString & ": Error draping aerial image: " & myImage.Path & " not found.")
             End If
         Catch ex As Exception
-            AJEBVisLocalMVSettings.errorsFound = True
-            AJEBVisLocalMVSettings.refreshLog.Add("Error draping image: " & ex.Message)
+            BELVETECVisLocalMVSettings.errorsFound = True
+            BELVETECVisLocalMVSettings.refreshLog.Add("Error draping image: " & ex.Message)
         End Try
 
 
@@ -690,7 +690,7 @@ Public Class AJEBVisualisation
         Try
             If Style = "NONE" Then
                 Dim myTransparency As Integer = 255 - (255 * (AJEBclsModelStyle.NoneMateralGroup.Transparency / 100))
-                If AJEBVisLocalMVSettings.UseTransparency = False Then myTransparency = 255
+                If BELVETECVisLocalMVSettings.UseTransparency = False Then myTransparency = 255
                 mySolid.Color = System.Drawing.Color.FromArgb(myTransparency, AJEBclsModelStyle.NoneMateralGroup.R, AJEBclsModelStyle.NoneMateralGroup.G, AJEBclsModelStyle.NoneMateralGroup.B)
                 mySolid.ColorMethod = colorMethodType.byEntity
                 Dim scaleX As Double = AJEBclsModelStyle.NoneMateralGroup.ScaleX
@@ -698,15 +698,15 @@ Public Class AJEBVisualisation
                 mySolid.ApplyMaterial(Style, textureMappingType.Planar, scaleX, scaleY)
 
             Else
-                Dim curStyle As AJEBMaterialGroup = AJEBclsModelStyle.returnMaterialGroup(Style)
+                Dim curStyle As BELVETECMaterialGroup = AJEBclsModelStyle.returnMaterialGroup(Style)
                 Dim myTransparency As Integer = curStyle.Transparency
-                If AJEBVisLocalMVSettings.fastRefresh = True And isBaseSurface = True Then
-                    myTransparency = AJEBVisLocalMVSettings.transparencyValue
+                If BELVETECVisLocalMVSettings.fastRefresh = True And isBaseSurface = True Then
+                    myTransparency = BELVETECVisLocalMVSettings.transparencyValue
                 End If
 
 
                 Dim newTransparency As Integer = 255 - (255 * (myTransparency / 100))
-                If AJEBVisLocalMVSettings.UseTransparency = False And AJEBVisLocalMVSettings.fastRefresh = False Then newTransparency = 255
+                If BELVETECVisLocalMVSettings.UseTransparency = False And BELVETECVisLocalMVSettings.fastRefresh = False Then newTransparency = 255
                 mySolid.Color = System.Drawing.Color.FromArgb(newTransparency, curStyle.R, curStyle.G, curStyle.B)
                 mySolid.ColorMethod = colorMethodType.byEntity
                 Dim scaleX As Double = curStyle.ScaleX
@@ -732,7 +732,7 @@ Public Class AJEBVisualisation
                 ' Converts a transparency percentage to alpha as 255 - 255 × t / 100; for example,
                 ' 25 gives 191.25, stored as 191.
                 Dim myTransparency As Integer = 255 - (255 * (AJEBclsModelStyle.NoneMateralGroup.Transparency / 100))
-                If AJEBVisLocalMVSettings.UseTransparency = False Then myTransparency = 255
+                If BELVETECVisLocalMVSettings.UseTransparency = False Then myTransparency = 255
                 myMesh.Color = System.Drawing.Color.FromArgb(myTransparency, AJEBclsModelStyle.NoneMateralGroup.R, AJEBclsModelStyle.NoneMateralGroup.G, AJEBclsModelStyle.NoneMateralGroup.B)
                 myMesh.ColorMethod = colorMethodType.byEntity
                 Dim scaleX As Double = AJEBclsModelStyle.NoneMateralGroup.ScaleX
@@ -748,15 +748,15 @@ Public Class AJEBVisualisation
                 ' Runs after ApplyMaterial, so this planar mapping is the one left on the mesh.
                 myMesh.ApplyTextureMapping(textureMappingType.Planar, 1, 1, New Point3D(0, 0, 0), New Point3D(textureWidth, textureHeigh, 0))
             Else
-                Dim curStyle As AJEBMaterialGroup = AJEBclsModelStyle.returnMaterialGroup(Style)
+                Dim curStyle As BELVETECMaterialGroup = AJEBclsModelStyle.returnMaterialGroup(Style)
                 Dim myTransparency As Integer = curStyle.Transparency
-                If AJEBVisLocalMVSettings.fastRefresh = True And isBaseSurface = True Then
-                    myTransparency = AJEBVisLocalMVSettings.transparencyValue
+                If BELVETECVisLocalMVSettings.fastRefresh = True And isBaseSurface = True Then
+                    myTransparency = BELVETECVisLocalMVSettings.transparencyValue
                 End If
                 Dim newTransparency As Integer = 255 - (255 * (myTransparency / 100))
                 ' The opaque override applies only when both UseTransparency and fastRefresh are
                 ' off, so fast refresh always keeps transparency.
-                If AJEBVisLocalMVSettings.UseTransparency = False And AJEBVisLocalMVSettings.fastRefresh = False Then newTransparency = 255
+                If BELVETECVisLocalMVSettings.UseTransparency = False And BELVETECVisLocalMVSettings.fastRefresh = False Then newTransparency = 255
                 myMesh.Color = System.Drawing.Color.FromArgb(newTransparency, curStyle.R, curStyle.G, curStyle.B)
                 myMesh.ColorMethod = colorMethodType.byEntity
                 Dim scaleX As Double = curStyle.ScaleX
@@ -809,9 +809,9 @@ Public Class AJEBVisualisation
             Dim ContourPoints2 As New List(Of ardLibraries.AJEBGeom.point)
             Dim ContourPoints3 As New List(Of ardLibraries.AJEBGeom.point)
             ardLibraries.modPublics.zdat.mysurface.AJEBreturnContoursOverRule(mySurface.SurfaceName, ContourPoints1, ContourPoints2, ContourPoints3)
-            ContourPoints1 = AJEBUtilities.transformToMVCoords(ContourPoints1)
-            ContourPoints2 = AJEBUtilities.transformToMVCoords(ContourPoints2)
-            ContourPoints3 = AJEBUtilities.transformToMVCoords(ContourPoints3)
+            ContourPoints1 = BELVETECUtilities.transformToMVCoords(ContourPoints1)
+            ContourPoints2 = BELVETECUtilities.transformToMVCoords(ContourPoints2)
+            ContourPoints3 = BELVETECUtilities.transformToMVCoords(ContourPoints3)
             Dim pts1() As Point3D = ContourPoints1.Select(Function(p) New Point3D(p.X, p.Y, p.Z)).ToArray
             Dim pts2() As Point3D = ContourPoints2.Select(Function(p) New Point3D(p.X, p.Y, p.Z)).ToArray
             Dim pts3() As Point3D = ContourPoints3.Select(Function(p) New Point3D(p.X, p.Y, p.Z)).ToArray
@@ -858,10 +858,10 @@ Public Class AJEBVisualisation
         getBaseSurface = Nothing
         Dim surfaceFound As Boolean = False
         For Each entity As devDept.Eyeshot.Entities.Entity In myVP.Entities
-            If entity.GetType.ToString = "modelViewerSuite.AJEBBlockReference" Or
+            If entity.GetType.ToString = "modelViewerSuite.BELVETECBlockReference" Or
         entity.GetType.ToString = "modelViewerSuite.MyFastPointCloud" Or
         entity.GetType.ToString = "devDept.Eyeshot.Entities.Picture" Or
-        entity.GetType.ToString = "modelViewerSuite.AJEBRotatingPicture" Then
+        entity.GetType.ToString = "modelViewerSuite.BELVETECRotatingPicture" Then
                 Continue For
             End If
             Try
@@ -881,10 +881,10 @@ Public Class AJEBVisualisation
     Shared Function BaseSurfaceCreated(myVP As devDept.Eyeshot.Control.Design) As Boolean
         BaseSurfaceCreated = False
         For Each entity As devDept.Eyeshot.Entities.Entity In myVP.Entities
-            If entity.GetType.ToString = "modelViewerSuite.AJEBBlockReference" Or
+            If entity.GetType.ToString = "modelViewerSuite.BELVETECBlockReference" Or
         entity.GetType.ToString = "modelViewerSuite.MyFastPointCloud" Or
         entity.GetType.ToString = "devDept.Eyeshot.Entities.Picture" Or
-        entity.GetType.ToString = "modelViewerSuite.AJEBRotatingPicture" Then
+        entity.GetType.ToString = "modelViewerSuite.BELVETECRotatingPicture" Then
                 Continue For
             End If
             Try
@@ -904,7 +904,7 @@ Public Class AJEBVisualisation
     Shared Sub translateEntitiesToOriginal(ByRef myVP As devDept.Eyeshot.Control.Design)
         For Each curEntity As Entity In myVP.Entities
 
-            curEntity.Translate(AJEBVisLocalMVSettings.XTransform, AJEBVisLocalMVSettings.YTransform, 0)
+            curEntity.Translate(BELVETECVisLocalMVSettings.XTransform, BELVETECVisLocalMVSettings.YTransform, 0)
         Next
 
         myVP.Entities.Regen()
@@ -937,7 +937,7 @@ Public Class AJEBVisualisation
 
         Dim curSurface As Double
         Try
-            curSurface = LANTERIXApi.Surfaces.returnElevation(AJEBVisLocalMVSettings.primarySurface.SurfaceName, myVP.ActiveViewport.Camera.Location.X + AJEBVisLocalMVSettings.XTransform, myVP.ActiveViewport.Camera.Location.Y + AJEBVisLocalMVSettings.YTransform)
+            curSurface = LANTERIXApi.Surfaces.returnElevation(BELVETECVisLocalMVSettings.primarySurface.SurfaceName, myVP.ActiveViewport.Camera.Location.X + BELVETECVisLocalMVSettings.XTransform, myVP.ActiveViewport.Camera.Location.Y + BELVETECVisLocalMVSettings.YTransform)
         Catch ex As Exception
             curSurface = -9999
         End Try
@@ -945,7 +945,7 @@ Public Class AJEBVisualisation
         ' Any elevation at or below zero, including the -9999 failure value, is treated as no
         ' data, and the base surface is sampled instead.
         If curSurface <= 0 Then
-            curSurface = LANTERIXApi.Surfaces.returnElevation(AJEBVisLocalMVSettings.baseSurface.SurfaceName, myVP.ActiveViewport.Camera.Location.X + AJEBVisLocalMVSettings.XTransform, myVP.ActiveViewport.Camera.Location.Y + AJEBVisLocalMVSettings.YTransform)
+            curSurface = LANTERIXApi.Surfaces.returnElevation(BELVETECVisLocalMVSettings.baseSurface.SurfaceName, myVP.ActiveViewport.Camera.Location.X + BELVETECVisLocalMVSettings.XTransform, myVP.ActiveViewport.Camera.Location.Y + BELVETECVisLocalMVSettings.YTransform)
         End If
         Dim addElevation As Double
 
@@ -996,7 +996,7 @@ Public Class AJEBVisualisation
 
                         ' The 0.005 lift is added before exaggeration, so it scales with it; an
                         ' exaggeration of 3 lifts the line by 0.015.
-                        myPoints.Add(New Point3D(myPoint.X - AJEBVisLocalMVSettings.XTransform, myPoint.Y - AJEBVisLocalMVSettings.YTransform, returnExaggeratedZ(myPoint.Z + 0.005)))
+                        myPoints.Add(New Point3D(myPoint.X - BELVETECVisLocalMVSettings.XTransform, myPoint.Y - BELVETECVisLocalMVSettings.YTransform, returnExaggeratedZ(myPoint.Z + 0.005)))
                     Next
 
                     Dim myLayerRef As New ardLibraries.clsRoadLayerDisplay0
@@ -1070,10 +1070,10 @@ Public Class AJEBVisualisation
     Shared Sub RemoveEntities(myVP As devDept.Eyeshot.Control.Design)
         Dim entitiestoRemove As New List(Of Entity)
         For Each entity As devDept.Eyeshot.Entities.Entity In myVP.Entities
-            If entity.GetType.ToString = "modelViewerSuite.AJEBBlockReference" Or
+            If entity.GetType.ToString = "modelViewerSuite.BELVETECBlockReference" Or
             entity.GetType.ToString = "modelViewerSuite.MyFastPointCloud" Or
             entity.GetType.ToString = "devDept.Eyeshot.Entities.Picture" Or
-            entity.GetType.ToString = "modelViewerSuite.AJEBRotatingPicture" Then
+            entity.GetType.ToString = "modelViewerSuite.BELVETECRotatingPicture" Then
                 Continue For
             End If
             Dim removeEntity As Boolean = True
@@ -1086,7 +1086,7 @@ Public Class AJEBVisualisation
 
                 ' In cached fast refresh, the base surface, line markings, lofts and extrusions
                 ' stay and are not rebuilt.
-                If AJEBVisLocalMVSettings.fastRefresh = True And AJEBVisLocalMVSettings.useCacheMode = True Then
+                If BELVETECVisLocalMVSettings.fastRefresh = True And BELVETECVisLocalMVSettings.useCacheMode = True Then
                     If EntitySettings.Type = MVSType.BaseSurface Or
                         EntitySettings.Type = MVSType.LineMarking Or
                         EntitySettings.Type = MVSType.Loft Or
@@ -1115,18 +1115,18 @@ Public Class AJEBVisualisation
         Try
             ' Loading is True while the ribbon controls below are being filled.
             Loading = True
-            AJEBVisLocalMVSettings.read(RefreshFilePath)
+            BELVETECVisLocalMVSettings.read(RefreshFilePath)
             ' An XTransform of 0 is read as unset and replaced by the -9999 sentinel, which later
             ' triggers SetXYTransform or AJEB_setupC3DTransformation.
-            If AJEBVisLocalMVSettings.XTransform = 0 Then
-                AJEBVisLocalMVSettings.XTransform = -9999
+            If BELVETECVisLocalMVSettings.XTransform = 0 Then
+                BELVETECVisLocalMVSettings.XTransform = -9999
             End If
             Try
-                Call AJEBVisPolylineExtrudeManager.read()
-                If AJEBVisPolylineExtrudeManager.displayed = True Then
-                    AJEBVisLocalMVSettings.ShowExtrusions = True
+                Call BELVETECVisPolylineExtrudeManager.read()
+                If BELVETECVisPolylineExtrudeManager.displayed = True Then
+                    BELVETECVisLocalMVSettings.ShowExtrusions = True
                 Else
-                    AJEBVisLocalMVSettings.ShowExtrusions = False
+                    BELVETECVisLocalMVSettings.ShowExtrusions = False
                 End If
             Catch ex As Exception
 
@@ -1142,13 +1142,13 @@ Public Class AJEBVisualisation
                         ' Expects the Home tab's panel 0 to hold the auto-update check box at item
                         ' 2, the visual style combo at item 3 and the exaggeration box at item 4.
                         Auto = Ribbon1.Tabs(i).Panels(0).Items(2)
-                        Auto.Checked = AJEBVisLocalMVSettings.AutoUpdate
+                        Auto.Checked = BELVETECVisLocalMVSettings.AutoUpdate
                         TBEx = Ribbon1.Tabs(i).Panels(0).Items(4)
-                        TBEx.TextBoxText = AJEBVisLocalMVSettings.Exaggeration
+                        TBEx.TextBoxText = BELVETECVisLocalMVSettings.Exaggeration
                         CBVisual = Ribbon1.Tabs(i).Panels(0).Items(3)
                         ' VisualStyle values 1 to 5 map to names. Any other value leaves the combo
                         ' text as it was.
-                        Select Case AJEBVisLocalMVSettings.VisualStyle
+                        Select Case BELVETECVisLocalMVSettings.VisualStyle
                             Case 1
                                 CBVisual.TextBoxText = "Rendered"
                             Case 2
@@ -1167,8 +1167,8 @@ Public Class AJEBVisualisation
 
             End Try
         Catch ex As Exception
-            AJEBVisLocalMVSettings.errorsFound = True
-            AJEBVisLocalMVSettings.refreshLog.Add(DateTime.Now.ToShortTimeString & ": Error loading refresh settings: " & ex.Message)
+            BELVETECVisLocalMVSettings.errorsFound = True
+            BELVETECVisLocalMVSettings.refreshLog.Add(DateTime.Now.ToShortTimeString & ": Error loading refresh settings: " & ex.Message)
         End Try
 
     End Sub
@@ -1202,10 +1202,10 @@ Public Class AJEBVisualisation
             If TBExText > 101 Then
                 TBExText = 1
             End If
-            AJEBVisLocalMVSettings.Exaggeration = TBExText
-            AJEBVisLocalMVSettings.AutoUpdate = CBAuto
+            BELVETECVisLocalMVSettings.Exaggeration = TBExText
+            BELVETECVisLocalMVSettings.AutoUpdate = CBAuto
 
-            AJEBVisLocalMVSettings.write(RefreshFilePath)
+            BELVETECVisLocalMVSettings.write(RefreshFilePath)
 
             Dim refreshArdMaterialsFilePath As String = AJEBclsModelStyle.DefaultsPath & "MaterialGroups.xml"
 
@@ -1221,9 +1221,9 @@ Public Class AJEBVisualisation
     ''' </summary>
     Public Function CreateMesh_BaseSurface(ByVal aData As TriangleNet.Geometry.Polygon, ByVal BoundarySegments As List(Of ardLibraries.AJEBGeom.segment), ByVal BoundaryHoles As List(Of devDept.Geometry.Point2D), surfaceName As String, Optional useSurfaceAnalysis As Boolean = False) As devDept.Eyeshot.Entities.Mesh
         'Get the existing surface analysis setup for this surface if there is one.
-        Dim mySurfaceAnalysis As AJEBSurfaceAnalysisItem
+        Dim mySurfaceAnalysis As BELVETECSurfaceAnalysisItem
         If useSurfaceAnalysis = True Then
-            mySurfaceAnalysis = AJEBSurfaceAnalysisManager.GetSurfaceAnalysis(surfaceName)
+            mySurfaceAnalysis = BELVETECSurfaceAnalysisManager.GetSurfaceAnalysis(surfaceName)
             If mySurfaceAnalysis Is Nothing Then useSurfaceAnalysis = False
         End If
 
@@ -1305,10 +1305,10 @@ Public Class AJEBVisualisation
 
                     ' A triangle stays only if its centroid, shifted back to world coordinates,
                     ' lies inside the surface. The point method keeps every triangle.
-                    Dim centroid As Point2D = AJEBUtilities.returnCentroid(centTRIangle)
-                    If AJEBUtilities.isPointinSurface(surfaceName, centroid.X + AJEBVisLocalMVSettings.XTransform, centroid.Y + AJEBVisLocalMVSettings.YTransform, C3DSurfaceBoundaries) = True Then includeTRI = True
+                    Dim centroid As Point2D = BELVETECUtilities.returnCentroid(centTRIangle)
+                    If BELVETECUtilities.isPointinSurface(surfaceName, centroid.X + BELVETECVisLocalMVSettings.XTransform, centroid.Y + BELVETECVisLocalMVSettings.YTransform, C3DSurfaceBoundaries) = True Then includeTRI = True
 
-                    If AJEBVisLocalMVSettings.usePointMethod = True Then includeTRI = True
+                    If BELVETECVisLocalMVSettings.usePointMethod = True Then includeTRI = True
 
                     If includeTRI Then
 
@@ -1352,8 +1352,8 @@ Public Class AJEBVisualisation
 
 
         Catch ex As Exception
-            AJEBVisLocalMVSettings.errorsFound = True
-            AJEBVisLocalMVSettings.refreshLog.Add("Error building base surface: " & ex.Message)
+            BELVETECVisLocalMVSettings.errorsFound = True
+            BELVETECVisLocalMVSettings.refreshLog.Add("Error building base surface: " & ex.Message)
         End Try
         Return Nothing
 
@@ -1418,7 +1418,7 @@ Public Class AJEBVisualisation
 
 
             Dim MyDT As clsDelaunay
-            If AJEBVisLocalMVSettings.usePointMethod = False Then
+            If BELVETECVisLocalMVSettings.usePointMethod = False Then
                 MyDT = New clsDelaunay
                 surfno = ardLibraries.modPublics.zdat.mysurface.findSurface(Name)
                 MyDT = ardLibraries.modPublics.zdat.mysurface.getSurfaceByNo(surfno)
@@ -1431,7 +1431,7 @@ Public Class AJEBVisualisation
 
                     Call returnTriangle(TriangleIndex(vIndex), V1, V2, V3, c1, c2, c3, SectionName)
 
-                    If AJEBVisLocalMVSettings.usePointMethod = False Then
+                    If BELVETECVisLocalMVSettings.usePointMethod = False Then
 
                         Dim showTriangle1 As Boolean = False
                         Dim V1D As New Point3D(V1(0), V1(1), V1(2))
@@ -1451,8 +1451,8 @@ Public Class AJEBVisualisation
                         ' Points are added when simplification is off, or when SimplifyInclude
                         ' returns True. A False result leaves the triangle's three points out of
                         ' the input.
-                        If AJEBVisLocalMVSettings.simplifySurface = True Then
-                            Dim DoNotInclude As Boolean = AJEBUtilities.SimplifyInclude(V1D, V2D, V3D, AJEBVisLocalMVSettings.useLevelDifference, AJEBVisLocalMVSettings.levelDifference, AJEBVisLocalMVSettings.gradeSimplify)
+                        If BELVETECVisLocalMVSettings.simplifySurface = True Then
+                            Dim DoNotInclude As Boolean = BELVETECUtilities.SimplifyInclude(V1D, V2D, V3D, BELVETECVisLocalMVSettings.useLevelDifference, BELVETECVisLocalMVSettings.levelDifference, BELVETECVisLocalMVSettings.gradeSimplify)
                             If DoNotInclude = True Then
                                 showTriangle1 = False
                             Else
@@ -1511,9 +1511,9 @@ Public Class AJEBVisualisation
                 'deal with surface simplify
                 Dim IncludeSecondTime As Boolean = False
 
-                If AJEBVisLocalMVSettings.simplifySurface = True Then
+                If BELVETECVisLocalMVSettings.simplifySurface = True Then
 
-                    Dim DoNotInclude As Boolean = AJEBUtilities.SimplifyInclude(V1, V2, V3, AJEBVisLocalMVSettings.useLevelDifference, AJEBVisLocalMVSettings.levelDifference, AJEBVisLocalMVSettings.gradeSimplify)
+                    Dim DoNotInclude As Boolean = BELVETECUtilities.SimplifyInclude(V1, V2, V3, BELVETECVisLocalMVSettings.useLevelDifference, BELVETECVisLocalMVSettings.levelDifference, BELVETECVisLocalMVSettings.gradeSimplify)
 
                     If DoNotInclude = True Then
                         IncludeSecondTime = False
@@ -1605,10 +1605,10 @@ Public Class AJEBVisualisation
             ' MinDistanceEdgeCheck, the last boundary distance is non-zero, that distance is at
             ' least MinDistanceEdgeCheck, and the longest edge does not exceed
             ' MinDistanceEdgeCheck.
-            If CurDistancetoBDY < AJEBVisSettings.MinDistanceEdgeCheck Then Include4mECBoundary = False
+            If CurDistancetoBDY < BELVETECVisSettings.MinDistanceEdgeCheck Then Include4mECBoundary = False
             If LastDistancetoBDY = 0 Then Include4mECBoundary = False
-            If LastDistancetoBDY < AJEBVisSettings.MinDistanceEdgeCheck Then Include4mECBoundary = False
-            If Dist1 > AJEBVisSettings.MinDistanceEdgeCheck Then Include4mECBoundary = False
+            If LastDistancetoBDY < BELVETECVisSettings.MinDistanceEdgeCheck Then Include4mECBoundary = False
+            If Dist1 > BELVETECVisSettings.MinDistanceEdgeCheck Then Include4mECBoundary = False
 
 
             ' A failed edge check resets the strip state to zero, so the next triangle starts with
@@ -1624,7 +1624,7 @@ Public Class AJEBVisualisation
                     ' In fast mode, a triangle that passes the edge check is closed off as three
                     ' constrained segments labelled 4 and counted in SkipCount. include4mSurface
                     ' then becomes False, so the distance update below is skipped for it.
-                    If AJEBVisSettings.FastModeCalc = True Then
+                    If BELVETECVisSettings.FastModeCalc = True Then
                         include4mSurface = False
                         If usePointIndex = False Then
                             aData.Segments.Add(New TriangleNet.Geometry.Segment(aData.Points(p1), aData.Points(p2), 4))
@@ -1653,7 +1653,7 @@ Public Class AJEBVisualisation
                 ' the checks above treat as no distance.
                 If TriSegmentsInterceptBDY(V1, V2, V3, TriX, TriY, LastDistancetoBDY) = False Then
                     LastDistancetoBDY = LastDistancetoBDY - Dist1 / 2
-                    If LastDistancetoBDY <= AJEBVisSettings.MinDistanceEdgeCheck Then LastDistancetoBDY = 0
+                    If LastDistancetoBDY <= BELVETECVisSettings.MinDistanceEdgeCheck Then LastDistancetoBDY = 0
                     aData.Segments.Add(New TriangleNet.Geometry.Segment(aData.Points(p1), aData.Points(p2), 4))
                     aData.Segments.Add(New TriangleNet.Geometry.Segment(aData.Points(p2), aData.Points(p3), 4))
                     aData.Segments.Add(New TriangleNet.Geometry.Segment(aData.Points(p3), aData.Points(p1), 4))
@@ -1695,10 +1695,10 @@ Public Class AJEBVisualisation
             ' An XTransform still at the -9999 sentinel means no origin has been chosen yet. The
             ' transform and ExaggerationBase are then taken from this surface before any triangle
             ' is read.
-            If AJEBVisLocalMVSettings.XTransform = "-9999" Then ardLibraries.modPublics.zdat.mysurface.AJEB_setupC3DTransformation(Name, AJEBVisLocalMVSettings.XTransform, AJEBVisLocalMVSettings.YTransform, AJEBVisLocalMVSettings.ExaggerationBase)
-            ardLibraries.modPublics.zdat.mysurface.AJEB_getC3DTriangles(Name, myPoints, myTriangles, AJEBVisLocalMVSettings.XTransform, AJEBVisLocalMVSettings.YTransform, CDbl(AJEBVisLocalMVSettings.Exaggeration), AJEBVisLocalMVSettings.ExaggerationBase)
+            If BELVETECVisLocalMVSettings.XTransform = "-9999" Then ardLibraries.modPublics.zdat.mysurface.AJEB_setupC3DTransformation(Name, BELVETECVisLocalMVSettings.XTransform, BELVETECVisLocalMVSettings.YTransform, BELVETECVisLocalMVSettings.ExaggerationBase)
+            ardLibraries.modPublics.zdat.mysurface.AJEB_getC3DTriangles(Name, myPoints, myTriangles, BELVETECVisLocalMVSettings.XTransform, BELVETECVisLocalMVSettings.YTransform, CDbl(BELVETECVisLocalMVSettings.Exaggeration), BELVETECVisLocalMVSettings.ExaggerationBase)
 
-            If AJEBVisLocalMVSettings.usePointMethod = False Then
+            If BELVETECVisLocalMVSettings.usePointMethod = False Then
 
 
                 ' All points are added first, in order, so a triangle's V1 to V3 are also its
@@ -1737,8 +1737,8 @@ Public Class AJEBVisualisation
                     Dim V3D As New Point3D(myPoints(index + 2).X, myPoints(index + 2).Y, myPoints(index + 2).Z)
 
 
-                    If AJEBVisLocalMVSettings.simplifySurface = True Then
-                        Dim DoNotInclude As Boolean = AJEBUtilities.SimplifyInclude(V1D, V2D, V3D, AJEBVisLocalMVSettings.useLevelDifference, AJEBVisLocalMVSettings.levelDifference, AJEBVisLocalMVSettings.gradeSimplify)
+                    If BELVETECVisLocalMVSettings.simplifySurface = True Then
+                        Dim DoNotInclude As Boolean = BELVETECUtilities.SimplifyInclude(V1D, V2D, V3D, BELVETECVisLocalMVSettings.useLevelDifference, BELVETECVisLocalMVSettings.levelDifference, BELVETECVisLocalMVSettings.gradeSimplify)
                         If DoNotInclude = True Then
                             showTriangle1 = False
                         Else
@@ -1771,8 +1771,8 @@ Public Class AJEBVisualisation
     ''' keep their previous flags.
     ''' </summary>
     Public Shared Sub setAnimatedObjects()
-        Dim curGroup As AJEBVisObjectGroup
-        For Each curGroup In AJEBVisObjectGroupManager.objectGroups
+        Dim curGroup As BELVETECVisObjectGroup
+        For Each curGroup In BELVETECVisObjectGroupManager.objectGroups
             If curGroup.animateGroup = True Then
                 Dim curObject As SolmeFenObject
                 For Each curObject In curGroup.objectList
@@ -1814,7 +1814,7 @@ Public Class AJEBVisualisation
     ''' object state.
     ''' </summary>
     Public Shared Function animatedObjectExists() As Boolean
-        AJEBVisObjectGroupManager.read(False)
+        BELVETECVisObjectGroupManager.read(False)
         setAnimatedObjects()
         Dim curObject As SolmeFenObject
         For Each curObject In AJEBclsVisObjects.ObjectList
@@ -1846,8 +1846,8 @@ Public Class AJEBVisualisation
     Public Shared Sub updateAnimationFrameObjects()
         Dim objectUpdated As Boolean = False
         Dim entsMoved As New EntityList
-        Dim curGroup As AJEBVisObjectGroup
-        For Each curGroup In AJEBVisObjectGroupManager.objectGroups
+        Dim curGroup As BELVETECVisObjectGroup
+        For Each curGroup In BELVETECVisObjectGroupManager.objectGroups
             If curGroup.animateGroup = True Then
                 Dim curObject As SolmeFenObject
                 For Each curObject In curGroup.objectList
@@ -1923,7 +1923,7 @@ Public Class AJEBVisualisation
             End If
 
 
-            Dim curTree As New AJEBVisTree(myStyleFull, 2, 3, myObjectpoint.X, myObjectpoint.Y, AJEBVisLocalMVSettings.baseSurface.SurfaceName)
+            Dim curTree As New BELVETECVisTree(myStyleFull, 2, 3, myObjectpoint.X, myObjectpoint.Y, BELVETECVisLocalMVSettings.baseSurface.SurfaceName)
 
             AJEBclsVisTrees.setCurrentPlane(visform.eyeVisualisation)
             AJEBclsVisTrees.DisplayTree(curTree)
@@ -1973,7 +1973,7 @@ Public Class AJEBVisualisation
             Dim YPlan As Single
             Dim XPlan As Single
 
-            MyDist = AJEBUtilities.DistToSegment(CSng(TriX), CSng(TriY), CSng(myBDFY.P0.X), CSng(myBDFY.P0.Y), CSng(myBDFY.P1.X), CSng(myBDFY.P1.Y), XPlan, YPlan)
+            MyDist = BELVETECUtilities.DistToSegment(CSng(TriX), CSng(TriY), CSng(myBDFY.P0.X), CSng(myBDFY.P0.Y), CSng(myBDFY.P1.X), CSng(myBDFY.P1.Y), XPlan, YPlan)
             ' 0 doubles as "not yet measured", so a segment measured at exactly 0 is replaced by
             ' the next segment's distance.
             If MinDistancetoBoundary = 0 Then
@@ -2016,17 +2016,17 @@ Public Class AJEBVisualisation
     Private Sub CreateSurfaceList(ByRef SurfaceList As List(Of String))
 
         SurfaceList.Clear()
-        If AJEBVisLocalMVSettings.primarySurface.Visible = True And
-            AJEBVisLocalMVSettings.primarySurface.TrimBase = True Then
-            SurfaceList.Add(AJEBVisLocalMVSettings.primarySurface.SurfaceName)
+        If BELVETECVisLocalMVSettings.primarySurface.Visible = True And
+            BELVETECVisLocalMVSettings.primarySurface.TrimBase = True Then
+            SurfaceList.Add(BELVETECVisLocalMVSettings.primarySurface.SurfaceName)
         End If
 
-        If AJEBVisLocalMVSettings.baseSurface.Visible = True And
-            AJEBVisLocalMVSettings.baseSurface.TrimBase = True Then
-            SurfaceList.Add(AJEBVisLocalMVSettings.baseSurface.SurfaceName)
+        If BELVETECVisLocalMVSettings.baseSurface.Visible = True And
+            BELVETECVisLocalMVSettings.baseSurface.TrimBase = True Then
+            SurfaceList.Add(BELVETECVisLocalMVSettings.baseSurface.SurfaceName)
         End If
 
-        For Each mySurface As VisSurface In AJEBVisLocalMVSettings.additionalSurfaces
+        For Each mySurface As VisSurface In BELVETECVisLocalMVSettings.additionalSurfaces
             If mySurface.Visible = True And mySurface.TrimBase = True Then
                 SurfaceList.Add(mySurface.SurfaceName)
             End If
@@ -2037,7 +2037,7 @@ Public Class AJEBVisualisation
 
         TriangleExistsinSurfaces = False
         For Each myName As String In SurfaceList
-            If AJEBUtilities.isPointinSurface(myName, aPoint.X + AJEBVisLocalMVSettings.XTransform, aPoint.Y + AJEBVisLocalMVSettings.YTransform, C3DSurfaceBoundaries) = True Then
+            If BELVETECUtilities.isPointinSurface(myName, aPoint.X + BELVETECVisLocalMVSettings.XTransform, aPoint.Y + BELVETECVisLocalMVSettings.YTransform, C3DSurfaceBoundaries) = True Then
                 TriangleExistsinSurfaces = True
                 Exit Function
             End If
@@ -2051,9 +2051,9 @@ Public Class AJEBVisualisation
     ''' </summary>
     Public Function CreateMesh_C3DSurface(ByVal Name As String, ByRef Hole As List(Of Point2D), ByRef BoundarySegments As List(Of ardLibraries.AJEBGeom.segment), ByVal Trimbase As Boolean, surfaceName As String, Optional useSurfaceAnalysis As Boolean = False) As devDept.Eyeshot.Entities.Mesh
         'Get the existing surface analysis setup for this surface if there is one.
-        Dim mySurfaceAnalysis As AJEBSurfaceAnalysisItem
+        Dim mySurfaceAnalysis As BELVETECSurfaceAnalysisItem
         If useSurfaceAnalysis = True Then
-            mySurfaceAnalysis = AJEBSurfaceAnalysisManager.GetSurfaceAnalysis(surfaceName)
+            mySurfaceAnalysis = BELVETECSurfaceAnalysisManager.GetSurfaceAnalysis(surfaceName)
             If mySurfaceAnalysis Is Nothing Then useSurfaceAnalysis = False
         End If
 
@@ -2063,9 +2063,9 @@ Public Class AJEBVisualisation
 
             surfno = ardLibraries.modPublics.zdat.mysurface.findSurface(Name)
 
-            ardLibraries.modPublics.zdat.mysurface.AJEB_getC3DTriangles(Name, myPoints, myTriangles, AJEBVisLocalMVSettings.XTransform, AJEBVisLocalMVSettings.YTransform, CDbl(AJEBVisLocalMVSettings.Exaggeration), AJEBVisLocalMVSettings.ExaggerationBase)
+            ardLibraries.modPublics.zdat.mysurface.AJEB_getC3DTriangles(Name, myPoints, myTriangles, BELVETECVisLocalMVSettings.XTransform, BELVETECVisLocalMVSettings.YTransform, CDbl(BELVETECVisLocalMVSettings.Exaggeration), BELVETECVisLocalMVSettings.ExaggerationBase)
             If Trimbase = True Then
-                ardLibraries.modPublics.zdat.mysurface.AJEB_getC3DBoundary4Vis(Name, BoundarySegments, AJEBVisLocalMVSettings.XTransform, AJEBVisLocalMVSettings.YTransform, CDbl(AJEBVisLocalMVSettings.Exaggeration), AJEBVisLocalMVSettings.ExaggerationBase, C3DSurfaceBoundaries)
+                ardLibraries.modPublics.zdat.mysurface.AJEB_getC3DBoundary4Vis(Name, BoundarySegments, BELVETECVisLocalMVSettings.XTransform, BELVETECVisLocalMVSettings.YTransform, CDbl(BELVETECVisLocalMVSettings.Exaggeration), BELVETECVisLocalMVSettings.ExaggerationBase, C3DSurfaceBoundaries)
 
                 'Set the center point of the first element (outer boundary points are created as holes)
 
@@ -2125,9 +2125,9 @@ Public Class AJEBVisualisation
 
         Dim useSurfaceAnalysis As Boolean = False
         If ModelStyleName = "Surface Analysis" Then useSurfaceAnalysis = True
-        Dim mySurfaceAnalysis As AJEBSurfaceAnalysisItem
+        Dim mySurfaceAnalysis As BELVETECSurfaceAnalysisItem
         If useSurfaceAnalysis = True Then
-            mySurfaceAnalysis = AJEBSurfaceAnalysisManager.GetSurfaceAnalysis(Name)
+            mySurfaceAnalysis = BELVETECSurfaceAnalysisManager.GetSurfaceAnalysis(Name)
             If mySurfaceAnalysis Is Nothing Then useSurfaceAnalysis = False
         End If
 
@@ -2149,16 +2149,16 @@ Public Class AJEBVisualisation
         ' -9999 is the unset sentinel. The first vertex of triangle 1 then becomes the model
         ' origin. This must happen before any returnTriangle call, because returnTriangle
         ' subtracts the transform.
-        If AJEBVisLocalMVSettings.XTransform = -9999 Then
+        If BELVETECVisLocalMVSettings.XTransform = -9999 Then
 
             SetXYTransform()
         End If
 
-        If AJEBVisLocalMVSettings.ExaggerationBase = -9999 Then
+        If BELVETECVisLocalMVSettings.ExaggerationBase = -9999 Then
             SetExaggerationBase()
         End If
 
-        If AJEBVisLocalMVSettings.useKatoSurface = True Then
+        If BELVETECVisLocalMVSettings.useKatoSurface = True Then
             Try
                 myVertices.Clear()
                 mytriangles.Clear()
@@ -2210,15 +2210,15 @@ Public Class AJEBVisualisation
                 If isBaseSurface = False Then
 
                     Dim tempTrim As Boolean = False
-                    If AJEBVisLocalMVSettings.usePointMethod = True Then
+                    If BELVETECVisLocalMVSettings.usePointMethod = True Then
                         tempTrim = False
                     Else
                         tempTrim = True
                     End If
                     If useSurfaceAnalysis = True Then
-                        Dim myKatoSurface As katoSurface = New katoSurface(Name, myVertices, mytrianglesColor, TrimBase, AJEBVisLocalMVSettings.allBoundariesHide, tempTrim)
+                        Dim myKatoSurface As katoSurface = New katoSurface(Name, myVertices, mytrianglesColor, TrimBase, BELVETECVisLocalMVSettings.allBoundariesHide, tempTrim)
                     Else
-                        Dim myKatoSurface As katoSurface = New katoSurface(Name, myVertices, mytriangles, TrimBase, AJEBVisLocalMVSettings.allBoundariesHide, tempTrim)
+                        Dim myKatoSurface As katoSurface = New katoSurface(Name, myVertices, mytriangles, TrimBase, BELVETECVisLocalMVSettings.allBoundariesHide, tempTrim)
                     End If
 
 
@@ -2234,8 +2234,8 @@ Public Class AJEBVisualisation
         ' Shared and only appended to here, so they hold entries from every surface set up since
         ' they were last cleared.
         If TrimBase = True Then
-            If AJEBVisLocalMVSettings.useKatoSurface = False And isBaseSurface = False Then
-                MyDT.returnBoundaries(BoundarySegments, AJEBVisLocalMVSettings.XTransform, AJEBVisLocalMVSettings.YTransform, CDbl(AJEBVisLocalMVSettings.Exaggeration), AJEBVisLocalMVSettings.ExaggerationBase)
+            If BELVETECVisLocalMVSettings.useKatoSurface = False And isBaseSurface = False Then
+                MyDT.returnBoundaries(BoundarySegments, BELVETECVisLocalMVSettings.XTransform, BELVETECVisLocalMVSettings.YTransform, CDbl(BELVETECVisLocalMVSettings.Exaggeration), BELVETECVisLocalMVSettings.ExaggerationBase)
             End If
 
 
@@ -2316,13 +2316,13 @@ Public Class AJEBVisualisation
     End Sub
 
     Private Sub SetXYTransform()
-        AJEBVisLocalMVSettings.XTransform = xfTri(trianglesfTri(1, 1))
-        AJEBVisLocalMVSettings.YTransform = yfTri(trianglesfTri(1, 1))
+        BELVETECVisLocalMVSettings.XTransform = xfTri(trianglesfTri(1, 1))
+        BELVETECVisLocalMVSettings.YTransform = yfTri(trianglesfTri(1, 1))
     End Sub
 
     Private Sub SetExaggerationBase()
         Dim dec As Double = zfTri(trianglesfTri(1, 1))
-        AJEBVisLocalMVSettings.ExaggerationBase = dec
+        BELVETECVisLocalMVSettings.ExaggerationBase = dec
     End Sub
 
 
@@ -2333,10 +2333,10 @@ Public Class AJEBVisualisation
     ''' value moves the model's Z origin.
     ''' </summary>
     Public Shared Function returnPreExaggeratedZ(ByVal ExaggeratedElevation As Double) As Double
-        If AJEBVisLocalMVSettings.Exaggeration = 1 Or AJEBVisLocalMVSettings.Exaggeration = 0 Then
+        If BELVETECVisLocalMVSettings.Exaggeration = 1 Or BELVETECVisLocalMVSettings.Exaggeration = 0 Then
             returnPreExaggeratedZ = ExaggeratedElevation
         Else
-            returnPreExaggeratedZ = ExaggeratedElevation / AJEBVisLocalMVSettings.Exaggeration + AJEBVisLocalMVSettings.ExaggerationBase
+            returnPreExaggeratedZ = ExaggeratedElevation / BELVETECVisLocalMVSettings.Exaggeration + BELVETECVisLocalMVSettings.ExaggerationBase
         End If
 
     End Function
@@ -2344,10 +2344,10 @@ Public Class AJEBVisualisation
     ''' An exaggeration of 0 is treated like 1, so no elevation is ever flattened to zero.
     ''' </summary>
     Public Shared Function returnExaggeratedZ(ByVal Elevation As Double) As Double
-        If AJEBVisLocalMVSettings.Exaggeration = 1 Or AJEBVisLocalMVSettings.Exaggeration = 0 Then
+        If BELVETECVisLocalMVSettings.Exaggeration = 1 Or BELVETECVisLocalMVSettings.Exaggeration = 0 Then
             returnExaggeratedZ = Elevation
         Else
-            returnExaggeratedZ = (Elevation - AJEBVisLocalMVSettings.ExaggerationBase) * AJEBVisLocalMVSettings.Exaggeration
+            returnExaggeratedZ = (Elevation - BELVETECVisLocalMVSettings.ExaggerationBase) * BELVETECVisLocalMVSettings.Exaggeration
         End If
     End Function
     ''' <summary>
@@ -2356,16 +2356,16 @@ Public Class AJEBVisualisation
     ''' from the code-combination table.
     ''' </summary>
     Public Sub returnTriangle(ByVal TriangleNumber As Integer, ByRef Point1() As Double, ByRef Point2() As Double, ByRef Point3() As Double, ByRef Code1 As String, ByRef Code2 As String, ByRef Code3 As String, ByRef SectionName As String)
-        Point1(0) = xfTri(trianglesfTri(1, TriangleNumber)) - AJEBVisLocalMVSettings.XTransform
-        Point1(1) = yfTri(trianglesfTri(1, TriangleNumber)) - AJEBVisLocalMVSettings.YTransform
+        Point1(0) = xfTri(trianglesfTri(1, TriangleNumber)) - BELVETECVisLocalMVSettings.XTransform
+        Point1(1) = yfTri(trianglesfTri(1, TriangleNumber)) - BELVETECVisLocalMVSettings.YTransform
         Point1(2) = returnExaggeratedZ(zfTri(trianglesfTri(1, TriangleNumber)))
         Code1 = codesfTri(trianglesfTri(1, TriangleNumber))
-        Point2(0) = xfTri(trianglesfTri(2, TriangleNumber)) - AJEBVisLocalMVSettings.XTransform
-        Point2(1) = yfTri(trianglesfTri(2, TriangleNumber)) - AJEBVisLocalMVSettings.YTransform
+        Point2(0) = xfTri(trianglesfTri(2, TriangleNumber)) - BELVETECVisLocalMVSettings.XTransform
+        Point2(1) = yfTri(trianglesfTri(2, TriangleNumber)) - BELVETECVisLocalMVSettings.YTransform
         Point2(2) = returnExaggeratedZ(zfTri(trianglesfTri(2, TriangleNumber)))
         Code2 = codesfTri(trianglesfTri(2, TriangleNumber))
-        Point3(0) = xfTri(trianglesfTri(3, TriangleNumber)) - AJEBVisLocalMVSettings.XTransform
-        Point3(1) = yfTri(trianglesfTri(3, TriangleNumber)) - AJEBVisLocalMVSettings.YTransform
+        Point3(0) = xfTri(trianglesfTri(3, TriangleNumber)) - BELVETECVisLocalMVSettings.XTransform
+        Point3(1) = yfTri(trianglesfTri(3, TriangleNumber)) - BELVETECVisLocalMVSettings.YTransform
         Point3(2) = returnExaggeratedZ(zfTri(trianglesfTri(3, TriangleNumber)))
         Code3 = codesfTri(trianglesfTri(3, TriangleNumber))
 
@@ -2686,9 +2686,9 @@ Public Class AJEBVisualisation
     ''' </summary>
     Public Sub CreateMesh_LANTERIXSurface(ByRef allMesh As devDept.Eyeshot.EntityList, applySingleMaterial As Boolean, singleMaterial As String, trimBase As Boolean, surfaceName As String, Optional useSurfaceAnalysis As Boolean = False)
 
-        Dim mySurfaceAnalysis As AJEBSurfaceAnalysisItem
+        Dim mySurfaceAnalysis As BELVETECSurfaceAnalysisItem
         If useSurfaceAnalysis = True Then
-            mySurfaceAnalysis = AJEBSurfaceAnalysisManager.GetSurfaceAnalysis(surfaceName)
+            mySurfaceAnalysis = BELVETECSurfaceAnalysisManager.GetSurfaceAnalysis(surfaceName)
             If mySurfaceAnalysis Is Nothing Then useSurfaceAnalysis = False
         End If
 
@@ -2711,7 +2711,7 @@ Public Class AJEBVisualisation
         AJEBclsModelStyle.NoneMateralGroup.myVertices.Capacity = UpperIndex
 
 
-        For Each myMateralGroup As AJEBMaterialGroup In AJEBclsModelStyle.MaterialGroups
+        For Each myMateralGroup As BELVETECMaterialGroup In AJEBclsModelStyle.MaterialGroups
 
 
             myMateralGroup.myTriangles.Clear()
@@ -2763,8 +2763,8 @@ Public Class AJEBVisualisation
                         myTriangle.Add(New ardLibraries.AJEBGeom.point(V2(0), V2(1)))
                         myTriangle.Add(New ardLibraries.AJEBGeom.point(V3(0), V3(1)))
 
-                        AJEBclsModelStyle.MaterialGroups(materialIndex).Area += (AJEBUtilities.returnPolygonArea(myTriangle))
-                        AJEBclsModelStyle.MaterialGroups(materialIndex).Area3D += (AJEBUtilities.returnTriangleArea(New Point3D(V1(0), V1(1), V1(2)), New Point3D(V2(0), V2(1), V2(2)), New Point3D(V3(0), V3(1), V3(2))))
+                        AJEBclsModelStyle.MaterialGroups(materialIndex).Area += (BELVETECUtilities.returnPolygonArea(myTriangle))
+                        AJEBclsModelStyle.MaterialGroups(materialIndex).Area3D += (BELVETECUtilities.returnTriangleArea(New Point3D(V1(0), V1(1), V1(2)), New Point3D(V2(0), V2(1), V2(2)), New Point3D(V3(0), V3(1), V3(2))))
                     End If
 
                 End If
@@ -2795,8 +2795,8 @@ Public Class AJEBVisualisation
                         myTriangle.Add(New ardLibraries.AJEBGeom.point(V2(0), V2(1)))
                         myTriangle.Add(New ardLibraries.AJEBGeom.point(V3(0), V3(1)))
 
-                        AJEBclsModelStyle.NoneMateralGroup.Area += (AJEBUtilities.returnPolygonArea(myTriangle))
-                        AJEBclsModelStyle.NoneMateralGroup.Area3D += (AJEBUtilities.returnTriangleArea(New Point3D(V1(0), V1(1), V1(2)), New Point3D(V2(0), V2(1), V2(2)), New Point3D(V3(0), V3(1), V3(2))))
+                        AJEBclsModelStyle.NoneMateralGroup.Area += (BELVETECUtilities.returnPolygonArea(myTriangle))
+                        AJEBclsModelStyle.NoneMateralGroup.Area3D += (BELVETECUtilities.returnTriangleArea(New Point3D(V1(0), V1(1), V1(2)), New Point3D(V2(0), V2(1), V2(2)), New Point3D(V3(0), V3(1), V3(2))))
                     End If
 
                 End If
@@ -2806,7 +2806,7 @@ Public Class AJEBVisualisation
 
         Next
 
-        For Each myGroup As AJEBMaterialGroup In AJEBclsModelStyle.MaterialGroups
+        For Each myGroup As BELVETECMaterialGroup In AJEBclsModelStyle.MaterialGroups
             If myGroup.myVertices.Count > 0 Then
                 ' Surface-analysis meshes keep their per-triangle colours and get no material.
                 If useSurfaceAnalysis = True Then
@@ -2958,8 +2958,8 @@ Public Class AJEBVisualisation
                 ' Points held in model coordinates are shifted back to world coordinates before
                 ' they are compared with the image position.
                 If addTransform = True Then
-                    myX += AJEBVisLocalMVSettings.XTransform
-                    myY += AJEBVisLocalMVSettings.YTransform
+                    myX += BELVETECVisLocalMVSettings.XTransform
+                    myY += BELVETECVisLocalMVSettings.YTransform
                 End If
                 Dim MyPercentX As Double = returnCoordPercent(ImgBoundsL, ImgBoundsB, myX)
                 Dim MyPercentY As Double = returnCoordPercent(ImgBoundsT, ImgBoundsBo, myY)
@@ -3002,11 +3002,11 @@ Public Class AJEBVisualisation
             ' Moves the image bounds into model coordinates so they compare directly with mesh
             ' vertices. For example, image X 1000, width 200 and a vertex at world X 1050 give
             ' 0.25.
-            Dim ImgBoundsL As Double = aImage.X + aImage.Width - AJEBVisLocalMVSettings.XTransform
-            Dim ImgBoundsB As Double = aImage.X - AJEBVisLocalMVSettings.XTransform
+            Dim ImgBoundsL As Double = aImage.X + aImage.Width - BELVETECVisLocalMVSettings.XTransform
+            Dim ImgBoundsB As Double = aImage.X - BELVETECVisLocalMVSettings.XTransform
 
-            Dim ImgBoundsT As Double = aImage.Y + aImage.Height - AJEBVisLocalMVSettings.YTransform
-            Dim ImgBoundsBo As Double = aImage.Y - AJEBVisLocalMVSettings.YTransform
+            Dim ImgBoundsT As Double = aImage.Y + aImage.Height - BELVETECVisLocalMVSettings.YTransform
+            Dim ImgBoundsBo As Double = aImage.Y - BELVETECVisLocalMVSettings.YTransform
             Dim ColourCount As Integer = 0
             For i = 0 To UBound(Triangles)
                 Try
@@ -3061,12 +3061,12 @@ Public Class AJEBVisualisation
             My.Computer.FileSystem.CopyDirectory(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation",
                                                  ardLibraries.modPublics.zdat.filePaths.datafolder & "Visualisation", overWrite)
             Dim myImage As New CADImage
-            If AJEBVisLocalMVSettings.baseSurface.imageDrape = True Then
-                Dim filename As String = System.IO.Path.GetFileName(AJEBVisLocalMVSettings.baseSurface.imagePath)
+            If BELVETECVisLocalMVSettings.baseSurface.imageDrape = True Then
+                Dim filename As String = System.IO.Path.GetFileName(BELVETECVisLocalMVSettings.baseSurface.imagePath)
                 Dim newFilePath As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "Visualisation\" & filename
                 ' File.Copy without overwrite throws if the image is already there; the catch
                 ' handles that.
-                System.IO.File.Copy(AJEBVisLocalMVSettings.baseSurface.imagePath, newFilePath)
+                System.IO.File.Copy(BELVETECVisLocalMVSettings.baseSurface.imagePath, newFilePath)
             End If
             performyCopy = True
         Catch ex As Exception
@@ -3077,7 +3077,7 @@ Public Class AJEBVisualisation
         performyCopy = True
 
         If performyCopy = True Then
-            AJEBVisLocalMVSettings.RunLocally = True
+            BELVETECVisLocalMVSettings.RunLocally = True
 
             AJEBclsModelStyle.MaterialGroupsPath = ardLibraries.modPublics.zdat.filePaths.datafolder & "Visualisation\MaterialGroups.xml"
             AJEBclsModelStyle.StylesPath = ardLibraries.modPublics.zdat.filePaths.datafolder & "Visualisation\Styles\"
@@ -3086,7 +3086,7 @@ Public Class AJEBVisualisation
 
             AJEBclsVisLabels.LabelStylePath = ardLibraries.modPublics.zdat.filePaths.datafolder & "Visualisation\Label Styles\"
 
-            AJEBVisLocalMVSettings.write(RefreshFilePath)
+            BELVETECVisLocalMVSettings.write(RefreshFilePath)
             Dim v As String = MsgBox("All Model Viewer data for this project is stored in the -Data folder location.", MsgBoxStyle.Information, "Model Viewer")
         End If
 

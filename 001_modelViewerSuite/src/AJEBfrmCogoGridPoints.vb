@@ -15,27 +15,27 @@ Public Class AJEBfrmCogoGridPoints
         AJEBDPIScaling.RescaleButtonImages(Me)
         '---
         'Get project datas
-        AJEBPointFileFormatManager.read()
+        BELVETECPointFileFormatManager.read()
         '---
         'Get Style
-        AJEBCogoPointStyleManager.read(False)
+        BELVETECCogoPointStyleManager.read(False)
 
-        AJEBCogoPointManager.pointParameters = pointParamIO.read() 'get point data parameters
-        AJEBSurveyStringSetTableManager.read(zdat.filePaths.datafolder & "surveyStringsSets.dat") 'Get table set
+        BELVETECCogoPointManager.pointParameters = pointParamIO.read() 'get point data parameters
+        BELVETECSurveyStringSetTableManager.read(zdat.filePaths.datafolder & "surveyStringsSets.dat") 'Get table set
 
         'Get Codes
-        AJEBCogoPointManager.readCodeList(zdat.filePaths.datafolder & "cogoCodeSets.dat") 'Get list of point codes
+        BELVETECCogoPointManager.readCodeList(zdat.filePaths.datafolder & "cogoCodeSets.dat") 'Get list of point codes
         '---
         'Get Points
-        AJEBCogoPointManager.readPoints(zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False) 'add to points to project manager
+        BELVETECCogoPointManager.readPoints(zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False) 'add to points to project manager
         '---
         'Get Point  Groups
-        AJEBCogoPointManager.readPointGroups(zdat.filePaths.datafolder & "cogoPointGroups.dat", True)
+        BELVETECCogoPointManager.readPointGroups(zdat.filePaths.datafolder & "cogoPointGroups.dat", True)
 
         'Populate Form
-        AJEBCogoPointUtilities.populatePointStyles(cboDefaultPointStyle) 'Populate point style combo box
+        BELVETECCogoPointUtilities.populatePointStyles(cboDefaultPointStyle) 'Populate point style combo box
         ' These combos are filled from the managers read above, so those reads must come first.
-        AJEBCogoPointUtilities.populateCodeSets(cboCodeStyleTables) 'populate code set combo box
+        BELVETECCogoPointUtilities.populateCodeSets(cboCodeStyleTables) 'populate code set combo box
         LANTERIXApi.PopulateControls.PopulateSurfaceListCombo(cboSurfaceList, False) 'add surface list
         LANTERIXApi.PopulateControls.PopulateSurfaceListCombo(cboSurfaceList2, False) 'add surface list
 
@@ -79,19 +79,19 @@ Public Class AJEBfrmCogoGridPoints
 
     Private Sub btnCreatePoint_Click(sender As Object, e As EventArgs) Handles btnCreatePoint.Click
         'Referencing the Style Manager to retrieve a Point Style
-        Dim usePointStyle As AJEBCogoPointStyle = AJEBCogoPointStyleManager.returnPointStyle(Me.cboDefaultPointStyle.Text)
+        Dim usePointStyle As BELVETECCogoPointStyle = BELVETECCogoPointStyleManager.returnPointStyle(Me.cboDefaultPointStyle.Text)
 
         'Reference a Code Set Table
-        Dim codeSetTable As AJEBCodeSetTable = AJEBCogoPointManager.returnCodeSet(cboCodeStyleTables.Text)
+        Dim codeSetTable As BELVETECCodeSetTable = BELVETECCogoPointManager.returnCodeSet(cboCodeStyleTables.Text)
 
 
         ' Both corners must have been picked. Otherwise the dialog stays open.
         If bottomLeftSet And topRightSet Then
             Try
                 'Create the points based on XY inputs, code, style name, and code set table (kind of a large argument set)
-                AJEBCogoPointUtilities.createPointsOnGrid(txtPointCode.Text, cboSurfaceList.Text, cboSurfaceList2.Text, usePointStyle, codeSetTable, CDbl(txtXSpacing.Text), CDbl(txtYSpacing.Text), bottomLeft, topRight, chkDynamic.Checked)
+                BELVETECCogoPointUtilities.createPointsOnGrid(txtPointCode.Text, cboSurfaceList.Text, cboSurfaceList2.Text, usePointStyle, codeSetTable, CDbl(txtXSpacing.Text), CDbl(txtYSpacing.Text), bottomLeft, topRight, chkDynamic.Checked)
                 ' Points are saved only if grid creation did not throw.
-                AJEBCogoPointManager.writePoints(zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False) 'add to project manager
+                BELVETECCogoPointManager.writePoints(zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False) 'add to project manager
             Catch ex As Exception
                 debugPrintException(ex)
             End Try
@@ -106,7 +106,7 @@ Public Class AJEBfrmCogoGridPoints
         Dim currentText As String = Me.cboDefaultPointStyle.Text
         Dim newPointStyleForm As New AJEBfrmPointStyle
         Autodesk.AutoCAD.ApplicationServices.Application.ShowModalDialog(newPointStyleForm)
-        AJEBCogoPointUtilities.populatePointStyles(cboDefaultPointStyle)
+        BELVETECCogoPointUtilities.populatePointStyles(cboDefaultPointStyle)
         Try
             If Me.cboDefaultPointStyle.Items.Contains(currentText) Then
                 Me.cboDefaultPointStyle.Text = currentText
@@ -125,7 +125,7 @@ Public Class AJEBfrmCogoGridPoints
         Dim currentText As String = Me.cboCodeStyleTables.Text
         Dim newCodeTableForm As New AJEBfrmCodeSetTable
         Autodesk.AutoCAD.ApplicationServices.Application.ShowModalDialog(newCodeTableForm)
-        AJEBCogoPointUtilities.populateCodeSets(cboCodeStyleTables)
+        BELVETECCogoPointUtilities.populateCodeSets(cboCodeStyleTables)
         Try
             If Me.cboCodeStyleTables.Items.Contains(currentText) Then
                 Me.cboCodeStyleTables.Text = currentText

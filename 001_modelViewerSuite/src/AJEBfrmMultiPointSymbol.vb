@@ -4,7 +4,7 @@ Imports ardLibraries.modPublics
 
 
 Public Class AJEBfrmMultiPointSymbol
-    Private curMultiSymbol As AJEBMultiPointSymbol
+    Private curMultiSymbol As BELVETECMultiPointSymbol
     ''' <summary>
     ''' Starts True so the Load handler can fill the list, combos and grid without the change
     ''' handlers saving half-built form state into a symbol. Every handler that changes the list or
@@ -20,10 +20,10 @@ Public Class AJEBfrmMultiPointSymbol
         ' The same file is written by Save and Close and by Create/Update.
         AJEBMultiPointSymbolManager.read(zdat.filePaths.datafolder & "multiSymbols.dat")
         AJEBMultiPointSymbolManager.populateMultiSymbols(Me)
-        Call AJEBUtilities.PopulateCADLayersCombo(cboLayer)
+        Call BELVETECUtilities.PopulateCADLayersCombo(cboLayer)
         ' Default layer until a symbol's own values are pushed to the form.
         Me.cboLayer.Text = "0"
-        AJEBCogoPointUtilities.populatePointGroups(cboPointGroups, False)
+        BELVETECCogoPointUtilities.populatePointGroups(cboPointGroups, False)
         ' With no symbols, the details stay disabled until one is added or loaded.
         If AJEBMultiPointSymbolManager.mutliSymbols.Count > 0 Then
             curMultiSymbol = AJEBMultiPointSymbolManager.mutliSymbols.First
@@ -69,7 +69,7 @@ Public Class AJEBfrmMultiPointSymbol
         If name <> "" Then
             loading = True
             clear()
-            curMultiSymbol = New AJEBMultiPointSymbol(name)
+            curMultiSymbol = New BELVETECMultiPointSymbol(name)
             AJEBMultiPointSymbolManager.mutliSymbols.Add(curMultiSymbol)
             txtName.Text = name
             curMultiSymbol.setFromForm(Me)
@@ -176,7 +176,7 @@ Public Class AJEBfrmMultiPointSymbol
             Dim rows = dgvMultiSymbols.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).ToList()
             Using writer = New StreamWriter(SaveFileDialog1.FileName)
                 ' Write header prefix with version number
-                writer.WriteLine($"{AJEBMultiPointSymbol.MSF_HEADER_PREFIX}{AJEBMultiPointSymbol.MSF_VERSION}")
+                writer.WriteLine($"{BELVETECMultiPointSymbol.MSF_HEADER_PREFIX}{BELVETECMultiPointSymbol.MSF_VERSION}")
                 ' Header fields
                 writer.WriteLine(txtName.Text)
                 writer.WriteLine(cboPointGroups.Text)
@@ -213,8 +213,8 @@ Public Class AJEBfrmMultiPointSymbol
                 Dim firstBodyLine As String
                 ' The prefix match ignores case. A file without the prefix is treated as version
                 ' 1, and its first line is the name.
-                If headerLine IsNot Nothing AndAlso headerLine.StartsWith(AJEBMultiPointSymbol.MSF_HEADER_PREFIX, StringComparison.OrdinalIgnoreCase) Then
-                    Dim vStr = headerLine.Substring(AJEBMultiPointSymbol.MSF_HEADER_PREFIX.Length).Trim()
+                If headerLine IsNot Nothing AndAlso headerLine.StartsWith(BELVETECMultiPointSymbol.MSF_HEADER_PREFIX, StringComparison.OrdinalIgnoreCase) Then
+                    Dim vStr = headerLine.Substring(BELVETECMultiPointSymbol.MSF_HEADER_PREFIX.Length).Trim()
                     ' A prefix with an unreadable version number is read as version 2, so each row
                     ' has six lines.
                     If Not Integer.TryParse(vStr, version) Then version = 2
@@ -293,7 +293,7 @@ Public Class AJEBfrmMultiPointSymbol
         If IO.File.Exists(OpenFileDialog1.FileName) = False Then Exit Sub
         Try
             ' Parse file
-            Dim newSym As AJEBMultiPointSymbol = AJEBMultiPointSymbol.LoadFromMsf(OpenFileDialog1.FileName)
+            Dim newSym As BELVETECMultiPointSymbol = BELVETECMultiPointSymbol.LoadFromMsf(OpenFileDialog1.FileName)
             If newSym Is Nothing OrElse String.IsNullOrWhiteSpace(newSym.Name) Then
                 MessageBox.Show("Failed to load Multi Symbol file.", "Load MSF", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub

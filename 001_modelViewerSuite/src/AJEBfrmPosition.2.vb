@@ -7,7 +7,7 @@ Partial Public Class AJEBfrmPosition
     ''' </summary>
     Dim groupMode As Boolean = False
 
-    Public Sub New(ByVal showHorzontal As Boolean, ByVal showVertical As Boolean, ByVal curPosition As AJEBPosition, Optional ByVal groupMode As Boolean = False, Optional ByVal surfaceOnlyReference As Boolean = False, Optional ByVal showCogoPoints As Boolean = True)
+    Public Sub New(ByVal showHorzontal As Boolean, ByVal showVertical As Boolean, ByVal curPosition As BELVETECPosition, Optional ByVal groupMode As Boolean = False, Optional ByVal surfaceOnlyReference As Boolean = False, Optional ByVal showCogoPoints As Boolean = True)
 
         ' formLoading stays True through InitializeComponent and populateCombos. It is cleared
         ' before loadPositionIntoForm, so loading the position runs with it False.
@@ -19,7 +19,7 @@ Partial Public Class AJEBfrmPosition
         ' fromSurface before the position is loaded into the form.
         Me.surfaceOnlyReference = surfaceOnlyReference
         If surfaceOnlyReference Then
-            curPosition.vertical.elevationType = AJEBEnums.elevationReferenceType.fromSurface
+            curPosition.vertical.elevationType = BELVETECEnums.elevationReferenceType.fromSurface
         End If
         ' A disabled group stays on the form and keeps its values; it just cannot be edited.
         If showHorzontal Then

@@ -7,8 +7,8 @@ Public Class AJEBfrmVIsLMSightDist
     ''' </summary>
     Public Sub Init()
         BELVETECUtilities.PopulateSurfaceListCombo(cboSurfaceList, False)
-        RALLAVIOLineMarkingStyle.PopulateLMStyles(cboBrokenStyle)
-        RALLAVIOLineMarkingStyle.PopulateLMStyles(cboUnBrokenStyle)
+        ARDLineMarkingStyle.PopulateLMStyles(cboBrokenStyle)
+        ARDLineMarkingStyle.PopulateLMStyles(cboUnBrokenStyle)
     End Sub
 
     Private Sub AJEBfrmVIsLMSightDist_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -22,8 +22,8 @@ Public Class AJEBfrmVIsLMSightDist
         Application.ShowModalDialog(vis)
         ' Both lists are filled from the same styles, so changes made in the editor are reloaded
         ' into both, not only the one that was edited.
-        RALLAVIOLineMarkingStyle.PopulateLMStyles(cboBrokenStyle)
-        RALLAVIOLineMarkingStyle.PopulateLMStyles(cboUnBrokenStyle)
+        ARDLineMarkingStyle.PopulateLMStyles(cboBrokenStyle)
+        ARDLineMarkingStyle.PopulateLMStyles(cboUnBrokenStyle)
     End Sub
 
     ''' <summary>
@@ -33,8 +33,8 @@ Public Class AJEBfrmVIsLMSightDist
         Dim vis As New AJEbfrmVisLMStyle
         vis.Init(cboUnBrokenStyle.Text)
         Application.ShowModalDialog(vis)
-        RALLAVIOLineMarkingStyle.PopulateLMStyles(cboBrokenStyle)
-        RALLAVIOLineMarkingStyle.PopulateLMStyles(cboUnBrokenStyle)
+        ARDLineMarkingStyle.PopulateLMStyles(cboBrokenStyle)
+        ARDLineMarkingStyle.PopulateLMStyles(cboUnBrokenStyle)
     End Sub
 
     Private Sub btnSaveTable_Click(sender As Object, e As EventArgs) Handles btnSaveTable.Click

@@ -1,5 +1,5 @@
 Public Class AJEBfrmVisPipePitDisplay
-    Public currentNetwork As BELVETECPipeNetwork = New BELVETECPipeNetwork
+    Public currentNetwork As AJEBPipeNetwork = New AJEBPipeNetwork
     Private loading As Boolean = True
     Private viewerType As BELVETECEnums.eyeshotModelType = BELVETECEnums.eyeshotModelType.modelViewer
 
@@ -63,7 +63,7 @@ Public Class AJEBfrmVisPipePitDisplay
             ' List positions must match networkCollection positions, because the selection handler
             ' looks networks up by index.
             lstNetworks.Items.Clear()
-            For Each nw As BELVETECPipeNetwork In BELVETECPipePitManager.networkCollection
+            For Each nw As AJEBPipeNetwork In BELVETECPipePitManager.networkCollection
                 lstNetworks.Items.Add(nw.name)
             Next
             If lstNetworks.Items.Count = 0 Then

@@ -36,26 +36,26 @@ Partial Public Class AJEBfrmVisualisation
             AJEBclsVisObjects.ObjectList.Clear()
             AJEBclsVisTrees.TreeList.Clear()
             AJEBclsVisTrees.TreeEntities.Clear()
-            AJEBVisLinemarking.LineMarkingLayers.Clear()
-            AJEBVisLinemarking.LineMarkingRanges.Clear()
-            AJEBVisMarkingOverrideManager.markingOverridesList.Clear()
+            BELVETECVisLinemarking.LineMarkingLayers.Clear()
+            BELVETECVisLinemarking.LineMarkingRanges.Clear()
+            BELVETECVisMarkingOverrideManager.markingOverridesList.Clear()
             ' The paste surface list is cleared and then read again, so entries are never
             ' duplicated across resets.
-            AJEBPasteSurfaceManager.pasteSurfacesList.Clear()
-            AJEBPasteSurfaceManager.read()
-            AJEBPipePitManager.labelList.Clear()
-            AJEBPipePitManager.meshToBeAdded.Clear()
+            BELVETECPasteSurfaceManager.pasteSurfacesList.Clear()
+            BELVETECPasteSurfaceManager.read()
+            BELVETECPipePitManager.labelList.Clear()
+            BELVETECPipePitManager.meshToBeAdded.Clear()
             AJEBclsModelStyle.MaterialGroups.Clear()
             AJEBclsModelStyle.MaterialGroupDic.Clear()
-            AJEBVisPointCloud.reset()
-            AJEBVisCADManager.cadList.Clear()
-            AJEBVisualisation.profileAndSectionAnalysis = AJEBProfileAndSectionAnalysis.Read()
-            AJEBSurfaceAnalysisManager.Read()
+            BELVETECVisPointCloud.reset()
+            BELVETECVisCADManager.cadList.Clear()
+            BELVETECVisualisation.profileAndSectionAnalysis = BELVETECProfileAndSectionAnalysis.Read()
+            BELVETECSurfaceAnalysisManager.Read()
 
             ' Failures clearing these two lists are ignored so the rest of the reset still runs.
             Try
                 AJEBsightTableManager.sightTables.Clear()
-                AJEBVisLinemarking.laneLines.Clear()
+                BELVETECVisLinemarking.laneLines.Clear()
             Catch ex As Exception
 
             End Try
@@ -64,12 +64,12 @@ Partial Public Class AJEBfrmVisualisation
             AJEBCADUtilities.LineMarkingOutput.Clear()
             AJEBCADUtilities.ObjectOutput.Clear()
 
-            AJEBVisLocalMVSettings.RunLocally = False
+            BELVETECVisLocalMVSettings.RunLocally = False
 
-            AJEBPointToObjectMVManager.pointToObjectList.Clear()
-            AJEBPointToObjectMVManager.objectsToCreate.Clear()
+            BELVETECPointToObjectMVManager.pointToObjectList.Clear()
+            BELVETECPointToObjectMVManager.objectsToCreate.Clear()
 
-            AJEBModelViewerSurvey.labelList.Clear()
+            BELVETECModelViewerSurvey.labelList.Clear()
 
             ' Settings are reset before the viewer's entities and materials are cleared.
             resetSettings()
@@ -104,17 +104,17 @@ Partial Public Class AJEBfrmVisualisation
 
     Private Sub LoadDisplaySettings()
 
-        AJEBVisSettings.LoadSettings()
+        BELVETECVisSettings.LoadSettings()
 
         ' HoverTime sets the pause, in milliseconds, before a tooltip appears.
         tooltipTimer.Interval = HoverTime
-        If AJEBVisSettings.BackgroundColour Then
+        If BELVETECVisSettings.BackgroundColour Then
             eyeVisualisation.ActiveViewport.Background.TopColor = Color.FromArgb(BackTopR, BackTopG, BackTopB)
             eyeVisualisation.ActiveViewport.Background.BottomColor = Color.FromArgb(BackBottomR, BackBottomG, BackBottomB)
         End If
         ' The image is loaded only when the file exists. If loading fails, the background set
         ' above is kept.
-        If AJEBVisSettings.BackgroundImage And File.Exists(BackgroundImageFilePath) Then
+        If BELVETECVisSettings.BackgroundImage And File.Exists(BackgroundImageFilePath) Then
             Try
                 eyeVisualisation.ActiveViewport.Background.Image = Image.FromFile(BackgroundImageFilePath)
                 eyeVisualisation.ActiveViewport.Background.StyleMode = backgroundStyleType.Image
@@ -151,7 +151,7 @@ Partial Public Class AJEBfrmVisualisation
         RefreshFilePath = datafolder & "modelViewer.dat"
         InitRibbon(Me.Ribbon1, Me)
 
-        AJEBTimers.init()
+        BELVETECTimers.init()
         LoadDisplaySettings()
         FirstTimeLoad = True
         If File.Exists(RefreshFilePath) Then
@@ -201,7 +201,7 @@ Partial Public Class AJEBfrmVisualisation
                 f.LoadPublicSettings()
 
                 setupDefaultLighting()
-                AJEBVisToggleDisplay.Save(f, RefreshFilePath)
+                BELVETECVisToggleDisplay.Save(f, RefreshFilePath)
             End If
 
             Refresh(False)
@@ -246,8 +246,8 @@ Partial Public Class AJEBfrmVisualisation
 
         ' Large model mode is switched off and saved, so the next opening of the viewer does not
         ' start in it.
-        AJEBVisLocalMVSettings.largeModelMode = False
-        AJEBVisLocalMVSettings.write(RefreshFilePath)
+        BELVETECVisLocalMVSettings.largeModelMode = False
+        BELVETECVisLocalMVSettings.write(RefreshFilePath)
     End Sub
 
     Private Sub ToolStripMenuItem5_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem5.Click
@@ -269,7 +269,7 @@ Partial Public Class AJEBfrmVisualisation
     Public Sub CreateSurface_fromPointCloud()
         If Not (currentPointCloud Is Nothing) Then
 
-            buildTerrainFromPointCloud(AJEBVisPointCloud.groundSurfaceName, currentPointCloud.PointArray, True)
+            buildTerrainFromPointCloud(BELVETECVisPointCloud.groundSurfaceName, currentPointCloud.PointArray, True)
         End If
     End Sub
 
@@ -341,8 +341,8 @@ Partial Public Class AJEBfrmVisualisation
                 ' ScreenToWorld gives model coordinates. Adding the stored X and Y transforms
                 ' turns them into the coordinates shown in the status bar and passed to the
                 ' tooltip lookup.
-                pt.X = AJEBVisLocalMVSettings.XTransform + pt.X
-                pt.Y = AJEBVisLocalMVSettings.YTransform + pt.Y
+                pt.X = BELVETECVisLocalMVSettings.XTransform + pt.X
+                pt.Y = BELVETECVisLocalMVSettings.YTransform + pt.Y
 
                 Dim wpt As Drawing.Point
 
@@ -586,7 +586,7 @@ Partial Public Class AJEBfrmVisualisation
             AJEBclsVisTrees.TreeSelected = False
             SelectingObject = False
             UnselectAll(eyeVisualisation)
-            AJEBVisPointCloud.Unselect(eyeVisualisation)
+            BELVETECVisPointCloud.Unselect(eyeVisualisation)
             Me.ToolStripStatusLabel1.Text = ""
         End If
 

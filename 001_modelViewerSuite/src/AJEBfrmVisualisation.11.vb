@@ -53,7 +53,7 @@ Public Sub stopAnimation()
         animationTimer.Stop()
         eyeVisualisation.StopAnimation()
         AJEBclsVisObjects.turnOffAnimationObjects()
-        AJEBVisualisation.resetObjectPositions()
+        BELVETECVisualisation.resetObjectPositions()
         AJEBclsVisObjects.UpdateObjectPositions(eyeVisualisation)
 
         ToolStripStatusLabel1.Text = "Animation Off."
@@ -74,11 +74,11 @@ Private Sub eyeVisualisation_WorkCompleted(sender As Object, e As devDept.WorkCo
     If TypeOf e.WorkUnit Is devDept.Eyeshot.Translators.ReadFileAsync Then
         Dim cadImportComplete As Boolean = True
 
-        If AJEBVisCADManager.loadingCAD Then
+        If BELVETECVisCADManager.loadingCAD Then
             Try
                 Dim rf As devDept.Eyeshot.Translators.ReadFileAsync = e.WorkUnit
 
-                If AJEBVisCADManager.loadingCADFileIsDWG Then
+                If BELVETECVisCADManager.loadingCADFileIsDWG Then
                     ' loadingCADFileIsDWG must be set only when the current unit is a ReadDWG.
                     ' Otherwise this cast throws and the outer Catch reports the whole file as
                     ' failed.
@@ -118,7 +118,7 @@ Private Sub eyeVisualisation_WorkCompleted(sender As Object, e As devDept.WorkCo
                                         ' a 0.05 texture scale, and an empty name leaves the mesh
                                         ' as it is.
                                         If AJEBclsModelStyle.materialGroupExists(ent.MaterialName) Then
-                                            AJEBVisualisation.ApplyMaterial(mesh1, ent.MaterialName, False)
+                                            BELVETECVisualisation.ApplyMaterial(mesh1, ent.MaterialName, False)
                                         Else
                                             If ent.MaterialName <> "" Then
                                                 mesh1.ApplyMaterial(mesh1.MaterialName, CType(1, devDept.Geometry.textureMappingType), 0.05, 0.05)
@@ -146,7 +146,7 @@ Private Sub eyeVisualisation_WorkCompleted(sender As Object, e As devDept.WorkCo
                                             s.MaterialName = ent.MaterialName
 
                                             If AJEBclsModelStyle.materialGroupExists(ent.MaterialName) Then
-                                                AJEBVisualisation.ApplyMaterial(s, ent.MaterialName, False)
+                                                BELVETECVisualisation.ApplyMaterial(s, ent.MaterialName, False)
                                             Else
                                                 If ent.MaterialName <> "" Then
                                                     s.ApplyMaterial(ent.MaterialName, CType(1, devDept.Geometry.textureMappingType), 0.05, 0.05)
@@ -159,7 +159,7 @@ Private Sub eyeVisualisation_WorkCompleted(sender As Object, e As devDept.WorkCo
                                             ' needs its own shift into local coordinates. For
                                             ' example, X = 500100 with XTransform = 500000 becomes
                                             ' 100.
-                                            s.Translate(-AJEBVisLocalMVSettings.XTransform, -AJEBVisLocalMVSettings.YTransform, 0)
+                                            s.Translate(-BELVETECVisLocalMVSettings.XTransform, -BELVETECVisLocalMVSettings.YTransform, 0)
                                             s.EntityData = New MVSBase("", "", MVSType.Cad, "", "", "")
                                             If noMaterial Then
                                                 ent.Visible = True
@@ -176,7 +176,7 @@ Private Sub eyeVisualisation_WorkCompleted(sender As Object, e As devDept.WorkCo
                                     ent.RegenMode = CType(1, devDept.Eyeshot.Entities.regenType)
                                     ' Every imported entity gets the same local shift and is
                                     ' tagged as CAD data, including Breps that end up hidden.
-                                    ent.Translate(-AJEBVisLocalMVSettings.XTransform, -AJEBVisLocalMVSettings.YTransform, 0)
+                                    ent.Translate(-BELVETECVisLocalMVSettings.XTransform, -BELVETECVisLocalMVSettings.YTransform, 0)
                                     ent.EntityData = New MVSBase("", "", MVSType.Cad, "", "", "")
                                 Catch ex As Exception
 
@@ -205,20 +205,20 @@ Private Sub eyeVisualisation_WorkCompleted(sender As Object, e As devDept.WorkCo
             ' the regen, refresh and "complete" status run only after the last file. For example,
             ' with three files, indexes 0 and 1 start the next read and index 2 finishes the
             ' chain.
-            If AJEBVisCADManager.loadIndex + 1 >= AJEBVisCADManager.loadList.Count Then
+            If BELVETECVisCADManager.loadIndex + 1 >= BELVETECVisCADManager.loadList.Count Then
                 cadImportComplete = True
             Else
-                AJEBVisCADManager.loadIndex += 1
+                BELVETECVisCADManager.loadIndex += 1
                 cadImportComplete = False
-                Me.eyeVisualisation.StartWork(AJEBVisCADManager.loadList.Item(AJEBVisCADManager.loadIndex))
+                Me.eyeVisualisation.StartWork(BELVETECVisCADManager.loadList.Item(BELVETECVisCADManager.loadIndex))
             End If
         End If
 
         ' A ReadFileAsync that was not part of a CAD load still regenerates and refreshes, but
         ' shows no import status.
         If cadImportComplete Then
-            If AJEBVisCADManager.loadingCAD Then
-                AJEBVisCADManager.loadingCAD = False
+            If BELVETECVisCADManager.loadingCAD Then
+                BELVETECVisCADManager.loadingCAD = False
                 cadLoadComplete = True
             End If
 
@@ -232,11 +232,11 @@ Private Sub eyeVisualisation_WorkCompleted(sender As Object, e As devDept.WorkCo
         ' The HTML fix applies only to the export that set the path. The path is cleared so that
         ' later exports skip it.
         If fixHTMLfilePath <> "" Then
-            AJEBVisualisation.fixHTMLExport(fixHTMLfilePath)
+            BELVETECVisualisation.fixHTMLExport(fixHTMLfilePath)
         End If
         fixHTMLfilePath = ""
 
-        If AJEBVisCADManager.cadDataLoadedInMV Then
+        If BELVETECVisCADManager.cadDataLoadedInMV Then
             loadCADFiles()
         End If
     End If
@@ -255,7 +255,7 @@ End Sub
 Private Sub eyeVisualisation_WorkFailed(sender As Object, e As devDept.WorkFailedEventArgs) Handles eyeVisualisation.WorkFailed
     ToolStripStatusLabel1.Text = "Work failed."
 
-    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ":  " & e.Error)
+    BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ":  " & e.Error)
     tsErrorsFound.Visible = True
 
     MessageBox.Show("Model Viewer was unable to compute the operation. Please save your drawing, restart the software and try again.", "Model Viewer", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -276,7 +276,7 @@ Private Sub eyeVisualisation_CameraMoveBegin(sender As Object, e As CameraMoveEv
     ' In walk mode, any camera movement re-snaps the camera to the ground. cameraGroundElevation
     ' is also the landing height used by tmrJump_Tick.
     If eyeVisualisation.Viewports(0).Navigation.Mode = CType(1, devDept.Eyeshot.Camera.navigationType) Then
-        AJEBVisualisation.updateCameraWalk(eyeVisualisation, cameraGroundElevation)
+        BELVETECVisualisation.updateCameraWalk(eyeVisualisation, cameraGroundElevation)
     End If
 End Sub
 Private Sub btnNavigationMode_Click(sender As Object, e As EventArgs) Handles btnNavigationMode.Click
@@ -285,9 +285,9 @@ Private Sub btnNavigationMode_Click(sender As Object, e As EventArgs) Handles bt
     If eyeVisualisation.Viewports(0).Navigation.Mode = CType(0, devDept.Eyeshot.Camera.navigationType) Then
 
         Try
-            If AJEBVisSettings.ShowTooltips Then
+            If BELVETECVisSettings.ShowTooltips Then
                 toolTipsOffTemp = True
-                AJEBVisSettings.ShowTooltips = False
+                BELVETECVisSettings.ShowTooltips = False
                 tooltipTimer.Enabled = False
                 CustomToolTip.GlobalForm.Visible = False
             End If
@@ -318,7 +318,7 @@ Private Sub btnNavigationMode_Click(sender As Object, e As EventArgs) Handles bt
         Dim res As DialogResult = MessageBox.Show(s, "Walk Mode", MessageBoxButtons.OK, MessageBoxIcon.Information)
         ' The camera is placed on the ground only after the help dialog closes. Focal length 22 is
         ' used in walk mode, and leaving restores 50.
-        AJEBVisualisation.updateCameraWalk(eyeVisualisation, cameraGroundElevation)
+        BELVETECVisualisation.updateCameraWalk(eyeVisualisation, cameraGroundElevation)
         eyeVisualisation.ActiveViewport.Camera.FocalLength = 22
         ToolStripStatusLabel1.Text = "Walk mode ON."
     Else
@@ -326,7 +326,7 @@ Private Sub btnNavigationMode_Click(sender As Object, e As EventArgs) Handles bt
         If toolTipsOffTemp Then
             toolTipsOffTemp = False
             tooltipTimer.Enabled = True
-            AJEBVisSettings.ShowTooltips = True
+            BELVETECVisSettings.ShowTooltips = True
         End If
 
         eyeVisualisation.ActionMode = CType(2, devDept.Eyeshot.actionType)
@@ -394,7 +394,7 @@ End Sub
 
 Private Sub eyeVisualisation_CameraChanged(sender As Object, e As CameraMoveEventArgs) Handles eyeVisualisation.CameraChanged
     If eyeVisualisation.Viewports(0).Navigation.Mode = CType(1, devDept.Eyeshot.Camera.navigationType) Then
-        AJEBVisualisation.updateCameraWalk(eyeVisualisation, cameraGroundElevation)
+        BELVETECVisualisation.updateCameraWalk(eyeVisualisation, cameraGroundElevation)
     End If
 End Sub
 
@@ -427,18 +427,18 @@ Private Sub addWaterDrop()
 
         '----get surface
 
-        SurfaceName = AJEBVisLocalMVSettings.primarySurface.SurfaceName
+        SurfaceName = BELVETECVisLocalMVSettings.primarySurface.SurfaceName
         ' The elevation is rounded to 2 decimals and used only for the validity test. The drop
         ' receives just the surface name.
-        elev = FormatNumber(AJEBUtilities.returnElevation(SurfaceName, SelX, SelY), 2)
+        elev = FormatNumber(BELVETECUtilities.returnElevation(SurfaceName, SelX, SelY), 2)
 
         If SurfaceName = "" Or elev < -1000 Then
             useSurface = False
         End If
 
         If useSurface = False Then
-            SurfaceName = AJEBVisLocalMVSettings.baseSurface.SurfaceName
-            elev = FormatNumber(AJEBUtilities.returnElevation(SurfaceName, SelX, SelY), 2)
+            SurfaceName = BELVETECVisLocalMVSettings.baseSurface.SurfaceName
+            elev = FormatNumber(BELVETECUtilities.returnElevation(SurfaceName, SelX, SelY), 2)
 
             If SurfaceName = "" Or elev < -1000 Then
                 useSurface2 = False
@@ -459,30 +459,30 @@ Private Sub WaterDropToolStripMenuItem_Click(sender As Object, e As EventArgs) H
     addWaterDrop()
 End Sub
 Private Sub btnTransparency_Click(sender As Object, e As EventArgs) Handles btnTransparency.Click
-    If AJEBVisLocalMVSettings.UseTransparency Then
-        AJEBVisLocalMVSettings.UseTransparency = False
+    If BELVETECVisLocalMVSettings.UseTransparency Then
+        BELVETECVisLocalMVSettings.UseTransparency = False
         ' The transparency setting is written to the refresh file before the material groups are
         ' reloaded and the scene refreshed.
-        AJEBVisLocalMVSettings.write(AJEBVisualisation.RefreshFilePath)
+        BELVETECVisLocalMVSettings.write(BELVETECVisualisation.RefreshFilePath)
     Else
-        AJEBVisLocalMVSettings.UseTransparency = True
-        AJEBVisLocalMVSettings.write(AJEBVisualisation.RefreshFilePath)
+        BELVETECVisLocalMVSettings.UseTransparency = True
+        BELVETECVisLocalMVSettings.write(BELVETECVisualisation.RefreshFilePath)
     End If
-    AJEBclsModelStyle.LoadMaterialGroups(AJEBVisualisation.visform.eyeVisualisation)
+    AJEBclsModelStyle.LoadMaterialGroups(BELVETECVisualisation.visform.eyeVisualisation)
     Refresh(False)
 End Sub
 Private Sub btnTransparency_MouseMove(sender As Object, e As MouseEventArgs) Handles btnTransparency.MouseMove
     ToolStripStatusLabel1.Text = "Toggle on/off transparency."
 End Sub
 Private Sub btnFastRefresh_Click(sender As Object, e As EventArgs) Handles btnFastRefresh.Click
-    If AJEBVisLocalMVSettings.fastRefresh = True Then
-        AJEBVisLocalMVSettings.fastRefresh = False
+    If BELVETECVisLocalMVSettings.fastRefresh = True Then
+        BELVETECVisLocalMVSettings.fastRefresh = False
         ToolStripStatusLabel1.Text = "Fast Refresh OFF."
 
         Dim s As String = "Fast Refresh mode is 'OFF'"
         Dim res As DialogResult = MessageBox.Show(s, "Fast Refresh", MessageBoxButtons.OK, MessageBoxIcon.Information)
     Else
-        AJEBVisLocalMVSettings.fastRefresh = True
+        BELVETECVisLocalMVSettings.fastRefresh = True
         ToolStripStatusLabel1.Text = "Fast Refresh ON."
 
         Dim s As String = "Fast Refresh mode is 'ON'" + vbNewLine + vbNewLine
@@ -522,10 +522,10 @@ Private Sub StatusStrip1_ItemClicked(sender As Object, e As ToolStripItemClicked
 End Sub
 
 Private Sub btnTogglePrimary_Click(sender As Object, e As EventArgs) Handles btnTogglePrimary.Click
-    If AJEBVisLocalMVSettings.primarySurface.Visible Then
-        AJEBVisLocalMVSettings.primarySurface.Visible = False
+    If BELVETECVisLocalMVSettings.primarySurface.Visible Then
+        BELVETECVisLocalMVSettings.primarySurface.Visible = False
     Else
-        AJEBVisLocalMVSettings.primarySurface.Visible = True
+        BELVETECVisLocalMVSettings.primarySurface.Visible = True
     End If
     Refresh(False)
 End Sub

@@ -119,7 +119,7 @@ Partial Public Class AJEBfrmVisualisation
             End If
 
             If BaseSurface Then
-                If BELVETECVisLocalMVSettings.useJalvotecSurface Then
+                If BELVETECVisLocalMVSettings.useKatoSurface Then
                     Dim knum As Integer = zdat.mysurface.findSurface(Name)
                     ' Setup runs only while XTransform still holds "-9999". Otherwise the existing
                     ' transform and exaggeration values go straight to the triangle extraction.
@@ -178,7 +178,7 @@ Partial Public Class AJEBfrmVisualisation
                     allMesh.Add(NSMesh)
                 End If
             Else
-                If BELVETECVisLocalMVSettings.useJalvotecSurface Then
+                If BELVETECVisLocalMVSettings.useKatoSurface Then
                     Dim knum As Integer = zdat.mysurface.findSurface(Name)
                     If BELVETECVisLocalMVSettings.XTransform = "-9999" Then
                         zdat.mysurface.BELVETEC_setupC3DTransformation(Name, BELVETECVisLocalMVSettings.XTransform, BELVETECVisLocalMVSettings.YTransform, BELVETECVisLocalMVSettings.ExaggerationBase)
@@ -208,7 +208,7 @@ Partial Public Class AJEBfrmVisualisation
                         usePointMethod = True
                     End If
 
-                    Dim SurfaceMesh As New jalvotecSurface(Name, TSBoundaries2, TSIndices2, TrimBase, BELVETECVisLocalMVSettings.allBoundariesHide, usePointMethod, Nothing, isSurfaceAnalysis)
+                    Dim SurfaceMesh As New katoSurface(Name, TSBoundaries2, TSIndices2, TrimBase, BELVETECVisLocalMVSettings.allBoundariesHide, usePointMethod, Nothing, isSurfaceAnalysis)
                     NSMesh2 = SurfaceMesh.eyeShotMesh
                 Else
                     NSMesh2 = B.CreateMesh_C3DSurface(Name, BELVETECVisualisation.HolePoints, BELVETECVisualisation.BoundarySegments, TrimBase, Name, isSurfaceAnalysis)

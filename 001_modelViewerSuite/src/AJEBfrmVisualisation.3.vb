@@ -48,13 +48,13 @@ Partial Public Class AJEBfrmVisualisation
         Try
 
             If BaseSurface Then
-                If AJEBVisLocalMVSettings.useJalvotecSurface Then
+                If BELVETECVisLocalMVSettings.useKatoSurface Then
                     If Style = "Surface Analysis" Then
                         drawingPlan = True
                         ' When no surface analysis is found under this name, drawingPlan falls
                         ' back to False, so the base surface gets a material or image drape
                         ' instead of analysis colours.
-                        Dim surfaceAnalysis = AJEBSurfaceAnalysisManager.GetSurfaceAnalysis(Name) 'getting surface anaylis to dervie colors
+                        Dim surfaceAnalysis = BELVETECSurfaceAnalysisManager.GetSurfaceAnalysis(Name) 'getting surface anaylis to dervie colors
                         If surfaceAnalysis Is Nothing Then
                             drawingPlan = False
                         End If
@@ -81,7 +81,7 @@ Partial Public Class AJEBfrmVisualisation
                     B.SetupARDSurface(Name, Style, TrimBase, False, False) ''adding trimbase feature on 26 March 2024
                     BaseSurface_Geometry = Me.B.SetupARDBaseSurface(Name)
                     If Style = "Surface Analysis" Then drawingPlan = True
-                    NSMesh = B.CreateMesh_BaseSurface(BaseSurface_Geometry, AJEBVisualisation.BoundarySegments, AJEBVisualisation.HolePoints, Name, drawingPlan)
+                    NSMesh = B.CreateMesh_BaseSurface(BaseSurface_Geometry, BELVETECVisualisation.BoundarySegments, BELVETECVisualisation.HolePoints, Name, drawingPlan)
 
                 End If
 
@@ -89,9 +89,9 @@ Partial Public Class AJEBfrmVisualisation
                 ' analysis, since analysis colours come from the mesh build itself.
                 If Not drawingPlan Then
                     If Not ImageDrape Then
-                        AJEBVisualisation.ApplyMaterial(NSMesh, Style, True)
+                        BELVETECVisualisation.ApplyMaterial(NSMesh, Style, True)
                     Else
-                        AJEBVisualisation.DrapeImage(NSMesh, eyeVisualisation, NSMesh)
+                        BELVETECVisualisation.DrapeImage(NSMesh, eyeVisualisation, NSMesh)
                     End If
                 End If
 
@@ -114,8 +114,8 @@ Partial Public Class AJEBfrmVisualisation
         Catch ex As Exception
             ' Errors are flagged and logged with the time and surface name, but not rethrown, so
             ' the caller goes on to the next surface.
-            AJEBVisLocalMVSettings.errorsFound = True
-            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error loading LANTERIX surface (" & Name & "): " & ex.Message)
+            BELVETECVisLocalMVSettings.errorsFound = True
+            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error loading LANTERIX surface (" & Name & "): " & ex.Message)
             Exit Sub
         End Try
 
@@ -146,11 +146,11 @@ Partial Public Class AJEBfrmVisualisation
         ' Any error here is ignored and nothing is logged.
         Try
 
-            If AJEBVisLocalMVSettings.ShowLabels Then
+            If BELVETECVisLocalMVSettings.ShowLabels Then
                 AJEBclsVisLabels.UpdateUserLabels()
                 AJEBclsVisLabels.AddRoadNameLabels()
                 AJEBclsVisLabels.AddDesignDataLabels()
-                AJEBclsVisLabels.DrawLabels(eyeVisualisation, AJEBEnums.eyeshotModelType.modelViewer)
+                AJEBclsVisLabels.DrawLabels(eyeVisualisation, BELVETECEnums.eyeshotModelType.modelViewer)
                 eyeVisualisation.Update()
                 eyeVisualisation.Refresh()
             End If
@@ -164,11 +164,11 @@ Partial Public Class AJEBfrmVisualisation
 
         'adding line marking otions on 16 Sept 2023
         Try
-            If AJEBVisLocalMVSettings.ShowLineMarking Then
-                AJEBVisLinemarking.createRangesfromLayers(eyeVisualisation)
+            If BELVETECVisLocalMVSettings.ShowLineMarking Then
+                BELVETECVisLinemarking.createRangesfromLayers(eyeVisualisation)
 
-                AJEBVisLinemarking.UpdateAll()
-                AJEBVisLinemarking.Draw(eyeVisualisation)
+                BELVETECVisLinemarking.UpdateAll()
+                BELVETECVisLinemarking.Draw(eyeVisualisation)
 
                 eyeVisualisation.Update()
                 eyeVisualisation.Refresh()
@@ -189,7 +189,7 @@ Partial Public Class AJEBfrmVisualisation
         If curSurface.Visible Then
             ' Only the local copy is cleared. curSurface.TrimBase keeps its setting, so a full
             ' refresh trims again.
-            If AJEBVisLocalMVSettings.fastRefresh And BaseSurfaceExistsinMV Then TrimBase = False
+            If BELVETECVisLocalMVSettings.fastRefresh And BaseSurfaceExistsinMV Then TrimBase = False
 
             ' progress is converted to the Integer progress bar value, so it must hold integer
             ' text.
@@ -202,7 +202,7 @@ Partial Public Class AJEBfrmVisualisation
             If curSurface.SurfaceType = "Civil3D" Then Load_Civil3DSurface(curSurface.SurfaceName, curSurface.Style, curSurface.isBaseSurface, curSurface.imageDrape, TrimBase)
             If curSurface.SurfaceType = "ARD" Then Load_ARDSurface(curSurface.SurfaceName, curSurface.Style, curSurface.isBaseSurface, curSurface.imageDrape, TrimBase, isAdditionalSurface) ''adding trimbase feature on 26 March 2024
 
-            AJEBVisLocalMVSettings.refreshLog.Add("Surface " & curSurface.SurfaceName & " (" & curSurface.SurfaceType & ") loaded successfully.")
+            BELVETECVisLocalMVSettings.refreshLog.Add("Surface " & curSurface.SurfaceName & " (" & curSurface.SurfaceType & ") loaded successfully.")
 
         End If
 
@@ -213,16 +213,16 @@ Partial Public Class AJEBfrmVisualisation
 
         ' Survey data is always cleared first, so an empty point group name leaves no survey
         ' display.
-        AJEBModelViewerSurvey.clearSurveyData(eyeVisualisation)
+        BELVETECModelViewerSurvey.clearSurveyData(eyeVisualisation)
 
-        If AJEBVisLocalMVSettings.surveyPointGroup <> "" Then
-            Dim thePointGroup = AJEBCogoPointManager.returnPointGroup(AJEBVisLocalMVSettings.surveyPointGroup)
-            Dim theStyle = AJEBVisLabelStyle.returnStyle(AJEBVisLocalMVSettings.surveyPointLabelStyle)
+        If BELVETECVisLocalMVSettings.surveyPointGroup <> "" Then
+            Dim thePointGroup = BELVETECCogoPointManager.returnPointGroup(BELVETECVisLocalMVSettings.surveyPointGroup)
+            Dim theStyle = BELVETECVisLabelStyle.returnStyle(BELVETECVisLocalMVSettings.surveyPointLabelStyle)
 
             If Not thePointGroup Is Nothing Then
 
-                If AJEBVisLocalMVSettings.showSurveyLines Then
-                    AJEBModelViewerSurvey.showSurveyLines(eyeVisualisation, thePointGroup)
+                If BELVETECVisLocalMVSettings.showSurveyLines Then
+                    BELVETECModelViewerSurvey.showSurveyLines(eyeVisualisation, thePointGroup)
 
                 End If
 
@@ -239,24 +239,24 @@ Partial Public Class AJEBfrmVisualisation
                 Next
 
                 ' Labels are drawn only when the label style name resolves to a style.
-                If AJEBVisLocalMVSettings.showSurveyPointLabels And Not theStyle Is Nothing Then
-                    AJEBModelViewerSurvey.showSurveyPointLabels(thePointGroup, theStyle, AJEBVisLocalMVSettings.showSurveyPointLabels_pn, AJEBVisLocalMVSettings.showSurveyPointLabels_elevation, AJEBVisLocalMVSettings.showSurveyPointLabels_code)
+                If BELVETECVisLocalMVSettings.showSurveyPointLabels And Not theStyle Is Nothing Then
+                    BELVETECModelViewerSurvey.showSurveyPointLabels(thePointGroup, theStyle, BELVETECVisLocalMVSettings.showSurveyPointLabels_pn, BELVETECVisLocalMVSettings.showSurveyPointLabels_elevation, BELVETECVisLocalMVSettings.showSurveyPointLabels_code)
                     AJEBclsVisLabels.AddSurveyPointLabels()
-                    AJEBclsVisLabels.DrawLabels(eyeVisualisation, AJEBEnums.eyeshotModelType.modelViewer)
+                    AJEBclsVisLabels.DrawLabels(eyeVisualisation, BELVETECEnums.eyeshotModelType.modelViewer)
                 End If
 
-                If AJEBVisLocalMVSettings.showSurveyPointObjects Then
+                If BELVETECVisLocalMVSettings.showSurveyPointObjects Then
                     Dim surveyPointBoxSize As Double
                     ' Any size outside these three cases leaves the box size at 0.
-                    Select Case AJEBVisLocalMVSettings.surveyPointSize
-                        Case AJEBEnums.surveyPointSize.small
+                    Select Case BELVETECVisLocalMVSettings.surveyPointSize
+                        Case BELVETECEnums.surveyPointSize.small
                             surveyPointBoxSize = 0.05
-                        Case AJEBEnums.surveyPointSize.standard
+                        Case BELVETECEnums.surveyPointSize.standard
                             surveyPointBoxSize = 0.1
-                        Case AJEBEnums.surveyPointSize.large
+                        Case BELVETECEnums.surveyPointSize.large
                             surveyPointBoxSize = 0.25
                     End Select
-                    AJEBModelViewerSurvey.showPointObjects(eyeVisualisation, thePointGroup, surveyPointBoxSize, Color.Orange)
+                    BELVETECModelViewerSurvey.showPointObjects(eyeVisualisation, thePointGroup, surveyPointBoxSize, Color.Orange)
                 End If
             End If
 

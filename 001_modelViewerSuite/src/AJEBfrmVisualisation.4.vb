@@ -51,21 +51,21 @@ Partial Public Class AJEBfrmVisualisation
                 stopAnimation() '6.1.10
                 ' The log and error flag are cleared so that the errors label reflects only this
                 ' refresh.
-                AJEBVisLocalMVSettings.refreshLog.Clear()
-                AJEBVisLocalMVSettings.errorsFound = False
+                BELVETECVisLocalMVSettings.refreshLog.Clear()
+                BELVETECVisLocalMVSettings.errorsFound = False
                 tsErrorsFound.Visible = False
                 Me.UpdateStatusBar(0, "Refreshing...")
                 eyeVisualisation.UseWaitCursor = True
 
                 Dim filePath As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "modelViewer.dat"
-                AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refreshing model - " & filePath)
+                BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refreshing model - " & filePath)
 
 
                 If File.Exists(filePath) = True Then
                     ' When the data folder path changes, the viewer is reset and a full reload is
                     ' forced, so one project's settings are not mixed with another's.
-                    If filePath <> AJEBVisualisation.RefreshFilePath Then
-                        AJEBVisualisation.RefreshFilePath = filePath
+                    If filePath <> BELVETECVisualisation.RefreshFilePath Then
+                        BELVETECVisualisation.RefreshFilePath = filePath
                         FirstTimeLoad = True
                         Reset()
                     End If
@@ -73,27 +73,27 @@ Partial Public Class AJEBfrmVisualisation
                     ' after the file path changes. Later refreshes reuse what is already in
                     ' memory.
                     If FirstTimeLoad = True Then
-                        AJEBVisualisation.LoadRefreshSettings(AJEBVisualisation.RefreshFilePath, Ribbon1) '6.6.2
+                        BELVETECVisualisation.LoadRefreshSettings(BELVETECVisualisation.RefreshFilePath, Ribbon1) '6.6.2
                         AJEBclsModelStyle.LoadMaterialGroups(eyeVisualisation) '6.6
                         AJEBsightTableManager.loadSightStyles()
                         AJEBsightTableManager.read() 'load the surveyor sight table
-                        AJEBVisLaneStyleManager.read()
-                        AJEBVisMarkingOverrideManager.read()
-                        AJEBVisObjectGroupManager.read(True)
+                        BELVETECVisLaneStyleManager.read()
+                        BELVETECVisMarkingOverrideManager.read()
+                        BELVETECVisObjectGroupManager.read(True)
                         AJEBclsVisObjects.blockLibrary.Clear()
-                        AJEBVisCADManager.read()
-                        AJEBPointToObjectMVManager.read()
-                        AJEBLoftManager.Read()
+                        BELVETECVisCADManager.read()
+                        BELVETECPointToObjectMVManager.read()
+                        BELVETECLoftManager.Read()
                         AJEBBRepManager.Read()
-                        AJEBSurfaceAnalysisManager.Read()
-                        AJEBVisualisation.profileAndSectionAnalysis = AJEBProfileAndSectionAnalysis.Read()
+                        BELVETECSurfaceAnalysisManager.Read()
+                        BELVETECVisualisation.profileAndSectionAnalysis = BELVETECProfileAndSectionAnalysis.Read()
                         viewerSettings.read()
                     End If
 
                     ' A refresh triggered automatically is skipped when the saved AutoUpdate
                     ' setting is off. A manual refresh (AutoUpdate = False) always goes ahead.
                     If AutoUpdate = True Then
-                        If AJEBVisLocalMVSettings.AutoUpdate = False Then
+                        If BELVETECVisLocalMVSettings.AutoUpdate = False Then
                             processVis = False
                         End If
                     End If
@@ -105,8 +105,8 @@ Partial Public Class AJEBfrmVisualisation
                 End If
 
             Catch ex As Exception
-                AJEBVisLocalMVSettings.errorsFound = True
-                AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error initialising refresh: " & ex.Message)
+                BELVETECVisLocalMVSettings.errorsFound = True
+                BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error initialising refresh: " & ex.Message)
             End Try
 
             If processVis = True Then
@@ -114,26 +114,26 @@ Partial Public Class AJEBfrmVisualisation
                     ' The status "Computing" is written to the settings file before any work
                     ' starts. "Complete" is written only near the end, so an interrupted run
                     ' leaves "Computing" in the file.
-                    AJEBVisLocalMVSettings.status = "Computing"
-                    AJEBVisLocalMVSettings.write(AJEBVisualisation.RefreshFilePath)
+                    BELVETECVisLocalMVSettings.status = "Computing"
+                    BELVETECVisLocalMVSettings.write(BELVETECVisualisation.RefreshFilePath)
 
                     '6.1.1
                     AJEBclsModelStyle.setUniqueCoding()
                     ' Meshes from the previous refresh are cleared because allMesh drives the
                     ' zoom-to-fit below.
                     allMesh.Clear()
-                    AJEBVisualisation.BoundarySegments.Clear()
-                    AJEBVisualisation.HolePoints.Clear()
-                    AJEBVisualisation.C3DSurfaceBoundaries.Clear()
-                    BaseSurfaceExistsinMV = AJEBVisualisation.BaseSurfaceCreated(eyeVisualisation)
+                    BELVETECVisualisation.BoundarySegments.Clear()
+                    BELVETECVisualisation.HolePoints.Clear()
+                    BELVETECVisualisation.C3DSurfaceBoundaries.Clear()
+                    BaseSurfaceExistsinMV = BELVETECVisualisation.BaseSurfaceCreated(eyeVisualisation)
 
                     Dim processBaseSurface As Boolean = True
-                    Dim printBaseSurface As Boolean = AJEBVisLocalMVSettings.baseSurface.imageDrape
+                    Dim printBaseSurface As Boolean = BELVETECVisLocalMVSettings.baseSurface.imageDrape
 
                     ' With both Fast Refresh and Cache Mode on, the base surface is rebuilt only
                     ' when it does not already exist in the viewer.
-                    If AJEBVisLocalMVSettings.fastRefresh = True And AJEBVisLocalMVSettings.useCacheMode = True Then
-                        AJEBVisLocalMVSettings.refreshLog.Add("Note: Using 'Fast Refresh' and 'Cache Mode'")
+                    If BELVETECVisLocalMVSettings.fastRefresh = True And BELVETECVisLocalMVSettings.useCacheMode = True Then
+                        BELVETECVisLocalMVSettings.refreshLog.Add("Note: Using 'Fast Refresh' and 'Cache Mode'")
                         Dim processDrapeImage As Boolean = True
                         processBaseSurface = False
 
@@ -141,11 +141,11 @@ Partial Public Class AJEBfrmVisualisation
                             processBaseSurface = True
                             processDrapeImage = False
                         End If
-                        If AJEBVisLocalMVSettings.useCacheMode = False Then
+                        If BELVETECVisLocalMVSettings.useCacheMode = False Then
                             If processDrapeImage = True Then
                                 If printBaseSurface = True Then
-                                    Dim baseSurface As Mesh = AJEBVisualisation.getBaseSurface(eyeVisualisation)
-                                    AJEBVisualisation.DrapeImage(baseSurface, eyeVisualisation, baseSurface)
+                                    Dim baseSurface As Mesh = BELVETECVisualisation.getBaseSurface(eyeVisualisation)
+                                    BELVETECVisualisation.DrapeImage(baseSurface, eyeVisualisation, baseSurface)
                                 End If
 
                             End If
@@ -154,29 +154,29 @@ Partial Public Class AJEBfrmVisualisation
 
                     ' The Kato item list is cleared on every refresh. A new base Kato surface is
                     ' created only when the base surface is being rebuilt.
-                    If AJEBVisLocalMVSettings.useKatoSurface = True Then
-                        AJEBVisLocalMVSettings.refreshLog.Add("Note: Using 'Kato' surface for trimming")
-                        katoSurfaceManager.items.Clear()
+                    If BELVETECVisLocalMVSettings.useKatoSurface = True Then
+                        BELVETECVisLocalMVSettings.refreshLog.Add("Note: Using 'Kato' surface for trimming")
+                        jalvotecSurfaceManager.items.Clear()
                         If processBaseSurface = True Then
                             ' iniitalise the kato surface manager
                             Dim useOpenGL As Boolean = False
                             ' The point method and OpenGL are mutually exclusive: OpenGL is used
                             ' exactly when the point method is off.
-                            If AJEBVisLocalMVSettings.usePointMethod = True Then
+                            If BELVETECVisLocalMVSettings.usePointMethod = True Then
                                 useOpenGL = False
                             Else
                                 useOpenGL = True
                             End If
 
                             Dim surfaceAnalysis As Boolean = False
-                            If AJEBVisLocalMVSettings.baseSurface.Style = "Surface Analysis" Then
+                            If BELVETECVisLocalMVSettings.baseSurface.Style = "Surface Analysis" Then
                                 surfaceAnalysis = True
                             End If
 
-                            katoSurfaceManager.baseSurface = New katoSurface(True, AJEBVisLocalMVSettings.allBoundariesHide, useOpenGL, surfaceAnalysis)
-                            katoSurfaceManager.baseSurface.surfaceName = AJEBVisLocalMVSettings.baseSurface.SurfaceName
+                            jalvotecSurfaceManager.baseSurface = New katoSurface(True, BELVETECVisLocalMVSettings.allBoundariesHide, useOpenGL, surfaceAnalysis)
+                            jalvotecSurfaceManager.baseSurface.surfaceName = BELVETECVisLocalMVSettings.baseSurface.SurfaceName
                             If surfaceAnalysis = True Then
-                                katoSurfaceManager.baseSurface.surfaceAnalysis = AJEBSurfaceAnalysisManager.GetSurfaceAnalysis(AJEBVisLocalMVSettings.baseSurface.SurfaceName)
+                                jalvotecSurfaceManager.baseSurface.surfaceAnalysis = BELVETECSurfaceAnalysisManager.GetSurfaceAnalysis(BELVETECVisLocalMVSettings.baseSurface.SurfaceName)
                             End If
                         End If
 
@@ -184,9 +184,9 @@ Partial Public Class AJEBfrmVisualisation
 
                     ' Area totals are set to zero here so that this refresh's surface build starts
                     ' from zero.
-                    If AJEBVisualisation.CalculateAreas = True Then
+                    If BELVETECVisualisation.CalculateAreas = True Then
                         AJEBclsModelStyle.NoneMateralGroup.Area = 0
-                        For Each materialGroup As AJEBMaterialGroup In AJEBclsModelStyle.MaterialGroups
+                        For Each materialGroup As BELVETECMaterialGroup In AJEBclsModelStyle.MaterialGroups
                             materialGroup.Area = 0
                             materialGroup.Area3D = 0
                         Next
@@ -196,27 +196,27 @@ Partial Public Class AJEBfrmVisualisation
                     ' surfaces. For example, 3 additional surfaces give 5. VB "/" divides as
                     ' floating point and the result is rounded when stored in the Integer, so 1 /
                     ' 3 * 80 = 26.67 gives 27.
-                    Dim numberOfSurfaces As Integer = AJEBVisLocalMVSettings.additionalSurfaces.Count + 2
+                    Dim numberOfSurfaces As Integer = BELVETECVisLocalMVSettings.additionalSurfaces.Count + 2
 
 
                     'process surfaces
                     progress = currenterProgress / numberOfSurfaces * 80
 
-                    loadVisSurface(AJEBVisLocalMVSettings.primarySurface, progress, False)
+                    loadVisSurface(BELVETECVisLocalMVSettings.primarySurface, progress, False)
 
                     '6.0.3
-                    For Each additionalSurface As VisSurface In AJEBVisLocalMVSettings.additionalSurfaces
+                    For Each additionalSurface As VisSurface In BELVETECVisLocalMVSettings.additionalSurfaces
                         loadVisSurface(additionalSurface, progress, True)
                     Next
 
                     ' The base surface is loaded after the primary and additional surfaces, with a
                     ' fixed progress value of 70.
-                    If processBaseSurface = True Then loadVisSurface(AJEBVisLocalMVSettings.baseSurface, 70, False)
+                    If processBaseSurface = True Then loadVisSurface(BELVETECVisLocalMVSettings.baseSurface, 70, False)
 
 
                 Catch ex As Exception
-                    AJEBVisLocalMVSettings.errorsFound = True
-                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error building surfaces: " & ex.Message)
+                    BELVETECVisLocalMVSettings.errorsFound = True
+                    BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error building surfaces: " & ex.Message)
                 End Try
 
 
@@ -226,8 +226,8 @@ Partial Public Class AJEBfrmVisualisation
                     UpdateDisplay()
 
                 Catch ex As Exception
-                    AJEBVisLocalMVSettings.errorsFound = True
-                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error updating display: " & ex.Message)
+                    BELVETECVisLocalMVSettings.errorsFound = True
+                    BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error updating display: " & ex.Message)
                 End Try
 
 
@@ -245,74 +245,74 @@ Partial Public Class AJEBfrmVisualisation
                         SetRibbonLoftsStatus()
                         '6.5.8
 
-                        AJEBSolidsModelViewer.SetBRepRibbon()
-                        AJEBModelViewerSurvey.updateToRibbon()
+                        BELVETECSolidsModelViewer.SetBRepRibbon()
+                        BELVETECModelViewerSurvey.updateToRibbon()
 
-                        If AJEBVisLocalMVSettings.showModelStrings = True Then
-                            AJEBVisualisation.showModelStrings(eyeVisualisation, AJEBVisLocalMVSettings.modelStringsName, AJEBVisLocalMVSettings.modelLineWeight)
+                        If BELVETECVisLocalMVSettings.showModelStrings = True Then
+                            BELVETECVisualisation.showModelStrings(eyeVisualisation, BELVETECVisLocalMVSettings.modelStringsName, BELVETECVisLocalMVSettings.modelLineWeight)
                         End If
 
-                        If AJEBVisualisation.profileAndSectionAnalysis.UseVerticalProfileAnalysis = True Then AJEBVisualisation.ShowVerticalGradingAnalysis(eyeVisualisation)
-                        If AJEBVisualisation.profileAndSectionAnalysis.UseCrossSectionAnalysis = True Then AJEBVisualisation.ShowCrossSectionAnalysis(eyeVisualisation)
+                        If BELVETECVisualisation.profileAndSectionAnalysis.UseVerticalProfileAnalysis = True Then BELVETECVisualisation.ShowVerticalGradingAnalysis(eyeVisualisation)
+                        If BELVETECVisualisation.profileAndSectionAnalysis.UseCrossSectionAnalysis = True Then BELVETECVisualisation.ShowCrossSectionAnalysis(eyeVisualisation)
 
                         ' On first load, objects are loaded in full. The display-only path only
                         ' re-adds point-group objects and updates positions.
-                        If AJEBVisLocalMVSettings.ShowObjects = True Then
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating objects...")
+                        If BELVETECVisLocalMVSettings.ShowObjects = True Then
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating objects...")
                             UpdateStatusBar(65, "Loading objects...")
                             AJEBclsVisObjects.LoadObjects(eyeVisualisation)
 
 
                         End If
-                        If AJEBVisLocalMVSettings.ShowTrees = True Then
+                        If BELVETECVisLocalMVSettings.ShowTrees = True Then
                             Me.UpdateStatusBar(70, "Creating cut-outs...")
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating cut-outs...")
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating cut-outs...")
                             AJEBclsVisTrees.LoadList(eyeVisualisation) '6.2
                         End If
 
                         'survey
-                        If AJEBVisLocalMVSettings.surveyPointGroup <> "" Then
+                        If BELVETECVisLocalMVSettings.surveyPointGroup <> "" Then
                             Me.UpdateStatusBar(72, "Loading survey...") 'flag
 
-                            Dim surveyPointGroup As AJEBCogoPointGroup = AJEBCogoPointManager.returnPointGroup(AJEBVisLocalMVSettings.surveyPointGroup)
-                            Dim labelStyle As AJEBVisLabelStyle = AJEBVisLabelStyle.returnStyle(AJEBVisLocalMVSettings.surveyPointLabelStyle)
+                            Dim surveyPointGroup As BELVETECCogoPointGroup = BELVETECCogoPointManager.returnPointGroup(BELVETECVisLocalMVSettings.surveyPointGroup)
+                            Dim labelStyle As BELVETECVisLabelStyle = BELVETECVisLabelStyle.returnStyle(BELVETECVisLocalMVSettings.surveyPointLabelStyle)
                             If Not surveyPointGroup Is Nothing Then
-                                If AJEBVisLocalMVSettings.showSurveyLines = True Then
-                                    AJEBModelViewerSurvey.showSurveyLines(eyeVisualisation, surveyPointGroup)
+                                If BELVETECVisLocalMVSettings.showSurveyLines = True Then
+                                    BELVETECModelViewerSurvey.showSurveyLines(eyeVisualisation, surveyPointGroup)
                                 End If
                                 'refresh label status...
 
-                                AJEBModelViewerSurvey.labelList.Clear()
-                                If AJEBVisLocalMVSettings.showSurveyPointLabels = True And Not labelStyle Is Nothing Then
-                                    AJEBModelViewerSurvey.showSurveyPointLabels(surveyPointGroup, labelStyle, AJEBVisLocalMVSettings.showSurveyPointLabels_pn, AJEBVisLocalMVSettings.showSurveyPointLabels_elevation, AJEBVisLocalMVSettings.showSurveyPointLabels_code)
+                                BELVETECModelViewerSurvey.labelList.Clear()
+                                If BELVETECVisLocalMVSettings.showSurveyPointLabels = True And Not labelStyle Is Nothing Then
+                                    BELVETECModelViewerSurvey.showSurveyPointLabels(surveyPointGroup, labelStyle, BELVETECVisLocalMVSettings.showSurveyPointLabels_pn, BELVETECVisLocalMVSettings.showSurveyPointLabels_elevation, BELVETECVisLocalMVSettings.showSurveyPointLabels_code)
                                 End If
 
-                                If AJEBVisLocalMVSettings.showSurveyPointObjects = True Then
+                                If BELVETECVisLocalMVSettings.showSurveyPointObjects = True Then
                                     Dim objectSize As Double
                                     ' objectSize stays 0 if surveyPointSize matches none of these
                                     ' three cases.
-                                    Select Case AJEBVisLocalMVSettings.surveyPointSize
-                                        Case AJEBEnums.surveyPointSize.small
+                                    Select Case BELVETECVisLocalMVSettings.surveyPointSize
+                                        Case BELVETECEnums.surveyPointSize.small
                                             objectSize = 0.05
-                                        Case AJEBEnums.surveyPointSize.standard
+                                        Case BELVETECEnums.surveyPointSize.standard
                                             objectSize = 0.1
-                                        Case AJEBEnums.surveyPointSize.large
+                                        Case BELVETECEnums.surveyPointSize.large
                                             objectSize = 0.25
                                     End Select
-                                    AJEBModelViewerSurvey.showPointObjects(eyeVisualisation, surveyPointGroup, objectSize, Color.Orange)
+                                    BELVETECModelViewerSurvey.showPointObjects(eyeVisualisation, surveyPointGroup, objectSize, Color.Orange)
                                 End If
 
-                                If AJEBVisLocalMVSettings.showPointGroupObjects = True Then
-                                    AJEBPointToObjectMVManager.addUpdateObjects(eyeVisualisation, surveyPointGroup)
+                                If BELVETECVisLocalMVSettings.showPointGroupObjects = True Then
+                                    BELVETECPointToObjectMVManager.addUpdateObjects(eyeVisualisation, surveyPointGroup)
                                     ' Objects are added from the point group before their
                                     ' positions are updated, so newly added objects are positioned
                                     ' too.
-                                    AJEBPointToObjectMVManager.addObjectsFromPointGroup(eyeVisualisation)
+                                    BELVETECPointToObjectMVManager.addObjectsFromPointGroup(eyeVisualisation)
                                     AJEBclsVisObjects.UpdateObjectPositions(eyeVisualisation)
                                 Else
                                     ' When point-group objects are turned off, all previously
                                     ' added ones are removed, not just hidden.
-                                    AJEBPointToObjectMVManager.removeAllObjects(eyeVisualisation)
+                                    BELVETECPointToObjectMVManager.removeAllObjects(eyeVisualisation)
                                 End If
                             End If
                         End If
@@ -322,40 +322,40 @@ Partial Public Class AJEBfrmVisualisation
                         UpdateStatusBar(75, "Loading pipe/pit data...")
                         ' Pipes and pits are rebuilt on every refresh, whether first load or
                         ' display-only.
-                        AJEBPipePitManager.buildAll(True, eyeVisualisation, AJEBEnums.eyeshotModelType.modelViewer)
+                        BELVETECPipePitManager.buildAll(True, eyeVisualisation, BELVETECEnums.eyeshotModelType.modelViewer)
 
                         ' Extrusions and lofts are skipped under Fast Refresh in both branches.
-                        If AJEBVisLocalMVSettings.ShowExtrusions = True And _
-                            AJEBVisLocalMVSettings.fastRefresh = False Then
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating extrusions...")
+                        If BELVETECVisLocalMVSettings.ShowExtrusions = True And _
+                            BELVETECVisLocalMVSettings.fastRefresh = False Then
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating extrusions...")
                             UpdateStatusBar(85, "Creating extrusions...")
                             ' Extrusion definitions are re-read from file only on first load. The
                             ' display-only path reuses them.
-                            AJEBVisPolylineExtrudeManager.read()
-                            AJEBVisPolylineExtrudeManager.createAllExtrusions(eyeVisualisation)
+                            BELVETECVisPolylineExtrudeManager.read()
+                            BELVETECVisPolylineExtrudeManager.createAllExtrusions(eyeVisualisation)
                         End If
 
                         If AJEBBRepManager.BRepDisplay.ShowBRep = True Then
-                            AJEBSolidsModelViewer.ReadBRep()
+                            BELVETECSolidsModelViewer.ReadBRep()
                         End If
 
-                        If AJEBLoftManager.loftManager.ShowLofts = True And _
-                                AJEBVisLocalMVSettings.fastRefresh = False Then
-                            AJEBLoftManager.BuildLofts(eyeVisualisation)
+                        If BELVETECLoftManager.loftManager.ShowLofts = True And _
+                                BELVETECVisLocalMVSettings.fastRefresh = False Then
+                            BELVETECLoftManager.BuildLofts(eyeVisualisation)
 
                         End If
 
-                        If AJEBVisLocalMVSettings.ShowLabels = True Then
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating user labels...")
+                        If BELVETECVisLocalMVSettings.ShowLabels = True Then
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating user labels...")
                             AJEBclsVisLabels.LoadList()
                         End If
                         ' All label sources are collected before one DrawLabels call, so every Add
                         ' must run before the draw.
-                        AJEBclsVisLabels.AddPipeNetworkLabels(AJEBEnums.eyeshotModelType.modelViewer) '6.5.3
+                        AJEBclsVisLabels.AddPipeNetworkLabels(BELVETECEnums.eyeshotModelType.modelViewer) '6.5.3
                         AJEBclsVisLabels.AddRoadNameLabels()
                         AJEBclsVisLabels.AddDesignDataLabels()
                         AJEBclsVisLabels.AddSurveyPointLabels()
-                        AJEBclsVisLabels.DrawLabels(eyeVisualisation, AJEBEnums.eyeshotModelType.modelViewer)
+                        AJEBclsVisLabels.DrawLabels(eyeVisualisation, BELVETECEnums.eyeshotModelType.modelViewer)
 
                         ' FirstTimeLoad is cleared only here. If an exception stops the full build
                         ' before this line, the next refresh repeats the full reload. Anything
@@ -366,20 +366,20 @@ Partial Public Class AJEBfrmVisualisation
 
                         ' On first load, line-marking is drawn even under Fast Refresh. The
                         ' display-only path skips it when Fast Refresh is on.
-                        If AJEBVisLocalMVSettings.ShowLineMarking = True Then
+                        If BELVETECVisLocalMVSettings.ShowLineMarking = True Then
                             UpdateStatusBar(95, "Updating line-marking...")
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating line-marking...")
-                            AJEBVisLinemarking.LoadList(eyeVisualisation)
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating line-marking...")
+                            BELVETECVisLinemarking.LoadList(eyeVisualisation)
 
 
                             ' Lane lines and layers must be read before ranges are created from
                             ' the layers.
-                            AJEBVisLinemarking.readLaneLines(True, True) '5.9.13
-                            AJEBVisLinemarking.loadLayerList(False, "") '5.9.13
-                            AJEBVisLinemarking.createRangesfromLayers(eyeVisualisation)
+                            BELVETECVisLinemarking.readLaneLines(True, True) '5.9.13
+                            BELVETECVisLinemarking.loadLayerList(False, "") '5.9.13
+                            BELVETECVisLinemarking.createRangesfromLayers(eyeVisualisation)
 
-                            AJEBVisLinemarking.UpdateAll()
-                            AJEBVisLinemarking.Draw(eyeVisualisation)
+                            BELVETECVisLinemarking.UpdateAll()
+                            BELVETECVisLinemarking.Draw(eyeVisualisation)
                         End If
 
                         Dim cadFilepath As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "VisCAD.txt"
@@ -396,7 +396,7 @@ Partial Public Class AJEBfrmVisualisation
                             End If
                             If AJEBCADUtilities.AutoUpdate = True Then
                                 AJEBCADUtilities.setupEntities(True)
-                                AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating CAD output...")
+                                BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating CAD output...")
                                 AJEBCADUtilities.drawEntities(False, False, "SightDistance")
                                 AJEBCADUtilities.saveCAD(False, "") 'flag
                             End If
@@ -405,91 +405,91 @@ Partial Public Class AJEBfrmVisualisation
                     Else
                         'display only
                         UpdateStatusBar(70, "Displaying...")
-                        If AJEBVisLocalMVSettings.showModelStrings = True Then
-                            AJEBVisualisation.showModelStrings(eyeVisualisation, AJEBVisLocalMVSettings.modelStringsName, AJEBVisLocalMVSettings.modelLineWeight)
+                        If BELVETECVisLocalMVSettings.showModelStrings = True Then
+                            BELVETECVisualisation.showModelStrings(eyeVisualisation, BELVETECVisLocalMVSettings.modelStringsName, BELVETECVisLocalMVSettings.modelLineWeight)
                         End If
 
-                        If AJEBVisualisation.profileAndSectionAnalysis.UseVerticalProfileAnalysis = True Then AJEBVisualisation.ShowVerticalGradingAnalysis(eyeVisualisation)
-                        If AJEBVisualisation.profileAndSectionAnalysis.UseCrossSectionAnalysis = True Then AJEBVisualisation.ShowCrossSectionAnalysis(eyeVisualisation)
+                        If BELVETECVisualisation.profileAndSectionAnalysis.UseVerticalProfileAnalysis = True Then BELVETECVisualisation.ShowVerticalGradingAnalysis(eyeVisualisation)
+                        If BELVETECVisualisation.profileAndSectionAnalysis.UseCrossSectionAnalysis = True Then BELVETECVisualisation.ShowCrossSectionAnalysis(eyeVisualisation)
 
-                        If AJEBVisLocalMVSettings.surveyPointGroup <> "" Then
+                        If BELVETECVisLocalMVSettings.surveyPointGroup <> "" Then
                             Me.UpdateStatusBar(72, "Loading survey...") 'flag
 
-                            Dim surveyPointGroup As AJEBCogoPointGroup = AJEBCogoPointManager.returnPointGroup(AJEBVisLocalMVSettings.surveyPointGroup)
-                            Dim labelStyle As AJEBVisLabelStyle = AJEBVisLabelStyle.returnStyle(AJEBVisLocalMVSettings.surveyPointLabelStyle)
+                            Dim surveyPointGroup As BELVETECCogoPointGroup = BELVETECCogoPointManager.returnPointGroup(BELVETECVisLocalMVSettings.surveyPointGroup)
+                            Dim labelStyle As BELVETECVisLabelStyle = BELVETECVisLabelStyle.returnStyle(BELVETECVisLocalMVSettings.surveyPointLabelStyle)
                             If Not surveyPointGroup Is Nothing Then
-                                If AJEBVisLocalMVSettings.showSurveyLines = True Then
-                                    AJEBModelViewerSurvey.showSurveyLines(eyeVisualisation, surveyPointGroup)
+                                If BELVETECVisLocalMVSettings.showSurveyLines = True Then
+                                    BELVETECModelViewerSurvey.showSurveyLines(eyeVisualisation, surveyPointGroup)
                                 End If
                                 'refresh label status...
 
-                                AJEBModelViewerSurvey.labelList.Clear()
-                                If AJEBVisLocalMVSettings.showSurveyPointLabels = True And Not labelStyle Is Nothing Then
-                                    AJEBModelViewerSurvey.showSurveyPointLabels(surveyPointGroup, labelStyle, AJEBVisLocalMVSettings.showSurveyPointLabels_pn, AJEBVisLocalMVSettings.showSurveyPointLabels_elevation, AJEBVisLocalMVSettings.showSurveyPointLabels_code)
+                                BELVETECModelViewerSurvey.labelList.Clear()
+                                If BELVETECVisLocalMVSettings.showSurveyPointLabels = True And Not labelStyle Is Nothing Then
+                                    BELVETECModelViewerSurvey.showSurveyPointLabels(surveyPointGroup, labelStyle, BELVETECVisLocalMVSettings.showSurveyPointLabels_pn, BELVETECVisLocalMVSettings.showSurveyPointLabels_elevation, BELVETECVisLocalMVSettings.showSurveyPointLabels_code)
                                 End If
 
-                                If AJEBVisLocalMVSettings.showSurveyPointObjects = True Then
+                                If BELVETECVisLocalMVSettings.showSurveyPointObjects = True Then
                                     Dim objectSize As Double
-                                    Select Case AJEBVisLocalMVSettings.surveyPointSize
-                                        Case AJEBEnums.surveyPointSize.small
+                                    Select Case BELVETECVisLocalMVSettings.surveyPointSize
+                                        Case BELVETECEnums.surveyPointSize.small
                                             objectSize = 0.05
-                                        Case AJEBEnums.surveyPointSize.standard
+                                        Case BELVETECEnums.surveyPointSize.standard
                                             objectSize = 0.1
-                                        Case AJEBEnums.surveyPointSize.large
+                                        Case BELVETECEnums.surveyPointSize.large
                                             objectSize = 0.25
                                     End Select
-                                    AJEBModelViewerSurvey.showPointObjects(eyeVisualisation, surveyPointGroup, objectSize, Color.Orange)
+                                    BELVETECModelViewerSurvey.showPointObjects(eyeVisualisation, surveyPointGroup, objectSize, Color.Orange)
                                 End If
-                                If AJEBVisLocalMVSettings.showPointGroupObjects = True Then
-                                    AJEBPointToObjectMVManager.addUpdateObjects(eyeVisualisation, surveyPointGroup)
+                                If BELVETECVisLocalMVSettings.showPointGroupObjects = True Then
+                                    BELVETECPointToObjectMVManager.addUpdateObjects(eyeVisualisation, surveyPointGroup)
                                 Else
-                                    AJEBPointToObjectMVManager.removeAllObjects(eyeVisualisation)
+                                    BELVETECPointToObjectMVManager.removeAllObjects(eyeVisualisation)
                                 End If
 
                             End If
                         End If
 
                         'objects
-                        If AJEBVisLocalMVSettings.ShowObjects = True Then
+                        If BELVETECVisLocalMVSettings.ShowObjects = True Then
                             Me.UpdateStatusBar(75, "Loading objects...")
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating objects...")
-                            AJEBPointToObjectMVManager.addObjectsFromPointGroup(eyeVisualisation)
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating objects...")
+                            BELVETECPointToObjectMVManager.addObjectsFromPointGroup(eyeVisualisation)
                             AJEBclsVisObjects.UpdateObjectPositions(eyeVisualisation)
 
                         End If
 
                         'pipes & pits
                         UpdateStatusBar(80, "Loading pipe/pit data...")
-                        AJEBPipePitManager.buildAll(True, eyeVisualisation, AJEBEnums.eyeshotModelType.modelViewer)
+                        BELVETECPipePitManager.buildAll(True, eyeVisualisation, BELVETECEnums.eyeshotModelType.modelViewer)
 
-                        If AJEBVisLocalMVSettings.ShowLabels = True Then
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating user-labels...")
+                        If BELVETECVisLocalMVSettings.ShowLabels = True Then
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating user-labels...")
                             AJEBclsVisLabels.UpdateUserLabels()
                         End If
 
-                        If AJEBVisLocalMVSettings.ShowExtrusions = True And _
-                            AJEBVisLocalMVSettings.fastRefresh = False Then
+                        If BELVETECVisLocalMVSettings.ShowExtrusions = True And _
+                            BELVETECVisLocalMVSettings.fastRefresh = False Then
                             UpdateStatusBar(85, "Creating extrusions...")
-                            AJEBVisPolylineExtrudeManager.createAllExtrusions(eyeVisualisation)
+                            BELVETECVisPolylineExtrudeManager.createAllExtrusions(eyeVisualisation)
                         End If
 
-                        If AJEBLoftManager.loftManager.ShowLofts = True And _
-                                AJEBVisLocalMVSettings.fastRefresh = False Then
-                            AJEBLoftManager.BuildLofts(eyeVisualisation)
+                        If BELVETECLoftManager.loftManager.ShowLofts = True And _
+                                BELVETECVisLocalMVSettings.fastRefresh = False Then
+                            BELVETECLoftManager.BuildLofts(eyeVisualisation)
                         End If
 
-                        AJEBclsVisLabels.AddPipeNetworkLabels(AJEBEnums.eyeshotModelType.modelViewer) '6.5.3
+                        AJEBclsVisLabels.AddPipeNetworkLabels(BELVETECEnums.eyeshotModelType.modelViewer) '6.5.3
                         AJEBclsVisLabels.AddRoadNameLabels()
                         AJEBclsVisLabels.AddDesignDataLabels()
 
                         AJEBclsVisLabels.AddSurveyPointLabels()
 
-                        AJEBclsVisLabels.DrawLabels(eyeVisualisation, AJEBEnums.eyeshotModelType.modelViewer)
+                        AJEBclsVisLabels.DrawLabels(eyeVisualisation, BELVETECEnums.eyeshotModelType.modelViewer)
 
                         'trees
-                        If AJEBVisLocalMVSettings.ShowTrees = True Then
+                        If BELVETECVisLocalMVSettings.ShowTrees = True Then
                             Me.UpdateStatusBar(90, "Loading cut-outs...")
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating cut-outs...")
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating cut-outs...")
                             ' When cut-outs are turned off, they are deleted from the model rather
                             ' than left in place.
                             AJEBclsVisTrees.RegenTrees(eyeVisualisation, True)
@@ -498,21 +498,21 @@ Partial Public Class AJEBfrmVisualisation
                         End If
 
                         'line marking
-                        If AJEBVisLocalMVSettings.ShowLineMarking = True And _
-                               AJEBVisLocalMVSettings.fastRefresh = False Then
+                        If BELVETECVisLocalMVSettings.ShowLineMarking = True And _
+                               BELVETECVisLocalMVSettings.fastRefresh = False Then
                             UpdateStatusBar(95, "Updating line-marking...")
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating line-marking...")
-                            AJEBVisLinemarking.createRangesfromLayers(eyeVisualisation)
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating line-marking...")
+                            BELVETECVisLinemarking.createRangesfromLayers(eyeVisualisation)
 
-                            AJEBVisLinemarking.UpdateAll() '6.0.1
+                            BELVETECVisLinemarking.UpdateAll() '6.0.1
 
-                            AJEBVisLinemarking.Draw(eyeVisualisation) '6.0.1
+                            BELVETECVisLinemarking.Draw(eyeVisualisation) '6.0.1
 
                         End If
 
                         'if autoupdate
                         If AJEBCADUtilities.AutoUpdate = True Then
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating CAD Output...")
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Updating CAD Output...")
                             AJEBCADUtilities.setupEntities(True)
                             AJEBCADUtilities.drawEntities(False, False, "SightDistance")
                             AJEBCADUtilities.saveCAD(False, "") 'flag
@@ -522,18 +522,18 @@ Partial Public Class AJEBfrmVisualisation
 
 
                 Catch ex As Exception
-                    AJEBVisLocalMVSettings.errorsFound = True
-                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refresh error: " & ex.Message)
+                    BELVETECVisLocalMVSettings.errorsFound = True
+                    BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refresh error: " & ex.Message)
                 End Try
                 Try '5.6.1
 
                     UpdateStatusBar(95, "Displaying Contours...")
                     Dim surfaceContours As New List(Of VisSurface)
-                    surfaceContours = AJEBVisToggleDisplay.loadDataSurfaceContours
-                    AJEBVisualisation.DisplaySurfaceContours(surfaceContours, eyeVisualisation)
+                    surfaceContours = BELVETECVisToggleDisplay.loadDataSurfaceContours
+                    BELVETECVisualisation.DisplaySurfaceContours(surfaceContours, eyeVisualisation)
                 Catch ex As Exception
-                    AJEBVisLocalMVSettings.errorsFound = True
-                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error displaying contours: " & ex.Message)
+                    BELVETECVisLocalMVSettings.errorsFound = True
+                    BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error displaying contours: " & ex.Message)
                 End Try
 
                 Try 'sightdistance
@@ -546,14 +546,14 @@ Partial Public Class AJEBfrmVisualisation
                         eyeVisualisation.Refresh()
                         eyeVisualisation.Update()
                     Catch ex As Exception
-                        AJEBVisLocalMVSettings.errorsFound = True
-                        AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error updating graphics engine: " & ex.Message)
+                        BELVETECVisLocalMVSettings.errorsFound = True
+                        BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Error updating graphics engine: " & ex.Message)
                     End Try
                     '5.9.10
                     For i = 0 To Ribbon1.Tabs.Count - 1
                         If Ribbon1.Tabs(i).Text = "Sight Distance" Then
                             UpdateStatusBar(100, "Calculating sight-distance...")
-                            AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Calculating sight distance...")
+                            BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Calculating sight distance...")
 
                             RefreshSightDistance()
                         End If
@@ -561,25 +561,25 @@ Partial Public Class AJEBfrmVisualisation
 
                     ' "Complete" and the ribbon state are saved only when this block gets this
                     ' far. A refresh with processVis False saves neither.
-                    AJEBVisLocalMVSettings.status = "Complete"
-                    AJEBVisLocalMVSettings.write(AJEBVisualisation.RefreshFilePath)
+                    BELVETECVisLocalMVSettings.status = "Complete"
+                    BELVETECVisLocalMVSettings.write(BELVETECVisualisation.RefreshFilePath)
 
-                    AJEBVisualisation.SaveRefreshSettings(AJEBVisualisation.RefreshFilePath, Ribbon1) '6.6.2
+                    BELVETECVisualisation.SaveRefreshSettings(BELVETECVisualisation.RefreshFilePath, Ribbon1) '6.6.2
                     UpdateStatusBar(0, "Refresh complete.")
                     ' The errors label shows if any earlier stage flagged errors during this
                     ' refresh.
-                    If AJEBVisLocalMVSettings.errorsFound = True Then
+                    If BELVETECVisLocalMVSettings.errorsFound = True Then
                         tsErrorsFound.Visible = True
                     End If
-                    AJEBVisLocalMVSettings.refreshLog.Add("Model Viewer File Format: v" & AJEBVisLocalMVSettings.modelViewerVersion)
-                    AJEBVisLocalMVSettings.refreshLog.Add("X Transform: " & FormatNumber(AJEBVisLocalMVSettings.XTransform, 2))
-                    AJEBVisLocalMVSettings.refreshLog.Add("Y Transform: " & FormatNumber(AJEBVisLocalMVSettings.YTransform, 2))
-                    AJEBVisLocalMVSettings.refreshLog.Add("Z Base: " & FormatNumber(AJEBVisLocalMVSettings.ExaggerationBase, 2))
-                    AJEBVisLocalMVSettings.refreshLog.Add("Run Locally: " & AJEBVisLocalMVSettings.RunLocally)
-                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refresh completed.")
+                    BELVETECVisLocalMVSettings.refreshLog.Add("Model Viewer File Format: v" & BELVETECVisLocalMVSettings.modelViewerVersion)
+                    BELVETECVisLocalMVSettings.refreshLog.Add("X Transform: " & FormatNumber(BELVETECVisLocalMVSettings.XTransform, 2))
+                    BELVETECVisLocalMVSettings.refreshLog.Add("Y Transform: " & FormatNumber(BELVETECVisLocalMVSettings.YTransform, 2))
+                    BELVETECVisLocalMVSettings.refreshLog.Add("Z Base: " & FormatNumber(BELVETECVisLocalMVSettings.ExaggerationBase, 2))
+                    BELVETECVisLocalMVSettings.refreshLog.Add("Run Locally: " & BELVETECVisLocalMVSettings.RunLocally)
+                    BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refresh completed.")
 
                 Catch ex As Exception
-                    AJEBVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refresh error: " & ex.Message)
+                    BELVETECVisLocalMVSettings.refreshLog.Add(Date.Now.ToShortTimeString & ": Refresh error: " & ex.Message)
                 End Try
 
             End If
@@ -614,7 +614,7 @@ Partial Public Class AJEBfrmVisualisation
     Public Sub CutOutImport()
         ' Import is refused while cut-outs are toggled off, and a message tells the user how to
         ' turn them on.
-        If AJEBVisLocalMVSettings.ShowTrees = False Then
+        If BELVETECVisLocalMVSettings.ShowTrees = False Then
             Dim tMsg As String
             tMsg = MsgBox("Toggle ON Cut-outs via the Objects Tab on the Ribbon before importing Cut-outs", MsgBoxStyle.Information, "Cut-outs")
             Exit Sub

@@ -26,6 +26,13 @@ Public Class AJEBsightTable
     Public pointCPosition As New BELVETECPosition
     Public pointCCriteriaStyle As New SightStyle
     Public pointCChainage As Double = 0
+    Public consoleCheck As New sightTableConsole
+
+    ''' <summary>The table columns and style that a drawn sight report takes.</summary>
+    Public Class sightTableConsole
+        Public tableColumns As New List(Of ardLibraries.zclsTableColumnSettings)
+        Public tableStyle As New ardLibraries.zclsTableStyle
+    End Class
 
     Public Sub New()
         ' Each new instance gets a fresh guid. Clone copies it, so a clone keeps the same

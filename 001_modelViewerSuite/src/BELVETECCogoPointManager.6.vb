@@ -325,7 +325,7 @@ Partial Public Class BELVETECCogoPointManager
                                 ' Runs after every position field is updated, so derived
                                 ' properties use the new location.
                                 curPoint.setupCoreProperties()
-                                BELVETECMultiPointSymbolManager.CreateOrUpdateForPoint(curPoint)
+                                AJEBMultiPointSymbolManager.CreateOrUpdateForPoint(curPoint)
                                 If curPoint.style.createCADPoint Then
                                     Dim acDoc As Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
                                     Dim acCurDb As Database = acDoc.Database

@@ -2797,7 +2797,7 @@ skipLine:
                     End If
                     ' Apply Multi-Point Symbol from codeset entry
                     curPoint.multiSymbolName = codeSetEntry.multiSymbolName
-                    BELVETECMultiPointSymbolManager.CreateOrUpdateForPoint(curPoint)
+                    AJEBMultiPointSymbolManager.CreateOrUpdateForPoint(curPoint)
                 Else
                     If curPoint.codeFormat IsNot Nothing Then
                         curPoint.codeFormat.setPropertyValuesFromCode(curPoint.pointDetails.code, curPoint)
@@ -2897,7 +2897,7 @@ skipLine:
                     End If
                     ' Apply Multi-Point Symbol from codeset entry
                     curPoint.multiSymbolName = codeSetEntry.multiSymbolName
-                    BELVETECMultiPointSymbolManager.CreateOrUpdateForPoint(curPoint)
+                    AJEBMultiPointSymbolManager.CreateOrUpdateForPoint(curPoint)
                 Else
                     If curPoint.codeFormat IsNot Nothing Then
                         curPoint.codeFormat.setPropertyValuesFromCode(curPoint.pointDetails.code, curPoint)
@@ -3163,7 +3163,7 @@ skipLine:
                     End If
                     ' Apply Multi-Point Symbol from codeset entry
                     curPoint.multiSymbolName = codeSetEntry.multiSymbolName
-                    BELVETECMultiPointSymbolManager.CreateOrUpdateForPoint(curPoint)
+                    AJEBMultiPointSymbolManager.CreateOrUpdateForPoint(curPoint)
                 Else
                     If curPoint.codeFormat IsNot Nothing Then
                         curPoint.codeFormat.setPropertyValuesFromCode(curPoint.pointDetails.code, curPoint)

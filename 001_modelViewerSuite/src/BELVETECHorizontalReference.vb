@@ -34,7 +34,7 @@ Public Class BELVETECHorizontalReference
     Public referenceCogoPointGUID As String 'only if frompointguid is used
     Public referenceFeatureLineID As String
 
-    Sub New(wData As BELVETECHorizontalPositionWrapper)
+    Sub New(wData As AJEBHorizontalPositionWrapper)
         pointLocation = New point(wData.X, wData.Y)
         positionType = wData.Positiontype
         offset = wData.Offset

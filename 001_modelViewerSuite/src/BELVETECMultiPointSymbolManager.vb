@@ -7,7 +7,7 @@ Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.DatabaseServices
 
 
-Public Class BELVETECMultiPointSymbolManager
+Public Class AJEBMultiPointSymbolManager
 
     Public Shared mutliSymbols As New List(Of BELVETECMultiPointSymbol)
 

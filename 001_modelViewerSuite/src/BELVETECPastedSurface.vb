@@ -72,7 +72,7 @@ Public Class BELVETECPastedSurface
     ''' surface from the result. Nothing is created unless at least two surfaces convert.
     ''' </summary>
     Public Sub buildSurface()
-        Dim kSurface As New List(Of jalvotecSurface)
+        Dim kSurface As New List(Of katoSurface)
         Dim surfaceMappingDictionary As New Dictionary(Of String, String)
 
         jalvotecSurfaceManager.items.Clear()
@@ -81,10 +81,10 @@ Public Class BELVETECPastedSurface
         Try
             For Each s As String In surfaceList
                 If zdat.mysurface.iscivil3d(s) Then
-                    Dim newSurface As jalvotecSurface = BELVETECSurfaceUtilities.convertCivil3DSurfaceToJalvotec(s, allBoundariesHide, edgeMethod, True, True)
+                    Dim newSurface As katoSurface = BELVETECSurfaceUtilities.convertCivil3DSurfaceToKato(s, allBoundariesHide, edgeMethod, True, True)
                     If IsNothing(newSurface) = False Then kSurface.Add(newSurface)
                 Else
-                    Dim newSurface As jalvotecSurface = BELVETECSurfaceUtilities.convertLANTERIXSurfaceToJalvotec(s, allBoundariesHide, edgeMethod, True, True)
+                    Dim newSurface As katoSurface = BELVETECSurfaceUtilities.convertLANTERIXSurfaceToKato(s, allBoundariesHide, edgeMethod, True, True)
                     If IsNothing(newSurface) = False Then kSurface.Add(newSurface)
                 End If
             Next
@@ -95,7 +95,7 @@ Public Class BELVETECPastedSurface
         Dim pointList As New List(Of point)
 
         If applyCodes Then
-            For Each jalvotec As jalvotecSurface In kSurface
+            For Each jalvotec As katoSurface In kSurface
                 For i As Integer = 0 To jalvotec.pointList.Count - 1
                     Dim tempCode As String = ""
                     If IsNothing(jalvotec.codeList) Then jalvotec.codeList = New List(Of String)
@@ -113,7 +113,7 @@ Public Class BELVETECPastedSurface
 
         ' With zero or one converted surface the method ends without creating anything.
         If kSurface.Count > 1 Then
-            Dim mainJalvotec As jalvotecSurface = kSurface(0) 'pick first surface
+            Dim mainJalvotec As katoSurface = kSurface(0) 'pick first surface
             For k As Integer = 1 To kSurface.Count - 1
                 mainJalvotec.combinedSurfaceListGUID.Add(kSurface(k).surfaceGUID)
             Next

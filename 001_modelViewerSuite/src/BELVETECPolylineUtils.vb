@@ -94,22 +94,22 @@ Public Class BELVETECPolylineUtils
     ''' segments keep only their start point; arcs also keep end, centre, radius and direction. All
     ''' elevations are 0.
     ''' </summary>
-    Public Function createFeatureLineFromPoly(message As String) As BELVETECFeatureLine
-        Dim retVal As BELVETECFeatureLine
+    Public Function createFeatureLineFromPoly(message As String) As AJEBFeatureLine
+        Dim retVal As AJEBFeatureLine
         curPoly = selectPolylineFromDrawing("Select polyline: " + vbNewLine)
         If curPoly IsNot Nothing Then
             If curPoly.NumberOfVertices > 1 Then
-                retVal = New BELVETECFeatureLine
+                retVal = New AJEBFeatureLine
                 For index As Int16 = 0 To curPoly.NumberOfVertices - 1
                     Dim vertexPoint As Geometry.Point2d = curPoly.GetPoint2dAt(index)
                     If curPoly.GetSegmentType(index) = SegmentType.Line Then
                         Dim lineSeg As Geometry.LineSegment2d = curPoly.GetLineSegment2dAt(index)
-                        Dim newIp As New AJEBIP(lineSeg.StartPoint.X, lineSeg.StartPoint.Y, 0.0#, BELVETECHorizontalCalculationType.userControlled)
+                        Dim newIp As New AJEBIP(lineSeg.StartPoint.X, lineSeg.StartPoint.Y, 0.0#, AJEBHorizontalCalculationType.userControlled)
                         retVal.Points.Add(newIp)
                     End If
                     If curPoly.GetSegmentType(index) = SegmentType.Arc Then
                         Dim arcSeg As Geometry.CircularArc2d = curPoly.GetArcSegment2dAt(index)
-                        Dim newIp As New AJEBIP(arcSeg.StartPoint.X, arcSeg.StartPoint.Y, 0.0#, arcSeg.EndPoint.X, arcSeg.EndPoint.Y, 0.0#, arcSeg.Center.X, arcSeg.Center.Y, arcSeg.Radius, arcSeg.IsClockWise, BELVETECHorizontalCalculationType.userControlled)
+                        Dim newIp As New AJEBIP(arcSeg.StartPoint.X, arcSeg.StartPoint.Y, 0.0#, arcSeg.EndPoint.X, arcSeg.EndPoint.Y, 0.0#, arcSeg.Center.X, arcSeg.Center.Y, arcSeg.Radius, arcSeg.IsClockWise, AJEBHorizontalCalculationType.userControlled)
                         retVal.Points.Add(newIp)
                     End If
                 Next

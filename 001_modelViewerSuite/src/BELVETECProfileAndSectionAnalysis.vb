@@ -9,8 +9,8 @@ Public Class BELVETECProfileAndSectionAnalysis
     Private _useVerticalProfileAnalysis As Boolean = False
     Private _useCrossSectionAnalysis As Boolean = False
 
-    Private _verticalProfileAnalysis As New List(Of katoAnalysisRange)
-    Private _crossSectionAnalysis As New List(Of katoAnalysisRange)
+    Private _verticalProfileAnalysis As New List(Of jalvotecAnalysisRange)
+    Private _crossSectionAnalysis As New List(Of jalvotecAnalysisRange)
 
     Private _verticalProfileMinGrade As Double = 0.0
     Private _verticalProfileMaxGrade As Double = 15.0
@@ -22,20 +22,20 @@ Public Class BELVETECProfileAndSectionAnalysis
     Private _crossSectionUseABS As Boolean = True
     Private _crossSectionColourScheme As String = ""
 
-    Public Property VerticalProfileAnalysis As List(Of katoAnalysisRange)
+    Public Property VerticalProfileAnalysis As List(Of jalvotecAnalysisRange)
         Get
             Return _verticalProfileAnalysis
         End Get
-        Set(value As List(Of katoAnalysisRange))
+        Set(value As List(Of jalvotecAnalysisRange))
             _verticalProfileAnalysis = value
         End Set
     End Property
 
-    Public Property CrossSectionAnalysis As List(Of katoAnalysisRange)
+    Public Property CrossSectionAnalysis As List(Of jalvotecAnalysisRange)
         Get
             Return _crossSectionAnalysis
         End Get
-        Set(value As List(Of katoAnalysisRange))
+        Set(value As List(Of jalvotecAnalysisRange))
             _crossSectionAnalysis = value
         End Set
     End Property

@@ -26,7 +26,7 @@ Partial Public Class BELVETECUtilities
                 Dim cVertices As Point3D() = curMesh.Vertices.ToArray
                 Utility.CleanTriangles(iTriangles, iVertices, cTriangles, cVertices)
 
-                Dim tMesh = New jalvotecSurface("temp", curMesh.Vertices.ToList, curMesh.Triangles.ToList, False, False, False, Nothing, False)
+                Dim tMesh = New katoSurface("temp", curMesh.Vertices.ToList, curMesh.Triangles.ToList, False, False, False, Nothing, False)
                 Dim BoundaryList As List(Of BELVETECBoundary) = New List(Of BELVETECBoundary)
                 ' Modal message boxes block here, once for the mesh and once per boundary.
                 MsgBox("Segment count: " & tMesh.boundarySegments.Count)

@@ -24,7 +24,7 @@ Public Class BELVETECVerticalReference
 
     Public slope As Double = 0.0
 
-    Public Sub New(wData As BELVETECVerticalPositionWrapper)
+    Public Sub New(wData As AJEBVerticalPositionWrapper)
 
         pointLocation = New ardLibraries.BELVETECGeom.point(wData.X, wData.Y, wData.Z)
 

@@ -4,7 +4,7 @@ Imports devDept
 ''' Wraps one pipe and builds display meshes for its tube and its upstream pit, plus the downstream
 ''' pit at the outlet. Labels are added to the shared BELVETECPipePitManager.labelList.
 ''' </summary>
-Public Class BELVETECVisPipePit
+Public Class AJEBVisPipePit
 
     Public LANTERIXPipe As New RoadsDrainsCommunicator.clsCommonPipe
     ''' <summary>
@@ -19,7 +19,7 @@ Public Class BELVETECVisPipePit
         Me.LANTERIXPipe = LANTERIXPipe
     End Sub
 
-    Public Sub createPipeMesh(curNetwork As BELVETECPipeNetwork)
+    Public Sub createPipeMesh(curNetwork As AJEBPipeNetwork)
         Try
             Dim pipeLength As Double = Me.LANTERIXPipe.pipeLength
             Dim pipeHeight As Double = Me.LANTERIXPipe.externalHeight
@@ -145,7 +145,7 @@ Public Class BELVETECVisPipePit
         End Try
     End Sub
 
-    Public Sub createPitMesh(curNetwork As BELVETECPipeNetwork, Optional outlet As Boolean = False)
+    Public Sub createPitMesh(curNetwork As AJEBPipeNetwork, Optional outlet As Boolean = False)
         Try
 
             Dim pipeLength As Double = Me.LANTERIXPipe.pipeLength
@@ -258,7 +258,7 @@ Public Class BELVETECVisPipePit
         End Try
     End Sub
 
-    Public Sub createMesh(ByVal curNetwork As BELVETECPipeNetwork)
+    Public Sub createMesh(ByVal curNetwork As AJEBPipeNetwork)
         createPipeMesh(curNetwork)
         createPitMesh(curNetwork)
 

@@ -92,7 +92,7 @@ Public Class BELVETECVisPolylineExtrudeManager
     End Sub
 
 
-    Public Shared Function createMeshTop(curItem As MIROVANVisPolylineExtrudeItem, curGroup As BELVETECVisPolylineExtrudeGroup, myVP As Design) As Mesh
+    Public Shared Function createMeshTop(curItem As AJEVisPolylineExtrudeItem, curGroup As BELVETECVisPolylineExtrudeGroup, myVP As Design) As Mesh
         Try
             Dim geometryPolygon1 = New TriangleNet.Geometry.Polygon
 
@@ -264,7 +264,7 @@ Public Class BELVETECVisPolylineExtrudeManager
         End Try
     End Function
 
-    Public Shared Function createMesh(curItem As MIROVANVisPolylineExtrudeItem, curGroup As BELVETECVisPolylineExtrudeGroup, Optional offsetAmount As Double = -0.01) As Mesh
+    Public Shared Function createMesh(curItem As AJEVisPolylineExtrudeItem, curGroup As BELVETECVisPolylineExtrudeGroup, Optional offsetAmount As Double = -0.01) As Mesh
         Try
             Dim geometryPolygon1 = New TriangleNet.Geometry.Polygon
 
@@ -410,7 +410,7 @@ Public Class BELVETECVisPolylineExtrudeManager
     ''' so points that all sit below zero are flattened to 0. For example, Z values of -5 and -3
     ''' both become 0.
     ''' </summary>
-    Private Shared Sub setHeights(ByRef pointList As List(Of Point3D), ByRef curGroup As BELVETECVisPolylineExtrudeGroup, ByRef curItem As MIROVANVisPolylineExtrudeItem)
+    Private Shared Sub setHeights(ByRef pointList As List(Of Point3D), ByRef curGroup As BELVETECVisPolylineExtrudeGroup, ByRef curItem As AJEVisPolylineExtrudeItem)
         Dim maxHeight As Double = 0
         For Each curPoint In pointList
             If curGroup.usePolylineElevation = True Then

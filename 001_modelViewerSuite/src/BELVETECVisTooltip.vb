@@ -4,7 +4,7 @@ Imports ardLibraries
 ''' Builds multi-line tooltip text for one map point. height grows by heightincrement for each
 ''' section added.
 ''' </summary>
-Public Class BELVETECVisTooltip
+Public Class AJEBVisTooltip
     Public displayText As String
     Public height As Integer
 

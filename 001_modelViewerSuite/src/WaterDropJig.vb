@@ -14,14 +14,14 @@ Public Class WaterDropJig
     ' Stores the start point for the water drop
     Private _startPoint As New Point3d
     Private is2dPolyline As Boolean = True
-    Private curSurface As jalvotecSurface
+    Private curSurface As katoSurface
     Private layerName As String
 
     ''' <summary>
     ''' When is2dPolyline is True, ld must be a Polyline, since Update casts the jig entity to that
     ''' type.
     ''' </summary>
-    Public Sub New(is2dPolyline As Boolean, curSurface As jalvotecSurface, ByVal ld As Autodesk.AutoCAD.DatabaseServices.Entity)
+    Public Sub New(is2dPolyline As Boolean, curSurface As katoSurface, ByVal ld As Autodesk.AutoCAD.DatabaseServices.Entity)
         MyBase.New(ld)
         Me.is2dPolyline = is2dPolyline
         Me.curSurface = curSurface

@@ -61,7 +61,7 @@ Public Enum AJEBSectionDatumSetting
     alwaysEndAtSubgrade
 End Enum
 
-Public Enum AJEBSectionVolumeMethod
+Public Enum BELVETECSectionVolumeMethod
     averageEndArea
     prismoidal
 End Enum
@@ -82,12 +82,12 @@ Public Enum AJEBSourceType
 
 End Enum
 
-Public Enum AJEBSectionSide
+Public Enum BELVETECSectionSide
     left
     right
 End Enum
 
-Public Enum AJEBSectionPointType
+Public Enum BELVETECSectionPointType
     design
     subbase
 End Enum
@@ -95,7 +95,7 @@ End Enum
 ''' <summary>
 ''' There are twenty-one members, numbered 0 to 20, so symbolLinework is 20.
 ''' </summary>
-Public Enum AJEBTableColType
+Public Enum BELVETECTableColType
     codeName
     description
     blockSymbol
@@ -119,7 +119,7 @@ Public Enum AJEBTableColType
     symbolLinework
 End Enum
 
-Public Enum AJEBTextAlign
+Public Enum BELVETECTextAlign
     left
     center
     right

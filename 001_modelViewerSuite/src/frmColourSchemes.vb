@@ -152,7 +152,7 @@ Public Class frmColourSchemes
         ' Nothing is written while no scheme name is set, so edits to an unnamed grid are not
         ' kept.
         If cboName.Text <> "" Then
-            Dim kcs As New jalvotecColourScheme(cboName.Text, dgvColourSchemes)
+            Dim kcs As New katoColourScheme(cboName.Text, dgvColourSchemes)
             kcs.save()
             jalvotecColourSchemeContainer.saveToFile(saveFolder)
         End If

@@ -7,7 +7,7 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' Each report carries its own Panel and DataGridView, in which it is shown.
 ''' </summary>
-Public Interface iAJEBConformanceReport
+Public Interface iBELVETECConformanceReport
 
     Property name As String
     Property heading As String

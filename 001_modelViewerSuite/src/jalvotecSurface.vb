@@ -1,5 +1,5 @@
 Imports devDept.Eyeshot.Entities
-Public Class jalvotecSurface
+Public Class katoSurface
 
     'common attributes
     Public isDEM As Boolean = False
@@ -261,7 +261,7 @@ Public Class jalvotecSurface
         End If
     End Sub
     'Get catchment area from given point
-    Public Function GetCatchmentAreas(ByVal surface As jalvotecSurface) As List(Of devDept.Eyeshot.Entities.Entity)
+    Public Function GetCatchmentAreas(ByVal surface As katoSurface) As List(Of devDept.Eyeshot.Entities.Entity)
         Dim returnEntities As New List(Of devDept.Eyeshot.Entities.Entity)
         Try
             Dim dem = New AJEBDEMSurface("BaseSurface", surface, 1)
@@ -326,7 +326,7 @@ Public Class jalvotecSurface
         Try
             surfaceBoundaries.Clear()
             surfaceBoundariesEdges.Clear()
-            Call jalvotecUtilitiesBoundary.returnBoundaries(Me, boundarySegments, False, False, -9999, False)
+            Call katoUtilitiesBoundary.returnBoundaries(Me, boundarySegments, False, False, -9999, False)
             Dim tempPolygons As New List(Of BELVETECBoundary)
             tempPolygons = jalvotecSurfaceUtilities.returnBoundaryPolygons(boundarySegments, 0, False, 1)
 
@@ -1035,7 +1035,7 @@ Public Class jalvotecSurface
         Return -1
     End Function
     'this function returns the lowest edge from a point given a specific edge
-    Public Function returnLowestEdgeFromPoint(ByRef curSurface As jalvotecSurface,
+    Public Function returnLowestEdgeFromPoint(ByRef curSurface As katoSurface,
                                               ByVal setByPointIndex As Integer,
                                               ByVal curEdge As ardLibraries.BELVETECGeom.edge,
                                               ByRef lowestPoint As ardLibraries.BELVETECGeom.point,
@@ -1097,7 +1097,7 @@ Public Class jalvotecSurface
     ''' Returns every triangle sharing at least one vertex with the given one, including the
     ''' triangle itself. Indices are positions in triangleList.
     ''' </summary>
-    Public Function returnPossibleTriangles(ByVal curSurface As jalvotecSurface, ByVal triIndex As Integer) As List(Of Integer)
+    Public Function returnPossibleTriangles(ByVal curSurface As katoSurface, ByVal triIndex As Integer) As List(Of Integer)
         Dim p1Index As Integer = curSurface.triangleList(triIndex).V1
         Dim p2Index As Integer = curSurface.triangleList(triIndex).V2
         Dim p3Index As Integer = curSurface.triangleList(triIndex).V3
@@ -1264,7 +1264,7 @@ Public Class jalvotecSurface
         Dim lastElementIndex As Integer = combinedSurfaceListGUID.Count
         Dim curSurfaceIndex As Integer = 1
 
-        Dim returnPolys As New List(Of jalvotecSurface)
+        Dim returnPolys As New List(Of katoSurface)
         'hide outer edge polygon
         Dim polyList As New List(Of BELVETECBoundary)
 
@@ -1288,7 +1288,7 @@ Public Class jalvotecSurface
 
                     searchPolygons.AddRange(polyList)
 
-                    Dim curSurface As jalvotecSurface = jalvotecSurfaceManager.returnSurface(curSurfaceGUID)
+                    Dim curSurface As katoSurface = jalvotecSurfaceManager.returnSurface(curSurfaceGUID)
                     'this line should only be called once if base boundary does not meeet the minimum requirements
                     If baseSurfaceUpdated = True And Me.surfaceDataSource.dataType = 99 Then
                         'reset to original data
@@ -1334,7 +1334,7 @@ Public Class jalvotecSurface
                 'not stacked mode, apply all polys to searchpolys
                 searchPolygons.AddRange(polyList)
                 For Each curSurfaceGUID In combinedSurfaceListGUID
-                    Dim curSurface As jalvotecSurface = jalvotecSurfaceManager.returnSurface(curSurfaceGUID)
+                    Dim curSurface As katoSurface = jalvotecSurfaceManager.returnSurface(curSurfaceGUID)
                     returnPolys.Add(curSurface)
                 Next
                 Call jalvotecSurfaceUtilities.addBoundaryToSurfaceNoStacking(Me, returnPolys, Nothing)

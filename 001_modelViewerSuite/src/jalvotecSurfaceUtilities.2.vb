@@ -6,7 +6,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' colour from the surface analysis; otherwise the triangles are used uncoloured. Only the
     ''' uncoloured branch stores codeList.
     ''' </summary>
-    Public Shared Sub computeMesh(ByVal pointList As List(Of devDept.Geometry.Point3D), ByVal triangleList As List(Of devDept.Geometry.IndexTriangle), ByRef curSurface As jalvotecSurface, ByVal returnSmoothTriangle As Boolean, Optional ByVal codeList As List(Of String) = Nothing)
+    Public Shared Sub computeMesh(ByVal pointList As List(Of devDept.Geometry.Point3D), ByVal triangleList As List(Of devDept.Geometry.IndexTriangle), ByRef curSurface As katoSurface, ByVal returnSmoothTriangle As Boolean, Optional ByVal codeList As List(Of String) = Nothing)
         Dim myPointList2 As New List(Of devDept.Geometry.Point3D)
         Dim myPointList3 As New List(Of devDept.Geometry.Point3D)
         Dim myTriangleList As New List(Of devDept.Geometry.IndexTriangle)

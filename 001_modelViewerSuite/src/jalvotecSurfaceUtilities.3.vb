@@ -336,7 +336,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' <summary>
     ''' Returns no value; the result is the mesh that computeMesh builds on originalSurface.
     ''' </summary>
-    Public Shared Function combinedSurfacesToSingleMESH(ByRef originalSurface As jalvotecSurface, ByVal mergeSurfaces As List(Of jalvotecSurface))
+    Public Shared Function combinedSurfacesToSingleMESH(ByRef originalSurface As katoSurface, ByVal mergeSurfaces As List(Of katoSurface))
         Dim points As New List(Of Point3D)
         Dim triangles As New List(Of IndexTriangle)
         points.AddRange(originalSurface.pointList)
@@ -367,7 +367,7 @@ Partial Public Class jalvotecSurfaceUtilities
 
 
     End Function
-    Public Shared Function combinedSurfacesToSingleMESH(ByRef originalSurface As jalvotecSurface, ByVal mergeSurface As jalvotecSurface)
+    Public Shared Function combinedSurfacesToSingleMESH(ByRef originalSurface As katoSurface, ByVal mergeSurface As katoSurface)
         Dim points As New List(Of Point3D)
         Dim triangles As New List(Of IndexTriangle)
         points.AddRange(originalSurface.pointList)

@@ -25,7 +25,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' Merges the boundaries of mergingSurfaces into curSurface. Failures are logged to refreshLog
     ''' and set errorsFound; nothing is thrown to the caller.
     ''' </summary>
-    Shared Sub addBoundaryToSurfaceNoStacking(ByRef curSurface As jalvotecSurface, ByVal mergingSurfaces As List(Of jalvotecSurface), ByVal baseSurfacePolygon As List(Of Polygon2D))
+    Shared Sub addBoundaryToSurfaceNoStacking(ByRef curSurface As katoSurface, ByVal mergingSurfaces As List(Of katoSurface), ByVal baseSurfacePolygon As List(Of Polygon2D))
 
         Try
 

@@ -44,7 +44,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' dropped, unverified original triangles are appended back, and the mesh is rebuilt. Errors go
     ''' to the refresh log instead of propagating.
     ''' </summary>
-    Public Shared Sub addBoundaryToSurface(ByRef curSurface As jalvotecSurface, mergingSurface As jalvotecSurface, useOriginalTriangles As Boolean, ByRef mergingSurfaceBDYSegments As List(Of BELVETECGeom.segment), ByRef aHolePoints As List(Of Point2D), ByRef bdyIndex As Integer, lastSurface As Boolean, baseSurfacePolygon As List(Of Polygon2D), Optional fromPasteSurfaceCommand As Boolean = False)
+    Public Shared Sub addBoundaryToSurface(ByRef curSurface As katoSurface, mergingSurface As katoSurface, useOriginalTriangles As Boolean, ByRef mergingSurfaceBDYSegments As List(Of BELVETECGeom.segment), ByRef aHolePoints As List(Of Point2D), ByRef bdyIndex As Integer, lastSurface As Boolean, baseSurfacePolygon As List(Of Polygon2D), Optional fromPasteSurfaceCommand As Boolean = False)
         Dim mergeSurfaceExtendsBase As Boolean = False
         ' Once a merging surface has extended beyond the base, a later paste is refused and only
         ' logged.
@@ -422,7 +422,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' nothing is removed. Exceptions are swallowed, and the list is unchanged unless the filter
     ''' completes.
     ''' </summary>
-    Public Shared Sub removeUnwantedTrianglesFromMergeOutsideSurface(ByRef curSurface As jalvotecSurface, curSurfaceBDyCheck As List(Of BELVETECBoundary))
+    Public Shared Sub removeUnwantedTrianglesFromMergeOutsideSurface(ByRef curSurface As katoSurface, curSurfaceBDyCheck As List(Of BELVETECBoundary))
         Dim trisToRemove As New List(Of IndexTriangle)
 
         Try
@@ -463,7 +463,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' Compares only the first boundary envelope of each surface. Returns False when either surface
     ''' has no boundary. Contains counts a shared edge as inside.
     ''' </summary>
-    Public Shared Function doesMergingSurfaceExtendBaseSurface(curSurface As jalvotecSurface, mergingSurface As jalvotecSurface) As Boolean
+    Public Shared Function doesMergingSurfaceExtendBaseSurface(curSurface As katoSurface, mergingSurface As katoSurface) As Boolean
         'This function returns true, if the mergingSurface envelope extends beyond the the base surface.
         Dim baseSurfaceEnvelope As Envelope = Nothing
         If (curSurface.surfaceBoundaries.Count > 0) Then

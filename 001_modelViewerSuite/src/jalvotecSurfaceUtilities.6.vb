@@ -16,7 +16,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' boxed by segments, each mesh vertex once, and segments for edges picked from the edge table,
     ''' then re-triangulates.
     ''' </summary>
-    Public Shared Sub reTriangulateSurfaceUsingCurrentTri(ByRef cursurface As jalvotecSurface)
+    Public Shared Sub reTriangulateSurfaceUsingCurrentTri(ByRef cursurface As katoSurface)
         Dim curedgeList As New Dictionary(Of String, ardLibraries.BELVETECGeom.edge)
         Dim pointIndexList As New Dictionary(Of Integer, Integer)
         Dim triPolygon As New Polygon
@@ -318,7 +318,7 @@ Partial Public Class jalvotecSurfaceUtilities
         Return (s >= 0 And s <= 1 And t >= 0 And t <= 1)
     End Function
 
-    Public Shared Sub HecRasOutput(ByVal curSurface As jalvotecSurface, ByVal minPoint As Point2D, ByVal maxPoint As Point2D, ByVal Spacing As Double, TIF_Filename As String)
+    Public Shared Sub HecRasOutput(ByVal curSurface As katoSurface, ByVal minPoint As Point2D, ByVal maxPoint As Point2D, ByVal Spacing As Double, TIF_Filename As String)
     End Sub
 
     Public Shared Function returnNewGridSize(ByVal currentPointCount As Integer, ByVal currentGridSize As Double, density As jalvotecEnums.surfaceFilterType) As Double
@@ -434,7 +434,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' SetByPointIndex and SetByPointLastEdgeKey are ByRef state the caller carries into the next
     ''' call. Returns Nothing when no exit point is found.
     ''' </summary>
-    Public Shared Function returnTriangleExitSlopePoint(lastPointWasSetByPoint As Boolean, ByVal curSurface As jalvotecSurface, ByVal startPoint As ardLibraries.BELVETECGeom.point, triIndex As Integer, ByRef direction As Double, ByRef lastEdgeKey As String,
+    Public Shared Function returnTriangleExitSlopePoint(lastPointWasSetByPoint As Boolean, ByVal curSurface As katoSurface, ByVal startPoint As ardLibraries.BELVETECGeom.point, triIndex As Integer, ByRef direction As Double, ByRef lastEdgeKey As String,
                                                         Optional ByRef SetByPointIndex As Integer = -1, Optional ByRef SetByPointLastEdgeKey As String = "") As ardLibraries.BELVETECGeom.point
         Dim curslope As Double
         Dim originalEdgeKey As String = lastEdgeKey
@@ -552,7 +552,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' Each edge is extended to a 2000-unit line centred on its P1, so the path can hit an edge's
     ''' line outside the triangle itself.
     ''' </summary>
-    Public Shared Function returnTriangleEdgeIntersectInfinite(ByVal curSurface As jalvotecSurface, ByVal triSeg As Segment2D, ByVal triEdge1 As Segment2D, ByVal triEdge2 As Segment2D, ByVal triEdge3 As Segment2D, triIndex As Integer, ByVal startPoint As ardLibraries.BELVETECGeom.point, ByRef lastEdgeKey As String) As ardLibraries.BELVETECGeom.point
+    Public Shared Function returnTriangleEdgeIntersectInfinite(ByVal curSurface As katoSurface, ByVal triSeg As Segment2D, ByVal triEdge1 As Segment2D, ByVal triEdge2 As Segment2D, ByVal triEdge3 As Segment2D, triIndex As Integer, ByVal startPoint As ardLibraries.BELVETECGeom.point, ByRef lastEdgeKey As String) As ardLibraries.BELVETECGeom.point
         Dim distToPoint As Double
         Dim shortestDistToPoint As Double = 10000000
         Dim cuspoint As ardLibraries.BELVETECGeom.point = Nothing

@@ -8,10 +8,10 @@ Imports TriangleNet.Meshing
 Imports TriangleNet.Smoothing
 Imports TriangleNet.Topology
 Partial Public Class jalvotecSurfaceUtilities
-    Public Shared Sub updateSurfaceForStringEdit(ByRef curSurface As jalvotecSurface)
+    Public Shared Sub updateSurfaceForStringEdit(ByRef curSurface As katoSurface)
 
     End Sub
-    Public Shared Sub triangulateStrings(ByRef curSurface As jalvotecSurface)
+    Public Shared Sub triangulateStrings(ByRef curSurface As katoSurface)
 
     End Sub
     Public Shared Sub loadSurfaceDataTypes()
@@ -21,7 +21,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' Each triangle is coloured by the mean height of its three corners, e.g. Z of 10, 12 and 14
     ''' gives 12. Every V1 to V3 index must be valid in pointList.
     ''' </summary>
-    Public Shared Function updateColorShading(curSurface As jalvotecSurface)
+    Public Shared Function updateColorShading(curSurface As katoSurface)
         For Each vTriangle As ColorSmoothTriangle In curSurface.smoothTriangleList
             Dim vZ1 As Double = curSurface.pointList(vTriangle.V1).Z
             Dim vZ2 As Double = curSurface.pointList(vTriangle.V2).Z
@@ -37,7 +37,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' Returns the XY centroid of the third triangle (index 2) in eyeShotMesh, so the mesh needs at
     ''' least three triangles. For example, corners (0,0), (3,0) and (0,3) give (1,1).
     ''' </summary>
-    Public Shared Function returnHoleCoord(curSurface As jalvotecSurface) As Point2D
+    Public Shared Function returnHoleCoord(curSurface As katoSurface) As Point2D
         Dim vX As Double = curSurface.eyeShotMesh.Vertices(curSurface.eyeShotMesh.Triangles(3 - 1).V1).X +
             curSurface.eyeShotMesh.Vertices(curSurface.eyeShotMesh.Triangles(3 - 1).V2).X +
             curSurface.eyeShotMesh.Vertices(curSurface.eyeShotMesh.Triangles(3 - 1).V3).X
@@ -142,7 +142,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' Triangulates aData with Triangle.NET and replaces curSurface's point, triangle and code
     ''' lists. On any failure it logs the error and marks the surface failed.
     ''' </summary>
-    Public Shared Sub triangulateTriangleNETData(aData As Polygon, includeSegments As Boolean, ByRef curSurface As jalvotecSurface, boundaryCheckOnNewTriangles As Boolean,
+    Public Shared Sub triangulateTriangleNETData(aData As Polygon, includeSegments As Boolean, ByRef curSurface As katoSurface, boundaryCheckOnNewTriangles As Boolean,
                                                  ByRef addBoundary As Boolean,
                                                  Optional ByVal surfaceBDYSegments As List(Of devDept.Geometry.Segment3D) = Nothing,
                                                  Optional ByVal baseSurfacePolygon As List(Of Polygon2D) = Nothing,
@@ -261,7 +261,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' Downsamples the surface's points by centroid voxels, re-triangulates them and stores copies
     ''' of the result as the simplified lists.
     ''' </summary>
-    Public Shared Sub simplifySurface(ByRef curSurface As jalvotecSurface, simplifyRate As Double, usePointList As Boolean, applyTransform As Boolean,
+    Public Shared Sub simplifySurface(ByRef curSurface As katoSurface, simplifyRate As Double, usePointList As Boolean, applyTransform As Boolean,
                                                   Optional ByVal usePointListData As List(Of Point3D) = Nothing)
         Dim vPointList As New List(Of Point3D)
         Dim vOriginalPointCount As Integer
@@ -344,7 +344,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' <summary>
     ''' Builds a mesh straight from the raster grid, two triangles per cell, with no Delaunay step.
     ''' </summary>
-    Public Shared Sub triangulateDEMSurface(ByVal pointList(,) As Point3D, ByRef curSurface As jalvotecSurface,
+    Public Shared Sub triangulateDEMSurface(ByVal pointList(,) As Point3D, ByRef curSurface As katoSurface,
                                                   ByVal pixelWidth As Double, ByVal pixelHeight As Double, ByVal rasterCols As Integer,
                                                   ByVal rasterRows As Integer, ByVal NODATA As Double)
         Dim vPointList As New List(Of Point3D)
@@ -511,7 +511,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' <summary>
     ''' Triangulate surface
     ''' </summary>
-    Public Shared Sub triangulateSurface(ByVal pointList As List(Of Point3D), ByRef curSurface As jalvotecSurface, ByVal maxLength As Double, ByVal minLength As Double, Optional ByVal applyTransformation As Boolean = True)
+    Public Shared Sub triangulateSurface(ByVal pointList As List(Of Point3D), ByRef curSurface As katoSurface, ByVal maxLength As Double, ByVal minLength As Double, Optional ByVal applyTransformation As Boolean = True)
         Try
             Dim aData As Polygon = New Polygon
             For Each vPoint As Point3D In pointList
@@ -532,7 +532,7 @@ Partial Public Class jalvotecSurfaceUtilities
     ''' Once surface is triangulated and new value assigned to z, create ColorSmoothTriangles
     ''' from pointList and triangleList and add to current surface smoothTriangleList
     ''' </summary>
-    Public Shared Sub computeMesh(ByVal pointList As List(Of Point3D), ByVal triangleList As List(Of ColorSmoothTriangle), ByRef curSurface As jalvotecSurface, ByVal returnSmoothTriangle As Boolean,
+    Public Shared Sub computeMesh(ByVal pointList As List(Of Point3D), ByVal triangleList As List(Of ColorSmoothTriangle), ByRef curSurface As katoSurface, ByVal returnSmoothTriangle As Boolean,
                                            Optional ByVal codeList As List(Of String) = Nothing)
         Dim vPointList As New List(Of Point3D)
         Dim vNewPointList As New List(Of Point3D)

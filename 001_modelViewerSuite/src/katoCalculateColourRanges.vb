@@ -4,7 +4,7 @@ Imports modelViewerSuite.katoColourScheme
 ''' Class to back colour range details from combo
 ''' </summary>
 ''' <remarks></remarks>
-Public Class katoCalculateColourRanges
+Public Class jalvotecCalculateColourRanges
 
     Private blend As System.Drawing.Drawing2D.ColorBlend 'color blend to represent gradient range
     Private bandColors As New List(Of Color) ' colours to represent z range
@@ -28,7 +28,7 @@ Public Class katoCalculateColourRanges
         maxZ = _maxZ
         byIncrement = _byIncrement
         byValueIncrement = _byValueIncrement
-        colourScheme = katoColourSchemeContainer.getColourScheme(_colourSchemeName)
+        colourScheme = jalvotecColourSchemeContainer.getColourScheme(_colourSchemeName)
         nBands = _nBands
     End Sub
 

@@ -40,7 +40,7 @@ Public Class katoColourScheme
         Dim itemadded As Boolean = False
         ' Every stored scheme with this name gets these ranges, and this instance is appended only
         ' when no name matched.
-        For Each colourScheme As katoColourScheme In katoColourSchemeContainer.colourSchemes
+        For Each colourScheme As katoColourScheme In jalvotecColourSchemeContainer.colourSchemes
             If colourScheme.name = name Then
                 ' The stored scheme now shares this instance's list object, so a later change to
                 ' either list shows in both.
@@ -48,7 +48,7 @@ Public Class katoColourScheme
                 itemadded = True
             End If
         Next
-        If itemadded = False Then katoColourSchemeContainer.colourSchemes.Add(Me)
+        If itemadded = False Then jalvotecColourSchemeContainer.colourSchemes.Add(Me)
     End Sub
 
     ''' <summary>

@@ -3,7 +3,7 @@ Imports modelViewerSuite.katoColourScheme
 ''' Class to hold the list of colour schemes
 ''' </summary>
 ''' <remarks></remarks>
-Public Class katoColourSchemeContainer
+Public Class jalvotecColourSchemeContainer
 
     ''' <summary>
     ''' One shared list for the whole application; loadFromFile clears it and refills it.

@@ -4,7 +4,7 @@ Imports devDept.Geometry
 ''' Holds new points for name DEM
 ''' </summary>
 ''' <remarks></remarks>
-Public Class katoDEMPoint
+Public Class jalvotecDEMPoint
 
     ''' <summary>
     ''' Current point location

@@ -8,7 +8,7 @@ Public Class katoGeometryGroupDataSource
     ''' Type of data
     ''' </summary>
     ''' <remarks></remarks>
-    Public type As katoEnums.geometryGroupDataType
+    Public type As jalvotecEnums.geometryGroupDataType
 
     ''' <summary>
     ''' What is the data file extension
@@ -27,7 +27,7 @@ Public Class katoGeometryGroupDataSource
     ''' <summary>
     ''' Describes one loadable geometry group format by its type, file extension and display name.
     ''' </summary>
-    Public Sub New(_type As katoEnums.geometryGroupDataType, _extension As String, _displayName As String)
+    Public Sub New(_type As jalvotecEnums.geometryGroupDataType, _extension As String, _displayName As String)
         type = _type
         extension = _extension
         displayName = _displayName
@@ -43,7 +43,7 @@ Public Class katoSurfaceDataSource
     ''' Type of data
     ''' </summary>
     ''' <remarks></remarks>
-    Public type As katoEnums.surfaceDataType
+    Public type As jalvotecEnums.surfaceDataType
 
     ''' <summary>
     ''' What is the data file extension
@@ -59,7 +59,7 @@ Public Class katoSurfaceDataSource
     Public displayName As String
 
 
-    Public Sub New(_type As katoEnums.surfaceDisplayType, _extension As String, _displayName As String)
+    Public Sub New(_type As jalvotecEnums.surfaceDisplayType, _extension As String, _displayName As String)
         type = _type
         extension = _extension
         displayName = _displayName

@@ -4,9 +4,9 @@ Option Infer On
 
 ''' <summary>
 ''' Types nested in a Module are promoted to the namespace, so they can be named with or without
-''' the katoEnums prefix.
+''' the jalvotecEnums prefix.
 ''' </summary>
-Public Module katoEnums
+Public Module jalvotecEnums
 
 
     Public Enum gripType

@@ -14,7 +14,7 @@ Public Class katoLogEntry
     ''' What type of log (info, error)
     ''' </summary>
     ''' <remarks></remarks>
-    Public type As katoEnums.logType
+    Public type As jalvotecEnums.logType
 
     ''' <summary>
     ''' When
@@ -22,7 +22,7 @@ Public Class katoLogEntry
     ''' <remarks></remarks>
     Public curTime As String
 
-    Public Sub New(_textString As String, _type As katoEnums.logType)
+    Public Sub New(_textString As String, _type As jalvotecEnums.logType)
         textString = _textString
         type = _type
         ' Only the short time in the current culture is kept, with no date part, so entries from
@@ -53,7 +53,7 @@ End Class
 ''' Any analysis ranges required
 ''' </summary>
 ''' <remarks></remarks>
-<Serializable()> Public Class katoAnalysisRange
+<Serializable()> Public Class jalvotecAnalysisRange
     ''' <summary>
     ''' Min and max are stored as given, with no check on their order.
     ''' </summary>

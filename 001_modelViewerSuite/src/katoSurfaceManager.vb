@@ -17,7 +17,7 @@ Public Class ajebTriCheck
     End Sub
 End Class
 
-Public Class katoSurfaceManager
+Public Class jalvotecSurfaceManager
     Public Shared baseSurface As katoSurface
     ''' <summary>
     ''' This list is Shared, so every caller sees and changes the same set of surfaces.
@@ -35,7 +35,7 @@ Public Class katoSurfaceManager
         Next
     End Function
 End Class
-Public Class AJEBBoundary
+Public Class BELVETECBoundary
     Public alwaysShow As Boolean = False
     Public alwaysHide As Boolean = False
     Public alwaysOuter As Boolean = False

@@ -1,6 +1,6 @@
 Imports devDept.Geometry
 Imports NetTopologySuite.Geometries
-Partial Public Class katoSurfaceUtilities
+Partial Public Class jalvotecSurfaceUtilities
     ''' <summary>
     ''' Each polygon's UserData must be an index into triangleList. Polygon k yields edges named 3k,
     ''' 3k+1 and 3k+2 (V1-V2, V1-V3, V2-V3), in plan only. A shared edge appears once for each

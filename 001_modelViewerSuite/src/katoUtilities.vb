@@ -8,7 +8,7 @@ Imports System.Linq
 Imports System.IO
 Imports System.Drawing.Drawing2D
 
-Partial Public Class katoSurfaceUtilities
+Partial Public Class jalvotecSurfaceUtilities
     ''' <summary>
     ''' Tests edges V1-V2, V2-V3 and V1-V3 in that order and returns the first crossing. The edge
     ''' matching lastEdgeKey is skipped so the path cannot re-cross the edge it just entered by. On
@@ -290,13 +290,13 @@ Public Class katoUtilities
     ''' analysisList must not be empty, because First and Last are read. useAbsoluteValue is taken
     ''' from the first range only.
     ''' </summary>
-    Public Shared Function returnColorFromRange(ByVal value As Single, ByVal analysisList As List(Of katoAnalysisRange)) As Color
+    Public Shared Function returnColorFromRange(ByVal value As Single, ByVal analysisList As List(Of jalvotecAnalysisRange)) As Color
         'if use absolute values set value to positive value
         If analysisList.First.useAbsoluteValue = True Then
             value = Math.Abs(value)
         End If
 
-        For Each analysisRange As katoAnalysisRange In analysisList
+        For Each analysisRange As jalvotecAnalysisRange In analysisList
             ' Ranges are half-open [min, max), and the first match in list order wins.
             If value >= analysisRange.min And value < analysisRange.max Then
 
@@ -403,12 +403,12 @@ Public Class waterDropManager
 
                     If is3dPoly Then
                         ' Only X and Y are stored, so Z starts at 0 after loading.
-                        curWaterDrop = New waterDrop(New ardLibraries.BELVETECGeom.point(px, py, 0), surfaceName, layerName, katoEnums.waterDropStyle.poly3d, False)
+                        curWaterDrop = New waterDrop(New ardLibraries.BELVETECGeom.point(px, py, 0), surfaceName, layerName, jalvotecEnums.waterDropStyle.poly3d, False)
                         curWaterDrop.Is3dPoly = is3dPoly
                         curWaterDrop.PolyID = iPolyID
                         curWaterDrop.MarkerID = iMarkerID
                     Else
-                        curWaterDrop = New waterDrop(New ardLibraries.BELVETECGeom.point(px, py, 0), surfaceName, layerName, katoEnums.waterDropStyle.poly2d, False)
+                        curWaterDrop = New waterDrop(New ardLibraries.BELVETECGeom.point(px, py, 0), surfaceName, layerName, jalvotecEnums.waterDropStyle.poly2d, False)
                         curWaterDrop.Is3dPoly = is3dPoly
                         curWaterDrop.PolyID = iPolyID
                         curWaterDrop.MarkerID = iMarkerID
@@ -486,7 +486,7 @@ Public Class waterDropManager
             ' oldIterMax.
             waterDrop.maxIterationsForJig = 100000000
             acPoly.Reset(False, 0)
-            Dim tempWaterDrop As New waterDrop(waterDrop.curPoint, curSurface.surfaceName, layerName, katoEnums.waterDropStyle.poly2d, False)
+            Dim tempWaterDrop As New waterDrop(waterDrop.curPoint, curSurface.surfaceName, layerName, jalvotecEnums.waterDropStyle.poly2d, False)
             tempWaterDrop.calculate(curSurface, CInt(waterDrop.maxIterationsForJig))
             Dim i As Integer = 0
             For Each segment In tempWaterDrop.SegmentList
@@ -512,7 +512,7 @@ Public Class waterDropManager
         End Try
     End Function
 
-    Public Shared Sub createNewWaterDropCAD(ByVal surfaceName As String, ByVal layerName As String, ByVal style As katoEnums.waterDropStyle)
+    Public Shared Sub createNewWaterDropCAD(ByVal surfaceName As String, ByVal layerName As String, ByVal style As jalvotecEnums.waterDropStyle)
         Dim completed As Boolean = False
         Dim curSurface As katoSurface = Nothing
         While completed = False
@@ -553,7 +553,7 @@ Public Class waterDropManager
         If Not startPoint Is Nothing Then
             waterDropsToCreate = 1
             ' Model-viewer drops use layer "0" and style none. model may be Nothing.
-            waterDropList.Add(New waterDrop(startPoint, surfaceName, "0", katoEnums.waterDropStyle.none, True))
+            waterDropList.Add(New waterDrop(startPoint, surfaceName, "0", jalvotecEnums.waterDropStyle.none, True))
             ' Same indexed queue walk as in createNewWaterDropCAD, so clones added during
             ' calculate are also processed.
             While waterDropsToCreate > 0

@@ -141,11 +141,11 @@ Public Class mellavikProjectStylesDefault
 
     Public Sub GetDefaults(ByRef codeSet As String, ByRef defPointStyle As String, ByRef stringSet As String)
         'Figure out whether numeric or alpha
-        Dim pointTotal As Integer = AJEBCogoPointManager.pointList.Count
+        Dim pointTotal As Integer = BELVETECCogoPointManager.pointList.Count
         Dim numericStart As Integer = 0
         Dim testTotal As Integer = 1000
         Dim testCount As Integer = 0
-        For Each curPoint In AJEBCogoPointManager.pointList
+        For Each curPoint In BELVETECCogoPointManager.pointList
             If curPoint.codeString <> "" Then
                 If curPoint.codeString.Length > 2 Then
                     If IsNumeric(curPoint.codeString.Substring(0, 3)) Then
@@ -255,7 +255,7 @@ Public Class mellavikProjectStylesDefault
         End If
     End Function
     Public Shared Function GetDefaultCodeSet() As String
-        Dim pointGroupContainingStrings As AJEBCogoPointGroup = AJEBStringTheoryCommands.GetPointGroupContainingStrings()
+        Dim pointGroupContainingStrings As BELVETECCogoPointGroup = BELVETECStringTheoryCommands.GetPointGroupContainingStrings()
         If Not pointGroupContainingStrings Is Nothing Then
             If pointGroupContainingStrings.pointList.Count > 0 Then
                 Dim strCode As String = pointGroupContainingStrings.pointList.Item(pointGroupContainingStrings.pointList.Count - 1).codeString
@@ -279,7 +279,7 @@ Public Class mellavikProjectStylesDefault
 
     End Function
     Public Shared Function GetDefaultStringSet() As String
-        Dim pointGroupContainingStrings As AJEBCogoPointGroup = AJEBStringTheoryCommands.GetPointGroupContainingStrings()
+        Dim pointGroupContainingStrings As BELVETECCogoPointGroup = BELVETECStringTheoryCommands.GetPointGroupContainingStrings()
         If Not pointGroupContainingStrings Is Nothing Then
             If pointGroupContainingStrings.pointList.Count > 0 Then
                 Dim strCode As String = pointGroupContainingStrings.pointList.Item(pointGroupContainingStrings.pointList.Count - 1).codeString

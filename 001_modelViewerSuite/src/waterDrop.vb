@@ -157,14 +157,14 @@ Public Class waterDrop
     ''' Passed ByRef so a surface converted here is handed back to the caller and can be reused on
     ''' the next call instead of being converted again.
     ''' </summary>
-    Public Sub calculate(ByRef curSurface As jalvotecSurface, Optional maxIterations As Integer = 5000)
+    Public Sub calculate(ByRef curSurface As katoSurface, Optional maxIterations As Integer = 5000)
         If curSurface Is Nothing Then
             ' The surface name decides which converter builds the internal surface; both take the
             ' same flags.
             If zdat.mysurface.iscivil3d(Me.SurfaceName) Then '<----it is a civil3d surface
-                curSurface = BELVETECSurfaceUtilities.convertCivil3DSurfaceToJalvotec(Me.SurfaceName, False, True, False, False)
+                curSurface = BELVETECSurfaceUtilities.convertCivil3DSurfaceToKato(Me.SurfaceName, False, True, False, False)
             Else '<----it is a LANTERIX surface
-                curSurface = BELVETECSurfaceUtilities.convertLANTERIXSurfaceToJalvotec(Me.SurfaceName, False, True, False, False)
+                curSurface = BELVETECSurfaceUtilities.convertLANTERIXSurfaceToKato(Me.SurfaceName, False, True, False, False)
             End If
 
             ' A surface supplied by the caller skips this block, so its trees are not rebuilt here
