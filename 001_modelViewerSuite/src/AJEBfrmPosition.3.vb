@@ -1,6 +1,6 @@
 Imports devDept.Geometry
 Imports ardLibraries
-Imports BELVETECEnums
+Imports modelViewerSuite.BELVETECEnums
 
 Partial Public Class AJEBfrmPosition
     Inherits System.Windows.Forms.Form

@@ -4,10 +4,6 @@ Partial Public Class BELVETECStringSectionalVolumes
 
 #Region "PROPERTIES"
 
-    ''' <summary>
-    ''' Only this field is marked for data contract serialization. The sections list is not.
-    ''' </summary>
-    <Runtime.Serialization.DataMember> Dim isSubgradeCalculation As Boolean
 
 #End Region 'PROPERTIES
 
