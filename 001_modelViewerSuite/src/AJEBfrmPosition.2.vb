@@ -57,7 +57,7 @@ Partial Public Class AJEBfrmPosition
         End If
 
     End Sub
-    Dim isCancelled As Boolean = False
+    Public isCancelled As Boolean = False
     Dim surfaceOnlyReference As Boolean = False
     Dim formLoading As Boolean = False
 

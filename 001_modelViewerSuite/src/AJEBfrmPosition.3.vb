@@ -666,5 +666,108 @@ Partial Public Class AJEBfrmPosition
 
     End Sub
 
+#Region "Methods relating to polylines and COGO points"
+    ''' <summary>
+    ''' Picks a point in the drawing and measures it against the polyline whose handle is in the
+    ''' text box: chainage and offset (2d), chainage (3d) or the nearest vertex index. An unknown
+    ''' handle or a cancelled pick leaves the text boxes as they were.
+    ''' </summary>
+    Private Sub pickOnPolyline(handle As String, is3D As Boolean, txtChainage As TextBox, txtOffset As TextBox, txtVertex As TextBox)
+        Me.Hide()
+        Dim polyUtils As New BELVETECPolylineUtils(False)
+        Try
+            Dim found As Boolean = False
+            Dim pick As Point2D = BELVETECUtilities.pickPoint("Select point on polyline: ")
+            Dim curPoint As New BELVETECGeom.point(pick.X, pick.Y)
+            Dim chainage As Double = 0
+            Dim offset As Double = 0
+            If is3D Then
+                Dim curPoly As Autodesk.AutoCAD.DatabaseServices.Polyline3d = polyUtils.returnPolyLine3DFromHandle(handle, True, found)
+                If found Then
+                    If txtVertex IsNot Nothing Then txtVertex.Text = polyUtils.returnClosestVertex3DPoly(curPoly, curPoint)
+                    polyUtils.returnChainage3DPolyline(curPoly, curPoint, chainage)
+                End If
+            Else
+                Dim curPoly As Autodesk.AutoCAD.DatabaseServices.Polyline = polyUtils.returnPolyLineFromHandle(handle, True, found)
+                If found Then
+                    If txtVertex IsNot Nothing Then txtVertex.Text = polyUtils.returnClosestVertex(curPoly, curPoint)
+                    polyUtils.returnChainageOffset(curPoly, curPoint, chainage, offset)
+                End If
+            End If
+            If found And txtChainage IsNot Nothing Then txtChainage.Text = chainage
+            If found And txtOffset IsNot Nothing Then txtOffset.Text = offset
+        Catch ex As Exception
+        End Try
+        polyUtils.closeTransaction(False)
+        Me.Show()
+    End Sub
+
+    Private Function pickPolylineHandle() As String
+        Me.Hide()
+        Dim polyUtils As New BELVETECPolylineUtils(False)
+        Dim handle As String = polyUtils.selectPolylineHandleFromDrawing("Select Polyline:")
+        polyUtils.closeTransaction(False)
+        Me.Show()
+        Return If(handle, "")
+    End Function
+
+    ''' <summary>
+    ''' Stores the picked COGO point's GUID, which is what loadPositionIntoForm and the position
+    ''' read back; the label shows its number.
+    ''' </summary>
+    Private Sub pickCogoPoint(txtGUID As TextBox, lblNumber As Label)
+        Me.Hide()
+        Dim curPoint As BELVETECCogoPoint = BELVETECCogoPointUtilities.selectCOGOPoint("Select COGO point:")
+        If curPoint IsNot Nothing Then
+            txtGUID.Text = curPoint.GUID
+            lblNumber.Text = "Point Number: " & curPoint.pointNumber
+        End If
+        Me.Show()
+    End Sub
+
+    Private Sub pnlPolyline3DbtnSelectPoly_Click(sender As Object, e As EventArgs) Handles pnlPolyline3DbtnSelectPoly.Click
+        pnlPolyline3DtxtPolyline.Text = pickPolylineHandle()
+    End Sub
+    Private Sub pnlPolyline2DbtnSelectPolyV_Click(sender As Object, e As EventArgs) Handles pnlPolyline2DbtnSelectPolyV.Click
+        txtPolyline2DtxtPolylineV.Text = pickPolylineHandle()
+    End Sub
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        txtPolyline3DtxtPolylineV.Text = pickPolylineHandle()
+    End Sub
+    Private Sub pnlPolyline2DbtnSelChainage_Click(sender As Object, e As EventArgs) Handles pnlPolyline2DbtnSelChainage.Click
+        pickOnPolyline(pnlPolyline2DtxtPolyline.Text, False, pnlPolyline2DtxtChainage, Nothing, Nothing)
+    End Sub
+    Private Sub pnlPolyline2DbtnSelOffset_Click(sender As Object, e As EventArgs) Handles pnlPolyline2DbtnSelOffset.Click
+        pickOnPolyline(pnlPolyline2DtxtPolyline.Text, False, Nothing, pnlPolyline2DtxtOffset, Nothing)
+    End Sub
+    Private Sub pnlPolyline2DbtnSelVertex_Click(sender As Object, e As EventArgs) Handles pnlPolyline2DbtnSelVertex.Click
+        pickOnPolyline(pnlPolyline2DtxtPolyline.Text, False, Nothing, Nothing, pnlPolyline2DtxtVertex)
+    End Sub
+    Private Sub pnlPolyline3DbtnSelChainage_Click(sender As Object, e As EventArgs) Handles pnlPolyline3DbtnSelChainage.Click
+        pickOnPolyline(pnlPolyline3DtxtPolyline.Text, True, pnlPolyline3DtxtChainage, Nothing, Nothing)
+    End Sub
+    Private Sub pnlPolyline3DbtnSelVertex_Click(sender As Object, e As EventArgs) Handles pnlPolyline3DbtnSelVertex.Click
+        pickOnPolyline(pnlPolyline3DtxtPolyline.Text, True, Nothing, Nothing, pnlPolyline3DtxtVertex)
+    End Sub
+    Private Sub btnSelCogoPointH_Click(sender As Object, e As EventArgs) Handles btnSelCogoPointH.Click
+        pickCogoPoint(txtCogoPointH, lblCogoPointNumberH)
+    End Sub
+    Private Sub btnSelCogoPointV_Click(sender As Object, e As EventArgs) Handles btnSelCogoPointV.Click
+        pickCogoPoint(txtCogoPointV, lblCogoPointNumberV)
+    End Sub
+
+    ''' <summary>
+    ''' A numeric vertex places the position at that vertex and the chainage is then not used
+    ''' (BELVETECHorizontalReference), so the chainage input is only open without one.
+    ''' </summary>
+    Private Sub pnlPolyline2DtxtVertex_TextChanged(sender As Object, e As EventArgs) Handles pnlPolyline2DtxtVertex.TextChanged
+        pnlPolyline2DtxtChainage.Enabled = Not IsNumeric(pnlPolyline2DtxtVertex.Text)
+        pnlPolyline2DbtnSelChainage.Enabled = pnlPolyline2DtxtChainage.Enabled
+    End Sub
+    Private Sub pnlPolyline3DtxtVertex_TextChanged(sender As Object, e As EventArgs) Handles pnlPolyline3DtxtVertex.TextChanged
+        pnlPolyline3DtxtChainage.Enabled = Not IsNumeric(pnlPolyline3DtxtVertex.Text)
+        pnlPolyline3DbtnSelChainage.Enabled = pnlPolyline3DtxtChainage.Enabled
+    End Sub
+#End Region
 
 End Class

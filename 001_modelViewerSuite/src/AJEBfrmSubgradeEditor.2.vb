@@ -8,8 +8,8 @@ Partial Public Class AJEBfrmSubgradeEditor
     End Sub
 
     ''' <summary>
-    ''' A class-level Dim is Private. Its initializer runs before the constructor body, so the flag
+    ''' Public: the style classes set it while they fill the form. Its initializer runs before the constructor body, so the flag
     ''' is already True while InitializeComponent builds the ribbon and its controls.
     ''' </summary>
-    Dim loading As Boolean = True
+    Public loading As Boolean = True
 End Class

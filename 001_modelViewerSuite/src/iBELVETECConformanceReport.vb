@@ -40,6 +40,14 @@ Partial Public Class BELVETECPointToStringCompare
         End Set
     End Property
 
+    Public Property heading As String Implements iBELVETECConformanceReport.heading
+
+    ''' <summary>
+    ''' calculate reads the panel's selections itself, so there is nothing to gather first.
+    ''' </summary>
+    Public Sub getPanelData() Implements iBELVETECConformanceReport.getPanelData
+    End Sub
+
     Public Property displayPanel As Panel Implements iBELVETECConformanceReport.displayPanel
         Get
             Return _displayPanel
@@ -165,6 +173,14 @@ Partial Public Class BELVETECPointToSurfaceCompare
             _name = value
         End Set
     End Property
+
+    Public Property heading As String Implements iBELVETECConformanceReport.heading
+
+    ''' <summary>
+    ''' calculate reads the panel's selections itself, so there is nothing to gather first.
+    ''' </summary>
+    Public Sub getPanelData() Implements iBELVETECConformanceReport.getPanelData
+    End Sub
 
     Public Property displayPanel As Panel Implements iBELVETECConformanceReport.displayPanel
         Get
