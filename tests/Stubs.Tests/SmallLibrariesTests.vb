@@ -2,6 +2,7 @@
 Imports Accord.Genetic
 Imports TriangleNet.Geometry
 Imports DotSpatial.Projections
+Imports SharpAvi.Output
 
 Public Class SmallLibrariesTests
 
@@ -65,6 +66,33 @@ Public Class SmallLibrariesTests
         Assert.Equal(5796489.777, xy(1), 0.01)
         Reproject.ReprojectPoints(xy, {0.0}, mga, KnownCoordinateSystems.Geographic.World.WGS1984, 0, 1)
         Assert.Equal(lonLat(1), xy(1), 0.0000002)
+    End Sub
+
+    <Fact>
+    Public Sub WritesAnAviOfThreeFramesThatItsHeaderCounts()
+        Dim file = IO.Path.GetTempFileName()
+        Dim writer As New AviWriter(file) With {.FramesPerSecond = 10, .EmitIndex1 = True}
+        Dim stream = writer.AddEncodingVideoStream(New SharpAvi.Codecs.UncompressedVideoEncoder(3, 2), True, 3, 2)
+        For i = 1 To 3 : stream.WriteFrame(True, Enumerable.Repeat(CByte(i), 3 * 2 * 4).ToArray(), 0, 24) : Next
+        writer.Close()
+        ' Walk the RIFF chunks: avih's frame count, the movi frame chunks and the idx1 entries.
+        Dim b = IO.File.ReadAllBytes(file)
+        Dim cc = Function(at As Integer) Text.Encoding.ASCII.GetString(b, at, 4)
+        Assert.Equal("RIFF", cc(0)) : Assert.Equal("AVI ", cc(8)) : Assert.Equal(b.Length - 8, BitConverter.ToInt32(b, 4))
+        Dim counts As New Dictionary(Of String, Integer)
+        Dim walk As Action(Of Integer, Integer) = Sub(at, [end])
+                                                      While at < [end]
+                                                          Dim id = cc(at), size = BitConverter.ToInt32(b, at + 4)
+                                                          If id = "LIST" Then walk(at + 12, at + 8 + size)
+                                                          If id = "avih" Then counts("frames") = BitConverter.ToInt32(b, at + 8 + 16)
+                                                          If id = "idx1" Then counts("index") = size \ 16
+                                                          If id = "00db" Then counts("00db") = If(counts.ContainsKey("00db"), counts("00db"), 0) + 1 : Assert.Equal(2 * 12, size) ' two rows of 9 bytes padded to 12
+                                                          at += 8 + size + (size And 1)
+                                                      End While
+                                                  End Sub
+        walk(12, b.Length)
+        Assert.Equal({3, 3, 3}, {counts("frames"), counts("00db"), counts("index")})
+        IO.File.Delete(file)
     End Sub
 
 End Class
