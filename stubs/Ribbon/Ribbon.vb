@@ -8,14 +8,12 @@ Imports System.Drawing
 Namespace System.Windows.Forms
 
     Public Enum RibbonOrbStyle
-        Office_2007
         Office_2010
         Office_2010_Extended
         Office_2013
     End Enum
 
     Public Enum RibbonTheme
-        Normal
         Blue
         Office2010Black
     End Enum
@@ -23,24 +21,19 @@ Namespace System.Windows.Forms
     Public Enum RibbonElementSizeMode
         None
         DropDown
-        Overflow
         Compact
         Medium
         Large
     End Enum
 
     Public Enum RibbonArrowDirection
-        Up
         Down
-        Right
         Left
     End Enum
 
     Public Enum RibbonButtonStyle
         Normal
         DropDown
-        SplitDropDown
-        DropDownListItem
     End Enum
 
     Public Class RibbonItemEventArgs
@@ -52,7 +45,7 @@ Namespace System.Windows.Forms
     End Class
 
     ''' <summary>Tabs, panels and items; each change tells the owning ribbon to lay itself out again.</summary>
-    Public Class RibbonCollection(Of T)
+    Public Class RibbonCollection(Of T As RibbonElement)
         Inherits Collection(Of T)
         Private ReadOnly owner As Object
         Friend Sub New(owner As Object)
@@ -60,12 +53,12 @@ Namespace System.Windows.Forms
         End Sub
         Protected Overrides Sub InsertItem(index As Integer, item As T)
             MyBase.InsertItem(index, item)
-            RibbonTree.SetOwner(item, owner)
+            item.Owner = owner
             RibbonTree.Changed(owner)
         End Sub
         Protected Overrides Sub SetItem(index As Integer, item As T)
             MyBase.SetItem(index, item)
-            RibbonTree.SetOwner(item, owner)
+            item.Owner = owner
             RibbonTree.Changed(owner)
         End Sub
         Protected Overrides Sub RemoveItem(index As Integer)
@@ -79,24 +72,11 @@ Namespace System.Windows.Forms
     End Class
 
     Friend Module RibbonTree
-        Sub SetOwner(item As Object, owner As Object)
-            If TypeOf item Is RibbonItem Then DirectCast(item, RibbonItem).Owner = owner
-            If TypeOf item Is RibbonPanel Then DirectCast(item, RibbonPanel).Owner = owner
-            If TypeOf item Is RibbonTab Then DirectCast(item, RibbonTab).Owner = owner
-        End Sub
         Function FindRibbon(o As Object) As Ribbon
-            Do
-                If TypeOf o Is Ribbon Then Return DirectCast(o, Ribbon)
-                If TypeOf o Is RibbonItem Then
-                    o = DirectCast(o, RibbonItem).Owner
-                ElseIf TypeOf o Is RibbonPanel Then
-                    o = DirectCast(o, RibbonPanel).Owner
-                ElseIf TypeOf o Is RibbonTab Then
-                    o = DirectCast(o, RibbonTab).Owner
-                Else
-                    Return Nothing
-                End If
-            Loop
+            While TypeOf o Is RibbonElement
+                o = DirectCast(o, RibbonElement).Owner
+            End While
+            Return TryCast(o, Ribbon)
         End Function
         ''' <summary>Makes shown the children of parent, in order, without taking off those that stay.</summary>
         Sub ShowOnly(parent As Control, shown As List(Of Control))
@@ -134,76 +114,23 @@ Namespace System.Windows.Forms
         End Sub
     End Module
 
-    ''' <summary>An item of a panel or of a drop-down: it keeps its values and makes the control that shows it.</summary>
-    Public MustInherit Class RibbonItem
+    ''' <summary>What tabs, panels and items share: a name, a caption, a visibility, and the owner they tell of changes.</summary>
+    Public MustInherit Class RibbonElement
         Inherits Component
-
-        Public Enum RibbonItemTextAlignment
-            Left
-            Center
-            Right
-            Manual
-        End Enum
-
         Private _text As String = ""
-        Private _enabled As Boolean = True
         Private _visible As Boolean = True
-        Private _checked As Boolean
-        Private _image As Image
-        Private _toolTip As String
         Friend Owner As Object
-        Friend Host As Control
-
         Public Property Name As String
         Public Property Value As String
-        Public Property Tag As Object
-        Public Property ToolTipTitle As String
-        Public Property TextAlignment As RibbonItemTextAlignment
-        Public Property MinimumSize As Size
-        Public Property MaximumSize As Size
-        Public Property MinSizeMode As RibbonElementSizeMode
-        Public Property MaxSizeMode As RibbonElementSizeMode
-        Public Event Click As EventHandler
 
         Public Property Text As String
             Get
                 Return _text
             End Get
             Set(value As String)
-                If value Is Nothing Then value = ""
-                If value = _text Then Return
-                _text = value
-                Update()
-            End Set
-        End Property
-
-        Public Property ToolTip As String
-            Get
-                Return _toolTip
-            End Get
-            Set(value As String)
-                _toolTip = value
-                Update(False)
-            End Set
-        End Property
-
-        Public Property Image As Image
-            Get
-                Return _image
-            End Get
-            Set(value As Image)
-                _image = value
-                Update()
-            End Set
-        End Property
-
-        Public Property Enabled As Boolean
-            Get
-                Return _enabled
-            End Get
-            Set(value As Boolean)
-                _enabled = value
-                Update(False)
+                If If(value, "") = _text Then Return
+                _text = If(value, "")
+                OnChanged(True)
             End Set
         End Property
 
@@ -214,18 +141,69 @@ Namespace System.Windows.Forms
             Set(value As Boolean)
                 If value = _visible Then Return
                 _visible = value
-                RibbonTree.Changed(Me)
+                OnChanged(True)
             End Set
         End Property
 
-        Public Overridable Property Checked As Boolean
+        ''' <summary>Shows a change; resized when the ribbon must lay itself out again.</summary>
+        Protected Overridable Sub OnChanged(resized As Boolean)
+            If resized Then RibbonTree.Changed(Me)
+        End Sub
+    End Class
+
+    ''' <summary>An item of a panel or of a drop-down: it keeps its values and makes the control that shows it.</summary>
+    Public MustInherit Class RibbonItem
+        Inherits RibbonElement
+
+        Public Enum RibbonItemTextAlignment
+            Left
+            Center
+            Right
+            Manual
+        End Enum
+
+        Private _enabled As Boolean = True
+        Private _checked As Boolean
+        Private _image As Image
+        Friend Host As Control
+
+        Public Property ToolTip As String
+        Public Property ToolTipTitle As String
+        Public Property TextAlignment As RibbonItemTextAlignment
+        Public Property MinimumSize As Size
+        Public Property MaximumSize As Size
+        Public Property MinSizeMode As RibbonElementSizeMode
+        Public Property MaxSizeMode As RibbonElementSizeMode
+        Public Event Click As EventHandler
+
+        Public Property Image As Image
+            Get
+                Return _image
+            End Get
+            Set(value As Image)
+                _image = value
+                OnChanged(True)
+            End Set
+        End Property
+
+        Public Property Enabled As Boolean
+            Get
+                Return _enabled
+            End Get
+            Set(value As Boolean)
+                _enabled = value
+                OnChanged(False)
+            End Set
+        End Property
+
+        Public Property Checked As Boolean
             Get
                 Return _checked
             End Get
             Set(value As Boolean)
                 If value = _checked Then Return
                 _checked = value
-                Update(False)
+                OnChanged(False)
                 OnCheckedChanged()
             End Set
         End Property
@@ -255,15 +233,15 @@ Namespace System.Windows.Forms
             Host.Enabled = _enabled
             Dim r = RibbonTree.FindRibbon(Me)
             If r Is Nothing Then Return
-            r.Tips.SetToolTip(Host, If(_toolTip, ""))
+            r.Tips.SetToolTip(Host, If(ToolTip, ""))
             For Each c As Control In Host.Controls
-                r.Tips.SetToolTip(c, If(_toolTip, ""))
+                r.Tips.SetToolTip(c, If(ToolTip, ""))
             Next
         End Sub
 
         ''' <summary>The size the item asks for in a row of the given height.</summary>
         Friend Overridable Function Measure(rowHeight As Integer) As Size
-            Return New Size(Math.Max(MinimumSize.Width, TextRenderer.MeasureText(_text, Ribbon.ItemFont).Width + 8), rowHeight)
+            Return New Size(Math.Max(MinimumSize.Width, TextRenderer.MeasureText(Text, Ribbon.ItemFont).Width + 8), rowHeight)
         End Function
 
         ''' <summary>True for an item that fills the whole height of its panel.</summary>
@@ -273,14 +251,14 @@ Namespace System.Windows.Forms
             End Get
         End Property
 
-        Protected Sub Update(Optional resized As Boolean = True)
+        Protected Overrides Sub OnChanged(resized As Boolean)
             If Host IsNot Nothing Then SyncHost()
-            If resized Then RibbonTree.Changed(Me)
+            MyBase.OnChanged(resized)
         End Sub
 
         ''' <summary>A menu entry for the item inside a drop-down; a click on it hands the item to pick.</summary>
         Friend Overridable Function CreateMenuItem(pick As Action(Of RibbonItem)) As ToolStripItem
-            Dim m As New ToolStripMenuItem(_text, RibbonTree.Scaled(_image, 16)) With {.Enabled = _enabled, .Checked = _checked, .ToolTipText = _toolTip}
+            Dim m As New ToolStripMenuItem(Text, RibbonTree.Scaled(_image, 16)) With {.Enabled = _enabled, .Checked = _checked, .ToolTipText = ToolTip}
             AddHandler m.Click, Sub() pick(Me)
             Return m
         End Function
@@ -310,7 +288,7 @@ Namespace System.Windows.Forms
             End Get
             Set(value As Image)
                 _small = value
-                Update()
+                OnChanged(True)
             End Set
         End Property
 
@@ -320,7 +298,7 @@ Namespace System.Windows.Forms
             End Get
             Set(value As Image)
                 _large = value
-                Update()
+                OnChanged(True)
             End Set
         End Property
 
@@ -589,12 +567,8 @@ Namespace System.Windows.Forms
     End Class
 
     Public Class RibbonPanel
-        Inherits Component
-        Private _text As String = ""
-        Private _visible As Boolean = True
-        Friend Owner As Object
+        Inherits RibbonElement
         Friend Host As Panel
-        Public Property Name As String
         Public Property ButtonMoreVisible As Boolean = True
         Public Property ButtonMoreEnabled As Boolean = True
         Public ReadOnly Property Items As RibbonCollection(Of RibbonItem)
@@ -605,28 +579,8 @@ Namespace System.Windows.Forms
 
         Public Sub New(text As String)
             Me.New()
-            _text = text
+            Me.Text = text
         End Sub
-
-        Public Property Text As String
-            Get
-                Return _text
-            End Get
-            Set(value As String)
-                _text = If(value, "")
-                RibbonTree.Changed(Me)
-            End Set
-        End Property
-
-        Public Property Visible As Boolean
-            Get
-                Return _visible
-            End Get
-            Set(value As Boolean)
-                _visible = value
-                RibbonTree.Changed(Me)
-            End Set
-        End Property
 
         ''' <summary>Places the visible items in columns: a large item fills one, small ones stack three high.</summary>
         Friend Sub Arrange(height As Integer)
@@ -657,26 +611,21 @@ Namespace System.Windows.Forms
             Next
             RibbonTree.ShowOnly(Host, shown)
             If row > 0 Then x += col + 2
-            Host.Width = Math.Max(x + 4, TextRenderer.MeasureText(_text, Ribbon.ItemFont).Width + 12)
+            Host.Width = Math.Max(x + 4, TextRenderer.MeasureText(Text, Ribbon.ItemFont).Width + 12)
             Host.Invalidate()
         End Sub
 
         Private Sub PaintFrame(sender As Object, e As PaintEventArgs)
             Dim r = Host.ClientRectangle
             e.Graphics.DrawLine(SystemPens.ControlDark, r.Right - 1, 2, r.Right - 1, r.Bottom - 3)
-            TextRenderer.DrawText(e.Graphics, _text, Ribbon.ItemFont,
+            TextRenderer.DrawText(e.Graphics, Text, Ribbon.ItemFont,
                 New Rectangle(0, r.Bottom - Ribbon.ItemFont.Height - 4, r.Width, Ribbon.ItemFont.Height + 2),
                 SystemColors.GrayText, TextFormatFlags.HorizontalCenter)
         End Sub
     End Class
 
     Public Class RibbonTab
-        Inherits Component
-        Private _text As String = ""
-        Private _visible As Boolean = True
-        Friend Owner As Object
-        Public Property Name As String
-        Public Property Value As String
+        Inherits RibbonElement
         Public ReadOnly Property Panels As RibbonCollection(Of RibbonPanel)
 
         Public Sub New()
@@ -685,28 +634,8 @@ Namespace System.Windows.Forms
 
         Public Sub New(text As String)
             Me.New()
-            _text = text
+            Me.Text = text
         End Sub
-
-        Public Property Text As String
-            Get
-                Return _text
-            End Get
-            Set(value As String)
-                _text = If(value, "")
-                RibbonTree.Changed(Me)
-            End Set
-        End Property
-
-        Public Property Visible As Boolean
-            Get
-                Return _visible
-            End Get
-            Set(value As Boolean)
-                _visible = value
-                RibbonTree.Changed(Me)
-            End Set
-        End Property
     End Class
 
     Public Class RibbonOrbDropDown
@@ -726,7 +655,6 @@ Namespace System.Windows.Forms
         Private _active As RibbonTab
         Private pending As Boolean
         Private _minimized As Boolean
-        Private _tabFont As Font
         Private tabRects As New List(Of KeyValuePair(Of RibbonTab, Rectangle))
         Public ReadOnly Property Tabs As RibbonCollection(Of RibbonTab)
         Public ReadOnly Property OrbDropDown As New RibbonOrbDropDown
@@ -736,6 +664,7 @@ Namespace System.Windows.Forms
         Public Property CaptionBarVisible As Boolean = True
         Public Property ThemeColor As RibbonTheme
         Public Property TabSpacing As Integer = 6
+        Public Property RibbonTabFont As Font = ItemFont
 
         Public Sub New()
             Tabs = New RibbonCollection(Of RibbonTab)(Me)
@@ -763,16 +692,6 @@ Namespace System.Windows.Forms
             End Get
             Set(value As Boolean)
                 _minimized = value
-                LayoutRibbon()
-            End Set
-        End Property
-
-        Public Property RibbonTabFont As Font
-            Get
-                Return If(_tabFont, Font)
-            End Get
-            Set(value As Font)
-                _tabFont = value
                 LayoutRibbon()
             End Set
         End Property
