@@ -85,6 +85,9 @@ Namespace devDept.Eyeshot.Control
     Public Class NavigationSettings
         Inherits ViewportSettings
         Public Property Mode As Camera.navigationType
+        Public Property Speed As Double = 1
+        Public Property Acceleration As Double = 1
+        Public Property RotationSpeed As Double = 1
         Public Sub New(ParamArray v As Object())
         End Sub
     End Class
@@ -316,6 +319,43 @@ Namespace devDept.Eyeshot.Control
         Public Sub New(ParamArray v As Object())
             Me.New(positionType.HorizontalTopCenter, True, v.OfType(Of ToolBarButton()).FirstOrDefault())
         End Sub
+        Friend Const ButtonSize = 32
+        ''' <summary>Screen rectangles of the visible buttons for a control of the given size.</summary>
+        Friend Function Layout(client As Size) As List(Of KeyValuePair(Of ToolBarButton, Rectangle))
+            Dim vis = Buttons.Where(Function(b) b.Visible).ToList(), w = vis.Count * (ButtonSize + 2)
+            Dim x0 = Select2(Position, 4, (client.Width - w) \ 2, client.Width - w - 4)
+            Return vis.Select(Function(b, i) New KeyValuePair(Of ToolBarButton, Rectangle)(b, New Rectangle(x0 + i * (ButtonSize + 2), 4, ButtonSize, ButtonSize))).ToList()
+        End Function
+        Private Shared Function Select2(p As positionType, left As Integer, center As Integer, right As Integer) As Integer
+            Select Case p
+                Case positionType.TopLeft, positionType.HorizontalTopLeft, positionType.BottomLeft, positionType.VerticalMiddleLeft : Return left
+                Case positionType.TopRight, positionType.HorizontalTopRight, positionType.BottomRight, positionType.VerticalMiddleRight : Return right
+                Case Else : Return center
+            End Select
+        End Function
+        Friend ClientSize As Size = New Size(800, 600)
+        ''' <summary>True when the client point is over a visible button.</summary>
+        Public Function Contains(pt As Point) As Boolean
+            Return Visible AndAlso Layout(ClientSize).Any(Function(kv) kv.Value.Contains(pt))
+        End Function
+        Friend Function ButtonAt(pt As Point) As ToolBarButton
+            If Not Visible Then Return Nothing
+            Return Layout(ClientSize).Where(Function(kv) kv.Value.Contains(pt)).Select(Function(kv) kv.Key).FirstOrDefault()
+        End Function
+        Friend Sub Draw(g As System.Drawing.Graphics)
+            If Not Visible Then Return
+            For Each kv In Layout(ClientSize)
+                Using bg As New SolidBrush(If(kv.Key.Pushed, Color.LightSteelBlue, Color.FromArgb(230, 230, 230)))
+                    g.FillRectangle(bg, kv.Value)
+                End Using
+                g.DrawRectangle(Pens.Gray, kv.Value)
+                If kv.Key.Image IsNot Nothing Then
+                    g.DrawImage(kv.Key.Image, kv.Value)
+                Else
+                    g.DrawString(If(kv.Key.Name, "").Substring(0, Math.Min(4, If(kv.Key.Name, "").Length)), SystemFonts.DefaultFont, Brushes.Black, kv.Value.X + 1, kv.Value.Y + 10)
+                End If
+            Next
+        End Sub
     End Class
 
     ''' <summary>The work-progress indicator; the plain renderer shows its text in a corner while work runs.</summary>
@@ -420,7 +460,7 @@ Namespace devDept.Eyeshot.Control
         Public Property DisplayMode As displayType = displayType.Rendered
         Public Property Background As New BackgroundSettings()
         Public Property ToolBars As New List(Of ToolBar)
-        Public Property Legends As New List(Of Legend)
+        Public Property Legends As Legend() = {}
         Public Property Grids As New List(Of Grid)
         Public Property OriginSymbols As New List(Of OriginSymbol)
         Public Property Histogram As Histogram
@@ -447,7 +487,7 @@ Namespace devDept.Eyeshot.Control
                 If TypeOf o Is Camera Then Camera = CType(o, Camera)
                 If TypeOf o Is BackgroundSettings Then Background = CType(o, BackgroundSettings)
                 If TypeOf o Is ToolBar() Then ToolBars.AddRange(CType(o, ToolBar()))
-                If TypeOf o Is Legend() Then Legends.AddRange(CType(o, Legend()))
+                If TypeOf o Is Legend() Then Legends = CType(o, Legend())
                 If TypeOf o Is Grid() Then Grids.AddRange(CType(o, Grid()))
                 If TypeOf o Is OriginSymbol() Then OriginSymbols.AddRange(CType(o, OriginSymbol()))
                 If TypeOf o Is displayType Then DisplayMode = CType(o, displayType)
@@ -674,6 +714,26 @@ Namespace devDept.Eyeshot.Control
                 Return ActiveViewport.Camera
             End Get
         End Property
+        Public ReadOnly Property Background As BackgroundSettings
+            Get
+                Return ActiveViewport.Background
+            End Get
+        End Property
+        Public ReadOnly Property Rotate As RotateSettings
+            Get
+                Return ActiveViewport.Rotate
+            End Get
+        End Property
+        Public ReadOnly Property Zoom As ZoomSettings
+            Get
+                Return ActiveViewport.Zoom
+            End Get
+        End Property
+        Public ReadOnly Property Pan As PanSettings
+            Get
+                Return ActiveViewport.Pan
+            End Get
+        End Property
         Public ReadOnly Property ToolBar As ToolBar
             Get
                 Return ActiveViewport.ToolBar
@@ -727,16 +787,8 @@ Namespace devDept.Eyeshot.Control
         End Sub
         Public Sub CompileUserInterfaceElements()
         End Sub
-        ''' <summary>Moves the camera to another camera's target and distance.</summary>
-        Public Sub AnimateCamera(target As Camera, Optional frames As Integer = 0)
-            ActiveViewport.Camera = CType(target.Clone(), Camera)
-            RaiseCameraChanged()
-        End Sub
-        Public Sub AnimateCamera(location As Point3D, target As Point3D, Optional frames As Integer = 0)
-            Camera.Target = target : Camera.Location = location
-            RaiseCameraChanged()
-        End Sub
-
+        ''' <summary>Whether camera moves are animated (the plain renderer moves at once).</summary>
+        Public Property AnimateCamera As Boolean
         ''' <summary>Runs a work unit now and raises WorkCompleted, or WorkFailed with the exception.</summary>
         Public Sub StartWork(w As devDept.WorkUnit)
             Try
@@ -862,7 +914,7 @@ Namespace devDept.Eyeshot.Control
             RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(added, removed))
             Invalidate()
         End Sub
-        Public Function GetLabelUnderMouseCursor(pt As Point) As Integer
+        Public Function GetLabelUnderMouseCursor(pt As Point, Optional selectableOnly As Boolean = False) As Integer
             Dim lbls = ActiveViewport.Labels
             For i = lbls.Count - 1 To 0 Step -1
                 Dim s = ActiveViewport.ToClient(lbls(i).AnchorPoint)
@@ -882,6 +934,11 @@ Namespace devDept.Eyeshot.Control
                 panFrom = e.Location
                 RaiseEvent CameraMoveBegin(Me, New CameraMoveEventArgs(ActiveViewport))
             ElseIf e.Button = MouseButtons.Left Then
+                Dim tb = ActiveViewport.ToolBar
+                tb.ClientSize = ClientSize
+                Dim btn = tb.ButtonAt(e.Location)
+                If btn IsNot Nothing Then ToolBarClick(btn) : Return
+                If tb.Buttons.OfType(Of PanToolBarButton).Any(Function(b) b.Pushed) Then panFrom = e.Location : Return
                 Select Case ActionMode
                     Case actionType.SelectByBox, actionType.SelectVisibleByBox, actionType.SelectByBoxSingle, actionType.RubberBandZoom
                         dragStart = e.Location : dragNow = e.Location
@@ -890,6 +947,18 @@ Namespace devDept.Eyeshot.Control
                         SelectEntities(If(i >= 0, {i}, New Integer() {}), ModifierKeys = Keys.Control)
                 End Select
             End If
+        End Sub
+        ''' <summary>Runs a toolbar button: Home and Zoom Fit fit the scene, Pan toggles drag-panning; every button raises its Click.</summary>
+        Private Sub ToolBarClick(btn As ToolBarButton)
+            If TypeOf btn Is PanToolBarButton OrElse TypeOf btn Is RotateToolBarButton Then
+                For Each b In ActiveViewport.ToolBar.Buttons
+                    If b IsNot btn AndAlso (TypeOf b Is PanToolBarButton OrElse TypeOf b Is RotateToolBarButton) Then b.Pushed = False
+                Next
+            End If
+            btn.PerformClick()
+            If TypeOf btn Is HomeToolBarButton Then SetView(viewType.Top) : ZoomFit()
+            If TypeOf btn Is ZoomFitToolBarButton Then ZoomFit()
+            Invalidate()
         End Sub
         Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
             MyBase.OnMouseMove(e)
@@ -954,6 +1023,8 @@ Namespace devDept.Eyeshot.Control
                     Next
                     Dim data As New DrawSceneParams() With {.RenderContext = paintCtx, .Viewport = vp}
                     DrawOverlay(data)
+                    vp.ToolBar.ClientSize = size
+                    vp.ToolBar.Draw(g)
                     If ProgressBar IsNot Nothing AndAlso ProgressBar.Visible AndAlso ProgressBar.Value > 0 AndAlso ProgressBar.Value < 100 Then ProgressBar.Draw(data)
                     If dragStart.HasValue Then
                         Using p As New Pen(Color.DodgerBlue) With {.DashStyle = Drawing2D.DashStyle.Dash}
@@ -1016,7 +1087,7 @@ Namespace devDept.Eyeshot.Control
                 g.DrawString(text, font, tb, left, top)
             End Using
         End Sub
-        Public Sub DrawText(x As Single, y As Single, text As String, font As Font, textColor As Color, fillColor As Color, align As ContentAlignment)
+        Public Sub DrawText(x As Double, y As Double, text As String, font As Font, textColor As Color, fillColor As Color, align As ContentAlignment)
             DrawText(CInt(x), CInt(y), text, font, textColor, fillColor, align)
         End Sub
         Public Sub DrawText(x As Integer, y As Integer, text As String, font As Font, textColor As Color, align As ContentAlignment)
@@ -1065,7 +1136,7 @@ Namespace devDept.Eyeshot.Control
     End Class
 
     Public Class Model
-        Inherits Workspace
+        Inherits Design
     End Class
 
 End Namespace
@@ -1158,6 +1229,9 @@ Namespace devDept.Eyeshot.Control.Labels
 
     Public Class LabelList
         Inherits List(Of Label)
+        Public Sub ClearSelection()
+            For Each l In Me : l.Selected = False : Next
+        End Sub
     End Class
 
 End Namespace

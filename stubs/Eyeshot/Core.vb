@@ -129,6 +129,23 @@ Namespace devDept.Graphics
             Dim s = states.Pop()
             CurrentColor = s.Item1 : PointSize = s.Item2 : LineWidth = s.Item3
         End Sub
+        Public Property ModelView As New devDept.Geometry.Transformation()
+        Private ReadOnly mvStack As New Stack(Of devDept.Geometry.Transformation)
+        Public Sub PushModelView()
+            mvStack.Push(CType(ModelView.Clone(), devDept.Geometry.Transformation))
+        End Sub
+        Public Sub PopModelView()
+            If mvStack.Count > 0 Then ModelView = mvStack.Pop()
+        End Sub
+        Public Sub MultMatrixModelView(t As devDept.Geometry.Transformation)
+            ModelView = ModelView * t
+        End Sub
+        ''' <summary>Multiplies by a 4x4 matrix given column by column.</summary>
+        Public Sub MultMatrixModelView(m As Double())
+            Dim t As New devDept.Geometry.Transformation()
+            For i = 0 To 15 : t.Matrix(i Mod 4, i \ 4) = m(i) : Next
+            MultMatrixModelView(t)
+        End Sub
         Public Sub EnableXOR(value As Boolean)
             XorMode = value
         End Sub
@@ -190,13 +207,6 @@ Namespace devDept.Graphics
 End Namespace
 
 Namespace devDept.Eyeshot
-
-    Public Enum colorMethodType
-        byLayer
-        byEntity
-        byParent
-        byMaterial
-    End Enum
 
     Public Enum displayType
         Wireframe
@@ -390,6 +400,10 @@ Namespace devDept.Eyeshot
         Public Sub New(name As String, ambient As Color, diffuse As Color, specular As Color, shininess As Single, transparency As Single)
             Me.New(name, ambient, diffuse, specular) : Me.Shininess = shininess : Me.Transparency = transparency
         End Sub
+        ''' <summary>The plain renderer draws no textures; loading checks that the image is there.</summary>
+        Public Function LoadTexture(rc As devDept.Graphics.RenderContextBase) As Boolean
+            Return TextureImage IsNot Nothing
+        End Function
         Public Function Clone() As Object
             Return MemberwiseClone()
         End Function
@@ -540,6 +554,15 @@ Namespace devDept.Eyeshot
         Public Sub ClearSelection()
             For Each e In Me : e.Selected = False : Next
         End Sub
+        Friend Blocks As BlockKeyedCollection
+        ''' <summary>The entities with block references replaced by their placed block entities.</summary>
+        Public Function Explode(Optional a As Boolean = False, Optional b As Boolean = False) As EntityList
+            Dim res As New EntityList()
+            For Each e In Me
+                If TypeOf e Is BlockReference Then res.AddRange(CType(e, BlockReference).GetEntities(Blocks)) Else res.Add(e)
+            Next
+            Return res
+        End Function
         Public Sub SelectAll()
             For Each e In Me : e.Selected = e.Selectable AndAlso e.Visible : Next
         End Sub
@@ -578,6 +601,7 @@ Namespace devDept.Eyeshot
         Public Sub New(entities As EntityList, layers As LayerKeyedCollection, blocks As BlockKeyedCollection, materials As MaterialKeyedCollection,
                        textStyles As TextStyleKeyedCollection, lineTypes As LineTypeKeyedCollection)
             Me.Entities = entities : Me.Layers = layers : Me.Blocks = blocks : Me.Materials = materials : Me.TextStyles = textStyles : Me.LineTypes = lineTypes
+            entities.Blocks = blocks
         End Sub
     End Class
 
@@ -630,11 +654,11 @@ Namespace devDept.Eyeshot
         Public Sub UpdateLocation()
             loc = Target + Rotation.Rotate(Vector3D.AxisZ) * Distance
         End Sub
-        ''' <summary>Unit view direction (from the eye to the target).</summary>
-        Public Function GetFrame(ByRef x As Vector3D, ByRef y As Vector3D, ByRef z As Vector3D) As Boolean
-            x = Rotation.Rotate(Vector3D.AxisX) : y = Rotation.Rotate(Vector3D.AxisY) : z = Rotation.Rotate(Vector3D.AxisZ)
-            Return True
-        End Function
+        ''' <summary>The eye point, the unit view direction, the up and the right vectors.</summary>
+        Public Sub GetFrame(ByRef location As Point3D, ByRef direction As Vector3D, ByRef up As Vector3D, ByRef right As Vector3D)
+            location = CType(Me.Location.Clone(), Point3D)
+            direction = Rotation.Rotate(Vector3D.AxisZ) * -1 : up = Rotation.Rotate(Vector3D.AxisY) : right = Rotation.Rotate(Vector3D.AxisX)
+        End Sub
         Public Function Clone() As Object
             Dim c = CType(MemberwiseClone(), Camera)
             c.Target = CType(Target.Clone(), Point3D)
@@ -659,12 +683,15 @@ Namespace devDept.Eyeshot
         Public Property Shadow As Boolean
         Public Sub New()
         End Sub
-        ''' <summary>Position, direction, colour, specular, type, active and the designer's further settings.</summary>
-        Public Sub New(position As Point3D, direction As Vector3D, color As Color, specular As Color, type As devDept.Graphics.lightType,
-                       active As Boolean, stationary As Boolean, ParamArray rest As Object())
-            Me.Position = position : Me.Direction = direction : Me.Color = color : Me.Specular = specular : Me.Type = type
-            Me.Active = active : Me.Stationary = stationary
-            If rest.Length > 2 AndAlso TypeOf rest(2) Is Double Then LinearAttenuation = CDbl(rest(2))
+        ''' <summary>The designer's values: the first point is the position, the first vector the direction, then colour and specular, the type and whether it is on.</summary>
+        Public Sub New(ParamArray v As Object())
+            Direction = v.OfType(Of Vector3D).FirstOrDefault()
+            Position = v.Where(Function(o) TypeOf o Is Point3D AndAlso Not TypeOf o Is Vector3D).Cast(Of Point3D).FirstOrDefault()
+            Dim cols = v.OfType(Of Color).ToList()
+            If cols.Count > 0 Then Color = cols(0)
+            If cols.Count > 1 Then Specular = cols(1)
+            Type = v.OfType(Of devDept.Graphics.lightType).FirstOrDefault()
+            Active = v.OfType(Of Boolean).FirstOrDefault()
         End Sub
     End Class
 

@@ -5,6 +5,13 @@ Imports devDept.Graphics
 
 Namespace devDept.Eyeshot.Entities
 
+    Public Enum colorMethodType
+        byLayer
+        byEntity
+        byParent
+        byMaterial
+    End Enum
+
     Public Enum sweepMethodType
         FrenetSerret
         RotationMinimizingFrames
@@ -228,6 +235,9 @@ Namespace devDept.Eyeshot.Entities
             l.Translate(side * amount)
             Return l
         End Function
+        Public Function QuickOffset(amount As Double, pl As Plane) As ICurve()
+            Return New LinearPath({StartPoint, EndPoint}).QuickOffset(amount, pl)
+        End Function
         Public Function Offset(amount As Double) As Line
             Return Offset(amount, Vector3D.AxisZ)
         End Function
@@ -289,13 +299,13 @@ Namespace devDept.Eyeshot.Entities
             Return Utility.IsOrientedClockwise(Vertices.Select(Function(p) pl.Project(p)).ToList())
         End Function
         ''' <summary>Offset of the path in the plane by amount (positive to the left), joining segments at their line crossings.</summary>
-        Public Function QuickOffset(amount As Double, pl As Plane) As LinearPath
+        Public Function QuickOffset(amount As Double, pl As Plane) As ICurve()
             Dim pts = Vertices.Select(Function(p) pl.Project(p)).ToList()
             Dim segs As New List(Of Segment2D)
             For i = 0 To pts.Count - 2
                 If pts(i).DistanceTo(pts(i + 1)) > 0 Then segs.Add(New Segment2D(pts(i), pts(i + 1)).Offset(amount))
             Next
-            If segs.Count = 0 Then Return Nothing
+            If segs.Count = 0 Then Return New ICurve() {}
             Dim res As New List(Of Point2D) From {segs(0).P0}
             For i = 0 To segs.Count - 2
                 res.Add(LineCross(segs(i), segs(i + 1)))
@@ -307,7 +317,7 @@ Namespace devDept.Eyeshot.Entities
             End If
             Dim lp = New LinearPath(res.Select(Function(p) pl.PointAt(p.X, p.Y)))
             CopyAttributes(Me, lp)
-            Return lp
+            Return {lp}
         End Function
         Private Shared Function LineCross(a As Segment2D, b As Segment2D) As Point2D
             Dim rx = a.P1.X - a.P0.X, ry = a.P1.Y - a.P0.Y, sx = b.P1.X - b.P0.X, sy = b.P1.Y - b.P0.Y
@@ -318,23 +328,22 @@ Namespace devDept.Eyeshot.Entities
         End Function
     End Class
 
-    Public Enum alignmentType
-        TopLeft
-        TopCenter
-        TopRight
-        MiddleLeft
-        MiddleCenter
-        MiddleRight
-        BottomLeft
-        BottomCenter
-        BottomRight
-        BaselineLeft
-        BaselineCenter
-        BaselineRight
-    End Enum
-
     Public Class Text
         Inherits Entity
+        Public Enum alignmentType
+            TopLeft
+            TopCenter
+            TopRight
+            MiddleLeft
+            MiddleCenter
+            MiddleRight
+            BottomLeft
+            BottomCenter
+            BottomRight
+            BaselineLeft
+            BaselineCenter
+            BaselineRight
+        End Enum
         Public Property TextString As String
         Public Property Height As Double
         Public Property Alignment As alignmentType = alignmentType.BaselineLeft
@@ -427,6 +436,9 @@ Namespace devDept.Eyeshot.Entities
         Public Sub New(pl As Plane, center As Point3D, radius As Double)
             Plane = New Plane(center, pl.AxisX, pl.AxisY) : Me.Center = center : Me.Radius = radius
             Regen()
+        End Sub
+        Public Sub New(pl As Plane, radius As Double)
+            Me.New(pl, pl.Origin, radius)
         End Sub
         Public Sub New(x As Double, y As Double, z As Double, radius As Double)
             Me.New(New Point3D(x, y, z), radius)
@@ -733,7 +745,7 @@ Namespace devDept.Eyeshot.Entities
             MyBase.New(vertices, triangles)
         End Sub
         ''' <summary>Skins a list of closed sections (each with the same vertex count) into one shell.</summary>
-        Public Shared Function Loft(sections As IList(Of ICurve), Optional a As Object = Nothing, Optional b As Object = Nothing) As Brep
+        Public Shared Function Loft(sections As IList(Of ICurve), ParamArray options As Object()) As Brep
             Dim secs = sections.Select(Function(s) CType(s, Entity).Vertices).ToList()
             Dim n = secs.Min(Function(s) s.Length)
             Dim v = secs.SelectMany(Function(s) s.Take(n)).ToList(), t As New List(Of IndexTriangle)
@@ -749,6 +761,9 @@ Namespace devDept.Eyeshot.Entities
             Dim m As New Mesh(Vertices.Select(Function(p) CType(p.Clone(), Point3D)), Triangles.Select(Function(x) CType(x.Clone(), IndexTriangle)))
             CopyAttributes(Me, m)
             Return m
+        End Function
+        Public Function ConvertToMesh(tol As Double, angle As Double, nature As Mesh.natureType, Optional weld As Boolean = False) As Mesh
+            Return ConvertToMesh(tol, nature)
         End Function
         Public Function ConvertToSolid(Optional tol As Double = 0, Optional angle As Double = 0) As Solid
             Dim s As New Solid(Vertices.Select(Function(p) CType(p.Clone(), Point3D)), Triangles.Select(Function(x) CType(x.Clone(), IndexTriangle)))

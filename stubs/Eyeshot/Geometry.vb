@@ -31,16 +31,16 @@ Namespace devDept.Geometry
         Public Overridable Function Clone() As Object Implements ICloneable.Clone
             Return New Point2D(X, Y)
         End Function
-        Public Shared Operator +(a As Point2D, b As Point2D) As Point2D
+        Public Overloads Shared Operator +(a As Point2D, b As Point2D) As Point2D
             Return New Point2D(a.X + b.X, a.Y + b.Y)
         End Operator
-        Public Shared Operator -(a As Point2D, b As Point2D) As Point2D
+        Public Overloads Shared Operator -(a As Point2D, b As Point2D) As Point2D
             Return New Point2D(a.X - b.X, a.Y - b.Y)
         End Operator
-        Public Shared Operator *(a As Point2D, s As Double) As Point2D
+        Public Overloads Shared Operator *(a As Point2D, s As Double) As Point2D
             Return New Point2D(a.X * s, a.Y * s)
         End Operator
-        Public Shared Operator /(a As Point2D, s As Double) As Point2D
+        Public Overloads Shared Operator /(a As Point2D, s As Double) As Point2D
             Return New Point2D(a.X / s, a.Y / s)
         End Operator
         Public Overrides Function ToString() As String
@@ -129,22 +129,22 @@ Namespace devDept.Geometry
         Public Shared Function MidPoint(a As Point3D, b As Point3D) As Point3D
             Return New Point3D((a.X + b.X) / 2, (a.Y + b.Y) / 2, (a.Z + b.Z) / 2)
         End Function
-        Public Shared Operator +(a As Point3D, b As Point3D) As Point3D
+        Public Overloads Shared Operator +(a As Point3D, b As Point3D) As Point3D
             Return New Point3D(a.X + b.X, a.Y + b.Y, a.Z + b.Z)
         End Operator
-        Public Shared Operator -(a As Point3D, b As Point3D) As Point3D
+        Public Overloads Shared Operator -(a As Point3D, b As Point3D) As Point3D
             Return New Point3D(a.X - b.X, a.Y - b.Y, a.Z - b.Z)
         End Operator
-        Public Shared Operator -(a As Point3D) As Point3D
+        Public Overloads Shared Operator -(a As Point3D) As Point3D
             Return New Point3D(-a.X, -a.Y, -a.Z)
         End Operator
-        Public Shared Operator *(a As Point3D, s As Double) As Point3D
+        Public Overloads Shared Operator *(a As Point3D, s As Double) As Point3D
             Return New Point3D(a.X * s, a.Y * s, a.Z * s)
         End Operator
-        Public Shared Operator *(s As Double, a As Point3D) As Point3D
+        Public Overloads Shared Operator *(s As Double, a As Point3D) As Point3D
             Return a * s
         End Operator
-        Public Shared Operator /(a As Point3D, s As Double) As Point3D
+        Public Overloads Shared Operator /(a As Point3D, s As Double) As Point3D
             Return New Point3D(a.X / s, a.Y / s, a.Z / s)
         End Operator
         Public Overrides Function ToString() As String
@@ -247,22 +247,22 @@ Namespace devDept.Geometry
             n.Normalize()
             Return n
         End Function
-        Public Shared Operator +(a As Vector3D, b As Vector3D) As Vector3D
+        Public Overloads Shared Operator +(a As Vector3D, b As Vector3D) As Vector3D
             Return New Vector3D(a.X + b.X, a.Y + b.Y, a.Z + b.Z)
         End Operator
-        Public Shared Operator -(a As Vector3D, b As Vector3D) As Vector3D
+        Public Overloads Shared Operator -(a As Vector3D, b As Vector3D) As Vector3D
             Return New Vector3D(a.X - b.X, a.Y - b.Y, a.Z - b.Z)
         End Operator
-        Public Shared Operator -(a As Vector3D) As Vector3D
+        Public Overloads Shared Operator -(a As Vector3D) As Vector3D
             Return New Vector3D(-a.X, -a.Y, -a.Z)
         End Operator
-        Public Shared Operator *(a As Vector3D, s As Double) As Vector3D
+        Public Overloads Shared Operator *(a As Vector3D, s As Double) As Vector3D
             Return New Vector3D(a.X * s, a.Y * s, a.Z * s)
         End Operator
-        Public Shared Operator *(s As Double, a As Vector3D) As Vector3D
+        Public Overloads Shared Operator *(s As Double, a As Vector3D) As Vector3D
             Return a * s
         End Operator
-        Public Shared Operator /(a As Vector3D, s As Double) As Vector3D
+        Public Overloads Shared Operator /(a As Vector3D, s As Double) As Vector3D
             Return New Vector3D(a.X / s, a.Y / s, a.Z / s)
         End Operator
     End Class
@@ -488,7 +488,7 @@ Namespace devDept.Geometry
         Public Function Multiply(p As Point3D) As Point3D
             Return Apply(p)
         End Function
-        Public Shared Operator *(a As Transformation, b As Transformation) As Transformation
+        Public Overloads Shared Operator *(a As Transformation, b As Transformation) As Transformation
             Dim r As New Transformation()
             For i = 0 To 3 : For j = 0 To 3
                     Dim s = 0.0
@@ -497,7 +497,7 @@ Namespace devDept.Geometry
                 Next : Next
             Return r
         End Operator
-        Public Shared Operator *(a As Transformation, p As Point3D) As Point3D
+        Public Overloads Shared Operator *(a As Transformation, p As Point3D) As Point3D
             Return a.Apply(p)
         End Operator
         Public Function Clone() As Object
@@ -526,6 +526,15 @@ Namespace devDept.Geometry
                 Next
             Next
             Matrix = inv.Matrix
+        End Sub
+        Public Sub Scaling(sx As Double, sy As Double, sz As Double)
+            Matrix = New Scaling(sx, sy, sz).Matrix
+        End Sub
+        Public Sub Translation(dx As Double, dy As Double, Optional dz As Double = 0)
+            Matrix = New Translation(dx, dy, dz).Matrix
+        End Sub
+        Public Sub Rotation(angle As Double, axis As Vector3D, Optional center As Point3D = Nothing)
+            Matrix = New Rotation(angle, axis, If(center, Point3D.Origin)).Matrix
         End Sub
         Public Sub Transpose()
             Dim t = CType(Matrix.Clone(), Double(,))
@@ -635,7 +644,7 @@ Namespace devDept.Geometry
             Dim l = Math.Sqrt(X * X + Y * Y + Z * Z + W * W)
             If l > 0 Then X /= l : Y /= l : Z /= l : W /= l
         End Sub
-        Public Shared Operator *(a As Quaternion, b As Quaternion) As Quaternion
+        Public Overloads Shared Operator *(a As Quaternion, b As Quaternion) As Quaternion
             Return New Quaternion(a.W * b.X + a.X * b.W + a.Y * b.Z - a.Z * b.Y, a.W * b.Y - a.X * b.Z + a.Y * b.W + a.Z * b.X,
                                   a.W * b.Z + a.X * b.Y - a.Y * b.X + a.Z * b.W, a.W * b.W - a.X * b.X - a.Y * b.Y - a.Z * b.Z)
         End Operator
@@ -741,6 +750,11 @@ Namespace devDept.Geometry
                 Next
             Next
             Return False
+        End Function
+        ''' <summary>True when the segment crosses an edge of this polygon.</summary>
+        Public Function Intersect(seg As Segment2D) As Boolean
+            Dim pt As Point2D = Nothing
+            Return Edges().Any(Function(e) Segment2D.Intersection(e, seg, pt))
         End Function
         Public Function Edges() As IEnumerable(Of Segment2D)
             Return Enumerable.Range(0, Points.Length).Select(Function(i) New Segment2D(Points(i), Points((i + 1) Mod Points.Length)))
