@@ -311,7 +311,7 @@ Namespace System.Windows.Forms
 
         Friend Overrides ReadOnly Property IsLarge As Boolean
             Get
-                Return (If(_large, Image) IsNot Nothing) AndAlso MaxSizeMode <> RibbonElementSizeMode.Compact AndAlso
+                Return (If(_large, Image) IsNot Nothing OrElse _small Is Nothing) AndAlso MaxSizeMode <> RibbonElementSizeMode.Compact AndAlso
                     MaxSizeMode <> RibbonElementSizeMode.Medium
             End Get
         End Property
@@ -479,7 +479,7 @@ Namespace System.Windows.Forms
 
         Protected Overrides Function CreateHost() As Control
             Dim p As New Panel
-            Dim box As New TextBox With {.Font = Ribbon.ItemFont}
+            Dim box As New TextBox With {.Font = Ribbon.ItemFont, .AutoSize = False}
             p.Controls.Add(New Label With {.Font = Ribbon.ItemFont, .TextAlign = ContentAlignment.MiddleLeft, .AutoEllipsis = True})
             p.Controls.Add(box)
             AddHandler box.TextChanged, Sub() TextBoxText = box.Text
@@ -496,7 +496,8 @@ Namespace System.Windows.Forms
         ''' <summary>Caption, then the text box, then (for a combo box) its drop-down arrow.</summary>
         Private Sub ArrangeHost()
             If Host Is Nothing OrElse Host.Controls.Count < 2 Then Return
-            Dim lbl = Host.Controls(0), box = Host.Controls(1)
+            Dim lbl = Host.Controls(0), box = DirectCast(Host.Controls(1), TextBox)
+            box.Height = Math.Min(box.PreferredHeight, Host.Height)
             Dim arrowW = If(Host.Controls.Count > 2, Host.Controls(2).Width, 0)
             lbl.SetBounds(0, 0, CaptionWidth(), Host.Height)
             box.SetBounds(lbl.Width, Math.Max(0, (Host.Height - box.Height) \ 2), Math.Max(20, Host.Width - lbl.Width - arrowW - 2), box.Height)
@@ -506,9 +507,9 @@ Namespace System.Windows.Forms
         Protected Overrides Sub SyncHost()
             MyBase.SyncHost()
             Host.Controls(0).Text = Text
-            Dim box = Host.Controls(1)
+            Dim box = DirectCast(Host.Controls(1), TextBox)
             If box.Text <> _textBoxText Then box.Text = _textBoxText
-            DirectCast(box, TextBox).ReadOnly = Not AllowTextEdit
+            box.ReadOnly = Not AllowTextEdit
             ArrangeHost()
         End Sub
 
@@ -557,8 +558,12 @@ Namespace System.Windows.Forms
 
         Protected Overrides Function CreateHost() As Control
             Dim p = MyBase.CreateHost()
-            Dim arrow As New Button With {.Text = "▾", .FlatStyle = FlatStyle.Flat, .Font = Ribbon.ItemFont, .Width = 18}
+            Dim arrow As New Button With {.FlatStyle = FlatStyle.Flat, .Width = 16}
             arrow.FlatAppearance.BorderSize = 0
+            AddHandler arrow.Paint, Sub(s, e)
+                                        Dim c As New Point(arrow.Width \ 2, arrow.Height \ 2)
+                                        e.Graphics.FillPolygon(Brushes.Black, {New Point(c.X - 4, c.Y - 2), New Point(c.X + 4, c.Y - 2), New Point(c.X, c.Y + 3)})
+                                    End Sub
             AddHandler arrow.Click, Sub() RibbonTree.ShowDropDown(p.Controls(1), DropDownItems, AddressOf Pick)
             AddHandler p.Controls(1).Click, Sub() If Not AllowTextEdit Then arrow.PerformClick()
             p.Controls.Add(arrow)
