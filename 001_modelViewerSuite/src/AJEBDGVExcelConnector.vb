@@ -48,7 +48,7 @@ Public Class AJEBDGVExcelConnector
     ''' </summary>
     Public Sub New(ByVal excelFilePath As String, ByVal columns As List(Of ExcelConnectColumn))
         ' Set the license context of the .NET library
-        ExcelPackage.LicenseContext = LicenseContext.Commercial
+        ' ExcelPackage.LicenseContext = LicenseContext.Commercial: EPPlus 5+ only; 4.5.3.3 (LGPL) takes no licence context
 
         Me.ExcelFilePath = excelFilePath
         Me.Columns = columns

@@ -11,7 +11,7 @@ Public Class ExcelUtility
     ''' </summary>
     Public Sub New(ByVal filePath As String)
         ' Set the license context of the .NET library
-        ExcelPackage.LicenseContext = LicenseContext.Commercial
+        ' ExcelPackage.LicenseContext = LicenseContext.Commercial: EPPlus 5+ only; 4.5.3.3 (LGPL) takes no licence context
 
         ' Initialize the workbook
         workbook = New ExcelPackage(New FileInfo(filePath))
