@@ -8,7 +8,7 @@ Imports ardLibraries.BELVETECGeom
 
 Namespace ardLibraries
 
-    Public Module modPublics
+    Partial Public Module modPublics
 
         Public Class zdat
             ''' <summary>The data folders. They come from the environment variable ARD_DATA_FOLDER, or else the
@@ -204,6 +204,8 @@ Namespace ardLibraries
         Public name As String = ""
         Public startChainage As Double
         Public vertices As New List(Of point)
+        ''' <summary>The vertical profile (intersection points and vertical-curve lengths), if the road has one.</summary>
+        Public profile As clsVCCopy
         Public ReadOnly Property length As Double
             Get
                 Dim l = 0.0
