@@ -506,6 +506,9 @@ Namespace devDept.Eyeshot
 
     Public Class BlockKeyedCollection
         Inherits NamedCollection(Of Block)
+        Public Overloads Sub Add(name As String, b As Block)
+            b.Name = name : AddOrReplace(b)
+        End Sub
         Protected Overrides Function GetKeyForItem(item As Block) As String
             Return item.Name
         End Function
@@ -513,6 +516,9 @@ Namespace devDept.Eyeshot
 
     Public Class TextStyleKeyedCollection
         Inherits NamedCollection(Of TextStyle)
+        Public Overloads Sub Add(name As String, fontFamily As String, Optional style As FontStyle = FontStyle.Regular, Optional widthFactor As Double = 1)
+            AddOrReplace(New TextStyle(name, fontFamily, style))
+        End Sub
         Protected Overrides Function GetKeyForItem(item As TextStyle) As String
             Return item.Name
         End Function
@@ -520,6 +526,9 @@ Namespace devDept.Eyeshot
 
     Public Class LineTypeKeyedCollection
         Inherits NamedCollection(Of LineType)
+        Public Overloads Sub Add(name As String, pattern As Single(), Optional description As String = "")
+            AddOrReplace(New LineType(name, pattern, description))
+        End Sub
         Protected Overrides Function GetKeyForItem(item As LineType) As String
             Return item.Name
         End Function

@@ -172,6 +172,7 @@ Namespace devDept.Eyeshot.Entities
         End Sub
     End Class
 
+
     Public Class Line
         Inherits Entity
         Implements ICurve
@@ -228,18 +229,16 @@ Namespace devDept.Eyeshot.Entities
             Return New Segment3D(StartPoint, EndPoint).PointAt(t)
         End Function
         ''' <summary>Copy moved sideways by amount in the plane (positive to the left).</summary>
-        Public Function Offset(amount As Double, normal As Vector3D) As Line
+        ''' <summary>The copy moved sideways by amount (positive to the left of the direction, seen along normal).</summary>
+        Public Function Offset(amount As Double, normal As Vector3D) As Line()
             Dim side = Vector3D.Cross(normal, Direction)
             side.Normalize()
             Dim l = CType(Clone(), Line)
             l.Translate(side * amount)
-            Return l
+            Return {l}
         End Function
         Public Function QuickOffset(amount As Double, pl As Plane) As ICurve()
             Return New LinearPath({StartPoint, EndPoint}).QuickOffset(amount, pl)
-        End Function
-        Public Function Offset(amount As Double) As Line
-            Return Offset(amount, Vector3D.AxisZ)
         End Function
         ''' <summary>Points every interval along the line, start and end included.</summary>
         Public Function GetPointsByLength(interval As Double) As Point3D()
