@@ -22,7 +22,6 @@ Namespace System.Windows.Forms
         None
         DropDown
         Compact
-        Medium
         Large
     End Enum
 
@@ -165,9 +164,9 @@ Namespace System.Windows.Forms
         Private _enabled As Boolean = True
         Private _checked As Boolean
         Private _image As Image
+        Private _toolTip As String
         Friend Host As Control
 
-        Public Property ToolTip As String
         Public Property ToolTipTitle As String
         Public Property TextAlignment As RibbonItemTextAlignment
         Public Property MinimumSize As Size
@@ -183,6 +182,16 @@ Namespace System.Windows.Forms
             Set(value As Image)
                 _image = value
                 OnChanged(True)
+            End Set
+        End Property
+
+        Public Property ToolTip As String
+            Get
+                Return _toolTip
+            End Get
+            Set(value As String)
+                _toolTip = value
+                OnChanged(False)
             End Set
         End Property
 
@@ -311,8 +320,7 @@ Namespace System.Windows.Forms
 
         Friend Overrides ReadOnly Property IsLarge As Boolean
             Get
-                Return (If(_large, Image) IsNot Nothing OrElse _small Is Nothing) AndAlso MaxSizeMode <> RibbonElementSizeMode.Compact AndAlso
-                    MaxSizeMode <> RibbonElementSizeMode.Medium
+                Return (If(_large, Image) IsNot Nothing OrElse _small Is Nothing) AndAlso MaxSizeMode <> RibbonElementSizeMode.Compact
             End Get
         End Property
 
