@@ -1093,6 +1093,27 @@ Namespace devDept.Eyeshot.Control
         Public Sub DrawText(x As Integer, y As Integer, text As String, font As Font, textColor As Color, align As ContentAlignment)
             DrawText(x, y, text, font, textColor, Color.Transparent, align)
         End Sub
+        ''' <summary>A bitmap of the text on its fill colour, turned as asked.</summary>
+        Public Function GetTextImage(text As String, font As Font, textColor As Color, fillColor As Color, align As ContentAlignment,
+                                     Optional rotateFlip As RotateFlipType = RotateFlipType.RotateNoneFlipNone) As Bitmap
+            Dim sz As SizeF
+            Using tmp As New Bitmap(1, 1), g = System.Drawing.Graphics.FromImage(tmp)
+                sz = g.MeasureString(If(text, ""), font)
+            End Using
+            Dim bmp As New Bitmap(Math.Max(1, CInt(Math.Ceiling(sz.Width))), Math.Max(1, CInt(Math.Ceiling(sz.Height))))
+            Using g = System.Drawing.Graphics.FromImage(bmp), fb As New SolidBrush(fillColor), tb As New SolidBrush(textColor)
+                g.FillRectangle(fb, 0, 0, bmp.Width, bmp.Height)
+                g.DrawString(If(text, ""), font, tb, 0, 0)
+            End Using
+            bmp.RotateFlip(rotateFlip)
+            Return bmp
+        End Function
+        ''' <summary>Draws a bitmap centred at a screen position (Y up from the bottom).</summary>
+        Public Sub DrawImage(x As Double, y As Double, img As Image)
+            Dim g = RenderContext.G
+            If g Is Nothing OrElse img Is Nothing Then Return
+            g.DrawImage(img, CSng(x - img.Width / 2), CSng(ClientSize.Height - y - img.Height / 2))
+        End Sub
         ''' <summary>The font scaled back from the screen's DPI to 96 DPI.</summary>
         Public Function CreateDpiIndependentFont(f As Font) As Font
             Dim dpi = 96.0F
