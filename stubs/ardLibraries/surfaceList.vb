@@ -49,7 +49,7 @@ Namespace ardLibraries
         Public _Description As String = ""
     End Class
 
-    Public Class surfaceList
+    Partial Public Class surfaceList
         Public ReadOnly surfaces As New List(Of surfaceEntry)
 
         ''' <summary>Adds (or replaces) a surface triangulated from points and breaklines; returns its number.</summary>
@@ -93,7 +93,7 @@ Namespace ardLibraries
             Dim i = If(TypeOf surface Is String, findSurface(CStr(surface)), CInt(surface))
             Return If(i >= 1 AndAlso i <= surfaces.Count, surfaces(i - 1), Nothing)
         End Function
-        Private Function byName(surfaceName As String) As surfaceEntry
+        Friend Function byName(surfaceName As String) As surfaceEntry
             Dim e = entry(surfaceName)
             If e Is Nothing Then Throw New ArgumentException("No surface " & surfaceName)
             Return e
