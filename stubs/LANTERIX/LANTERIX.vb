@@ -1,1 +1,672 @@
-' Plain stand-in of the host road-design platform API (LANTERIX = CSD) and its licensing, which always refuses.
+' Plain stand-in of the host road-design platform API (LANTERIX = CSD): the static classes the plug-in calls
+' (Strings, Alignments, Surfaces, Model, Lists, PopulateControls, Utilities, onScreenPick, OpenLANTERIXCommand),
+' answered from the project in memory (LanterixProject.vb).
+Imports System
+Imports System.Collections.Generic
+Imports System.Linq
+Imports System.Windows.Forms
+Imports ardLibraries
+Imports P = ardLibraries.BELVETECGeom.point
+
+Namespace LANTERIXApi
+
+    ''' <summary>Helpers of the API shared by its classes.</summary>
+    Public Module LanterixApiMath
+        Public Function fuzzyDoubleEquals(a As Double, b As Double, Optional tolerance As Double = 0.000001) As Boolean
+            Return Math.Abs(a - b) <= tolerance
+        End Function
+
+        ''' <summary>Offset and level of a code across a road at a chainage, interpolated between the coded points
+        ''' of the strings tied to it (the road's own points too); else from the road's template.</summary>
+        Friend Function CodeAt(road As LanterixString, code As String, chainage As Double, ByRef level As Double, ByRef offset As Double) As Boolean
+            Dim pts As New List(Of Double())
+            For Each s In LanterixProject.Strings.Values
+                If s IsNot road AndAlso Not String.Equals(s.Alignment, road.Name, StringComparison.OrdinalIgnoreCase) Then Continue For
+                For i = 0 To s.X.Count - 1
+                    Dim ch, off As Double
+                    If String.Equals(s.Codes(i), code, StringComparison.OrdinalIgnoreCase) AndAlso road.Station(s.X(i), s.Y(i), ch, off) Then pts.Add({ch, off, s.Z(i)})
+                Next
+            Next
+            pts = pts.OrderBy(Function(p) p(0)).ToList()
+            If pts.Count = 1 AndAlso Math.Abs(pts(0)(0) - chainage) < 0.001 Then offset = pts(0)(1) : level = pts(0)(2) : Return True
+            For i = 0 To pts.Count - 2
+                If chainage >= pts(i)(0) - 0.000001 AndAlso chainage <= pts(i + 1)(0) + 0.000001 Then
+                    Dim t = If(pts(i + 1)(0) = pts(i)(0), 0, (chainage - pts(i)(0)) / (pts(i + 1)(0) - pts(i)(0)))
+                    offset = pts(i)(1) + (pts(i + 1)(1) - pts(i)(1)) * t
+                    level = pts(i)(2) + (pts(i + 1)(2) - pts(i)(2)) * t
+                    Return True
+                End If
+            Next
+            Dim tp As LanterixTemplate = Nothing, x, y, z As Double
+            If LanterixProject.Templates.TryGetValue(road.Template, tp) AndAlso road.PointAt(chainage, 0, x, y, z) Then
+                Dim k = tp.Codes.FindIndex(Function(c) String.Equals(c, code, StringComparison.OrdinalIgnoreCase))
+                If k >= 0 Then offset = tp.Offsets(k) : level = z + tp.Grades(k) * Math.Abs(tp.Offsets(k)) : Return True
+            End If
+            Return False
+        End Function
+
+        ''' <summary>Every code known at a chainage of a road, as (code, offset, level), ordered left to right.</summary>
+        Friend Function DesignSection(road As LanterixString, chainage As Double) As List(Of Tuple(Of String, Double, Double))
+            Dim codes As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+            For Each s In LanterixProject.Strings.Values
+                If s Is road OrElse String.Equals(s.Alignment, road.Name, StringComparison.OrdinalIgnoreCase) Then codes.UnionWith(s.Codes.Where(Function(c) c <> ""))
+            Next
+            Dim tp As LanterixTemplate = Nothing
+            If LanterixProject.Templates.TryGetValue(road.Template, tp) Then codes.UnionWith(tp.Codes)
+            Dim r As New List(Of Tuple(Of String, Double, Double))
+            For Each c In codes
+                Dim lv, off As Double
+                If CodeAt(road, c, chainage, lv, off) Then r.Add(Tuple.Create(c, off, lv))
+            Next
+            Return r.OrderBy(Function(t) t.Item2).ToList()
+        End Function
+
+        ''' <summary>Section of a surface across a string at a chainage: where the section line crosses the
+        ''' triangle edges, as points X = offset, Y = level, ordered left to right.</summary>
+        Friend Function SurfaceSection(surface As LanterixSurface, str As LanterixString, chainage As Double) As List(Of P)
+            Dim r As New List(Of P)
+            Dim ox, oy, oz, rx, ry As Double
+            If Not str.PointAt(chainage, 0, ox, oy, oz) OrElse Not str.PointAt(chainage, 1, rx, ry, oz) Then Return r
+            Dim ux = rx - ox, uy = ry - oy
+            Dim seen As New HashSet(Of Long)
+            For Each t In surface.Triangles
+                For e = 0 To 2
+                    Dim a = t(e), b = t((e + 1) Mod 3)
+                    ' Signed distances of the edge ends from the section line.
+                    Dim da = (surface.X(a) - ox) * -uy + (surface.Y(a) - oy) * ux
+                    Dim db = (surface.X(b) - ox) * -uy + (surface.Y(b) - oy) * ux
+                    If (da > 0 AndAlso db > 0) OrElse (da < 0 AndAlso db < 0) OrElse da = db Then Continue For
+                    Dim k = CLng(Math.Min(a, b)) * 10000000L + Math.Max(a, b)
+                    If Not seen.Add(k) Then Continue For
+                    Dim f = da / (da - db)
+                    Dim px = surface.X(a) + (surface.X(b) - surface.X(a)) * f, py = surface.Y(a) + (surface.Y(b) - surface.Y(a)) * f
+                    r.Add(New P((px - ox) * ux + (py - oy) * uy, surface.Z(a) + (surface.Z(b) - surface.Z(a)) * f, 0))
+                Next
+            Next
+            Return r.OrderBy(Function(q) q.X).ToList()
+        End Function
+
+        Friend Function Names(Of T)(d As Dictionary(Of String, T), keep As Func(Of T, Boolean), ByRef list As List(Of String), addBlank As Boolean) As List(Of String)
+            If list Is Nothing Then list = New List(Of String)
+            list.Clear()
+            If addBlank Then list.Add("")
+            list.AddRange(d.Where(Function(kv) keep(kv.Value)).Select(Function(kv) kv.Key))
+            Return list
+        End Function
+    End Module
+
+    Public Class Strings
+        Public Shared Function returnStringType(name As String) As Integer
+            Return LanterixProject.GetString(name).Type
+        End Function
+
+        Public Shared Function returnChainageListAll(name As String) As List(Of Double)
+            Dim s = LanterixProject.GetString(name)
+            Return s.VertexChainages().Union(s.Sections).Distinct().OrderBy(Function(c) c).ToList()
+        End Function
+
+        ''' <summary>The string's cross-section chainages (its vertex chainages when none are given).</summary>
+        Public Shared Function returnChainageList(name As String) As List(Of Double)
+            Dim s = LanterixProject.GetString(name)
+            Return If(s.Sections.Count > 0, s.Sections.ToList(), s.VertexChainages())
+        End Function
+
+        Public Shared Sub returnChainageList(name As String, sectionsList As String, ByRef chainageList As List(Of Double))
+            chainageList = If(sectionsList = "All Sections", returnChainageListAll(name), returnChainageList(name))
+        End Sub
+
+        Public Shared Function returnNearestChainage(name As String, chainage As Double) As Double
+            Return returnChainageListAll(name).OrderBy(Function(c) Math.Abs(c - chainage)).First()
+        End Function
+
+        Public Shared Function returnStringElevation(name As String, chainage As Double) As Double
+            Dim x, y, z As Double
+            If LanterixProject.GetString(name).PointAt(chainage, 0, x, y, z) Then Return z
+            Return Double.NaN
+        End Function
+
+        Public Shared Function returnVCGrade(name As String, chainage As Double) As Double
+            Return LanterixProject.GetString(name).Grade(chainage)
+        End Function
+
+        Public Shared Sub returnCodeDetails(road As String, code As String, chainage As Double, ByRef level As Double, ByRef offset As Double)
+            If Not CodeAt(LanterixProject.GetString(road), code, chainage, level, offset) Then level = Double.NaN : offset = Double.NaN
+        End Sub
+
+        Public Shared Function returnCodeOffset(road As String, code As String, chainage As Double) As Double
+            Dim lv, off As Double
+            returnCodeDetails(road, code, chainage, lv, off)
+            Return off
+        End Function
+
+        ''' <summary>Crossfall (fraction, level change over offset) from the road centre to a code, at the
+        ''' chainage of (x, y).</summary>
+        Public Shared Function returnCrossfall(road As String, code As String, x As Double, y As Double) As Double
+            Dim s = LanterixProject.GetString(road), ch, off, lv, cOff, px, py, pz As Double
+            If Not s.Station(x, y, ch, off) OrElse Not CodeAt(s, code, ch, lv, cOff) OrElse cOff = 0 OrElse Not s.PointAt(ch, 0, px, py, pz) Then Return Double.NaN
+            Return (lv - pz) / Math.Abs(cOff)
+        End Function
+
+        Public Shared Function returnNearestCode(road As String, x As Double, y As Double) As String
+            Dim s = LanterixProject.GetString(road), ch, off As Double
+            If Not s.Station(x, y, ch, off) Then Return ""
+            Return returnNearestAtChainage(road, ch, off)
+        End Function
+
+        Public Shared Function returnNearestAtChainage(road As String, chainage As Double, offset As Double) As String
+            Dim sec = DesignSection(LanterixProject.GetString(road), chainage)
+            Return If(sec.Count = 0, "", sec.OrderBy(Function(t) Math.Abs(t.Item2 - offset)).First().Item1)
+        End Function
+
+        ''' <summary>Level on the design cross-section at an offset, interpolated between its codes.</summary>
+        Public Shared Function returnLevelonXSect(road As String, chainage As Double, offset As Double) As Double
+            Dim sec = DesignSection(LanterixProject.GetString(road), chainage)
+            For i = 0 To sec.Count - 2
+                If offset >= sec(i).Item2 AndAlso offset <= sec(i + 1).Item2 Then
+                    Dim w = sec(i + 1).Item2 - sec(i).Item2
+                    Return If(w = 0, sec(i).Item3, sec(i).Item3 + (sec(i + 1).Item3 - sec(i).Item3) * (offset - sec(i).Item2) / w)
+                End If
+            Next
+            Return Double.NaN
+        End Function
+
+        ''' <summary>Design cross-section points (X = offset, Y = level, with their codes).</summary>
+        Public Shared Function returnDesignSurfacePoints(road As String, chainage As Double, Optional withCodes As Boolean = True, Optional subgrade As Boolean = False) As List(Of P)
+            Return DesignSection(LanterixProject.GetString(road), chainage).Select(Function(t) New P(t.Item2, t.Item3, 0) With {.code = If(withCodes, t.Item1, "")}).ToList()
+        End Function
+
+        Public Shared Function returnSurfaceSectionPoints(surface As String, road As String, chainage As Double) As List(Of P)
+            Return SurfaceSection(LanterixProject.GetSurface(surface), LanterixProject.GetString(road), chainage)
+        End Function
+
+        Public Shared Function returnExistingSurfacePoints(road As String, chainage As Double, Optional extend As Boolean = True) As List(Of P)
+            Return returnSurfaceSectionPoints(LanterixProject.ExistingSurface, road, chainage)
+        End Function
+
+        ''' <summary>Section points on the existing surface (True) or the design (False).</summary>
+        Public Shared Function returnSectionSurfacePoints(road As String, chainage As Double, existing As Boolean) As List(Of P)
+            Return If(existing, returnExistingSurfacePoints(road, chainage), returnDesignSurfacePoints(road, chainage))
+        End Function
+
+        Public Shared Sub returnCutFillFactors(road As String, chainage As Double, ByRef cutFactor As Double, ByRef fillFactor As Double)
+            Dim s = LanterixProject.GetString(road)
+            cutFactor = s.Value("CUT", 1) : fillFactor = s.Value("FILL", 1)
+        End Sub
+
+        Public Shared Sub returnStrippingDepth(road As String, chainage As Double, ByRef depth As Double)
+            depth = LanterixProject.GetString(road).Value("STRIP", 0)
+        End Sub
+
+        Public Shared Function returnTemplateList() As List(Of String)
+            Return LanterixProject.Templates.Keys.ToList()
+        End Function
+
+        Private Shared Function TemplateOf(name As String) As LanterixTemplate
+            Dim t As LanterixTemplate = Nothing, s As LanterixString = Nothing
+            If LanterixProject.Templates.TryGetValue(name, t) Then Return t
+            If LanterixProject.Strings.TryGetValue(name, s) AndAlso LanterixProject.Templates.TryGetValue(s.Template, t) Then Return t
+            Throw New ArgumentException("No template named '" & name & "' in the LANTERIX project")
+        End Function
+
+        ''' <summary>Codes of a template (or of a road's template); side 0 = left, 1 = right, else both.</summary>
+        Public Shared Function returnTemplateCodes(template As String, Optional side As Integer = -1) As List(Of String)
+            Dim t = TemplateOf(template)
+            Return Enumerable.Range(0, t.Codes.Count).Where(Function(i) side < 0 OrElse (side = 0 AndAlso t.Offsets(i) < 0) OrElse (side = 1 AndAlso t.Offsets(i) >= 0)).Select(Function(i) t.Codes(i)).ToList()
+        End Function
+
+        Public Shared Function returnLocalTemplate(road As String) As List(Of String)
+            Return returnTemplateCodes(road)
+        End Function
+
+        ''' <summary>Offsets and grades of a code on each side of a template (0 where the side lacks it).</summary>
+        Public Shared Sub returnTemplateCodeDetails(template As String, code As String, ByRef offsetLeft As Double, ByRef offsetRight As Double, ByRef rightFraction As Double, ByRef leftFraction As Double)
+            Dim t = TemplateOf(template)
+            offsetLeft = 0 : offsetRight = 0 : rightFraction = 0 : leftFraction = 0
+            For i = 0 To t.Codes.Count - 1
+                If Not String.Equals(t.Codes(i), code, StringComparison.OrdinalIgnoreCase) Then Continue For
+                If t.Offsets(i) < 0 Then offsetLeft = t.Offsets(i) : leftFraction = t.Grades(i) Else offsetRight = t.Offsets(i) : rightFraction = t.Grades(i)
+            Next
+        End Sub
+
+        ' Design data (templates, variations, batters) that the plug-in adds to a string: kept in the string's list.
+        Public Shared Sub addDesignData(data As Object, road As String, Optional insertSections As Boolean = False)
+            LanterixProject.GetString(road).DesignData.Add(data) : LanterixProject.ModelsRequireRebuild = True
+        End Sub
+
+        Private Shared Function DataOf(road As String, kind As String, want As Boolean) As List(Of Object)
+            Return LanterixProject.GetString(road).DesignData.Where(Function(d) d.GetType().Name.IndexOf(kind, StringComparison.OrdinalIgnoreCase) >= 0 = want).ToList()
+        End Function
+
+        Public Shared Function returnTemplateData(road As String) As List(Of Object)
+            Return DataOf(road, "Template", True)
+        End Function
+
+        Public Shared Function returnBatterData(road As String) As List(Of Object)
+            Return DataOf(road, "Bat", True)
+        End Function
+
+        Public Shared Function returnVariationData(road As String) As List(Of Object)
+            Return DataOf(road, "Template", False).Where(Function(d) d.GetType().Name.IndexOf("Bat", StringComparison.OrdinalIgnoreCase) < 0).ToList()
+        End Function
+
+        Public Shared Sub deleteVariation(index As Integer, road As String)
+            Dim d = returnVariationData(road)
+            If index >= 0 AndAlso index < d.Count Then LanterixProject.GetString(road).DesignData.Remove(d(index)) : LanterixProject.ModelsRequireRebuild = True
+        End Sub
+
+        Public Shared Sub deleteBatter(index As Integer, road As String)
+            Dim d = returnBatterData(road)
+            If index >= 0 AndAlso index < d.Count Then LanterixProject.GetString(road).DesignData.Remove(d(index)) : LanterixProject.ModelsRequireRebuild = True
+        End Sub
+
+        Public Shared Function returnSubgradeVariationData(road As String) As Object
+            Return LanterixProject.GetString(road).SubgradeVariations
+        End Function
+
+        Public Shared Sub setSubgradeVariationData(road As String, data As Object)
+            LanterixProject.GetString(road).SubgradeVariations = data : LanterixProject.ModelsRequireRebuild = True
+        End Sub
+
+        ''' <summary>The stand-in holds each string as given: computing one only checks that it exists.</summary>
+        Public Shared Sub computeString(road As String)
+            LanterixProject.GetString(road)
+        End Sub
+
+        Public Shared Sub restoreStringSections(road As String)
+            LanterixProject.GetString(road)
+        End Sub
+
+        Public Shared Sub setupSubgradeData(road As String, Optional a As Object = Nothing, Optional b As Boolean = False, Optional c As Boolean = False)
+            LanterixProject.GetString(road)
+        End Sub
+
+        Public Shared Sub TrimRoadStringsTotalModel()
+        End Sub
+
+        ' The host's own records (subgrade layers, road settings, surface sections) that the stand-in has none of.
+        Public Shared Function returnSubgradeData(road As String, Optional chainage As Double = 0) As Object
+            LanterixProject.GetString(road)
+            Return Nothing
+        End Function
+
+        Public Shared Function returnRoadDesignSettings(road As String) As Object
+            LanterixProject.GetString(road)
+            Return Nothing
+        End Function
+
+        Public Shared Function returnExistingSurfaceSection(road As String, chainage As Double) As Object
+            Return Nothing
+        End Function
+
+        Public Shared Function returnSurfaceSection(surface As String, road As String, chainage As Double) As Object
+            Return Nothing
+        End Function
+    End Class
+
+    Public Class Alignments
+        Public Shared Function returnStartChainage(name As String) As Double
+            Return LanterixProject.GetString(name).StartChainage
+        End Function
+
+        Public Shared Function returnEndChainage(name As String) As Double
+            Return LanterixProject.GetString(name).EndChainage
+        End Function
+
+        Public Shared Function returnChainage(name As String, x As Double, y As Double) As Double
+            Dim ch, off As Double
+            Return If(LanterixProject.GetString(name).Station(x, y, ch, off), ch, Double.NaN)
+        End Function
+
+        ''' <summary>Offset of (x, y) from the alignment, right positive.</summary>
+        Public Shared Function returnOffset(name As String, x As Double, y As Double) As Double
+            Dim ch, off As Double
+            Return If(LanterixProject.GetString(name).Station(x, y, ch, off), off, Double.NaN)
+        End Function
+
+        ''' <summary>Offset from an alignment of a string's point at a chainage of that string.</summary>
+        Public Shared Function returnOffset(name As String, stringName As String, chainage As Double) As Double
+            Dim x, y, z As Double
+            If Not LanterixProject.GetString(stringName).PointAt(chainage, 0, x, y, z) Then Return Double.NaN
+            Return returnOffset(name, x, y)
+        End Function
+
+        ''' <summary>Bearing (radians, clockwise from north) of the alignment where (x, y) falls on it.</summary>
+        Public Shared Function returnBearing(name As String, x As Double, y As Double) As Double
+            Dim ch, off, b As Double
+            Return If(LanterixProject.GetString(name).Station(x, y, ch, off, b), b, Double.NaN)
+        End Function
+
+        ''' <summary>Point at a chainage and offset (right positive), with the alignment's level; Nothing off it.</summary>
+        Public Shared Sub returnPoint(name As String, chainage As Double, offset As Double, ByRef point As P)
+            Dim x, y, z As Double
+            point = If(LanterixProject.GetString(name).PointAt(chainage, offset, x, y, z), New P(x, y, z), Nothing)
+        End Sub
+
+        Public Shared Function returnClosestAlignment(x As Double, y As Double, roadsOnly As Boolean, ByRef alignmentName As String, ByRef offset As Double) As Boolean
+            Dim best = Double.MaxValue
+            For Each s In LanterixProject.Strings.Values
+                Dim ch, off As Double
+                If Not s.IsAlignment OrElse (roadsOnly AndAlso s.Type <> 1) OrElse Not s.Station(x, y, ch, off) Then Continue For
+                If ch < s.StartChainage - 0.000001 OrElse ch > s.EndChainage + 0.000001 Then Continue For
+                If Math.Abs(off) < best Then best = Math.Abs(off) : alignmentName = s.Name : offset = off
+            Next
+            Return best < Double.MaxValue
+        End Function
+
+        Public Shared Function returnAlignmentIntersections(name1 As String, name2 As String) As List(Of P)
+            Dim a = LanterixProject.GetString(name1), b = LanterixProject.GetString(name2), r As New List(Of P)
+            For i = 0 To a.X.Count - 2
+                For j = 0 To b.X.Count - 2
+                    Dim dax = a.X(i + 1) - a.X(i), day = a.Y(i + 1) - a.Y(i), dbx = b.X(j + 1) - b.X(j), dby = b.Y(j + 1) - b.Y(j)
+                    Dim den = dax * dby - day * dbx
+                    If den = 0 Then Continue For
+                    Dim t = ((b.X(j) - a.X(i)) * dby - (b.Y(j) - a.Y(i)) * dbx) / den
+                    Dim u = ((b.X(j) - a.X(i)) * day - (b.Y(j) - a.Y(i)) * dax) / den
+                    If t >= 0 AndAlso t <= 1 AndAlso u >= 0 AndAlso u <= 1 Then r.Add(New P(a.X(i) + dax * t, a.Y(i) + day * t, a.Z(i) + (a.Z(i + 1) - a.Z(i)) * t))
+                Next
+            Next
+            Return r
+        End Function
+
+        ''' <summary>Start chainage, start northing and easting, and length in km of an alignment.</summary>
+        Public Shared Sub returnAlignmentDetails(name As String, ByRef chainage As Double, ByRef northing As Double, ByRef easting As Double, ByRef roadKm As Double)
+            Dim s = LanterixProject.GetString(name)
+            chainage = s.StartChainage : easting = s.X(0) : northing = s.Y(0) : roadKm = (s.EndChainage - s.StartChainage) / 1000
+        End Sub
+    End Class
+
+    Public Class Surfaces
+        ''' <summary>Elevation of a surface at (x, y); NaN outside it.</summary>
+        Public Shared Function returnElevation(name As String, x As Double, y As Double) As Double
+            Return LanterixProject.GetSurface(name).Elevation(x, y)
+        End Function
+
+        Public Shared Function IsCivil3DSurface(name As String) As Boolean
+            Dim s As LanterixSurface = Nothing
+            Return LanterixProject.Surfaces.TryGetValue(name, s) AndAlso s.IsCivil3D
+        End Function
+
+        Public Shared Function isPointinLANTERIXSurface(name As String, x As Double, y As Double) As Boolean
+            Return Not Double.IsNaN(returnElevation(name, x, y))
+        End Function
+
+        ''' <summary>Corners of the surface's plan extents (lower left, lower right, upper right, upper left).</summary>
+        Public Shared Function returnSurfaceExtents(name As String) As List(Of P)
+            Dim s = LanterixProject.GetSurface(name)
+            Dim x0 = s.X.Min, x1 = s.X.Max, y0 = s.Y.Min, y1 = s.Y.Max
+            Return New List(Of P) From {New P(x0, y0, 0), New P(x1, y0, 0), New P(x1, y1, 0), New P(x0, y1, 0)}
+        End Function
+
+        Public Shared Sub returnSurfaceData(name As String, ByRef triangles As List(Of BELVETECGeom.triangle), ByRef points As List(Of P))
+            Dim s = LanterixProject.GetSurface(name)
+            If triangles Is Nothing Then triangles = New List(Of BELVETECGeom.triangle)
+            If points Is Nothing Then points = New List(Of P)
+            triangles.Clear() : points.Clear()
+            For i = 0 To s.X.Count - 1
+                points.Add(New P(s.X(i), s.Y(i), s.Z(i)))
+            Next
+            For Each t In s.Triangles
+                triangles.Add(New BELVETECGeom.triangle With {.V1 = t(0), .V2 = t(1), .V3 = t(2)})
+            Next
+        End Sub
+    End Class
+
+    Public Class Model
+        Public Shared MeshRefinement As Boolean
+
+        Public Shared Sub toggleMeshRefinement(isOn As Boolean)
+            MeshRefinement = isOn
+        End Sub
+
+        Public Shared Function isModelAuto(name As String) As Boolean
+            Dim m As LanterixModel = Nothing
+            Return LanterixProject.Models.TryGetValue(name, m) AndAlso m.IsAuto
+        End Function
+
+        Public Shared Function returnStringsIncludedInModel(name As String) As List(Of String)
+            Dim m As LanterixModel = Nothing
+            If Not LanterixProject.Models.TryGetValue(name, m) Then Throw New ArgumentException("No model named '" & name & "' in the LANTERIX project")
+            Return m.Strings.ToList()
+        End Function
+
+        ''' <summary>The model's strings as feature lines of coded 3D points.</summary>
+        Public Shared Function returnModelStringsAsFeatureLines(name As String, Optional includeAlignments As Boolean = True) As List(Of BELVETECGeom.featureLine)
+            Dim r As New List(Of BELVETECGeom.featureLine)
+            For Each sn In returnStringsIncludedInModel(name)
+                Dim s = LanterixProject.GetString(sn)
+                If s.IsAlignment AndAlso Not includeAlignments Then Continue For
+                Dim f As New BELVETECGeom.featureLine(s.Name) With {.stringName = s.Name, .code = s.Code}
+                For i = 0 To s.X.Count - 1
+                    f.pointList.Add(New P(s.X(i), s.Y(i), s.Z(i)) With {.code = s.Codes(i)})
+                Next
+                r.Add(f)
+            Next
+            Return r
+        End Function
+
+        Public Shared Sub TrimStringsToModelBuilderModel(name As String)
+            returnStringsIncludedInModel(name)
+        End Sub
+
+        Public Shared Sub setupSubgradeData(isAutomatic As Boolean, Optional b As Boolean = False)
+        End Sub
+
+        Public Shared Function returnSubgradeData(isAutomatic As Boolean) As Object
+            Return Nothing
+        End Function
+    End Class
+
+    Public Class Lists
+        Public Shared Function returnStringList(ByRef list As List(Of String), Optional addBlank As Boolean = False) As List(Of String)
+            Return Names(LanterixProject.Strings, Function(s) True, list, addBlank)
+        End Function
+
+        Public Shared Function returnAlignmentList(ByRef list As List(Of String), Optional addBlank As Boolean = False) As List(Of String)
+            Return Names(LanterixProject.Strings, Function(s) s.IsAlignment, list, addBlank)
+        End Function
+
+        ''' <summary>Roads: the alignments of type 1.</summary>
+        Public Shared Function returnRoadList(ByRef list As List(Of String), Optional addBlank As Boolean = False) As List(Of String)
+            Return Names(LanterixProject.Strings, Function(s) s.IsAlignment AndAlso s.Type = 1, list, addBlank)
+        End Function
+
+        Public Shared Function returnSurfaceList(ByRef list As List(Of String), Optional lanterixOnly As Boolean = False) As List(Of String)
+            Return Names(LanterixProject.Surfaces, Function(s) Not (lanterixOnly AndAlso s.IsCivil3D), list, False)
+        End Function
+
+        Public Shared Function returnModelList(ByRef list As List(Of String), Optional addBlank As Boolean = False) As List(Of String)
+            Return Names(LanterixProject.Models, Function(m) True, list, addBlank)
+        End Function
+
+        ''' <summary>Every code used by the strings and templates, sorted.</summary>
+        Public Shared Function returnCodeList(ByRef list As List(Of String), Optional addBlank As Boolean = False) As List(Of String)
+            If list Is Nothing Then list = New List(Of String)
+            list.Clear()
+            If addBlank Then list.Add("")
+            list.AddRange(LanterixProject.Strings.Values.SelectMany(Function(s) s.Codes).Concat(LanterixProject.Templates.Values.SelectMany(Function(t) t.Codes)) _
+                          .Where(Function(c) c <> "").Distinct(StringComparer.OrdinalIgnoreCase).OrderBy(Function(c) c))
+            Return list
+        End Function
+    End Class
+
+    ''' <summary>Fills combo boxes and grid combo cells (anything with Items) from the project's lists.</summary>
+    Public Class PopulateControls
+        Private Shared Sub Fill(control As Object, items As List(Of String))
+            control.Items.Clear()
+            For Each i In items
+                control.Items.Add(i)
+            Next
+        End Sub
+
+        Public Shared Sub PopulateSurfaceListCombo(combo As Object, Optional lanterixOnly As Boolean = False)
+            Fill(combo, Lists.returnSurfaceList(Nothing, lanterixOnly))
+        End Sub
+
+        Public Shared Sub PopulateAlignmentListCombo(combo As Object, Optional addBlank As Boolean = False)
+            Fill(combo, Lists.returnAlignmentList(Nothing, addBlank))
+        End Sub
+
+        Public Shared Sub PopulateStringListCombo(combo As Object, Optional addBlank As Boolean = False)
+            Fill(combo, Lists.returnStringList(Nothing, addBlank))
+        End Sub
+
+        Public Shared Sub PopulateCodeListCombo(combo As Object, Optional addBlank As Boolean = False)
+            Fill(combo, Lists.returnCodeList(Nothing, addBlank))
+        End Sub
+
+        Public Shared Sub PopulateRoadListCombo(combo As Object, Optional addBlank As Boolean = False)
+            Fill(combo, Lists.returnRoadList(Nothing, addBlank))
+        End Sub
+
+        Public Shared Sub PopulateSurfaceListDGV(cell As Object)
+            Fill(cell, Lists.returnSurfaceList(Nothing))
+        End Sub
+
+        Public Shared Sub PopulateRoadListDGV(cell As Object)
+            Fill(cell, Lists.returnRoadList(Nothing))
+        End Sub
+
+        Public Shared Sub PopulateCodeListDGV(cell As Object)
+            Fill(cell, Lists.returnCodeList(Nothing))
+        End Sub
+    End Class
+
+    Public Class Utilities
+        Public Shared Function generateGUID() As String
+            Return Guid.NewGuid().ToString()
+        End Function
+
+        ''' <summary>Makes (or replaces) surface prefix+name from the points, Delaunay-triangulated.</summary>
+        Public Shared Sub CreateLANTERIXSurface(prefix As String, name As String, points As List(Of P), Optional a As Boolean = False, Optional b As Boolean = False,
+                                                Optional ByRef flag As Boolean = False, Optional style As String = "", Optional boundary As Object = Nothing,
+                                                Optional breaklines As Object = Nothing, Optional extra As Object = Nothing)
+            Dim s As New LanterixSurface With {.Name = prefix & name}
+            For Each pt In points
+                s.X.Add(pt.X) : s.Y.Add(pt.Y) : s.Z.Add(pt.Z)
+            Next
+            s.Triangulate()
+            LanterixProject.Surfaces(s.Name) = s
+        End Sub
+
+        ''' <summary>Writes the grid's visible columns to a CSV file the user chooses.</summary>
+        Public Shared Sub DataViewtoCSV(dgv As DataGridView)
+            Using dlg As New SaveFileDialog With {.Filter = "CSV files (*.csv)|*.csv"}
+                If dlg.ShowDialog() <> DialogResult.OK Then Return
+                Dim cols = dgv.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
+                Dim lines As New List(Of String) From {String.Join(",", cols.Select(Function(c) Csv(c.HeaderText)))}
+                For Each r As DataGridViewRow In dgv.Rows
+                    If Not r.IsNewRow Then lines.Add(String.Join(",", cols.Select(Function(c) Csv(Convert.ToString(r.Cells(c.Index).Value)))))
+                Next
+                IO.File.WriteAllLines(dlg.FileName, lines)
+            End Using
+        End Sub
+
+        Private Shared Function Csv(s As String) As String
+            Return If(s Is Nothing, "", If(s.IndexOfAny({","c, """"c, ControlChars.Lf}) >= 0, """" & s.Replace("""", """""") & """", s))
+        End Function
+
+        Public Shared Function isModelsRequireRebuild() As Boolean
+            Return LanterixProject.ModelsRequireRebuild
+        End Function
+
+        Public Shared Sub rebuildModels(Optional a As Boolean = False, Optional b As Boolean = False)
+            LanterixProject.ModelsRequireRebuild = False
+        End Sub
+
+        Public Shared Sub computeDesignModels()
+            LanterixProject.ModelsRequireRebuild = False
+        End Sub
+
+        ' Host windows and drawings that the stand-in has none of: nothing to refresh.
+        Public Shared Sub updateToolspaces()
+        End Sub
+
+        Public Shared Sub upDateXSectWindows()
+        End Sub
+
+        Public Shared Sub refreshModelViewer()
+        End Sub
+
+        Public Shared Sub regenerateDWG()
+        End Sub
+    End Class
+
+    ''' <summary>Picks in the drawing, asked through the CAD stand-in's prompt hook.</summary>
+    Public Class onScreenPick
+        Private Shared Function Ask(prompt As String) As Double()
+            Dim hook = Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer
+            Dim answer = If(hook Is Nothing, Nothing, hook(prompt))
+            If String.IsNullOrWhiteSpace(answer) Then Return Nothing
+            Return answer.Split(","c).Select(Function(v) LanterixProject.Num(v.Trim())).ToArray()
+        End Function
+
+        ''' <summary>A typed "x,y" point; Nothing when cancelled.</summary>
+        Public Shared Function pick2dPoint(prompt As String) As P
+            Dim v = Ask(prompt)
+            If v Is Nothing Then Return Nothing
+            If v.Length < 2 Then Throw New FormatException("A point is typed as x,y")
+            Return New P(v(0), v(1), 0)
+        End Function
+
+        ''' <summary>A typed chainage, or a typed "x,y" point whose chainage on the string is taken; NaN when cancelled.</summary>
+        Public Shared Function pickChainage(name As String, prompt As String) As Double
+            Dim v = Ask(prompt)
+            If v Is Nothing Then Return Double.NaN
+            Return If(v.Length = 1, v(0), Alignments.returnChainage(name, v(0), v(1)))
+        End Function
+    End Class
+
+    ''' <summary>The host's commands that open windows. Those the plug-in has a form for open it (found by name in
+    ''' the loaded assemblies); the host's own windows go to Handler, which a host sets.</summary>
+    Public Module OpenLANTERIXCommand
+        Public Handler As Action(Of String, Object())
+
+        Private Sub Open(command As String, formName As String, ParamArray args() As Object)
+            If Handler IsNot Nothing Then Handler(command, args) : Return
+            Dim t = If(formName = "", Nothing, AppDomain.CurrentDomain.GetAssemblies().Where(Function(a) Not a.IsDynamic).SelectMany(Function(a) a.GetTypes()) _
+                .FirstOrDefault(Function(x) x.Name = formName AndAlso GetType(Form).IsAssignableFrom(x)))
+            If t Is Nothing Then Throw New NotSupportedException("The LANTERIX stand-in has no window for " & command)
+            DirectCast(Activator.CreateInstance(t, args), Form).Show()
+        End Sub
+
+        Public Sub openCrossSectionViewer(road As String, chainage As Double)
+            Open("openCrossSectionViewer", "AJEBfrmCrossSectionDesign", road, chainage)
+        End Sub
+
+        Public Sub openVolumeReport(road As String)
+            Open("openVolumeReport", "AJEBfrmSectionalStringVolumes")
+        End Sub
+
+        Public Sub openDesignDataForm(road As String)
+            Open("openDesignDataForm", "MIROVANBfrmVisDesignDataEdit")
+        End Sub
+
+        Public Sub openVGE(road As String)
+            Open("openVGE", "", road)
+        End Sub
+
+        Public Sub openLongSectionPlot(road As String)
+            Open("openLongSectionPlot", "", road)
+        End Sub
+
+        Public Sub openCrossSectionPlot(road As String)
+            Open("openCrossSectionPlot", "", road)
+        End Sub
+
+        Public Sub openModelBuilder()
+            Open("openModelBuilder", "")
+        End Sub
+
+        ''' <summary>The viewer tells the host it has closed; the stand-in keeps no viewer state.</summary>
+        Public Sub shutDownModelViewer()
+        End Sub
+    End Module
+
+End Namespace
+
+''' <summary>The maker's licensing: this stand-in has no licence to check against, so every check refuses.</summary>
+Public Class ZENRATORLicensingManager
+    Public Shared Function IsValidLicense(product As String) As Boolean
+        Return False
+    End Function
+End Class

@@ -1,0 +1,265 @@
+' Plain stand-in of the host road-design platform (LANTERIX = CSD): its design model in memory (strings with coded
+' points, alignments with chainage/offset, triangulated surfaces, models, templates) and the loader of the stand-in's
+' own plain project file (format below). Call LANTERIXApi.LanterixProject.Load(path) to give the plug-in a design.
+'
+' Project file (text; one record a line; fields split by tabs or blanks; "#" starts a comment; names without blanks):
+'   ALIGNMENT name type startChainage [code]  then V x y z lines: a road centre line (type 1 = road)
+'   STRING name type [alignment] [code]       then P x y z [code] lines: a 3D string of coded points (its
+'                                             default code is [code]); [alignment] ties it to a road ("-" = none)
+'   SECTIONS name ch1 ch2 ...                 cross-section chainages of a string (default: its vertex chainages)
+'   TEMPLATE name  then C code offset grade   template codes (offset < 0 left, > 0 right; grade as a fraction)
+'   USETEMPLATE string template               applies a template to a road
+'   SURFACE name [CIVIL3D]  then S x y z lines (and optional T i j k lines, 0-based; without them the points
+'                                             are Delaunay-triangulated)
+'   MODEL name [AUTO] string1 string2 ...     a model and the strings it includes
+'   EXISTING surface                          the existing (natural) surface of the project
+'   SET string key value                      a string's value: CUT / FILL (bulking factors), STRIP (stripping depth)
+Imports System
+Imports System.Collections.Generic
+Imports System.Globalization
+Imports System.IO
+Imports System.Linq
+
+Namespace LANTERIXApi
+
+    ''' <summary>A host string: a polyline of 3D points, each with a code; chainage runs along it.</summary>
+    Public Class LanterixString
+        Public Name As String
+        Public Type As Integer
+        Public IsAlignment As Boolean
+        Public Alignment As String = ""
+        Public Code As String = ""
+        Public StartChainage As Double
+        Public Template As String = ""
+        Public X As New List(Of Double), Y As New List(Of Double), Z As New List(Of Double)
+        Public Codes As New List(Of String)
+        Public Sections As New List(Of Double)
+        Public DesignData As New List(Of Object)
+        Public SubgradeVariations As Object
+        Public Values As New Dictionary(Of String, Double)(StringComparer.OrdinalIgnoreCase)
+
+        Public Function Value(key As String, unset As Double) As Double
+            Dim v As Double
+            Return If(Values.TryGetValue(key, v), v, unset)
+        End Function
+
+        ''' <summary>Chainage of each vertex.</summary>
+        Public Function VertexChainages() As List(Of Double)
+            Dim r As New List(Of Double) From {StartChainage}
+            For i = 1 To X.Count - 1
+                r.Add(r(i - 1) + Math.Sqrt((X(i) - X(i - 1)) ^ 2 + (Y(i) - Y(i - 1)) ^ 2))
+            Next
+            Return r
+        End Function
+
+        Public ReadOnly Property EndChainage As Double
+            Get
+                Return VertexChainages.Last
+            End Get
+        End Property
+
+        ''' <summary>Chainage and offset (right of the direction of travel positive) of (px, py) on the nearest
+        ''' segment; the result is False when the string has fewer than two points.</summary>
+        Public Function Station(px As Double, py As Double, ByRef chainage As Double, ByRef offset As Double, Optional ByRef bearing As Double = 0) As Boolean
+            If X.Count < 2 Then Return False
+            Dim chs = VertexChainages(), best = Double.MaxValue
+            For i = 0 To X.Count - 2
+                Dim dx = X(i + 1) - X(i), dy = Y(i + 1) - Y(i), len = Math.Sqrt(dx * dx + dy * dy)
+                If len = 0 Then Continue For
+                Dim t = ((px - X(i)) * dx + (py - Y(i)) * dy) / len
+                Dim along = Math.Max(0, Math.Min(len, t))
+                Dim qx = X(i) + dx * along / len, qy = Y(i) + dy * along / len
+                Dim d = Math.Sqrt((px - qx) ^ 2 + (py - qy) ^ 2)
+                If d < best - 0.000000001 Then
+                    best = d
+                    ' Before the start or past the end the chainage runs on along the end segment.
+                    If (i = 0 AndAlso t < 0) OrElse (i = X.Count - 2 AndAlso t > len) Then along = t
+                    chainage = chs(i) + along
+                    offset = (dy * (px - X(i)) - dx * (py - Y(i))) / len
+                    bearing = Math.Atan2(dx, dy)
+                    If bearing < 0 Then bearing += 2 * Math.PI
+                End If
+            Next
+            Return best < Double.MaxValue
+        End Function
+
+        ''' <summary>Plan point and level at a chainage and offset (right positive); False off the string.</summary>
+        Public Function PointAt(chainage As Double, offset As Double, ByRef px As Double, ByRef py As Double, ByRef pz As Double) As Boolean
+            If X.Count < 2 Then Return False
+            Dim chs = VertexChainages()
+            If chainage < chs(0) - 0.000001 OrElse chainage > chs.Last + 0.000001 Then Return False
+            Dim i = 0
+            While i < X.Count - 2 AndAlso chainage > chs(i + 1)
+                i += 1
+            End While
+            Dim len = chs(i + 1) - chs(i), t = If(len = 0, 0, (chainage - chs(i)) / len)
+            Dim dx = X(i + 1) - X(i), dy = Y(i + 1) - Y(i), l2 = Math.Sqrt(dx * dx + dy * dy)
+            px = X(i) + dx * t + If(l2 = 0, 0, dy / l2 * offset)
+            py = Y(i) + dy * t - If(l2 = 0, 0, dx / l2 * offset)
+            pz = Z(i) + (Z(i + 1) - Z(i)) * t
+            Return True
+        End Function
+
+        ''' <summary>Longitudinal grade (rise over run) of the segment at a chainage.</summary>
+        Public Function Grade(chainage As Double) As Double
+            Dim chs = VertexChainages()
+            For i = 0 To X.Count - 2
+                If chainage <= chs(i + 1) OrElse i = X.Count - 2 Then
+                    Return If(chs(i + 1) = chs(i), 0, (Z(i + 1) - Z(i)) / (chs(i + 1) - chs(i)))
+                End If
+            Next
+            Return 0
+        End Function
+    End Class
+
+    ''' <summary>A triangulated surface: points and triangles (0-based indices).</summary>
+    Public Class LanterixSurface
+        Public Name As String
+        Public IsCivil3D As Boolean
+        Public X As New List(Of Double), Y As New List(Of Double), Z As New List(Of Double)
+        Public Triangles As New List(Of Integer())
+
+        ''' <summary>Delaunay triangulation of the points (NetTopologySuite).</summary>
+        Public Sub Triangulate()
+            Triangles.Clear()
+            If X.Count < 3 Then Return
+            Dim b As New NetTopologySuite.Triangulate.DelaunayTriangulationBuilder()
+            Dim coords = Enumerable.Range(0, X.Count).Select(Function(i) New NetTopologySuite.Geometries.Coordinate(X(i), Y(i))).ToArray()
+            b.SetSites(coords)
+            Dim index As New Dictionary(Of String, Integer)
+            For i = 0 To X.Count - 1
+                index(Key(X(i), Y(i))) = i
+            Next
+            Dim tris = b.GetTriangles(New NetTopologySuite.Geometries.GeometryFactory())
+            For g = 0 To tris.NumGeometries - 1
+                Dim c = tris.GetGeometryN(g).Coordinates
+                Triangles.Add({index(Key(c(0).X, c(0).Y)), index(Key(c(1).X, c(1).Y)), index(Key(c(2).X, c(2).Y))})
+            Next
+        End Sub
+
+        Private Shared Function Key(x As Double, y As Double) As String
+            Return x.ToString("R", CultureInfo.InvariantCulture) & "," & y.ToString("R", CultureInfo.InvariantCulture)
+        End Function
+
+        ''' <summary>Elevation at (px, py) on the triangle that holds it; NaN outside the surface.</summary>
+        Public Function Elevation(px As Double, py As Double) As Double
+            For Each t In Triangles
+                Dim x1 = X(t(0)), y1 = Y(t(0)), x2 = X(t(1)), y2 = Y(t(1)), x3 = X(t(2)), y3 = Y(t(2))
+                Dim den = (y2 - y3) * (x1 - x3) + (x3 - x2) * (y1 - y3)
+                If den = 0 Then Continue For
+                Dim a = ((y2 - y3) * (px - x3) + (x3 - x2) * (py - y3)) / den
+                Dim b = ((y3 - y1) * (px - x3) + (x1 - x3) * (py - y3)) / den
+                Dim c = 1 - a - b
+                If a >= -0.000000001 AndAlso b >= -0.000000001 AndAlso c >= -0.000000001 Then
+                    Return a * Z(t(0)) + b * Z(t(1)) + c * Z(t(2))
+                End If
+            Next
+            Return Double.NaN
+        End Function
+    End Class
+
+    Public Class LanterixModel
+        Public Name As String
+        Public IsAuto As Boolean
+        Public Strings As New List(Of String)
+    End Class
+
+    Public Class LanterixTemplate
+        Public Name As String
+        Public Codes As New List(Of String), Offsets As New List(Of Double), Grades As New List(Of Double)
+    End Class
+
+    ''' <summary>The host's open project: everything the API answers from.</summary>
+    Public Class LanterixProject
+        Public Shared Strings As New Dictionary(Of String, LanterixString)(StringComparer.OrdinalIgnoreCase)
+        Public Shared Surfaces As New Dictionary(Of String, LanterixSurface)(StringComparer.OrdinalIgnoreCase)
+        Public Shared Models As New Dictionary(Of String, LanterixModel)(StringComparer.OrdinalIgnoreCase)
+        Public Shared Templates As New Dictionary(Of String, LanterixTemplate)(StringComparer.OrdinalIgnoreCase)
+        Public Shared ExistingSurface As String = ""
+        Public Shared FileName As String = ""
+        ''' <summary>Set when design data changes, cleared when the models are rebuilt.</summary>
+        Public Shared ModelsRequireRebuild As Boolean
+
+        ''' <summary>Reads a project file (format at the top of this file) and replaces the open project.</summary>
+        Public Shared Sub Load(path As String)
+            Strings.Clear() : Surfaces.Clear() : Models.Clear() : Templates.Clear() : ExistingSurface = ""
+            Dim curString As LanterixString = Nothing, curSurface As LanterixSurface = Nothing, curTemplate As LanterixTemplate = Nothing
+            Dim n = 0
+            For Each raw In File.ReadAllLines(path)
+                n += 1
+                Dim line = raw.Split("#"c)(0).Trim()
+                If line = "" Then Continue For
+                Dim f = line.Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
+                Dim kw = f(0).ToUpperInvariant()
+                Try
+                    Select Case kw
+                        Case "ALIGNMENT", "STRING"
+                            curString = New LanterixString With {.Name = f(1), .Type = CInt(f(2)), .IsAlignment = (kw = "ALIGNMENT")}
+                            If curString.IsAlignment Then
+                                If f.Length > 3 Then curString.StartChainage = Num(f(3))
+                                If f.Length > 4 Then curString.Code = f(4)
+                            Else
+                                If f.Length > 3 AndAlso f(3) <> "-" Then curString.Alignment = f(3)
+                                If f.Length > 4 Then curString.Code = f(4)
+                            End If
+                            Strings(curString.Name) = curString : curSurface = Nothing : curTemplate = Nothing
+                        Case "V", "P"
+                            curString.X.Add(Num(f(1))) : curString.Y.Add(Num(f(2))) : curString.Z.Add(Num(f(3)))
+                            curString.Codes.Add(If(f.Length > 4, f(4), curString.Code))
+                        Case "SECTIONS"
+                            Strings(f(1)).Sections = f.Skip(2).Select(AddressOf Num).OrderBy(Function(c) c).ToList()
+                        Case "TEMPLATE"
+                            curTemplate = New LanterixTemplate With {.Name = f(1)}
+                            Templates(f(1)) = curTemplate : curString = Nothing : curSurface = Nothing
+                        Case "C"
+                            curTemplate.Codes.Add(f(1)) : curTemplate.Offsets.Add(Num(f(2))) : curTemplate.Grades.Add(Num(f(3)))
+                        Case "USETEMPLATE"
+                            Strings(f(1)).Template = f(2)
+                        Case "SURFACE"
+                            curSurface = New LanterixSurface With {.Name = f(1), .IsCivil3D = f.Length > 2 AndAlso f(2).ToUpperInvariant() = "CIVIL3D"}
+                            Surfaces(f(1)) = curSurface : curString = Nothing : curTemplate = Nothing
+                        Case "S"
+                            curSurface.X.Add(Num(f(1))) : curSurface.Y.Add(Num(f(2))) : curSurface.Z.Add(Num(f(3)))
+                        Case "T"
+                            curSurface.Triangles.Add({CInt(f(1)), CInt(f(2)), CInt(f(3))})
+                        Case "MODEL"
+                            Dim m As New LanterixModel With {.Name = f(1)}
+                            Dim rest = f.Skip(2).ToList()
+                            If rest.Count > 0 AndAlso rest(0).ToUpperInvariant() = "AUTO" Then m.IsAuto = True : rest.RemoveAt(0)
+                            m.Strings.AddRange(rest)
+                            Models(m.Name) = m
+                        Case "SET"
+                            Strings(f(1)).Values(f(2)) = Num(f(3))
+                        Case "EXISTING"
+                            ExistingSurface = f(1)
+                        Case Else
+                            Throw New FormatException("unknown record " & f(0))
+                    End Select
+                Catch ex As Exception When Not TypeOf ex Is InvalidDataException
+                    Throw New InvalidDataException(path & " line " & n & ": " & ex.Message, ex)
+                End Try
+            Next
+            For Each s In Surfaces.Values
+                If s.Triangles.Count = 0 Then s.Triangulate()
+            Next
+            FileName = path : ModelsRequireRebuild = False
+        End Sub
+
+        Friend Shared Function Num(s As String) As Double
+            Return Double.Parse(s, NumberStyles.Float, CultureInfo.InvariantCulture)
+        End Function
+
+        Friend Shared Function GetString(name As String) As LanterixString
+            Dim s As LanterixString = Nothing
+            If name IsNot Nothing AndAlso Strings.TryGetValue(name, s) Then Return s
+            Throw New ArgumentException("No string named '" & name & "' in the LANTERIX project")
+        End Function
+
+        Friend Shared Function GetSurface(name As String) As LanterixSurface
+            Dim s As LanterixSurface = Nothing
+            If name IsNot Nothing AndAlso Surfaces.TryGetValue(name, s) Then Return s
+            Throw New ArgumentException("No surface named '" & name & "' in the LANTERIX project")
+        End Function
+    End Class
+
+End Namespace

@@ -1,0 +1,52 @@
+' Checks of the LANTERIX host stand-in: a project file loaded by it answers chainage, offset, code and surface queries.
+Imports LANTERIXApi
+
+Public Class LANTERIXTests
+    Private Shared Function LoadSample() As String
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "lanterix-test-" & Guid.NewGuid().ToString("N") & ".txt")
+        IO.File.WriteAllLines(path, {
+            "# two alignments, three strings, one surface",
+            "ALIGNMENT MC01 1 100", "V 0 0 10", "V 100 0 12", "V 100 100 14",
+            "ALIGNMENT MC02 1 0", "V 0 50 5", "V 50 50 5",
+            "STRING LIP01 2 MC01 LIP", "P 0 -3 9.9", "P 100 -3 11.9",
+            "STRING LIP02 2 MC01 RLIP", "P 0 4 10.1", "P 100 4 12.1",
+            "STRING GR01 6 -", "P 10 10 1", "P 20 10 2 TOE",
+            "SURFACE EX", "S 0 0 0", "S 10 0 10", "S 0 10 20", "S 10 10 30",
+            "MODEL DESIGN MC01 LIP01"})
+        LanterixProject.Load(path)
+        Return path
+    End Function
+
+    <Fact>
+    Public Sub ProjectFileGivesChainageOffsetAndSurfaceElevation()
+        IO.File.Delete(LoadSample())
+        Assert.Equal(150, Alignments.returnChainage("MC01", 50, 7), 6)
+        Assert.Equal(-7, Alignments.returnOffset("MC01", 50, 7), 6)          ' left of the eastbound leg
+        Assert.Equal(230, Alignments.returnChainage("MC01", 104, 30), 6)     ' on the northbound leg
+        Assert.Equal(4, Alignments.returnOffset("MC01", 104, 30), 6)
+        Assert.Equal(10.5, Surfaces.returnElevation("EX", 2.5, 4), 6)        ' the plane z = x + 2y
+        Assert.True(Double.IsNaN(Surfaces.returnElevation("EX", 20, 4)))
+        Dim level, offset As Double
+        Strings.returnCodeDetails("MC01", "LIP", 150, level, offset)
+        Assert.Equal(3, offset, 6) : Assert.Equal(10.9, level, 6)
+        Dim p As ardLibraries.BELVETECGeom.point = Nothing
+        Alignments.returnPoint("MC01", 230, 4, p)
+        Assert.Equal(104, p.X, 6) : Assert.Equal(30, p.Y, 6) : Assert.Equal(12.6, p.Z, 6)
+        Assert.Equal({"MC01", "MC02"}, Lists.returnAlignmentList(Nothing))
+        Assert.Equal(5, Lists.returnStringList(Nothing).Count)
+    End Sub
+
+    <Fact>
+    Public Sub BadRecordNamesItsLine()
+        Dim path = IO.Path.GetTempFileName()
+        IO.File.WriteAllLines(path, {"ALIGNMENT A 1 0", "V 0 zero 0"})
+        Dim ex = Assert.Throws(Of IO.InvalidDataException)(Sub() LanterixProject.Load(path))
+        Assert.Contains("line 2", ex.Message)
+        IO.File.Delete(path)
+    End Sub
+
+    <Fact>
+    Public Sub LicenceCheckRefuses()
+        Assert.False(ZENRATORLicensingManager.IsValidLicense("|CRPZ"))
+    End Sub
+End Class
