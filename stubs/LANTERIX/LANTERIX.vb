@@ -376,7 +376,7 @@ Namespace LANTERIXApi
     End Class
 
     Public Class Surfaces
-        ''' <summary>Elevation of a surface at (x, y); NaN outside it.</summary>
+        ''' <summary>Elevation of a surface at (x, y); -9999 outside it.</summary>
         Public Shared Function returnElevation(name As String, x As Double, y As Double) As Double
             Return LanterixProject.GetSurface(name).Elevation(x, y)
         End Function
@@ -387,7 +387,7 @@ Namespace LANTERIXApi
         End Function
 
         Public Shared Function isPointinLANTERIXSurface(name As String, x As Double, y As Double) As Boolean
-            Return Not Double.IsNaN(returnElevation(name, x, y))
+            Return returnElevation(name, x, y) > -9999
         End Function
 
         ''' <summary>Corners of the surface's plan extents (lower left, lower right, upper right, upper left).</summary>
@@ -546,6 +546,7 @@ Namespace LANTERIXApi
             Next
             s.Triangulate()
             LanterixProject.Surfaces(s.Name) = s
+            LanterixProject.Mirror(s)
         End Sub
 
         ''' <summary>Writes the grid's visible columns to a CSV file the user chooses.</summary>

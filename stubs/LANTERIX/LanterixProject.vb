@@ -141,7 +141,7 @@ Namespace LANTERIXApi
             Return x.ToString("R", CultureInfo.InvariantCulture) & "," & y.ToString("R", CultureInfo.InvariantCulture)
         End Function
 
-        ''' <summary>Elevation at (px, py) on the triangle that holds it; NaN outside the surface.</summary>
+        ''' <summary>Elevation at (px, py) on the triangle that holds it; -9999 outside the surface.</summary>
         Public Function Elevation(px As Double, py As Double) As Double
             For Each t In Triangles
                 Dim x1 = X(t(0)), y1 = Y(t(0)), x2 = X(t(1)), y2 = Y(t(1)), x3 = X(t(2)), y3 = Y(t(2))
@@ -154,7 +154,7 @@ Namespace LANTERIXApi
                     Return a * Z(t(0)) + b * Z(t(1)) + c * Z(t(2))
                 End If
             Next
-            Return Double.NaN
+            Return -9999
         End Function
     End Class
 
@@ -243,6 +243,19 @@ Namespace LANTERIXApi
                 If s.Triangles.Count = 0 Then s.Triangulate()
             Next
             FileName = path : ModelsRequireRebuild = False
+            ' The maker's library keeps its own lists of the design's surfaces and alignments: fill them too.
+            For Each s In Surfaces.Values
+                Mirror(s)
+            Next
+            For Each a In Strings.Values.Where(Function(x) x.IsAlignment)
+                ardLibraries.modPublics.myalign.alignments.RemoveAll(Function(m) String.Equals(m.name, a.Name, StringComparison.OrdinalIgnoreCase))
+                ardLibraries.modPublics.myalign.add(a.Name, Enumerable.Range(0, a.X.Count).Select(Function(i) New ardLibraries.BELVETECGeom.point(a.X(i), a.Y(i), a.Z(i))).ToList(), a.StartChainage)
+            Next
+        End Sub
+
+        ''' <summary>Puts a surface in the maker's library's surface list as well.</summary>
+        Friend Shared Sub Mirror(s As LanterixSurface)
+            ardLibraries.modPublics.zdat.mysurface.addSurface(s.Name, Enumerable.Range(0, s.X.Count).Select(Function(i) New ardLibraries.BELVETECGeom.point(s.X(i), s.Y(i), s.Z(i))), Nothing, s.IsCivil3D)
         End Sub
 
         Friend Shared Function Num(s As String) As Double

@@ -3,7 +3,8 @@ Imports LANTERIXApi
 
 Public Class LANTERIXTests
     Private Shared Function LoadSample() As String
-        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "lanterix-test-" & Guid.NewGuid().ToString("N") & ".txt")
+        ardLibraries.modPublics.zdat.filePaths.datafolder = IO.Path.Combine(IO.Path.GetTempPath(), "lanterix-test-data")
+        Dim path = ardLibraries.modPublics.zdat.filePaths.datafolder & "project-" & Guid.NewGuid().ToString("N") & ".lxp"
         IO.File.WriteAllLines(path, {
             "# two alignments, three strings, one surface",
             "ALIGNMENT MC01 1 100", "V 0 0 10", "V 100 0 12", "V 100 100 14",
@@ -25,7 +26,9 @@ Public Class LANTERIXTests
         Assert.Equal(230, Alignments.returnChainage("MC01", 104, 30), 6)     ' on the northbound leg
         Assert.Equal(4, Alignments.returnOffset("MC01", 104, 30), 6)
         Assert.Equal(10.5, Surfaces.returnElevation("EX", 2.5, 4), 6)        ' the plane z = x + 2y
-        Assert.True(Double.IsNaN(Surfaces.returnElevation("EX", 20, 4)))
+        Assert.Equal(-9999, Surfaces.returnElevation("EX", 20, 4))
+        Assert.Equal(10.5, ardLibraries.modPublics.zdat.mysurface.BELVETEC_getC3DHeight("EX", 2.5, 4), 6)   ' filled for the maker's library too
+        Assert.Equal(300, ardLibraries.modPublics.myalign.endingStation(ardLibraries.modPublics.myalign.findAlignment("MC01")), 6)
         Dim level, offset As Double
         Strings.returnCodeDetails("MC01", "LIP", 150, level, offset)
         Assert.Equal(3, offset, 6) : Assert.Equal(10.9, level, 6)
