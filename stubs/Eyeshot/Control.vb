@@ -757,13 +757,13 @@ Namespace devDept.Eyeshot.Control
         End Property
 
         ''' <summary>Visible entities on visible layers, block references expanded.</summary>
-        Friend Function AllVisibleEntities() As List(Of Entity)
+        Friend Function AllVisibleEntities(Optional expandBlocks As Boolean = True) As List(Of Entity)
             Dim res As New List(Of Entity)
             For Each e In Entities.ToList()
                 If Not e.Visible Then Continue For
                 Dim ly As Layer = Nothing
                 If Layers.TryGetValue(e.LayerName, ly) AndAlso Not ly.Visible Then Continue For
-                If TypeOf e Is BlockReference Then res.AddRange(CType(e, BlockReference).GetEntities(Blocks)) Else res.Add(e)
+                If TypeOf e Is BlockReference AndAlso expandBlocks Then res.AddRange(CType(e, BlockReference).GetEntities(Blocks)) Else res.Add(e)
             Next
             Return res
         End Function
@@ -1016,7 +1016,7 @@ Namespace devDept.Eyeshot.Control
             End Using
             paintCtx = New RenderContextBase(g, size.Height)
             Try
-                For Each en In AllVisibleEntities() : DrawEntity(g, en) : Next
+                For Each en In AllVisibleEntities(False) : DrawEntity(g, en) : Next
                 If overlays Then
                     For Each lb In vp.Labels.ToList()
                         If lb.Visible Then lb.Draw(paintCtx, vp)
@@ -1036,33 +1036,44 @@ Namespace devDept.Eyeshot.Control
                 paintCtx = Nothing
             End Try
         End Sub
+        ''' <summary>Runs the entity's drawing hooks for the display mode (MoveTo while animating), then draws its plain wireframe,
+        ''' text and picture through the model-view transformation the hooks left (block references draw their block's entities).</summary>
         Private Sub DrawEntity(g As System.Drawing.Graphics, en As Entity)
             Dim vp = ActiveViewport
-            Dim c = If(en.Selected, SelectionColor, en.GetColor(Layers))
-            en.CallDraw(New DrawParams(paintCtx, vp))
-            Using pen As New Pen(c, Math.Max(1.0F, en.LineWeight))
-                For Each s In en.WireSegments()
-                    Dim a = vp.ToClient(s(0)), b = vp.ToClient(s(1))
-                    If Single.IsNaN(a.X + a.Y + b.X + b.Y) OrElse Math.Abs(a.X) + Math.Abs(a.Y) + Math.Abs(b.X) + Math.Abs(b.Y) > 1000000.0F Then Continue For
-                    If a = b Then g.FillRectangle(pen.Brush, a.X - 1, a.Y - 1, 2, 2) Else g.DrawLine(pen, a, b)
-                Next
-            End Using
-            Dim t = TryCast(en, Text)
-            If t IsNot Nothing AndAlso Not String.IsNullOrEmpty(t.TextString) Then
-                Dim px = CSng(Math.Max(6, Math.Min(200, t.Height * vp.PixelScale)))
-                Using f As New Font(FontFamily.GenericSansSerif, px, GraphicsUnit.Pixel), b As New SolidBrush(c)
-                    Dim p = vp.ToClient(t.InsertionPoint)
-                    g.DrawString(t.TextString, f, b, p.X, p.Y - px)
+            paintCtx.ModelView = New Transformation()
+            Dim dp As DrawParams = If(vp.DisplayMode = displayType.Rendered, New RenderParams(), New DrawParams())
+            dp.RenderContext = paintCtx : dp.Viewport = vp : dp.Selected = en.Selected
+            If animTimer IsNot Nothing AndAlso animTimer.Enabled Then en.MoveTo(dp)
+            en.CallDraw(vp.DisplayMode, dp)
+            Dim mv = paintCtx.ModelView, moved = Not mv.IsIdentity
+            Dim parts As IEnumerable(Of Entity) = If(TypeOf en Is BlockReference, CType(en, BlockReference).GetEntities(Blocks), {en})
+            Dim toClient = Function(p As Point3D) vp.ToClient(If(moved, mv.Apply(p), p))
+            For Each part In parts
+                Dim c = If(en.Selected, SelectionColor, If(part IsNot en AndAlso part.ColorMethod = colorMethodType.byParent, en.GetColor(Layers), part.GetColor(Layers)))
+                Using pen As New Pen(c, Math.Max(1.0F, part.LineWeight))
+                    For Each s In part.WireSegments()
+                        Dim a = toClient(s(0)), b = toClient(s(1))
+                        If Single.IsNaN(a.X + a.Y + b.X + b.Y) OrElse Math.Abs(a.X) + Math.Abs(a.Y) + Math.Abs(b.X) + Math.Abs(b.Y) > 1000000.0F Then Continue For
+                        If a = b Then g.FillRectangle(pen.Brush, a.X - 1, a.Y - 1, 2, 2) Else g.DrawLine(pen, a, b)
+                    Next
                 End Using
-            End If
-            Dim pic = TryCast(en, Picture)
-            If pic IsNot Nothing AndAlso pic.Image IsNot Nothing Then
-                Dim pts = pic.Vertices.Select(Function(p) vp.ToClient(p)).ToArray()
-                Try
-                    g.DrawImage(pic.Image, {pts(3), pts(2), pts(0)})
-                Catch ex As Exception
-                End Try
-            End If
+                Dim t = TryCast(part, Text)
+                If t IsNot Nothing AndAlso Not String.IsNullOrEmpty(t.TextString) Then
+                    Dim px = CSng(Math.Max(6, Math.Min(200, t.Height * vp.PixelScale)))
+                    Using f As New Font(FontFamily.GenericSansSerif, px, GraphicsUnit.Pixel), b As New SolidBrush(c)
+                        Dim p = toClient(t.InsertionPoint)
+                        g.DrawString(t.TextString, f, b, p.X, p.Y - px)
+                    End Using
+                End If
+                Dim pic = TryCast(part, Picture)
+                If pic IsNot Nothing AndAlso pic.Image IsNot Nothing Then
+                    Dim pts = pic.Vertices.Select(Function(p) toClient(p)).ToArray()
+                    Try
+                        g.DrawImage(pic.Image, {pts(3), pts(2), pts(0)})
+                    Catch ex As Exception
+                    End Try
+                End If
+            Next
         End Sub
         ''' <summary>Called after the scene is painted; subclasses draw their own overlay here.</summary>
         Protected Overridable Sub DrawOverlay(data As DrawSceneParams)

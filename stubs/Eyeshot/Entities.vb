@@ -2,6 +2,7 @@
 Imports System.Drawing
 Imports devDept.Geometry
 Imports devDept.Graphics
+Imports devDept.Eyeshot
 
 Namespace devDept.Eyeshot.Entities
 
@@ -128,8 +129,15 @@ Namespace devDept.Eyeshot.Entities
         End Sub
         Public Overridable Sub MoveTo(data As DrawParams)
         End Sub
-        Friend Sub CallDraw(data As DrawParams)
-            Draw(data)
+        ''' <summary>The drawing hook the display mode uses.</summary>
+        Friend Sub CallDraw(mode As displayType, data As DrawParams)
+            Select Case mode
+                Case displayType.Rendered : Render(CType(data, RenderParams))
+                Case displayType.Wireframe : DrawWireframe(data)
+                Case displayType.Flat : DrawFlat(data)
+                Case displayType.HiddenLines : DrawHiddenLines(data)
+                Case Else : Draw(data)
+            End Select
         End Sub
         Friend Sub CallAnimate(frame As Integer)
             Animate(frame)
