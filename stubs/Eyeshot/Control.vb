@@ -417,25 +417,6 @@ Namespace devDept.Eyeshot.Control
         End Sub
     End Class
 
-    Public Class SavedViewsManager
-        Private ReadOnly vp As Viewport
-        Private ReadOnly views As New List(Of Camera)
-        Public Sub New(vp As Viewport)
-            Me.vp = vp
-        End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return views.Count
-            End Get
-        End Property
-        Public Sub Add(c As Camera)
-            views.Add(CType(c.Clone(), Camera))
-        End Sub
-        Public Sub Restore(i As Integer)
-            vp.Camera = CType(views(i).Clone(), Camera)
-        End Sub
-    End Class
-
     Public Class CameraMoveEventArgs
         Inherits EventArgs
         Public ReadOnly Property Viewport As Viewport
@@ -456,6 +437,27 @@ Namespace devDept.Eyeshot.Control
     ''' <summary>One view of the scene: camera, display mode, labels and the plan-view projection (pixels per unit around the camera target).</summary>
     Public Class Viewport
         Friend Owner As Workspace
+        ''' <summary>Named camera positions of a viewport.</summary>
+        Public Class SavedViewsManager
+            Friend Viewport As Viewport
+            Private ReadOnly views As New List(Of Camera)
+            Public Property MaxViews As Integer
+            Public Sub New(Optional maxViews As Integer = 8)
+                Me.MaxViews = maxViews
+            End Sub
+            Public ReadOnly Property Count As Integer
+                Get
+                    Return views.Count
+                End Get
+            End Property
+            Public Sub Add(c As Camera)
+                views.Add(CType(c.Clone(), Camera))
+                If views.Count > MaxViews Then views.RemoveAt(0)
+            End Sub
+            Public Sub Restore(i As Integer)
+                If Viewport IsNot Nothing Then Viewport.Camera = CType(views(i).Clone(), Camera) : Viewport.Invalidate()
+            End Sub
+        End Class
         Public Property Camera As Camera = New Camera()
         Public Property DisplayMode As displayType = displayType.Rendered
         Public Property Background As New BackgroundSettings()
@@ -475,11 +477,20 @@ Namespace devDept.Eyeshot.Control
         Public Property AutoHideLabels As Boolean
         Public Property Location As Point
         Public Property Size As Size
-        Public Property SavedViewsManager As SavedViewsManager
+        Private svm As SavedViewsManager
+        Public Property SavedViews As SavedViewsManager
+            Get
+                Return svm
+            End Get
+            Set(v As SavedViewsManager)
+                svm = v
+                If v IsNot Nothing Then v.Viewport = Me
+            End Set
+        End Property
         ''' <summary>Pixels per world unit of the plan view.</summary>
         Public Property PixelScale As Double = 1
         Public Sub New()
-            SavedViewsManager = New SavedViewsManager(Me)
+            SavedViews = New SavedViewsManager()
         End Sub
         Public Sub New(ParamArray v As Object())
             Me.New()
@@ -499,6 +510,7 @@ Namespace devDept.Eyeshot.Control
                 If TypeOf o Is ViewCubeIcon Then ViewCubeIcon = CType(o, ViewCubeIcon)
                 If TypeOf o Is Histogram Then Histogram = CType(o, Histogram)
                 If TypeOf o Is ScaleBar Then ScaleBar = CType(o, ScaleBar)
+                If TypeOf o Is SavedViewsManager Then SavedViews = CType(o, SavedViewsManager)
                 If TypeOf o Is Point Then Location = CType(o, Point)
                 If TypeOf o Is Size Then Size = CType(o, Size)
             Next
@@ -848,8 +860,9 @@ Namespace devDept.Eyeshot.Control
             Dim v = FindClosestVertex(pt, PickBoxSize)
             Return v
         End Function
+        ''' <summary>World points under the client points; points over empty space are left out.</summary>
         Public Function ScreenToWorld(pts As IEnumerable(Of Point)) As Point3D()
-            Return pts.Select(Function(p) ScreenToWorld(p)).ToArray()
+            Return pts.Select(Function(p) ScreenToWorld(p)).Where(Function(p) p IsNot Nothing).ToArray()
         End Function
         ''' <summary>Point of a plane under a client point (plan view: straight down onto the plane).</summary>
         Public Function ScreenToPlane(pt As Point, pl As Plane, ByRef result As Point3D) As Boolean

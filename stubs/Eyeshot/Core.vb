@@ -43,6 +43,13 @@ Namespace devDept
         End Sub
     End Class
 
+    Public Class EyeshotException
+        Inherits Exception
+        Public Sub New(message As String)
+            MyBase.New(message)
+        End Sub
+    End Class
+
     Public Class ProgressChangedEventArgs
         Inherits EventArgs
         Public ReadOnly Property Progress As Integer
@@ -75,13 +82,6 @@ Namespace devDept.Graphics
         LinearMipmapNearest
         NearestMipmapLinear
         LinearMipmapLinear
-    End Enum
-
-    Public Enum rendererType
-        OpenGL
-        Direct3D
-        Native
-        Accelerated
     End Enum
 
     Public Enum backgroundStyleType
@@ -208,6 +208,13 @@ End Namespace
 
 Namespace devDept.Eyeshot
 
+    Public Enum rendererType
+        OpenGL
+        Direct3D
+        Native
+        Accelerated
+    End Enum
+
     Public Enum displayType
         Wireframe
         Shaded
@@ -299,12 +306,6 @@ Namespace devDept.Eyeshot
     Public Enum projectionType
         Perspective
         Orthographic
-    End Enum
-
-    Public Enum regenType
-        RegenAndCompile
-        CompileOnly
-        None
     End Enum
 
     Public Enum linearUnitsType
@@ -534,8 +535,17 @@ Namespace devDept.Eyeshot
         End Function
     End Class
 
+    Public Class EyeshotCollection(Of T)
+        Inherits List(Of T)
+        Public Sub New()
+        End Sub
+        Public Sub New(items As IEnumerable(Of T))
+            MyBase.New(items)
+        End Sub
+    End Class
+
     Public Class EntityList
-        Inherits List(Of Entity)
+        Inherits EyeshotCollection(Of Entity)
         Public Sub New()
         End Sub
         Public Sub New(items As IEnumerable(Of Entity))
@@ -701,13 +711,6 @@ Namespace devDept.Eyeshot
             If cols.Count > 1 Then Specular = cols(1)
             Type = v.OfType(Of devDept.Graphics.lightType).FirstOrDefault()
             Active = v.OfType(Of Boolean).FirstOrDefault()
-        End Sub
-    End Class
-
-    Public Class EyeshotException
-        Inherits Exception
-        Public Sub New(message As String)
-            MyBase.New(message)
         End Sub
     End Class
 

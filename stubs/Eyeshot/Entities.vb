@@ -13,6 +13,12 @@ Namespace devDept.Eyeshot.Entities
         byMaterial
     End Enum
 
+    Public Enum regenType
+        RegenAndCompile
+        CompileOnly
+        None
+    End Enum
+
     Public Enum sweepMethodType
         FrenetSerret
         RotationMinimizingFrames
@@ -604,15 +610,23 @@ Namespace devDept.Eyeshot.Entities
         Public Sub BuildOctree()
             UpdateBoundingBox()
         End Sub
-        ''' <summary>Index of the triangle whose plan (X/Y) footprint holds the segment's start point (else the one nearest to it), -1 if none.</summary>
-        Public Function FindClosestTriangle(data As Object, seg As Segment3D) As Integer
-            Dim best = -1, bestD = Double.MaxValue
+        ''' <summary>The triangles the segment crosses (Moller-Trumbore), nearest to P0 first.</summary>
+        Public Function FindClosestTriangle(data As Object, seg As Segment3D) As IList(Of HitTriangle)
+            Dim hits As New List(Of HitTriangle), d = Vector3D.Subtract(seg.P1, seg.P0)
             For i = 0 To Triangles.Length - 1
-                Dim hit = HitPlan(i, seg.P0)
-                Dim d = If(hit IsNot Nothing, 0, TriangleVertices(i).Min(Function(p) p.DistanceTo(seg.P0)))
-                If d < bestD Then bestD = d : best = i
+                Dim v = TriangleVertices(i)
+                Dim e1 = Vector3D.Subtract(v(1), v(0)), e2 = Vector3D.Subtract(v(2), v(0))
+                Dim p = Vector3D.Cross(d, e2), det = Vector3D.Dot(e1, p)
+                If Math.Abs(det) < 1.0E-15 Then Continue For
+                Dim s = Vector3D.Subtract(seg.P0, v(0)), u = Vector3D.Dot(s, p) / det
+                If u < 0 OrElse u > 1 Then Continue For
+                Dim q = Vector3D.Cross(s, e1), w = Vector3D.Dot(d, q) / det
+                If w < 0 OrElse u + w > 1 Then Continue For
+                Dim t = Vector3D.Dot(e2, q) / det
+                If t < 0 OrElse t > 1 Then Continue For
+                hits.Add(New HitTriangle(seg.PointAt(t), i, t * d.Length))
             Next
-            Return best
+            Return hits.OrderBy(Function(h) h.Distance).ToList()
         End Function
         ''' <summary>Point on triangle i straight above/below p (plan view), Nothing when p is outside.</summary>
         Public Function HitPlan(i As Integer, p As Point2D) As Point3D

@@ -323,6 +323,9 @@ Namespace devDept.Geometry
     Public Class Segment3D
         Public Property P0 As Point3D
         Public Property P1 As Point3D
+        Public Sub New()
+            Me.New(New Point3D(), New Point3D())
+        End Sub
         Public Sub New(p0 As Point3D, p1 As Point3D)
             Me.P0 = p0 : Me.P1 = p1
         End Sub

@@ -99,7 +99,7 @@ Namespace devDept.Serialization
             Else
                 dto = CType(Model.Deserialize(s, Nothing, GetType(DocumentDto)), DocumentDto)
             End If
-            If dto Is Nothing Then Throw New EyeshotException("The file holds no model.")
+            If dto Is Nothing Then Throw New devDept.EyeshotException("The file holds no model.")
             Dim doc As New Document()
             doc.Layers.Clear()
             For Each l In dto.Layers
