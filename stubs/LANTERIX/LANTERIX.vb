@@ -86,6 +86,38 @@ Namespace LANTERIXApi
             Return r.OrderBy(Function(q) q.X).ToList()
         End Function
 
+        ''' <summary>Plan point and bearing of a road's cross section at a chainage.</summary>
+        Friend Sub SectionPlace(road As LanterixString, chainage As Double, section As clsSection2)
+            Dim z, x1, y1 As Double
+            road.PointAt(chainage, 0, section.x, section.y, z)
+            road.PointAt(chainage, 1, x1, y1, z)
+            section.chainage = chainage
+            section.bearing = Math.Atan2(section.y - y1, x1 - section.x)
+        End Sub
+
+        ''' <summary>Subgrade layers of a road at a chainage: each LAYER under the design between its two codes,
+        ''' the layers of one code pair stacked in order.</summary>
+        Friend Function SubgradeLayers(road As LanterixString, chainage As Double) As List(Of clsSubgrade1)
+            Dim r As New List(Of clsSubgrade1), sec = DesignSection(road, chainage), below As New Dictionary(Of String, Double)
+            For n = 0 To road.Layers.Count - 1
+                Dim l = road.Layers(n), key = l.Code1.ToUpperInvariant() & "|" & l.Code2.ToUpperInvariant()
+                Dim a = sec.FindIndex(Function(t) String.Equals(t.Item1, l.Code1, StringComparison.OrdinalIgnoreCase))
+                Dim b = sec.FindIndex(Function(t) String.Equals(t.Item1, l.Code2, StringComparison.OrdinalIgnoreCase))
+                If a < 0 OrElse b < 0 Then Continue For
+                Dim top = If(below.ContainsKey(key), below(key), 0.0)
+                Dim g As New clsSubgrade1 With {.chainage = chainage, .material = l.Material, .layerNo = n + 1}
+                g.parent.code1 = l.Code1 : g.parent.code2 = l.Code2
+                SectionPlace(road, chainage, g.section)
+                For i = Math.Min(a, b) To Math.Max(a, b)
+                    g.rawTop.points.Add(New clsXYPoint(sec(i).Item2, sec(i).Item3 - top))
+                    g.rawBottom.points.Add(New clsXYPoint(sec(i).Item2, sec(i).Item3 - top - l.Depth))
+                Next
+                below(key) = top + l.Depth
+                r.Add(g)
+            Next
+            Return r
+        End Function
+
         Friend Function Names(Of T)(d As Dictionary(Of String, T), keep As Func(Of T, Boolean), ByRef list As List(Of String), addBlank As Boolean) As List(Of String)
             If list Is Nothing Then list = New List(Of String)
             list.Clear()
@@ -218,6 +250,7 @@ Namespace LANTERIXApi
             Return returnTemplateCodes(road)
         End Function
 
+
         ''' <summary>Offsets and grades of a code on each side of a template (0 where the side lacks it).</summary>
         Public Shared Sub returnTemplateCodeDetails(template As String, code As String, ByRef offsetLeft As Double, ByRef offsetRight As Double, ByRef rightFraction As Double, ByRef leftFraction As Double)
             Dim t = TemplateOf(template)
@@ -228,44 +261,89 @@ Namespace LANTERIXApi
             Next
         End Sub
 
-        ' Design data (templates, variations, batters) that the plug-in adds to a string: kept in the string's list.
-        Public Shared Sub addDesignData(data As Object, road As String, Optional insertSections As Boolean = False)
-            LanterixProject.GetString(road).DesignData.Add(data) : LanterixProject.ModelsRequireRebuild = True
+        ' Design data (templates, variations, batters) that the plug-in adds to a string: kept in the string's list;
+        ' each record's index is its place among the records of its kind.
+        Private Shared Function Kind(d As IAJEBDesignData) As Integer
+            Select Case d.type
+                Case BELVETECDesignDataEnums.BELVETECDesignData.varTemplate : Return 0
+                Case BELVETECDesignDataEnums.BELVETECDesignData.batSlope, BELVETECDesignDataEnums.BELVETECDesignData.batFixedWidth : Return 1
+                Case Else : Return 2
+            End Select
+        End Function
+
+        Private Shared Function DataOf(road As String, k As Integer) As List(Of IAJEBDesignData)
+            Return LanterixProject.GetString(road).DesignData.Where(Function(d) Kind(d) = k).ToList()
+        End Function
+
+        Private Shared Sub Changed(road As String)
+            For k = 0 To 2
+                Dim d = DataOf(road, k)
+                For i = 0 To d.Count - 1
+                    d(i).index = i
+                Next
+            Next
+            LanterixProject.ModelsRequireRebuild = True
         End Sub
 
-        Private Shared Function DataOf(road As String, kind As String, want As Boolean) As List(Of Object)
-            Return LanterixProject.GetString(road).DesignData.Where(Function(d) d.GetType().Name.IndexOf(kind, StringComparison.OrdinalIgnoreCase) >= 0 = want).ToList()
+        Public Shared Sub addDesignData(data As IAJEBDesignData, road As String, Optional insertSections As Boolean = False)
+            LanterixProject.GetString(road).DesignData.Add(data) : Changed(road)
+        End Sub
+
+        Public Shared Function returnTemplateData(road As String) As List(Of IAJEBDesignData)
+            Return DataOf(road, 0)
         End Function
 
-        Public Shared Function returnTemplateData(road As String) As List(Of Object)
-            Return DataOf(road, "Template", True)
+        Public Shared Function returnBatterData(road As String) As List(Of IAJEBDesignData)
+            Return DataOf(road, 1)
         End Function
 
-        Public Shared Function returnBatterData(road As String) As List(Of Object)
-            Return DataOf(road, "Bat", True)
+        Public Shared Function returnVariationData(road As String) As List(Of IAJEBDesignData)
+            Return DataOf(road, 2)
         End Function
 
-        Public Shared Function returnVariationData(road As String) As List(Of Object)
-            Return DataOf(road, "Template", False).Where(Function(d) d.GetType().Name.IndexOf("Bat", StringComparison.OrdinalIgnoreCase) < 0).ToList()
-        End Function
+        Private Shared Sub Delete(index As Integer, road As String, k As Integer)
+            Dim d = DataOf(road, k)
+            If index < 0 OrElse index >= d.Count Then Throw New ArgumentOutOfRangeException(NameOf(index))
+            LanterixProject.GetString(road).DesignData.Remove(d(index)) : Changed(road)
+        End Sub
 
         Public Shared Sub deleteVariation(index As Integer, road As String)
-            Dim d = returnVariationData(road)
-            If index >= 0 AndAlso index < d.Count Then LanterixProject.GetString(road).DesignData.Remove(d(index)) : LanterixProject.ModelsRequireRebuild = True
+            Delete(index, road, 2)
         End Sub
 
         Public Shared Sub deleteBatter(index As Integer, road As String)
-            Dim d = returnBatterData(road)
-            If index >= 0 AndAlso index < d.Count Then LanterixProject.GetString(road).DesignData.Remove(d(index)) : LanterixProject.ModelsRequireRebuild = True
+            Delete(index, road, 1)
         End Sub
 
-        Public Shared Function returnSubgradeVariationData(road As String) As Object
-            Return LanterixProject.GetString(road).SubgradeVariations
+        Public Shared Function returnSubgradeVariationData(road As String) As List(Of BELVETECSubgradeVariation)
+            Return LanterixProject.GetString(road).SubgradeVariations.ToList()
         End Function
 
-        Public Shared Sub setSubgradeVariationData(road As String, data As Object)
-            LanterixProject.GetString(road).SubgradeVariations = data : LanterixProject.ModelsRequireRebuild = True
+        Public Shared Sub setSubgradeVariationData(road As String, data As List(Of BELVETECSubgradeVariation))
+            LanterixProject.GetString(road).SubgradeVariations = data.ToList() : LanterixProject.ModelsRequireRebuild = True
         End Sub
+
+        Public Shared Function returnRoadDesignSettings(road As String) As List(Of IDataStore)
+            Return LanterixProject.GetString(road).Settings.ToList()
+        End Function
+
+        ''' <summary>The road's subgrade layers at a chainage (from the project's LAYER records); none there = Nothing.</summary>
+        Public Shared Function returnSubgradeData(road As String, chainage As Double) As List(Of BELVETECSectionLayer)
+            Dim r = SubgradeLayers(LanterixProject.GetString(road), chainage)
+            Return If(r.Count = 0, Nothing, r.Select(Function(l) New BELVETECSectionLayer With {.layerData = l}).ToList())
+        End Function
+
+        Public Shared Function returnExistingSurfaceSection(road As String, chainage As Double) As clsSection1
+            Return returnSurfaceSection(LanterixProject.ExistingSurface, road, chainage)
+        End Function
+
+        ''' <summary>A surface's cross section across a road at a chainage, placed in plan.</summary>
+        Public Shared Function returnSurfaceSection(surface As String, road As String, chainage As Double) As clsSection1
+            Dim s = LanterixProject.GetString(road), r As New clsSection1 With {.chainage = chainage}
+            SectionPlace(s, chainage, r)
+            r.points.AddRange(returnSurfaceSectionPoints(surface, road, chainage).Select(Function(p) New clsXYPoint(p.X, p.Y)))
+            Return r
+        End Function
 
         ''' <summary>The stand-in holds each string as given: computing one only checks that it exists.</summary>
         Public Shared Sub computeString(road As String)
@@ -282,25 +360,6 @@ Namespace LANTERIXApi
 
         Public Shared Sub TrimRoadStringsTotalModel()
         End Sub
-
-        ' The host's own records (subgrade layers, road settings, surface sections) that the stand-in has none of.
-        Public Shared Function returnSubgradeData(road As String, Optional chainage As Double = 0) As Object
-            LanterixProject.GetString(road)
-            Return Nothing
-        End Function
-
-        Public Shared Function returnRoadDesignSettings(road As String) As Object
-            LanterixProject.GetString(road)
-            Return Nothing
-        End Function
-
-        Public Shared Function returnExistingSurfaceSection(road As String, chainage As Double) As Object
-            Return Nothing
-        End Function
-
-        Public Shared Function returnSurfaceSection(surface As String, road As String, chainage As Double) As Object
-            Return Nothing
-        End Function
     End Class
 
     Public Class Alignments
@@ -336,10 +395,10 @@ Namespace LANTERIXApi
             Return If(LanterixProject.GetString(name).Station(x, y, ch, off, b), b, Double.NaN)
         End Function
 
-        ''' <summary>Point at a chainage and offset (right positive), with the alignment's level; Nothing off it.</summary>
+        ''' <summary>Point at a chainage and offset (right positive), with the alignment's level; not valid off it.</summary>
         Public Shared Sub returnPoint(name As String, chainage As Double, offset As Double, ByRef point As P)
             Dim x, y, z As Double
-            point = If(LanterixProject.GetString(name).PointAt(chainage, offset, x, y, z), New P(x, y, z), Nothing)
+            point = If(LanterixProject.GetString(name).PointAt(chainage, offset, x, y, z), New P(x, y, z), New P())
         End Sub
 
         Public Shared Function returnClosestAlignment(x As Double, y As Double, roadsOnly As Boolean, ByRef alignmentName As String, ByRef offset As Double) As Boolean
@@ -429,19 +488,10 @@ Namespace LANTERIXApi
             Return m.Strings.ToList()
         End Function
 
-        ''' <summary>The model's strings as feature lines of coded 3D points.</summary>
-        Public Shared Function returnModelStringsAsFeatureLines(name As String, Optional includeAlignments As Boolean = True) As List(Of BELVETECGeom.featureLine)
-            Dim r As New List(Of BELVETECGeom.featureLine)
-            For Each sn In returnStringsIncludedInModel(name)
-                Dim s = LanterixProject.GetString(sn)
-                If s.IsAlignment AndAlso Not includeAlignments Then Continue For
-                Dim f As New BELVETECGeom.featureLine(s.Name) With {.stringName = s.Name, .code = s.Code}
-                For i = 0 To s.X.Count - 1
-                    f.pointList.Add(New P(s.X(i), s.Y(i), s.Z(i)) With {.code = s.Codes(i)})
-                Next
-                r.Add(f)
-            Next
-            Return r
+        ''' <summary>The model's strings as feature lines of coded 3D points, each tied to its road.</summary>
+        Public Shared Function returnModelStringsAsFeatureLines(name As String, Optional meshRefinement As Boolean = False) As List(Of BELVETECGeom.featureLine)
+            returnStringsIncludedInModel(name)
+            Return LanterixProject.FeatureLines(LanterixProject.Models(name))
         End Function
 
         Public Shared Sub TrimStringsToModelBuilderModel(name As String)
@@ -451,8 +501,21 @@ Namespace LANTERIXApi
         Public Shared Sub setupSubgradeData(isAutomatic As Boolean, Optional b As Boolean = False)
         End Sub
 
-        Public Shared Function returnSubgradeData(isAutomatic As Boolean) As Object
-            Return Nothing
+        ''' <summary>Every road's subgrade layers, paired from each cross-section chainage to the next.</summary>
+        Public Shared Function returnSubgradeData(isAutomatic As Boolean) As List(Of clsSubgrade4)
+            Dim r As New List(Of clsSubgrade4)
+            For Each s In LanterixProject.Strings.Values.Where(Function(x) x.Layers.Count > 0)
+                Dim g As New clsSubgrade4 With {.stringName = s.Name}, chs = Strings.returnChainageList(s.Name)
+                For i = 0 To chs.Count - 2
+                    Dim a = SubgradeLayers(s, chs(i)), b = SubgradeLayers(s, chs(i + 1))
+                    For Each l In a
+                        Dim nxt = b.FirstOrDefault(Function(x) x.layerNo = l.layerNo)
+                        If nxt IsNot Nothing Then g.sectionData.Add(New BELVETECSectionLayerPair With {.thisLayerData = l, .nextLayerData = nxt, .thisChainageValue = chs(i), .nextChainageValue = chs(i + 1)})
+                    Next
+                Next
+                r.Add(g)
+            Next
+            Return r
         End Function
     End Class
 
@@ -559,6 +622,31 @@ Namespace LANTERIXApi
                     If Not r.IsNewRow Then lines.Add(String.Join(",", cols.Select(Function(c) Csv(Convert.ToString(r.Cells(c.Index).Value)))))
                 Next
                 IO.File.WriteAllLines(dlg.FileName, lines)
+            End Using
+        End Sub
+
+        ''' <summary>Puts the grid's visible columns as a table, with the title above the headings, in the current
+        ''' drawing at a picked point.</summary>
+        Public Shared Sub DataViewtoACADTable(dgv As DataGridView, title As String, Optional owner As Form = Nothing)
+            Dim at = onScreenPick.pick2dPoint("Select table location: ")
+            If at Is Nothing Then Return
+            Dim cols = dgv.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
+            Dim rows = dgv.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).ToList()
+            Dim t As New Autodesk.AutoCAD.DatabaseServices.Table With {.Position = New Autodesk.AutoCAD.Geometry.Point3d(at.X, at.Y, 0)}
+            t.SetSize(rows.Count + 2, Math.Max(1, cols.Count))
+            t.SetTextString(0, 0, title)
+            For c = 0 To cols.Count - 1
+                t.SetTextString(1, c, cols(c).HeaderText)
+                For r = 0 To rows.Count - 1
+                    t.SetTextString(r + 2, c, Convert.ToString(rows(r).Cells(cols(c).Index).Value))
+                Next
+            Next
+            Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim space = DirectCast(tr.GetObject(db.CurrentSpaceId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite), Autodesk.AutoCAD.DatabaseServices.BlockTableRecord)
+                space.AppendEntity(t)
+                tr.AddNewlyCreatedDBObject(t, True)
+                tr.Commit()
             End Using
         End Sub
 

@@ -14,6 +14,9 @@
 '   MODEL name [AUTO] string1 string2 ...     a model and the strings it includes
 '   EXISTING surface                          the existing (natural) surface of the project
 '   SET string key value                      a string's value: CUT / FILL (bulking factors), STRIP (stripping depth)
+'   SETTING road key start end [values...]    a design setting of a road over a chainage range
+'   LAYER road code1 code2 depth [material]   a subgrade layer under the design between two codes (layers
+'                                             of one code pair stack in the order given)
 Imports System
 Imports System.Collections.Generic
 Imports System.Globalization
@@ -34,8 +37,10 @@ Namespace LANTERIXApi
         Public X As New List(Of Double), Y As New List(Of Double), Z As New List(Of Double)
         Public Codes As New List(Of String)
         Public Sections As New List(Of Double)
-        Public DesignData As New List(Of Object)
-        Public SubgradeVariations As Object
+        Public DesignData As New List(Of ardLibraries.IAJEBDesignData)
+        Public SubgradeVariations As New List(Of ardLibraries.BELVETECSubgradeVariation)
+        Public Settings As New List(Of ardLibraries.IDataStore)
+        Public Layers As New List(Of LanterixLayer)
         Public Values As New Dictionary(Of String, Double)(StringComparer.OrdinalIgnoreCase)
 
         Public Function Value(key As String, unset As Double) As Double
@@ -158,6 +163,11 @@ Namespace LANTERIXApi
         End Function
     End Class
 
+    Public Class LanterixLayer
+        Public Code1, Code2, Material As String
+        Public Depth As Double
+    End Class
+
     Public Class LanterixModel
         Public Name As String
         Public IsAuto As Boolean
@@ -215,6 +225,13 @@ Namespace LANTERIXApi
                             curTemplate.Codes.Add(f(1)) : curTemplate.Offsets.Add(Num(f(2))) : curTemplate.Grades.Add(Num(f(3)))
                         Case "USETEMPLATE"
                             Strings(f(1)).Template = f(2)
+                            Strings(f(1)).DesignData.Add(New ardLibraries.BELVETECStringTemplate With {.templateName = f(2), .index = 0})
+                        Case "SETTING"
+                            Dim st As New ardLibraries.clsDesignSetting With {.fID = f(2), .startChainage = Num(f(3)), .endChainage = Num(f(4))}
+                            st.values.AddRange(f.Skip(5))
+                            Strings(f(1)).Settings.Add(st)
+                        Case "LAYER"
+                            Strings(f(1)).Layers.Add(New LanterixLayer With {.Code1 = f(2), .Code2 = f(3), .Depth = Num(f(4)), .Material = If(f.Length > 5, f(5), "")})
                         Case "SURFACE"
                             curSurface = New LanterixSurface With {.Name = f(1), .IsCivil3D = f.Length > 2 AndAlso f(2).ToUpperInvariant() = "CIVIL3D"}
                             Surfaces(f(1)) = curSurface : curString = Nothing : curTemplate = Nothing
@@ -243,15 +260,42 @@ Namespace LANTERIXApi
                 If s.Triangles.Count = 0 Then s.Triangulate()
             Next
             FileName = path : ModelsRequireRebuild = False
-            ' The maker's library keeps its own lists of the design's surfaces and alignments: fill them too.
+            For Each s In Strings.Values
+                For Each t In s.DesignData.OfType(Of ardLibraries.BELVETECStringTemplate)()
+                    t.startChainage = s.StartChainage : t.endChainage = s.EndChainage
+                Next
+            Next
+            ' The maker's library keeps its own lists of the design's surfaces, alignments (with their levels as
+            ' the vertical profile) and model strings: fill them too.
             For Each s In Surfaces.Values
                 Mirror(s)
             Next
             For Each a In Strings.Values.Where(Function(x) x.IsAlignment)
                 ardLibraries.modPublics.myalign.alignments.RemoveAll(Function(m) String.Equals(m.name, a.Name, StringComparison.OrdinalIgnoreCase))
-                ardLibraries.modPublics.myalign.add(a.Name, Enumerable.Range(0, a.X.Count).Select(Function(i) New ardLibraries.BELVETECGeom.point(a.X(i), a.Y(i), a.Z(i))).ToList(), a.StartChainage)
+                Dim k = ardLibraries.modPublics.myalign.add(a.Name, Enumerable.Range(0, a.X.Count).Select(Function(i) New ardLibraries.BELVETECGeom.point(a.X(i), a.Y(i), a.Z(i))).ToList(), a.StartChainage)
+                ardLibraries.modPublics.myalign.alignments(k - 1).profile = New ardLibraries.clsVCCopy With {.ipChainages = a.VertexChainages(), .ipLevels = a.Z.ToList()}
+            Next
+            For Each m In Models.Values
+                ardLibraries.modPublics.modelStrings(m.Name) = FeatureLines(m)
             Next
         End Sub
+
+        ''' <summary>A model's strings as feature lines: name = the string, stringName = the road it belongs to
+        ''' (itself when it has none), its code, and its points with their codes and chainages on that road.</summary>
+        Friend Shared Function FeatureLines(m As LanterixModel) As List(Of ardLibraries.BELVETECGeom.featureLine)
+            Dim r As New List(Of ardLibraries.BELVETECGeom.featureLine)
+            For Each s In m.Strings.Select(AddressOf GetString)
+                Dim road = If(s.Alignment <> "", GetString(s.Alignment), s)
+                Dim f As New ardLibraries.BELVETECGeom.featureLine(s.Name) With {.stringName = road.Name, .code = s.Code}
+                For i = 0 To s.X.Count - 1
+                    Dim ch, off As Double
+                    road.Station(s.X(i), s.Y(i), ch, off)
+                    f.pointList.Add(New ardLibraries.BELVETECGeom.point(s.X(i), s.Y(i), s.Z(i), s.Codes(i)) With {.chainage = ch})
+                Next
+                r.Add(f)
+            Next
+            Return r
+        End Function
 
         ''' <summary>Puts a surface in the maker's library's surface list as well.</summary>
         Friend Shared Sub Mirror(s As LanterixSurface)

@@ -9,11 +9,12 @@ Public Class LANTERIXTests
             "# two alignments, three strings, one surface",
             "ALIGNMENT MC01 1 100", "V 0 0 10", "V 100 0 12", "V 100 100 14",
             "ALIGNMENT MC02 1 0", "V 0 50 5", "V 50 50 5",
-            "STRING LIP01 2 MC01 LIP", "P 0 -3 9.9", "P 100 -3 11.9",
-            "STRING LIP02 2 MC01 RLIP", "P 0 4 10.1", "P 100 4 12.1",
+            "STRING LIP01 2 MC01 LIP", "P 0 -3 9.9", "P 90 -3 11.7",
+            "STRING LIP02 2 MC01 RLIP", "P 0 4 10.1", "P 90 4 11.9",
             "STRING GR01 6 -", "P 10 10 1", "P 20 10 2 TOE",
             "SURFACE EX", "S 0 0 0", "S 10 0 10", "S 0 10 20", "S 10 10 30",
-            "MODEL DESIGN MC01 LIP01"})
+            "MODEL DESIGN MC01 LIP01", "EXISTING EX",
+            "LAYER MC01 RLIP LIP 0.2 AC", "LAYER MC01 RLIP LIP 0.3 BASE", "SETTING MC01 SPEED 100 200 60", "SECTIONS MC01 100 150 190"})
         LanterixProject.Load(path)
         Return path
     End Function
@@ -37,6 +38,19 @@ Public Class LANTERIXTests
         Assert.Equal(104, p.X, 6) : Assert.Equal(30, p.Y, 6) : Assert.Equal(12.6, p.Z, 6)
         Assert.Equal({"MC01", "MC02"}, Lists.returnAlignmentList(Nothing))
         Assert.Equal(5, Lists.returnStringList(Nothing).Count)
+    End Sub
+
+    <Fact>
+    Public Sub SubgradeLayersStackUnderTheDesign()
+        IO.File.Delete(LoadSample())
+        Dim layers = Strings.returnSubgradeData("MC01", 150)
+        Assert.Equal(2, layers.Count)
+        Dim base = layers(1).layerData                        ' the second layer starts where the first ends
+        Assert.Equal(-4, base.rawTop.points(0).x, 6) : Assert.Equal(11.1 - 0.2, base.rawTop.points(0).y, 6)
+        Assert.Equal(3, base.rawBottom.points.Last.x, 6) : Assert.Equal(10.9 - 0.5, base.rawBottom.points.Last.y, 6)
+        Dim pairs = Model.returnSubgradeData(False).Single().sectionData
+        Assert.Equal(4, pairs.Count)                          ' two layers, sections 100-150 and 150-190
+        Assert.Equal("SPEED", Strings.returnRoadDesignSettings("MC01").Single().fID)
     End Sub
 
     <Fact>
