@@ -437,6 +437,7 @@ Namespace devDept.Eyeshot.Control
     ''' <summary>One view of the scene: camera, display mode, labels and the plan-view projection (pixels per unit around the camera target).</summary>
     Public Class Viewport
         Friend Owner As Workspace
+        Friend AutoCreated As Boolean
         ''' <summary>Named camera positions of a viewport.</summary>
         Public Class SavedViewsManager
             Friend Viewport As Viewport
@@ -606,7 +607,9 @@ Namespace devDept.Eyeshot.Control
         Friend Sub New(owner As Workspace)
             Me.owner = owner
         End Sub
+        ''' <summary>Adds a viewport; the default one made before the designer's viewports arrive gives way to the first of them.</summary>
         Public Overloads Sub Add(vp As Viewport)
+            If Count = 1 AndAlso Me(0).AutoCreated Then RemoveAt(0)
             vp.Owner = owner
             MyBase.Add(vp)
         End Sub
@@ -717,7 +720,7 @@ Namespace devDept.Eyeshot.Control
         End Property
         Public ReadOnly Property ActiveViewport As Viewport
             Get
-                If Viewports.Count = 0 Then Viewports.Add(New Viewport())
+                If Viewports.Count = 0 Then Viewports.Add(New Viewport() With {.AutoCreated = True})
                 Return Viewports(Math.Max(0, Math.Min(ActiveViewportIndex, Viewports.Count - 1)))
             End Get
         End Property
