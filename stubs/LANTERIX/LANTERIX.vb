@@ -10,10 +10,18 @@ Imports P = ardLibraries.BELVETECGeom.point
 
 Namespace LANTERIXApi
 
-    ''' <summary>Helpers of the API shared by its classes.</summary>
-    Public Module LanterixApiMath
+    ''' <summary>The API's functions called without a class (through Imports LANTERIXApi), and helpers of its classes.</summary>
+    Public Module LanterixApiModule
         Public Function fuzzyDoubleEquals(a As Double, b As Double, Optional tolerance As Double = 0.000001) As Boolean
             Return Math.Abs(a - b) <= tolerance
+        End Function
+
+        Public Function returnNearestChainage(name As String, chainage As Double) As Double
+            Return Strings.returnNearestChainage(name, chainage)
+        End Function
+
+        Public Function returnRoadDesignSettings(road As String) As List(Of IDataStore)
+            Return Strings.returnRoadDesignSettings(road)
         End Function
 
         ''' <summary>Offset and level of a code across a road at a chainage, interpolated between the coded points
@@ -710,13 +718,23 @@ Namespace LANTERIXApi
     Public Module OpenLANTERIXCommand
         Public Handler As Action(Of String, Object())
 
-        Private Sub Open(command As String, formName As String, ParamArray args() As Object)
-            If Handler IsNot Nothing Then Handler(command, args) : Return
-            Dim t = If(formName = "", Nothing, AppDomain.CurrentDomain.GetAssemblies().Where(Function(a) Not a.IsDynamic).SelectMany(Function(a) a.GetTypes()) _
+        Private Function Open(command As String, formName As String, ParamArray args() As Object) As Form
+            If Handler IsNot Nothing Then Handler(command, args) : Return Nothing
+            Dim t = If(formName = "", Nothing, AppDomain.CurrentDomain.GetAssemblies().Where(Function(a) Not a.IsDynamic).SelectMany(AddressOf TypesOf) _
                 .FirstOrDefault(Function(x) x.Name = formName AndAlso GetType(Form).IsAssignableFrom(x)))
             If t Is Nothing Then Throw New NotSupportedException("The LANTERIX stand-in has no window for " & command)
-            DirectCast(Activator.CreateInstance(t, args), Form).Show()
-        End Sub
+            Dim f = DirectCast(Activator.CreateInstance(t, args), Form)
+            f.Show()
+            Return f
+        End Function
+
+        Private Function TypesOf(a As Reflection.Assembly) As Type()
+            Try
+                Return a.GetTypes()
+            Catch ex As Reflection.ReflectionTypeLoadException
+                Return ex.Types.Where(Function(x) x IsNot Nothing).ToArray()
+            End Try
+        End Function
 
         Public Sub openCrossSectionViewer(road As String, chainage As Double)
             Open("openCrossSectionViewer", "AJEBfrmCrossSectionDesign", road, chainage)
@@ -726,8 +744,10 @@ Namespace LANTERIXApi
             Open("openVolumeReport", "AJEBfrmSectionalStringVolumes")
         End Sub
 
+        ''' <summary>The road's design settings in the plug-in's settings editor.</summary>
         Public Sub openDesignDataForm(road As String)
-            Open("openDesignDataForm", "MIROVANBfrmVisDesignDataEdit")
+            Dim f = Open("openDesignDataForm", "MIROVANBfrmVisDesignDataEdit")
+            If f IsNot Nothing Then CallByName(f, "LoadDesignData", CallType.Method, road)
         End Sub
 
         Public Sub openVGE(road As String)
