@@ -23,7 +23,7 @@ Public Class MVSBase
 
         ' VB treats Nothing as equal to "", so a null id also gets a GUID.
         If id = "" Then
-            Me.ID = BELVETECUtilities.GenerateGUID
+            Me.ID = Guid.NewGuid().ToString() ' what BELVETECUtilities.GenerateGUID returns (that class is not in the build yet)
         End If
 
     End Sub

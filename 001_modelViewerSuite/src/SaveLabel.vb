@@ -9,7 +9,8 @@ Imports System.ComponentModel
 Public Class SaveLabel
 
     ''' <summary>
-    ''' The viewer window whose labelMgr.labels ad writes (late bound: it is the stand-alone viewer's Form1).
+    ''' The viewer window whose labelMgr.labels ad writes (late bound: it is the stand-alone viewer's Form1),
+    ''' with its scene in the control named MainDesign.
     ''' </summary>
     Private ReadOnly host As Object
 
@@ -24,6 +25,7 @@ Public Class SaveLabel
     ''' </summary>
     Public Sub ad(markList As List(Of Entity))
         Dim inv = Globalization.CultureInfo.InvariantCulture
+        Dim scene = CType(CType(host, System.Windows.Forms.Control).Controls.Find("MainDesign", True)(0), devDept.Eyeshot.Control.Workspace)
         For Each item As LabelItem In host.labelMgr.labels
             Dim f As Font = item.LabelFont
             Dim userData = String.Join("|", {item.WorldPos.X.ToString("R", inv), item.WorldPos.Y.ToString("R", inv), f.Name, f.Size.ToString("R", inv), CInt(f.Style).ToString(),
@@ -32,7 +34,7 @@ Public Class SaveLabel
             Dim p1 As New devDept.Eyeshot.Entities.Point(item.WorldPos)
             p1.Visible = False
             p1.EntityData = New MVSBase("Label", item.WorldPos.Z.ToString("R", inv) & "|" & item.Text, MVSType.LABEL, "", Guid.NewGuid().ToString(), userData)
-            host.MainDesign.Entities.Add(p1)
+            scene.Entities.Add(p1)
             markList.Add(p1)
         Next
     End Sub

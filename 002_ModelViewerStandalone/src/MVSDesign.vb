@@ -32,8 +32,8 @@ Public Class MVSDesign
             If Not SkipMouseCoordinates Then
                 'Always draw mouse coordinates at current mouse location
 
-                Dim mousePos As Point = System.Windows.Forms.Control.MousePosition
-                Dim mouseClient As Point = PointToClient(mousePos)
+                Dim mousePos As Drawing.Point = System.Windows.Forms.Control.MousePosition
+                Dim mouseClient As Drawing.Point = PointToClient(mousePos)
                 Dim mouseWorld As Point3D = ScreenToWorld(mouseClient)
                 ' Y counts up from the bottom edge, the same origin as the WorldToScreen results
                 ' passed to DrawText elsewhere in this class.
@@ -302,7 +302,7 @@ Public Class MVSDesign
     ''' Z is divided back by zExag so the text shows model units. For example, a display Z of 50
     ''' with zExag 5 shows Z=10.00.
     ''' </summary>
-    Private Sub DrawCoordinates(mouseWorld As Point3D, mouseClient As Point, flippedY As Integer)
+    Private Sub DrawCoordinates(mouseWorld As Point3D, mouseClient As Drawing.Point, flippedY As Integer)
 
         Dim xTxt As Double = mouseWorld.X
         Dim yTxt As Double = mouseWorld.Y

@@ -281,7 +281,7 @@ Partial Class frmLabelStyle
         ' lblTextColour
         ' 
         lblTextColour.AutoSize = True
-        lblTextColour.LiveSetting = System.Windows.Forms.Automation.AutomationLiveSetting.Polite
+        ' lblTextColour.LiveSetting = System.Windows.Forms.Automation.AutomationLiveSetting.Polite (Mono's Windows Forms has no LiveSetting)
         lblTextColour.Location = New Point(13, 112)
         lblTextColour.Name = "lblTextColour"
         lblTextColour.Size = New Size(67, 15)
@@ -291,7 +291,7 @@ Partial Class frmLabelStyle
         ' lblTemplate
         ' 
         lblTemplate.AutoSize = True
-        lblTemplate.LiveSetting = System.Windows.Forms.Automation.AutomationLiveSetting.Polite
+        ' lblTemplate.LiveSetting = System.Windows.Forms.Automation.AutomationLiveSetting.Polite (Mono's Windows Forms has no LiveSetting)
         lblTemplate.Location = New Point(12, 235)
         lblTemplate.Name = "lblTemplate"
         lblTemplate.Size = New Size(115, 15)
