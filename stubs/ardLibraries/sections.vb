@@ -93,8 +93,9 @@ Namespace ardLibraries
     End Class
 
     Public Module modStructures
+        ''' <summary>The cells of one table row.</summary>
         Public Structure stringHolder
-            Public text As String
+            Public text() As String
         End Structure
         Public Structure makeChainageListTYPE
             Public chainage As Double
