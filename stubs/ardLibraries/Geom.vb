@@ -199,6 +199,12 @@ Namespace ardLibraries
                     p.X = basePoint.X + dx * c - dy * s : p.Y = basePoint.Y + dx * s + dy * c
                 Next
             End Sub
+            ''' <summary>Moves every point by newPoint - basePoint (X, Y and Z).</summary>
+            Public Shared Sub MovePoints(points As List(Of point), basePoint As point, newPoint As point)
+                For Each p In points
+                    p.X += newPoint.X - basePoint.X : p.Y += newPoint.Y - basePoint.Y : p.Z += newPoint.Z - basePoint.Z
+                Next
+            End Sub
             ''' <summary>Scales the plan distance of every point from basePoint by factor.</summary>
             Public Shared Sub ScalePoints(points As List(Of point), basePoint As point, factor As Double)
                 For Each p In points

@@ -1,7 +1,8 @@
 ' Stand-in of the maker's library ardLibraries: Civil 3D COGO points and surfaces as the CAD stand-in holds them.
 ' A COGO point is a drawing point with XData "AECC_COGO": number, raw description (code), GUID; its user-defined
-' properties are XData "AJEB_UDP" (name, value pairs). A point group is the set of points of one description,
-' plus "_All Points". Civil 3D surfaces are the surfaces of zdat.mysurface marked isCivil3D.
+' properties are XData "AJEB_UDP" (name, value pairs). A point's point group (named by the plug-in's group GUID)
+' is a fifth XData value; "_All Points" holds every point. Civil 3D surfaces are the surfaces of zdat.mysurface
+' marked isCivil3D.
 Imports System.IO
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.EditorInput
@@ -21,9 +22,12 @@ Namespace ardLibraries
         ''' <summary>Whether the points' properties are copied to the Civil 3D points as user-defined properties.</summary>
         Public Shared applyUDPS As Boolean = True
         Private Shared groups As New SortedDictionary(Of String, List(Of Long))(StringComparer.OrdinalIgnoreCase)
+        ''' <summary>The numbers of the points last sent to the drawing, which updateC3DPointGroup puts in a group.</summary>
+        Private Shared lastSent As New List(Of Long)
+        Private Shared watched As New HashSet(Of Database)
 
         ''' <summary>Each COGO point of the current drawing with its data, inside one open transaction.</summary>
-        Private Shared Iterator Function cogoPoints(tr As Transaction, mode As OpenMode) As IEnumerable(Of Tuple(Of DBPoint, Long, String, String))
+        Private Shared Iterator Function cogoPoints(tr As Transaction, mode As OpenMode) As IEnumerable(Of Tuple(Of DBPoint, Long, String, String, String))
             Dim db = AcApp.DocumentManager.MdiActiveDocument.Database
             Dim ms = DirectCast(tr.GetObject(db.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord)
             For Each id As ObjectId In ms
@@ -31,7 +35,7 @@ Namespace ardLibraries
                 Dim xd = If(p Is Nothing, Nothing, p.GetXDataForApplication(CogoApp))
                 If xd Is Nothing Then Continue For
                 Dim v = xd.AsArray()
-                Yield Tuple.Create(p, Convert.ToInt64(v(1).Value), CStr(v(2).Value), CStr(v(3).Value))
+                Yield Tuple.Create(p, Convert.ToInt64(v(1).Value), CStr(v(2).Value), CStr(v(3).Value), If(v.Length > 4, CStr(v(4).Value), ""))
             Next
         End Function
 
@@ -43,9 +47,9 @@ Namespace ardLibraries
             apps.Add(r) : tr.AddNewlyCreatedDBObject(r, True)
         End Sub
 
-        Private Shared Function cogoXData(number As Long, code As String, guid As String) As ResultBuffer
+        Private Shared Function cogoXData(number As Long, code As String, guid As String, group As String) As ResultBuffer
             Return New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, CogoApp), New TypedValue(DxfCode.ExtendedDataInteger32, CInt(number)),
-                                    New TypedValue(DxfCode.ExtendedDataAsciiString, code), New TypedValue(DxfCode.ExtendedDataAsciiString, guid))
+                                    New TypedValue(DxfCode.ExtendedDataAsciiString, code), New TypedValue(DxfCode.ExtendedDataAsciiString, guid), New TypedValue(DxfCode.ExtendedDataAsciiString, group))
         End Function
 
         ''' <summary>A point's code is "code|GUID" where the plug-in passes its GUID along.</summary>
@@ -64,7 +68,10 @@ Namespace ardLibraries
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
             Using lock = doc.LockDocument(), tr = doc.Database.TransactionManager.StartTransaction()
                 ensureApp(tr, CogoApp)
-                Dim existing = cogoPoints(tr, OpenMode.ForWrite).GroupBy(Function(c) c.Item2).ToDictionary(Function(g) g.Key, Function(g) g.First.Item1)
+                Dim all = cogoPoints(tr, OpenMode.ForWrite).ToList()
+                Dim existing = all.GroupBy(Function(c) c.Item2).ToDictionary(Function(g) g.Key, Function(g) g.First.Item1)
+                Dim groupOf = all.GroupBy(Function(c) c.Item2).ToDictionary(Function(g) g.Key, Function(g) g.First.Item5)
+                lastSent.Clear()
                 Dim nextNumber = If(existing.Count = 0, 1L, existing.Keys.Max() + 1)
                 Dim ms = DirectCast(tr.GetObject(doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord)
                 For Each p In pts
@@ -79,7 +86,8 @@ Namespace ardLibraries
                         ms.AppendEntity(dbp) : tr.AddNewlyCreatedDBObject(dbp, True)
                         existing(number) = dbp
                     End If
-                    dbp.XData = cogoXData(number, code, guid)
+                    dbp.XData = cogoXData(number, code, guid, If(groupOf.ContainsKey(number), groupOf(number), ""))
+                    lastSent.Add(number)
                     nextNumber = Math.Max(nextNumber, number + 1)
                 Next
                 tr.Commit()
@@ -93,13 +101,53 @@ Namespace ardLibraries
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
             Using tr = doc.Database.TransactionManager.StartTransaction()
                 For Each c In cogoPoints(tr, OpenMode.ForRead)
-                    For Each g In {"_All Points", c.Item3}.Where(Function(x) x <> "")
+                    For Each g In {"_All Points", c.Item5}.Where(Function(x) x <> "")
                         If Not groups.ContainsKey(g) Then groups(g) = New List(Of Long)
                         groups(g).Add(c.Item2)
                     Next
                 Next
                 tr.Commit()
             End Using
+        End Sub
+
+        ''' <summary>Puts the points last sent to the drawing in the point group of that name.</summary>
+        Public Shared Sub updateC3DPointGroup(groupName As String)
+            Dim doc = AcApp.DocumentManager.MdiActiveDocument
+            Using lock = doc.LockDocument(), tr = doc.Database.TransactionManager.StartTransaction()
+                For Each c In cogoPoints(tr, OpenMode.ForWrite).Where(Function(x) lastSent.Contains(x.Item2)).ToList()
+                    c.Item1.XData = cogoXData(c.Item2, c.Item3, c.Item4, groupName)
+                Next
+                tr.Commit()
+            End Using
+            updateAllPointGroups()
+        End Sub
+
+        ''' <summary>Gives the COGO points the numbers of the points (as in the point list) and their codes.</summary>
+        Public Shared Sub updateC3DPointNameUsingPNNumbers(pts As List(Of point))
+            setCogoPointDetails(pts, False, True)
+        End Sub
+
+        ''' <summary>The points of the point group of that name: position, number and description ("code|GUID").</summary>
+        Public Shared Function getCogoPointsUsingHandle(groupName As String, useNumberAsPN As Boolean) As List(Of point)
+            Dim doc = AcApp.DocumentManager.MdiActiveDocument
+            Using tr = doc.Database.TransactionManager.StartTransaction()
+                Return cogoPoints(tr, OpenMode.ForRead).Where(Function(c) String.Equals(c.Item5, groupName, StringComparison.OrdinalIgnoreCase)).
+                    Select(Function(c) New point(c.Item1.Position.X, c.Item1.Position.Y, c.Item1.Position.Z, If(c.Item4 = "", c.Item3, c.Item3 & "|" & c.Item4)) With {.pointNumber = c.Item2}).ToList()
+            End Using
+        End Function
+
+        ''' <summary>Watches the drawing: COGO points changed while the plug-in is not changing them are listed in
+        ''' editedPointsList, and an erased one sets cogoPointErased.</summary>
+        Public Shared Sub updateCogoPointHandlers()
+            Dim db = AcApp.DocumentManager.MdiActiveDocument.Database
+            If Not watched.Add(db) Then Return
+            AddHandler db.ObjectModified, Sub(sender, e)
+                                              Dim xd = If(TypeOf e.DBObject Is DBPoint, e.DBObject.GetXDataForApplication(CogoApp), Nothing)
+                                              If xd Is Nothing OrElse dynamicTimerOn Then Return
+                                              If e.DBObject.IsErased Then cogoPointErased = True
+                                              Dim n = Convert.ToInt64(xd.AsArray()(1).Value)
+                                              If Not editedPointsList.Contains(n) Then editedPointsList.Add(n)
+                                          End Sub
         End Sub
 
         Public Shared Function getPointGroups() As List(Of String)
@@ -220,6 +268,21 @@ Namespace ardLibraries
                 last = n
             Next
             modPublics.zdat.mysurface.addSurface(surfaceName, pts, lines, True)
+        End Sub
+
+        ''' <summary>Adds the feature lines (their vertices, joined) to the surface as breaklines and triangulates it
+        ''' again; when not updating, breaklines added before are replaced.</summary>
+        Public Shared Sub addBreakslinesToSurface(surfaceName As String, lines As List(Of BELVETECGeom.featureLine), isUpdating As Boolean)
+            Dim i = modPublics.zdat.mysurface.add(surfaceName)
+            Dim s = modPublics.zdat.mysurface.getSurfaceByNo(i)
+            If Not isUpdating Then s.breaklines.Clear()
+            For Each l In lines
+                For k = 0 To l.pointList.Count - 1
+                    s.points.Add(l.pointList(k))
+                    If k > 0 Then s.breaklines.Add(New BELVETECGeom.breakline(s.points.Count - 2, s.points.Count - 1))
+                Next
+            Next
+            s.triangulate()
         End Sub
 
         ''' <summary>Draws the feature lines as 3D polylines on layer layerName, each tagged with its name.</summary>

@@ -73,9 +73,10 @@ Namespace ardLibraries
         Public mUnits As String = "Metric"
         Public mSurfaceStyleAUTOCAD As String = "Standard"
         Public cboSurfaceStyleAUTOCADBM As String = "Standard"
-        Public txtSCHFAnnoP As String = "P"
-        Public txtSCHFAnnoS As String = "S"
-        Public txtSCHFAnnoSym As String = "%"
+        ''' <summary>Chainage annotation: prefix, suffix and the symbol between thousands and the rest.</summary>
+        Public txtSCHFAnnoP As String = ""
+        Public txtSCHFAnnoS As String = ""
+        Public txtSCHFAnnoSym As String = ""
         Public Sub New()
             Dim f = zdat.filePaths.datafolder & "defaults.xml"
             If Not File.Exists(f) Then Return
@@ -285,6 +286,28 @@ Namespace ardLibraries
                 run += l
             Next
         End Sub
+        ''' <summary>Where alignment first crosses alignment other in plan: xyz(0) = x, xyz(1) = y. Throws when they don't cross.</summary>
+        Public Sub intersectAlignments(first As Integer, other As Integer, ByRef xyz() As Double)
+            Dim a = alignments(first - 1).vertices, b = alignments(other - 1).vertices
+            For i = 1 To a.Count - 1
+                For j = 1 To b.Count - 1
+                    Dim hit = New segment(a(i - 1), a(i)).IntersectsWith(New segment(b(j - 1), b(j)))
+                    If hit IsNot Nothing Then
+                        If xyz Is Nothing OrElse xyz.Length < 2 Then ReDim xyz(1)
+                        xyz(0) = hit.X : xyz(1) = hit.Y
+                        Return
+                    End If
+                Next
+            Next
+            Throw New InvalidOperationException(alignments(first - 1).name & " does not cross " & alignments(other - 1).name)
+        End Sub
+        ''' <summary>The alignment's name (its grading name when it is a GUID) with its chainage range to decimals places.</summary>
+        Public Function guidstuffCH(alignmentName As String, decimals As Integer) As String
+            Dim n = findAlignment(alignmentName)
+            Dim shown = If(modStandardRoutines.isGUID(alignmentName), modPublics.roadBridge.nameForGradingGUID(alignmentName), alignmentName)
+            If n = 0 Then Return shown
+            Return shown & " (" & FormatNumber(startIngStation(n), decimals) & " - " & FormatNumber(endingStation(n), decimals) & ")"
+        End Function
         ''' <summary>Radius of the curve through the vertices about that chainage (0 on a straight).</summary>
         Public Function getRadius(index As Integer, chainage As Double) As Double
             Dim a = alignments(index - 1), d = chainage - a.startChainage

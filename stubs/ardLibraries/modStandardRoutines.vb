@@ -65,7 +65,33 @@ Namespace ardLibraries
         End Function
     End Module
 
+    Partial Public Module modStandardRoutines
+        ''' <summary>A number typed by the user (either decimal separator); 0 when it is not one.</summary>
+        Public Function myUVal(text As String) As Double
+            Dim v As Double
+            Return If(Double.TryParse(If(text, "").Trim.Replace(","c, "."c), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, v), v, 0)
+        End Function
+        Public Function fDegToRadians(degrees As Double) As Double
+            Return degrees * Math.PI / 180
+        End Function
+    End Module
+
     Public Module modCurves
+        ''' <summary>A chainage as annotated: prefix, the value to decimals places split by symbol into thousands and
+        ''' the rest ("1+234.500"; no split without a symbol), suffix. minDigits pads the part before the symbol.</summary>
+        Public Function makeChString(value As String, prefix As String, suffix As String, symbol As String, decimals As Integer, minDigits As String, unused As String) As String
+            Dim v = modStandardRoutines.myUVal(value), sign = If(v < 0, "-", "")
+            v = Math.Abs(Math.Round(v, Math.Max(decimals, 0)))
+            Dim fmt = "0" & If(decimals > 0, "." & New String("0"c, decimals), "")
+            Dim body As String
+            If String.IsNullOrEmpty(symbol) Then
+                body = v.ToString(fmt, Globalization.CultureInfo.InvariantCulture)
+            Else
+                Dim thousands = Math.Floor(v / 1000)
+                body = thousands.ToString(New String("0"c, Math.Max(1, CInt(modStandardRoutines.myUVal(minDigits)))), Globalization.CultureInfo.InvariantCulture) & symbol & (v - thousands * 1000).ToString("000" & fmt.Substring(1), Globalization.CultureInfo.InvariantCulture)
+            End If
+            Return prefix & sign & body & suffix
+        End Function
         ''' <summary>Radius of the circle through three plan points; 0 when they lie on a line.</summary>
         Public Function circumRadius(a As BELVETECGeom.point, b As BELVETECGeom.point, c As BELVETECGeom.point) As Double
             Dim ab = BELVETECGeom.PointHelper.Distance2D(a, b), bc = BELVETECGeom.PointHelper.Distance2D(b, c), ca = BELVETECGeom.PointHelper.Distance2D(c, a)
