@@ -260,7 +260,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             o.db = Me : o.h = h : o.ownerH = owner.h
             objs(h) = o
             Dim t = TransactionManager.TopTransaction
-            If t IsNot Nothing Then t.added.Add(o)
+            If t IsNot Nothing Then t.AddNew(o)
             o.OnAdded()
             Return o.ObjectId
         End Function
@@ -376,6 +376,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Private ReadOnly db As Database
         Private ReadOnly tm As TransactionManager
         Friend ReadOnly added As New List(Of DBObject)
+        Friend ReadOnly addedSet As New HashSet(Of DBObject)
+        Friend Sub AddNew(o As DBObject)
+            If addedSet.Add(o) Then added.Add(o)
+        End Sub
         Friend ReadOnly snaps As New Dictionary(Of DBObject, String)
         Private done As Boolean
         Friend Sub New(db As Database, tm As TransactionManager)
@@ -393,11 +397,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Return o
         End Function
         Friend Sub Snap(o As DBObject)
-            If o.db Is Nothing OrElse snaps.ContainsKey(o) OrElse added.Contains(o) Then Return
+            If o.db Is Nothing OrElse snaps.ContainsKey(o) OrElse addedSet.Contains(o) Then Return
             snaps(o) = Drawing.Encode(o)
         End Sub
         Public Sub AddNewlyCreatedDBObject(o As DBObject, add As Boolean)
-            If add AndAlso o.db Is db AndAlso Not added.Contains(o) Then added.Add(o)
+            If add AndAlso o.db Is db Then AddNew(o)
         End Sub
         Public Sub Commit()
             If done Then Return
@@ -406,9 +410,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Dim outer = tm.TopTransaction
             If outer IsNot Nothing Then
                 For Each kv In snaps
-                    If Not outer.snaps.ContainsKey(kv.Key) AndAlso Not outer.added.Contains(kv.Key) Then outer.snaps(kv.Key) = kv.Value
+                    If Not outer.snaps.ContainsKey(kv.Key) AndAlso Not outer.addedSet.Contains(kv.Key) Then outer.snaps(kv.Key) = kv.Value
                 Next
-                outer.added.AddRange(added)
+                For Each o In added : outer.AddNew(o) : Next
             End If
             Dim changed = snaps.Keys.Concat(added).Where(Function(o) o.db IsNot Nothing).ToList()
             For Each o In changed

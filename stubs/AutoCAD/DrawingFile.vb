@@ -1,4 +1,10 @@
 ' Stand-in of the CAD host: the drawing's text file (one object a line: handle, type, field=value ...), object snapshots and change notices.
+' The file: a first line "CADSTANDIN<TAB>nextHandle=..<TAB>tables=[..]..", then one object a line:
+'   handle<TAB>type full name<TAB>field=value<TAB>field=value ...
+' Values: numbers and text as is (\ escapes \ [ ] , ~ = tab and line ends), ~ for nothing, [a,b,..] for a list or a
+' structure (its fields in declaration order, e.g. a point [x,y,z]), <type>value where the field holds any object.
+' A line may leave out fields (they keep their defaults) and may give handle 0 (it takes the next free one); an entity
+' without an owner joins model space. Example: 0<TAB>Autodesk.AutoCAD.DatabaseServices.DBPoint<TAB>_Position=[1,2,3]
 Imports System.Reflection
 Imports System.Globalization
 
@@ -23,7 +29,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Sub RaiseChanged(db As Database, Optional changed As IEnumerable(Of DBObject) = Nothing)
             If changed IsNot Nothing Then
                 For Each o In changed
-                    If TypeOf o Is Entity AndAlso Not o.IsErased Then GraphicsInterface.Display.DrawEntity(DirectCast(o, Entity), ObjectId.Null)
+                    Try
+                        If TypeOf o Is Entity AndAlso Not o.IsErased Then GraphicsInterface.Display.DrawEntity(DirectCast(o, Entity), ObjectId.Null)
+                    Catch ex As System.Exception
+                        ' As in the host, a failing draw does not undo the change.
+                        Console.Error.WriteLine("draw of " & o.Handle.ToString() & " failed: " & ex.Message)
+                    End Try
                     db.OnObjectModified(o)
                 Next
             End If

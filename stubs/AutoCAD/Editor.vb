@@ -593,20 +593,13 @@ Namespace Autodesk.AutoCAD.EditorInput
             Return New PromptIntegerResult(st, t, If(st = PromptStatus.OK, CInt(v), 0))
         End Function
 
-        ''' <summary>Runs a jig: its sampler reads answers until one is taken (OK) or refused (Cancel); Update reshapes the entity each time.</summary>
+        ''' <summary>Runs a jig: its sampler reads one answer; unless it cancels, Update reshapes the entity.</summary>
         Public Function Drag(jig As Jig) As PromptResult
             Dim prompts As New JigPrompts(Me)
-            For attempt = 1 To 100
-                Select Case jig.RunSampler(prompts)
-                    Case SamplerStatus.Cancel
-                        Return New PromptResult(PromptStatus.Cancel, "")
-                    Case Else
-                        Dim ej = TryCast(jig, EntityJig)
-                        If ej IsNot Nothing Then ej.RunUpdate()
-                        Return New PromptResult(PromptStatus.OK, "")
-                End Select
-            Next
-            Return New PromptResult(PromptStatus.Cancel, "")
+            If jig.RunSampler(prompts) = SamplerStatus.Cancel Then Return New PromptResult(PromptStatus.Cancel, "")
+            Dim ej = TryCast(jig, EntityJig)
+            If ej IsNot Nothing Then ej.RunUpdate()
+            Return New PromptResult(PromptStatus.OK, "")
         End Function
 
         ''' <summary>Draws every entity of the current space again through the drawable overrules.</summary>

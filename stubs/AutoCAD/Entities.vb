@@ -647,7 +647,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 d.objs(h) = Me
                 p2.db = Nothing
                 openedBy = p2.openedBy
-                openedBy?.added.Add(Me)
+                openedBy?.AddNew(Me)
             End If
         End Sub
         Public Overrides Function GetOffsetCurves(offsetDist As Double) As DBObjectCollection

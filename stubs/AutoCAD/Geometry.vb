@@ -27,6 +27,9 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Function GetDistanceTo(p As Point2d) As Double
             Return GetVectorTo(p).Length
         End Function
+        Public Function GetAsVector() As Vector2d
+            Return New Vector2d(X, Y)
+        End Function
         Public Function IsEqualTo(p As Point2d, Optional tol As Tolerance = Nothing) As Boolean
             Return GetDistanceTo(p) <= If(tol, Tolerance.Global).EqualPoint
         End Function
@@ -596,7 +599,9 @@ Namespace Autodesk.AutoCAD.Geometry
             Return New Point2d(Center.X + Radius * Math.Cos(param), Center.Y + If(IsClockWise, -1, 1) * Radius * Math.Sin(param))
         End Function
         Public Overrides Function GetParameterOf(p As Point2d) As Double
-            Return StartAngle + Norm(AngleOf(p) - StartAngle)
+            Dim d = Norm(AngleOf(p) - StartAngle)
+            If d > 2 * Math.PI - 0.000000001 Then d = 0
+            Return StartAngle + d
         End Function
         Public Overrides ReadOnly Property StartPoint As Point2d
             Get
@@ -713,7 +718,8 @@ Namespace Autodesk.AutoCAD.Geometry
         Private Function AngleOf(p As Point3d) As Double
             Dim v = p - Center, y = Normal.CrossProduct(refVec)
             Dim ang = Math.Atan2(v.DotProduct(y), v.DotProduct(refVec))
-            Return If(ang < 0, ang + 2 * Math.PI, ang)
+            If ang < 0 Then ang += 2 * Math.PI
+            Return If(ang > 2 * Math.PI - 0.000000001, 0, ang)
         End Function
         Public Overrides Function EvaluatePoint(param As Double) As Point3d
             Dim y = Normal.CrossProduct(refVec)
