@@ -83,6 +83,7 @@ Namespace devDept.Serialization
                                                      .Texture = ImageBytes(m.TextureImage)}).ToList()
             dto.Blocks = doc.Blocks.Select(Function(b) New BlockDto With {.Name = b.Name, .BasePoint = Coords({b.BasePoint}), .Entities = b.Entities.Select(Function(e) ToDto(e)).ToList()}).ToList()
             dto.Entities = doc.Entities.Select(Function(e) ToDto(e)).ToList()
+            s.Write(Magic, 0, Magic.Length) : s.WriteByte(CByte(If(withLengthPrefix, 1, 0)))
             If withLengthPrefix Then
                 Model.SerializeWithLengthPrefix(s, dto, GetType(DocumentDto), PrefixStyle.Base128, 1)
             Else
@@ -90,9 +91,15 @@ Namespace devDept.Serialization
             End If
         End Sub
 
-        ''' <summary>Reads a document written by WriteDocument (either prefix style).</summary>
-        Public Function ReadDocument(s As Stream, withLengthPrefix As Boolean) As Document
+        Private Shared ReadOnly Magic As Byte() = System.Text.Encoding.ASCII.GetBytes("EYESTANDIN1")
+        ''' <summary>Reads a document written by WriteDocument: a magic word, the prefix style, then the protobuf document.</summary>
+        Public Function ReadDocument(s As Stream) As Document
             EnsureModel()
+            Dim head(Magic.Length) As Byte
+            If s.Read(head, 0, head.Length) <> head.Length OrElse Not head.Take(Magic.Length).SequenceEqual(Magic) Then
+                Throw New devDept.EyeshotException("Not a model file of the Eyeshot stand-in.")
+            End If
+            Dim withLengthPrefix = head(Magic.Length) = 1
             Dim dto As DocumentDto
             If withLengthPrefix Then
                 dto = CType(Model.DeserializeWithLengthPrefix(s, Nothing, GetType(DocumentDto), PrefixStyle.Base128, 1), DocumentDto)

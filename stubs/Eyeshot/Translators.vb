@@ -169,18 +169,10 @@ Namespace devDept.Eyeshot.Translators
             Me.New(fileName, New FileSerializer(content), x)
             Me.Content = content
         End Sub
-        ''' <summary>Reads the file; a file without a length prefix is read again without one.</summary>
         Public Overrides Sub DoWork()
-            Dim bytes = File.ReadAllBytes(FileName)
-            Try
-                Using ms As New MemoryStream(bytes)
-                    Document = Serializer.ReadDocument(ms, True)
-                End Using
-            Catch ex As Exception When Not TypeOf ex Is IOException
-                Using ms As New MemoryStream(bytes)
-                    Document = Serializer.ReadDocument(ms, False)
-                End Using
-            End Try
+            Using fs = File.OpenRead(FileName)
+                Document = Serializer.ReadDocument(fs)
+            End Using
             Entities = Document.Entities.ToArray() : Layers = Document.Layers : Blocks = Document.Blocks : Materials = Document.Materials
             Result = True
         End Sub
