@@ -71,24 +71,25 @@ Namespace LANTERIXApi
 
         ''' <summary>Section of a surface across a string at a chainage: where the section line crosses the
         ''' triangle edges, as points X = offset, Y = level, ordered left to right.</summary>
-        Friend Function SurfaceSection(surface As LanterixSurface, str As LanterixString, chainage As Double) As List(Of P)
+        Friend Function SurfaceSection(surface As clsDelaunay, str As LanterixString, chainage As Double) As List(Of P)
             Dim r As New List(Of P)
             Dim ox, oy, oz, rx, ry As Double
             If Not str.PointAt(chainage, 0, ox, oy, oz) OrElse Not str.PointAt(chainage, 1, rx, ry, oz) Then Return r
             Dim ux = rx - ox, uy = ry - oy
             Dim seen As New HashSet(Of Long)
-            For Each t In surface.Triangles
+            Dim pts = surface.points
+            For Each t In surface.triangles
                 For e = 0 To 2
-                    Dim a = t(e), b = t((e + 1) Mod 3)
+                    Dim a = t.GetVertex(e), b = t.GetVertex((e + 1) Mod 3)
                     ' Signed distances of the edge ends from the section line.
-                    Dim da = (surface.X(a) - ox) * -uy + (surface.Y(a) - oy) * ux
-                    Dim db = (surface.X(b) - ox) * -uy + (surface.Y(b) - oy) * ux
+                    Dim da = (pts(a).X - ox) * -uy + (pts(a).Y - oy) * ux
+                    Dim db = (pts(b).X - ox) * -uy + (pts(b).Y - oy) * ux
                     If (da > 0 AndAlso db > 0) OrElse (da < 0 AndAlso db < 0) OrElse da = db Then Continue For
                     Dim k = CLng(Math.Min(a, b)) * 10000000L + Math.Max(a, b)
                     If Not seen.Add(k) Then Continue For
                     Dim f = da / (da - db)
-                    Dim px = surface.X(a) + (surface.X(b) - surface.X(a)) * f, py = surface.Y(a) + (surface.Y(b) - surface.Y(a)) * f
-                    r.Add(New P((px - ox) * ux + (py - oy) * uy, surface.Z(a) + (surface.Z(b) - surface.Z(a)) * f, 0))
+                    Dim px = pts(a).X + (pts(b).X - pts(a).X) * f, py = pts(a).Y + (pts(b).Y - pts(a).Y) * f
+                    r.Add(New P((px - ox) * ux + (py - oy) * uy, pts(a).Z + (pts(b).Z - pts(a).Z) * f, 0))
                 Next
             Next
             Return r.OrderBy(Function(q) q.X).ToList()
@@ -442,15 +443,15 @@ Namespace LANTERIXApi
         End Sub
     End Class
 
+    ''' <summary>The design's surfaces: those of the maker's library's surface list (the project file's among them).</summary>
     Public Class Surfaces
         ''' <summary>Elevation of a surface at (x, y); -9999 outside it.</summary>
         Public Shared Function returnElevation(name As String, x As Double, y As Double) As Double
-            Return LanterixProject.GetSurface(name).Elevation(x, y)
+            Return LanterixProject.GetSurface(name).FindElevationAtXY(x, y)
         End Function
 
         Public Shared Function IsCivil3DSurface(name As String) As Boolean
-            Dim s As LanterixSurface = Nothing
-            Return LanterixProject.Surfaces.TryGetValue(name, s) AndAlso s.IsCivil3D
+            Return modPublics.zdat.mysurface.iscivil3d(name)
         End Function
 
         Public Shared Function isPointinLANTERIXSurface(name As String, x As Double, y As Double) As Boolean
@@ -459,22 +460,14 @@ Namespace LANTERIXApi
 
         ''' <summary>Corners of the surface's plan extents (lower left, lower right, upper right, upper left).</summary>
         Public Shared Function returnSurfaceExtents(name As String) As List(Of P)
-            Dim s = LanterixProject.GetSurface(name)
-            Dim x0 = s.X.Min, x1 = s.X.Max, y0 = s.Y.Min, y1 = s.Y.Max
+            Dim s = LanterixProject.GetSurface(name).points
+            Dim x0 = s.Min(Function(q) q.X), x1 = s.Max(Function(q) q.X), y0 = s.Min(Function(q) q.Y), y1 = s.Max(Function(q) q.Y)
             Return New List(Of P) From {New P(x0, y0, 0), New P(x1, y0, 0), New P(x1, y1, 0), New P(x0, y1, 0)}
         End Function
 
         Public Shared Sub returnSurfaceData(name As String, ByRef triangles As List(Of BELVETECGeom.triangle), ByRef points As List(Of P))
             Dim s = LanterixProject.GetSurface(name)
-            If triangles Is Nothing Then triangles = New List(Of BELVETECGeom.triangle)
-            If points Is Nothing Then points = New List(Of P)
-            triangles.Clear() : points.Clear()
-            For i = 0 To s.X.Count - 1
-                points.Add(New P(s.X(i), s.Y(i), s.Z(i)))
-            Next
-            For Each t In s.Triangles
-                triangles.Add(New BELVETECGeom.triangle With {.V1 = t(0), .V2 = t(1), .V3 = t(2)})
-            Next
+            triangles = s.triangles.ToList() : points = s.points.ToList()
         End Sub
     End Class
 
@@ -542,7 +535,10 @@ Namespace LANTERIXApi
         End Function
 
         Public Shared Function returnSurfaceList(ByRef list As List(Of String), Optional lanterixOnly As Boolean = False) As List(Of String)
-            Return Names(LanterixProject.Surfaces, Function(s) Not (lanterixOnly AndAlso s.IsCivil3D), list, False)
+            If list Is Nothing Then list = New List(Of String)
+            list.Clear()
+            list.AddRange(modPublics.zdat.mysurface.surfaces.Where(Function(e) Not (lanterixOnly AndAlso e.isCivil3D)).Select(Function(e) e.name))
+            Return list
         End Function
 
         Public Shared Function returnModelList(ByRef list As List(Of String), Optional addBlank As Boolean = False) As List(Of String)
@@ -607,17 +603,18 @@ Namespace LANTERIXApi
             Return Guid.NewGuid().ToString()
         End Function
 
-        ''' <summary>Makes (or replaces) surface prefix+name from the points, Delaunay-triangulated.</summary>
-        Public Shared Sub CreateLANTERIXSurface(prefix As String, name As String, points As List(Of P), Optional a As Boolean = False, Optional b As Boolean = False,
-                                                Optional ByRef flag As Boolean = False, Optional style As String = "", Optional boundary As Object = Nothing,
-                                                Optional breaklines As Object = Nothing, Optional extra As Object = Nothing)
-            Dim s As New LanterixSurface With {.Name = prefix & name}
-            For Each pt In points
-                s.X.Add(pt.X) : s.Y.Add(pt.Y) : s.Z.Add(pt.Z)
-            Next
-            s.Triangulate()
-            LanterixProject.Surfaces(s.Name) = s
-            LanterixProject.Mirror(s)
+        ''' <summary>Makes (or replaces) surface prefix+name from the points: with the given triangles (0-based), or
+        ''' Delaunay-triangulated keeping the breaklines as edges.</summary>
+        Public Shared Sub CreateLANTERIXSurface(prefix As String, name As String, points As List(Of P), Optional triangulate As Boolean = True, Optional showDialog As Boolean = False,
+                                                Optional ByRef cancelled As Boolean = False, Optional style As String = "Standard", Optional boundary As Object = Nothing,
+                                                Optional breaklines As List(Of BELVETECGeom.breakline) = Nothing, Optional triangles As List(Of BELVETECGeom.triangle) = Nothing)
+            Dim surfaces = modPublics.zdat.mysurface
+            If triangulate OrElse triangles Is Nothing OrElse triangles.Count = 0 Then
+                surfaces.addSurface(prefix & name, points, breaklines)
+            Else
+                surfaces.surfaces(surfaces.add(prefix & name) - 1).surface = New clsDelaunay With {.name = prefix & name, .points = points.ToList(), .triangles = triangles.ToList()}
+            End If
+            cancelled = False
         End Sub
 
         ''' <summary>Writes the grid's visible columns to a CSV file the user chooses.</summary>

@@ -10,7 +10,8 @@
 '   TEMPLATE name  then C code offset grade   template codes (offset < 0 left, > 0 right; grade as a fraction)
 '   USETEMPLATE string template               applies a template to a road
 '   SURFACE name [CIVIL3D]  then S x y z lines (and optional T i j k lines, 0-based; without them the points
-'                                             are Delaunay-triangulated)
+'                                             are Delaunay-triangulated). Surfaces are kept in the maker's library's
+'                                             surface list (ardLibraries.modPublics.zdat.mysurface), the one the plug-in reads.
 '   MODEL name [AUTO] string1 string2 ...     a model and the strings it includes
 '   EXISTING surface                          the existing (natural) surface of the project
 '   SET string key value                      a string's value: CUT / FILL (bulking factors), STRIP (stripping depth)
@@ -117,52 +118,6 @@ Namespace LANTERIXApi
         End Function
     End Class
 
-    ''' <summary>A triangulated surface: points and triangles (0-based indices).</summary>
-    Public Class LanterixSurface
-        Public Name As String
-        Public IsCivil3D As Boolean
-        Public X As New List(Of Double), Y As New List(Of Double), Z As New List(Of Double)
-        Public Triangles As New List(Of Integer())
-
-        ''' <summary>Delaunay triangulation of the points (NetTopologySuite).</summary>
-        Public Sub Triangulate()
-            Triangles.Clear()
-            If X.Count < 3 Then Return
-            Dim b As New NetTopologySuite.Triangulate.DelaunayTriangulationBuilder()
-            Dim coords = Enumerable.Range(0, X.Count).Select(Function(i) New NetTopologySuite.Geometries.Coordinate(X(i), Y(i))).ToArray()
-            b.SetSites(coords)
-            Dim index As New Dictionary(Of String, Integer)
-            For i = 0 To X.Count - 1
-                index(Key(X(i), Y(i))) = i
-            Next
-            Dim tris = b.GetTriangles(New NetTopologySuite.Geometries.GeometryFactory())
-            For g = 0 To tris.NumGeometries - 1
-                Dim c = tris.GetGeometryN(g).Coordinates
-                Triangles.Add({index(Key(c(0).X, c(0).Y)), index(Key(c(1).X, c(1).Y)), index(Key(c(2).X, c(2).Y))})
-            Next
-        End Sub
-
-        Private Shared Function Key(x As Double, y As Double) As String
-            Return x.ToString("R", CultureInfo.InvariantCulture) & "," & y.ToString("R", CultureInfo.InvariantCulture)
-        End Function
-
-        ''' <summary>Elevation at (px, py) on the triangle that holds it; -9999 outside the surface.</summary>
-        Public Function Elevation(px As Double, py As Double) As Double
-            For Each t In Triangles
-                Dim x1 = X(t(0)), y1 = Y(t(0)), x2 = X(t(1)), y2 = Y(t(1)), x3 = X(t(2)), y3 = Y(t(2))
-                Dim den = (y2 - y3) * (x1 - x3) + (x3 - x2) * (y1 - y3)
-                If den = 0 Then Continue For
-                Dim a = ((y2 - y3) * (px - x3) + (x3 - x2) * (py - y3)) / den
-                Dim b = ((y3 - y1) * (px - x3) + (x1 - x3) * (py - y3)) / den
-                Dim c = 1 - a - b
-                If a >= -0.000000001 AndAlso b >= -0.000000001 AndAlso c >= -0.000000001 Then
-                    Return a * Z(t(0)) + b * Z(t(1)) + c * Z(t(2))
-                End If
-            Next
-            Return -9999
-        End Function
-    End Class
-
     Public Class LanterixLayer
         Public Code1, Code2, Material As String
         Public Depth As Double
@@ -182,7 +137,8 @@ Namespace LANTERIXApi
     ''' <summary>The host's open project: everything the API answers from.</summary>
     Public Class LanterixProject
         Public Shared Strings As New Dictionary(Of String, LanterixString)(StringComparer.OrdinalIgnoreCase)
-        Public Shared Surfaces As New Dictionary(Of String, LanterixSurface)(StringComparer.OrdinalIgnoreCase)
+        ''' <summary>The surfaces the last project file gave (their names).</summary>
+        Public Shared Surfaces As New List(Of String)
         Public Shared Models As New Dictionary(Of String, LanterixModel)(StringComparer.OrdinalIgnoreCase)
         Public Shared Templates As New Dictionary(Of String, LanterixTemplate)(StringComparer.OrdinalIgnoreCase)
         Public Shared ExistingSurface As String = ""
@@ -192,8 +148,10 @@ Namespace LANTERIXApi
 
         ''' <summary>Reads a project file (format at the top of this file) and replaces the open project.</summary>
         Public Shared Sub Load(path As String)
+            Dim mysurface = ardLibraries.modPublics.zdat.mysurface
+            mysurface.surfaces.RemoveAll(Function(e) Surfaces.Contains(e.name, StringComparer.OrdinalIgnoreCase))
             Strings.Clear() : Surfaces.Clear() : Models.Clear() : Templates.Clear() : ExistingSurface = ""
-            Dim curString As LanterixString = Nothing, curSurface As LanterixSurface = Nothing, curTemplate As LanterixTemplate = Nothing
+            Dim curString As LanterixString = Nothing, curSurface As ardLibraries.surfaceEntry = Nothing, curTemplate As LanterixTemplate = Nothing
             Dim n = 0
             For Each raw In File.ReadAllLines(path)
                 n += 1
@@ -233,12 +191,14 @@ Namespace LANTERIXApi
                         Case "LAYER"
                             Strings(f(1)).Layers.Add(New LanterixLayer With {.Code1 = f(2), .Code2 = f(3), .Depth = Num(f(4)), .Material = If(f.Length > 5, f(5), "")})
                         Case "SURFACE"
-                            curSurface = New LanterixSurface With {.Name = f(1), .IsCivil3D = f.Length > 2 AndAlso f(2).ToUpperInvariant() = "CIVIL3D"}
-                            Surfaces(f(1)) = curSurface : curString = Nothing : curTemplate = Nothing
+                            curSurface = mysurface.surfaces(mysurface.add(f(1)) - 1)
+                            curSurface.surface = New ardLibraries.clsDelaunay With {.name = f(1)}
+                            curSurface.isCivil3D = f.Length > 2 AndAlso f(2).ToUpperInvariant() = "CIVIL3D"
+                            Surfaces.Add(f(1)) : curString = Nothing : curTemplate = Nothing
                         Case "S"
-                            curSurface.X.Add(Num(f(1))) : curSurface.Y.Add(Num(f(2))) : curSurface.Z.Add(Num(f(3)))
+                            curSurface.surface.points.Add(New ardLibraries.BELVETECGeom.point(Num(f(1)), Num(f(2)), Num(f(3))))
                         Case "T"
-                            curSurface.Triangles.Add({CInt(f(1)), CInt(f(2)), CInt(f(3))})
+                            curSurface.surface.triangles.Add(New ardLibraries.BELVETECGeom.triangle(CInt(f(1)), CInt(f(2)), CInt(f(3))))
                         Case "MODEL"
                             Dim m As New LanterixModel With {.Name = f(1)}
                             Dim rest = f.Skip(2).ToList()
@@ -256,8 +216,9 @@ Namespace LANTERIXApi
                     Throw New InvalidDataException(path & " line " & n & ": " & ex.Message, ex)
                 End Try
             Next
-            For Each s In Surfaces.Values
-                If s.Triangles.Count = 0 Then s.Triangulate()
+            For Each name In Surfaces
+                Dim d = GetSurface(name)
+                If d.triangles.Count = 0 Then d.triangulate()
             Next
             FileName = path : ModelsRequireRebuild = False
             For Each s In Strings.Values
@@ -265,11 +226,8 @@ Namespace LANTERIXApi
                     t.startChainage = s.StartChainage : t.endChainage = s.EndChainage
                 Next
             Next
-            ' The maker's library keeps its own lists of the design's surfaces, alignments (with their levels as
-            ' the vertical profile) and model strings: fill them too.
-            For Each s In Surfaces.Values
-                Mirror(s)
-            Next
+            ' The maker's library keeps its own lists of the design's alignments (with their levels as the vertical
+            ' profile) and model strings: fill them too.
             For Each a In Strings.Values.Where(Function(x) x.IsAlignment)
                 ardLibraries.modPublics.myalign.alignments.RemoveAll(Function(m) String.Equals(m.name, a.Name, StringComparison.OrdinalIgnoreCase))
                 Dim k = ardLibraries.modPublics.myalign.add(a.Name, Enumerable.Range(0, a.X.Count).Select(Function(i) New ardLibraries.BELVETECGeom.point(a.X(i), a.Y(i), a.Z(i))).ToList(), a.StartChainage)
@@ -297,10 +255,6 @@ Namespace LANTERIXApi
             Return r
         End Function
 
-        ''' <summary>Puts a surface in the maker's library's surface list as well.</summary>
-        Friend Shared Sub Mirror(s As LanterixSurface)
-            ardLibraries.modPublics.zdat.mysurface.addSurface(s.Name, Enumerable.Range(0, s.X.Count).Select(Function(i) New ardLibraries.BELVETECGeom.point(s.X(i), s.Y(i), s.Z(i))), Nothing, s.IsCivil3D)
-        End Sub
 
         Friend Shared Function Num(s As String) As Double
             Return Double.Parse(s, NumberStyles.Float, CultureInfo.InvariantCulture)
@@ -312,9 +266,9 @@ Namespace LANTERIXApi
             Throw New ArgumentException("No string named '" & name & "' in the LANTERIX project")
         End Function
 
-        Friend Shared Function GetSurface(name As String) As LanterixSurface
-            Dim s As LanterixSurface = Nothing
-            If name IsNot Nothing AndAlso Surfaces.TryGetValue(name, s) Then Return s
+        Friend Shared Function GetSurface(name As String) As ardLibraries.clsDelaunay
+            Dim n = If(name Is Nothing, 0, ardLibraries.modPublics.zdat.mysurface.findSurface(name))
+            If n > 0 Then Return ardLibraries.modPublics.zdat.mysurface.getSurfaceByNo(n)
             Throw New ArgumentException("No surface named '" & name & "' in the LANTERIX project")
         End Function
     End Class
