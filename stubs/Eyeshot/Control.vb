@@ -392,28 +392,37 @@ Namespace devDept.Eyeshot.Control
         Public Property ZoomFit As Keys = Keys.F
     End Class
 
-    ''' <summary>Moves/rotates entities interactively in the full product; here it holds the edit state and applies a transformation.</summary>
+    ''' <summary>Moves entities interactively: Enable places it on the selected entities (or the given ones), a left drag in the view
+    ''' translates them in plan (shown as a preview), Apply transforms them by the accumulated move, Cancel drops it.</summary>
     Public Class ObjectManipulator
+        Friend Owner As Workspace
         Public Property Visible As Boolean
         Public Property ShowOriginalWhileEditing As Boolean
         Public Property RotationStep As Double
         Public Property TranslationStep As Double
+        ''' <summary>Where the manipulator was placed.</summary>
+        Public Property Placement As New Transformation()
+        ''' <summary>The move made since Enable.</summary>
         Public Property Transformation As New Transformation()
-        Private editing As IList(Of Entity) = New List(Of Entity)
+        Friend Editing As IList(Of Entity) = New List(Of Entity)
         Public Sub Enable(t As Transformation, center As Boolean, Optional entities As IList(Of Entity) = Nothing)
-            Transformation = If(t, New Transformation()) : Visible = True
-            editing = If(entities, New List(Of Entity))
+            Placement = If(t, New Transformation()) : Transformation = New Transformation() : Visible = True
+            Editing = If(entities, If(Owner Is Nothing, New List(Of Entity), Owner.Entities.Where(Function(e) e.Selected).ToList()))
         End Sub
         Public Sub Enable(t As Transformation, center As Boolean)
             Enable(t, center, Nothing)
         End Sub
-        ''' <summary>Applies the manipulator's transformation to the entities being edited.</summary>
+        Friend Sub Drag(dx As Double, dy As Double)
+            If TranslationStep > 0 Then dx = Math.Round(dx / TranslationStep) * TranslationStep : dy = Math.Round(dy / TranslationStep) * TranslationStep
+            Transformation = New Translation(dx, dy, 0) * Transformation
+        End Sub
         Public Sub Apply()
-            For Each e In editing : e.TransformBy(Transformation) : Next
+            For Each e In Editing : e.TransformBy(Transformation) : Next
             Cancel()
         End Sub
         Public Sub Cancel()
-            Visible = False : editing = New List(Of Entity) : Transformation = New Transformation()
+            Visible = False : Editing = New List(Of Entity) : Transformation = New Transformation()
+            If Owner IsNot Nothing Then Owner.Invalidate()
         End Sub
     End Class
 
@@ -674,11 +683,12 @@ Namespace devDept.Eyeshot.Control
         Public Property ActiveViewportIndex As Integer
         Public Property AnimationFrame As Integer
         Private paintCtx As RenderContextBase
-        Private dragStart As Point?, dragNow As Point, panFrom As Point?
+        Private dragStart As Point?, dragNow As Point, panFrom As Point?, manipFrom As Point?
         Private WithEvents animTimer As Timer
 
         Public Sub New()
             Viewports = New ViewportList(Me)
+            ObjectManipulator.Owner = Me
             DoubleBuffered = True
             BackColor = Color.White
         End Sub
@@ -955,6 +965,7 @@ Namespace devDept.Eyeshot.Control
                 Dim btn = tb.ButtonAt(e.Location)
                 If btn IsNot Nothing Then ToolBarClick(btn) : Return
                 If tb.Buttons.OfType(Of PanToolBarButton).Any(Function(b) b.Pushed) Then panFrom = e.Location : Return
+                If ObjectManipulator.Visible Then manipFrom = e.Location : Return
                 Select Case ActionMode
                     Case actionType.SelectByBox, actionType.SelectVisibleByBox, actionType.SelectByBoxSingle, actionType.RubberBandZoom
                         dragStart = e.Location : dragNow = e.Location
@@ -984,12 +995,17 @@ Namespace devDept.Eyeshot.Control
                 vp.Camera.UpdateLocation()
                 panFrom = e.Location
                 RaiseCameraChanged()
+            ElseIf manipFrom.HasValue Then
+                Dim a = ActiveViewport.ScreenToPlan(manipFrom.Value), b = ActiveViewport.ScreenToPlan(e.Location)
+                ObjectManipulator.Drag(b.X - a.X, b.Y - a.Y)
+                manipFrom = e.Location : Invalidate()
             ElseIf dragStart.HasValue Then
                 dragNow = e.Location : Invalidate()
             End If
         End Sub
         Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
             MyBase.OnMouseUp(e)
+            manipFrom = Nothing
             If panFrom.HasValue Then panFrom = Nothing : RaiseEvent CameraMoveEnd(Me, New CameraMoveEventArgs(ActiveViewport))
             If dragStart.HasValue Then
                 Dim r = Rectangle.FromLTRB(Math.Min(dragStart.Value.X, e.X), Math.Min(dragStart.Value.Y, e.Y), Math.Max(dragStart.Value.X, e.X), Math.Max(dragStart.Value.Y, e.Y))
@@ -1060,6 +1076,7 @@ Namespace devDept.Eyeshot.Control
             Dim dp As DrawParams = If(vp.DisplayMode = displayType.Rendered, New RenderParams(), New DrawParams())
             dp.RenderContext = paintCtx : dp.Viewport = vp : dp.Selected = en.Selected
             If animTimer IsNot Nothing AndAlso animTimer.Enabled Then en.MoveTo(dp)
+            If ObjectManipulator.Visible AndAlso ObjectManipulator.Editing.Contains(en) Then paintCtx.MultMatrixModelView(ObjectManipulator.Transformation)
             en.CallDraw(vp.DisplayMode, dp)
             Dim mv = paintCtx.ModelView, moved = Not mv.IsIdentity
             Dim parts As IEnumerable(Of Entity) = If(TypeOf en Is BlockReference, CType(en, BlockReference).GetEntities(Blocks), {en})

@@ -538,7 +538,7 @@ Namespace devDept.Eyeshot.Entities
         End Enum
         Public Property Triangles As IndexTriangle() = New IndexTriangle() {}
         Public Property Normals As Vector3D()
-        Public Property TextureCoords As PointRGB()
+        Public Property TextureCoords As PointF()
         Public Property NormalAveragingMode As normalAveragingType = normalAveragingType.Averaged
         Public Property EdgeStyle As edgeStyleType = edgeStyleType.Free
         Public Property LightWeight As Boolean
@@ -580,11 +580,12 @@ Namespace devDept.Eyeshot.Entities
             Me.MaterialName = materialName
             ApplyTextureMapping(mapping, scaleU, scaleV)
         End Sub
-        ''' <summary>Planar texture coordinates from X/Y (other mappings use the same projection).</summary>
+        ''' <summary>Planar texture coordinates from X/Y, over the min-max box when given (other mappings use the same projection).</summary>
         Public Sub ApplyTextureMapping(mapping As textureMappingType, scaleU As Double, scaleV As Double, Optional min As Point3D = Nothing, Optional max As Point3D = Nothing)
             If min Is Nothing Then UpdateBoundingBox() : min = BoxMin
             If min Is Nothing Then Return
-            TextureCoords = Vertices.Select(Function(p) New PointRGB((p.X - min.X) * scaleU, (p.Y - min.Y) * scaleV, 0, 0, 0, 0)).ToArray()
+            Dim w = If(max Is Nothing OrElse max.X = min.X, 1, max.X - min.X), h = If(max Is Nothing OrElse max.Y = min.Y, 1, max.Y - min.Y)
+            TextureCoords = Vertices.Select(Function(p) New PointF(CSng((p.X - min.X) / w * scaleU), CSng((p.Y - min.Y) / h * scaleV))).ToArray()
         End Sub
         ''' <summary>Per-vertex normals averaged from the triangle normals.</summary>
         Public Sub FixNormals()
