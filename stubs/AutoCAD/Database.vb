@@ -397,6 +397,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Return o
         End Function
         Friend Sub Snap(o As DBObject)
+            If done Then
+                ' Opened in a transaction that has ended: the one now running keeps the copy.
+                If tm.TopTransaction IsNot Nothing Then tm.TopTransaction.Snap(o)
+                Return
+            End If
             If o.db Is Nothing OrElse snaps.ContainsKey(o) OrElse addedSet.Contains(o) Then Return
             snaps(o) = Drawing.Encode(o)
         End Sub
@@ -417,7 +422,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Dim changed = snaps.Keys.Concat(added).Where(Function(o) o.db IsNot Nothing).ToList()
             For Each o In changed
                 o.writeEnabled = False
-                o.FireModified()
+                If Not addedSet.Contains(o) Then o.FireModified()
             Next
             If changed.Count > 0 Then Drawing.RaiseChanged(db, changed)
         End Sub

@@ -529,6 +529,49 @@ Namespace Autodesk.AutoCAD.EditorInput
                 Grips(id) = g
             Next
         End Sub
+        ''' <summary>The modes of a shown grip, from the multi-mode grip extension of the entity's class (empty if none).</summary>
+        Public Function GetGripModes(id As ObjectId, gripIndex As Integer, ByRef curMode As UInteger) As GripModeCollection
+            Dim modes As New GripModeCollection()
+            Dim e = TryCast(id.Obj, Entity)
+            Dim pe = MultiModes(e)
+            If pe IsNot Nothing Then pe.GetGripModes(e, Grips(id)(gripIndex), modes, curMode)
+            Return modes
+        End Function
+        Private Shared Function MultiModes(e As Entity) As MultiModesGripPE
+            If e Is Nothing Then Return Nothing
+            Dim c = Runtime.RXObject.GetClass(e.GetType())
+            While c IsNot Nothing
+                Dim pe = c.xs.Values.OfType(Of MultiModesGripPE)().FirstOrDefault()
+                If pe IsNot Nothing Then Return pe
+                c = If(c.Type.BaseType Is Nothing, Nothing, Runtime.RXObject.GetClass(c.Type.BaseType))
+            End While
+            Return Nothing
+        End Function
+        ''' <summary>Chooses a mode of a grip: a command mode sends its command string to the command line.</summary>
+        Public Sub RunGripMode(id As ObjectId, gripIndex As Integer, modeIndex As Integer)
+            Dim e = TryCast(id.Obj, Entity)
+            Dim cur As UInteger
+            Dim modes = GetGripModes(id, gripIndex, cur)
+            Dim pe = MultiModes(e)
+            pe?.SetCurrentMode(e, Grips(id)(gripIndex), CUInt(modeIndex))
+            Dim m = modes(modeIndex)
+            If m.Action = GripMode.ActionType.Command Then doc.SendStringToExecute(m.CommandString, True, False, True)
+        End Sub
+        ''' <summary>Drags a shown grip by an offset (the grip overrule moves it) and commits the change.</summary>
+        Public Sub MoveGrip(id As ObjectId, gripIndex As Integer, offset As Vector3d)
+            Using tr = doc.Database.TransactionManager.StartTransaction()
+                Dim e = DirectCast(tr.GetObject(id, OpenMode.ForWrite), Entity)
+                Dim moved As New GripDataCollection() From {Grips(id)(gripIndex)}
+                Dim ovs = Runtime.Overrule.Applying(Of GripOverrule)(e)
+                If ovs.Count > 0 Then
+                    ovs(0).MoveGripPointsAt(e, moved, offset, CType(0, MoveGripPointsFlags))
+                Else
+                    e.TransformBy(Matrix3d.Displacement(offset))
+                End If
+                tr.Commit()
+            End Using
+            SetImpliedSelection(implied.ToArray())
+        End Sub
         Public Sub SetImpliedSelection(ss As SelectionSet)
             SetImpliedSelection(If(ss Is Nothing, Nothing, ss.GetObjectIds()))
         End Sub
