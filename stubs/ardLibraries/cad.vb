@@ -63,6 +63,9 @@ Namespace ardLibraries
         Public rotation, height As Double
         Public Style As String = ""
         Public centerJustify As Boolean
+        ''' <summary>When SetColor is True the text takes Colour, else the colour of its layer.</summary>
+        Public SetColor As Boolean
+        Public Colour As Drawing.Color
         Public Sub New(position As point, text As String, rotation As Double, inRadians As Boolean, height As Double, layer As String, tag As String)
             MyBase.New(layer, tag)
             Me.position = position : textString = text : Me.height = height
@@ -72,6 +75,7 @@ Namespace ardLibraries
             Dim p As New Point3d(position.X, position.Y, position.Z)
             Dim t As New DBText With {.Position = p, .AlignmentPoint = p, .TextString = textString, .Height = height, .Rotation = rotation}
             If Style <> "" Then t.TextStyleName = Style
+            If SetColor Then t.Color = Autodesk.AutoCAD.Colors.Color.FromRgb(Colour.R, Colour.G, Colour.B)
             If centerJustify Then t.HorizontalMode = TextHorizontalMode.TextCenter : t.VerticalMode = TextVerticalMode.TextVerticalMid
             Return t
         End Function
