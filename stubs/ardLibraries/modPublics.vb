@@ -11,45 +11,8 @@ Namespace ardLibraries
     Partial Public Module modPublics
 
         Public Class zdat
-            ''' <summary>The data folders. They come from the environment variable ARD_DATA_FOLDER, or else the
-            ''' folder ardLibraries under the user's local application data; both are created when missing.
-            ''' The host and tests may set datafolder (and commonFolder) at run time. Both end with a separator.</summary>
-            Public Class filePaths
-                Public Const DataFolderSetting As String = "ARD_DATA_FOLDER"
-                Private Shared _data, _common As String
-                Public Shared Property datafolder As String
-                    Get
-                        If _data Is Nothing Then
-                            Dim root = Environment.GetEnvironmentVariable(DataFolderSetting)
-                            If String.IsNullOrEmpty(root) Then root = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "ardLibraries")
-                            datafolder = root
-                        End If
-                        Return _data
-                    End Get
-                    Set(value As String)
-                        _data = withSeparator(value)
-                        Directory.CreateDirectory(_data)
-                    End Set
-                End Property
-                ''' <summary>Settings shared by every project: the folder Common under the data folder unless set.</summary>
-                Public Shared Property commonFolder As String
-                    Get
-                        If _common IsNot Nothing Then Return _common
-                        Dim c = datafolder & "Common" & Path.DirectorySeparatorChar
-                        Directory.CreateDirectory(c)
-                        Return c
-                    End Get
-                    Set(value As String)
-                        _common = If(value Is Nothing, Nothing, withSeparator(value))
-                        If _common IsNot Nothing Then Directory.CreateDirectory(_common)
-                    End Set
-                End Property
-                Private Shared Function withSeparator(folder As String) As String
-                    If folder.EndsWith("\") OrElse folder.EndsWith("/") Then Return folder
-                    Return folder & Path.DirectorySeparatorChar
-                End Function
-            End Class
-
+            ''' <summary>The data folders (see clsFilePaths).</summary>
+            Public Shared filePaths As New clsFilePaths
             Public Shared mysurface As New surfaceList
             Public Shared myDefaults As New defaultSettings
             Public Shared localRoadCodeLayerColour As New roadCodeLayerColours
@@ -63,6 +26,45 @@ Namespace ardLibraries
         Public roadBridge As New gradingNames
 
     End Module
+
+    ''' <summary>The data folders. They come from the environment variable ARD_DATA_FOLDER, or else the folder
+    ''' ardLibraries under the user's local application data; both are created when missing. The host and tests
+    ''' may set datafolder (and commonFolder) at run time. Both end with a separator.</summary>
+    Public Class clsFilePaths
+        Public Const DataFolderSetting As String = "ARD_DATA_FOLDER"
+        Private _data, _common As String
+        Public Property datafolder As String
+            Get
+                If _data Is Nothing Then
+                    Dim root = Environment.GetEnvironmentVariable(DataFolderSetting)
+                    If String.IsNullOrEmpty(root) Then root = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "ardLibraries")
+                    datafolder = root
+                End If
+                Return _data
+            End Get
+            Set(value As String)
+                _data = withSeparator(value)
+                Directory.CreateDirectory(_data)
+            End Set
+        End Property
+        ''' <summary>Settings shared by every project: the folder Common under the data folder unless set.</summary>
+        Public Property commonFolder As String
+            Get
+                If _common IsNot Nothing Then Return _common
+                Dim c = datafolder & "Common" & Path.DirectorySeparatorChar
+                Directory.CreateDirectory(c)
+                Return c
+            End Get
+            Set(value As String)
+                _common = If(value Is Nothing, Nothing, withSeparator(value))
+                If _common IsNot Nothing Then Directory.CreateDirectory(_common)
+            End Set
+        End Property
+        Private Shared Function withSeparator(folder As String) As String
+            If folder.EndsWith("\") OrElse folder.EndsWith("/") Then Return folder
+            Return folder & Path.DirectorySeparatorChar
+        End Function
+    End Class
 
     ''' <summary>The project's defaults, read from defaults.xml in the data folder (XMLHelper, node /Defaults);
     ''' a value missing there keeps the default below.</summary>
