@@ -1040,29 +1040,53 @@ Namespace devDept.Eyeshot.Control
                 RaiseEvent ErrorOccurred(Me, New ErrorOccurredEventArgs(ex))
             End Try
         End Sub
-        ''' <summary>Paints background, entities, temporary entities, labels, the overlay and the selection box.</summary>
+        Private sceneCache As Bitmap, sceneKey As String
+        ''' <summary>What the drawn scene depends on: view, size, display, layers and every entity's state and coordinates.</summary>
+        Private Function SceneSignature(size As Size) As String
+            Dim vp = ActiveViewport, h = 0.0
+            For Each e In Entities.ToList()
+                h = h * 1.000001 + e.Signature() + Runtime.CompilerServices.RuntimeHelpers.GetHashCode(e) Mod 9973
+            Next
+            Dim ly = String.Join(",", Layers.Select(Function(l) l.Name & l.Visible.ToString() & l.Color.ToArgb().ToString()))
+            Return String.Join("|", size, vp.PixelScale, vp.Camera.Target, vp.DisplayMode, vp.Background.TopColor.ToArgb(), vp.Background.BottomColor.ToArgb(),
+                               SelectionColor.ToArgb(), Entities.Count, h.ToString("R"), ly, Blocks.Count, ObjectManipulator.Visible, String.Join(",", ObjectManipulator.Transformation.Matrix.Cast(Of Double)))
+        End Function
+        ''' <summary>Paints background and entities (kept as a bitmap while nothing they depend on changes), then labels, the overlay,
+        ''' the toolbar and the selection box.</summary>
         Friend Sub PaintScene(g As System.Drawing.Graphics, size As Size, overlays As Boolean)
             Dim vp = ActiveViewport
-            Using bg As New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, Math.Max(1, size.Width), Math.Max(1, size.Height)), vp.Background.TopColor, vp.Background.BottomColor, 90.0F)
-                g.FillRectangle(bg, 0, 0, size.Width, size.Height)
-            End Using
+            Dim animating = animTimer IsNot Nothing AndAlso animTimer.Enabled
+            Dim key = If(overlays AndAlso Not animating, SceneSignature(size), Nothing)
+            If key Is Nothing OrElse key <> sceneKey OrElse sceneCache Is Nothing Then
+                Dim bmp As New Bitmap(Math.Max(1, size.Width), Math.Max(1, size.Height))
+                Using cg = System.Drawing.Graphics.FromImage(bmp), bg As New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, bmp.Width, bmp.Height), vp.Background.TopColor, vp.Background.BottomColor, 90.0F)
+                    cg.FillRectangle(bg, 0, 0, bmp.Width, bmp.Height)
+                    paintCtx = New RenderContextBase(cg, size.Height)
+                    Try
+                        For Each en In AllVisibleEntities(False) : DrawEntity(cg, en) : Next
+                    Finally
+                        paintCtx = Nothing
+                    End Try
+                End Using
+                If sceneCache IsNot Nothing Then sceneCache.Dispose()
+                sceneCache = bmp : sceneKey = key
+            End If
+            g.DrawImageUnscaled(sceneCache, 0, 0)
+            If Not overlays Then Return
             paintCtx = New RenderContextBase(g, size.Height)
             Try
-                For Each en In AllVisibleEntities(False) : DrawEntity(g, en) : Next
-                If overlays Then
-                    For Each lb In vp.Labels.ToList()
-                        If lb.Visible Then lb.Draw(paintCtx, vp)
-                    Next
-                    Dim data As New DrawSceneParams() With {.RenderContext = paintCtx, .Viewport = vp}
-                    DrawOverlay(data)
-                    vp.ToolBar.ClientSize = size
-                    vp.ToolBar.Draw(g)
-                    If ProgressBar IsNot Nothing AndAlso ProgressBar.Visible AndAlso ProgressBar.Value > 0 AndAlso ProgressBar.Value < 100 Then ProgressBar.Draw(data)
-                    If dragStart.HasValue Then
-                        Using p As New Pen(Color.DodgerBlue) With {.DashStyle = Drawing2D.DashStyle.Dash}
-                            g.DrawRectangle(p, Rectangle.FromLTRB(Math.Min(dragStart.Value.X, dragNow.X), Math.Min(dragStart.Value.Y, dragNow.Y), Math.Max(dragStart.Value.X, dragNow.X), Math.Max(dragStart.Value.Y, dragNow.Y)))
-                        End Using
-                    End If
+                For Each lb In vp.Labels.ToList()
+                    If lb.Visible Then lb.Draw(paintCtx, vp)
+                Next
+                Dim data As New DrawSceneParams() With {.RenderContext = paintCtx, .Viewport = vp}
+                DrawOverlay(data)
+                vp.ToolBar.ClientSize = size
+                vp.ToolBar.Draw(g)
+                If ProgressBar IsNot Nothing AndAlso ProgressBar.Visible AndAlso ProgressBar.Value > 0 AndAlso ProgressBar.Value < 100 Then ProgressBar.Draw(data)
+                If dragStart.HasValue Then
+                    Using p As New Pen(Color.DodgerBlue) With {.DashStyle = Drawing2D.DashStyle.Dash}
+                        g.DrawRectangle(p, Rectangle.FromLTRB(Math.Min(dragStart.Value.X, dragNow.X), Math.Min(dragStart.Value.Y, dragNow.Y), Math.Max(dragStart.Value.X, dragNow.X), Math.Max(dragStart.Value.Y, dragNow.Y)))
+                    End Using
                 End If
             Finally
                 paintCtx = Nothing

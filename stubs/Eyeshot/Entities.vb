@@ -148,6 +148,14 @@ Namespace devDept.Eyeshot.Entities
         Friend Sub CallAnimate(frame As Integer)
             Animate(frame)
         End Sub
+        ''' <summary>A number that changes when the entity's look or coordinates change (for the control's drawing cache).</summary>
+        Friend Overridable Function Signature() As Double
+            Dim s = If(Visible, 1.0, 2.0) + If(Selected, 4.0, 0.0) + Color.ToArgb() / 1000.0 + CInt(ColorMethod) * 8 + LineWeight * 16 + If(LayerName, "").GetHashCode() Mod 1000
+            For Each p In Vertices
+                If p IsNot Nothing Then s += p.X * 1.1 + p.Y * 1.3 + p.Z * 1.7
+            Next
+            Return s
+        End Function
         ''' <summary>Line segments of the plain wireframe (pairs of points).</summary>
         Friend Overridable Function WireSegments() As IEnumerable(Of Point3D())
             Dim v = Vertices
@@ -572,6 +580,9 @@ Namespace devDept.Eyeshot.Entities
             m.Triangles = Triangles.Select(Function(t) CType(t.Clone(), IndexTriangle)).ToArray()
             Return m
         End Function
+        Friend Overrides Function Signature() As Double
+            Return MyBase.Signature() + Triangles.Length * 0.5 + Runtime.CompilerServices.RuntimeHelpers.GetHashCode(Triangles) Mod 997
+        End Function
         Public Function TriangleVertices(i As Integer) As Point3D()
             Dim t = Triangles(i)
             Return {Vertices(t.V1), Vertices(t.V2), Vertices(t.V3)}
@@ -867,6 +878,11 @@ Namespace devDept.Eyeshot.Entities
         End Sub
         Public Overrides Function Clone() As Object
             Return New FastPointCloud(Me)
+        End Function
+        Friend Overrides Function Signature() As Double
+            Dim s = If(Visible, 1.0, 2.0) + If(Selected, 4.0, 0.0) + Color.ToArgb() / 1000.0 + PointArray.Length
+            For i = 0 To PointArray.Length - 1 : s += PointArray(i) * (1 + (i Mod 3) * 0.3) : Next
+            Return s
         End Function
         Friend Overrides Function WireSegments() As IEnumerable(Of Point3D())
             Return Vertices.Select(Function(p) New Point3D() {p, p})
