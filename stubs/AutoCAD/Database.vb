@@ -64,6 +64,13 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return Obj IsNot Nothing
             End Get
         End Property
+        ''' <summary>In the drawing and not erased.</summary>
+        Friend ReadOnly Property IsLive As Boolean
+            Get
+                Dim o = Obj
+                Return o IsNot Nothing AndAlso Not o.IsErased
+            End Get
+        End Property
         Public ReadOnly Property IsErased As Boolean
             Get
                 Dim o = Obj
@@ -676,7 +683,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Implements IEnumerable
         Private entries As New List(Of KeyValuePair(Of String, Long))
         Private Function IndexOf(key As String) As Integer
-            Return entries.FindIndex(Function(e) String.Equals(e.Key, key, StringComparison.OrdinalIgnoreCase) AndAlso Not New ObjectId(db, e.Value).IsErased)
+            Return entries.FindIndex(Function(e) String.Equals(e.Key, key, StringComparison.OrdinalIgnoreCase) AndAlso New ObjectId(db, e.Value).IsLive)
         End Function
         Public Function Contains(key As String) As Boolean
             Return IndexOf(key) >= 0
@@ -696,7 +703,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Property
         Public ReadOnly Property Count As Integer
             Get
-                Return entries.Where(Function(e) Not New ObjectId(db, e.Value).IsErased).Count()
+                Return entries.Where(Function(e) New ObjectId(db, e.Value).IsLive).Count()
             End Get
         End Property
         ''' <summary>Adds (or replaces) an entry; a new object joins the drawing.</summary>
@@ -719,7 +726,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             entries.RemoveAll(Function(e) e.Value = id.h)
         End Sub
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return entries.Where(Function(e) Not New ObjectId(db, e.Value).IsErased).Select(Function(e) New DBDictionaryEntry(e.Key, New ObjectId(db, e.Value))).ToList().GetEnumerator()
+            Return entries.Where(Function(e) New ObjectId(db, e.Value).IsLive).Select(Function(e) New DBDictionaryEntry(e.Key, New ObjectId(db, e.Value))).ToList().GetEnumerator()
         End Function
     End Class
 
@@ -758,7 +765,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Return Rec(name) IsNot Nothing
         End Function
         Public Function Has(id As ObjectId) As Boolean
-            Return recs.Contains(id.h) AndAlso Not id.IsErased
+            Return recs.Contains(id.h) AndAlso id.IsLive
         End Function
         Default Public ReadOnly Property Item(name As String) As ObjectId
             Get
@@ -783,7 +790,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             recs.Remove(id.h)
         End Sub
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return recs.Select(Function(x) New ObjectId(db, x)).Where(Function(i) Not i.IsErased).ToList().GetEnumerator()
+            Return recs.Select(Function(x) New ObjectId(db, x)).Where(Function(i) i.IsLive).ToList().GetEnumerator()
         End Function
     End Class
 

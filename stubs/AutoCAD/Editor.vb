@@ -264,9 +264,29 @@ Namespace Autodesk.AutoCAD.EditorInput
         Public Function GetFilter() As TypedValue()
             Return values
         End Function
-        Private Shared Function Wild(pattern As String, text As String) As Boolean
-            For Each p In pattern.Split(","c)
-                If text Like p.Trim().ToUpperInvariant().Replace("[", "[[]").Replace("?", "[?]").Replace("@", "[A-Z]").Replace("[[]", "[").Replace("[?]", "?") OrElse text.ToUpperInvariant() Like p.Trim().ToUpperInvariant() Then Return True
+        ''' <summary>The host's wildcards: * ? # @ (a letter) . (not a letter or digit) [..] [~..] ~ (not) ` (escape), comma-separated alternatives.</summary>
+        Friend Shared Function Wild(pattern As String, text As String) As Boolean
+            Dim t = text.ToUpperInvariant()
+            For Each raw In pattern.Split(","c)
+                Dim p = raw.Trim().ToUpperInvariant()
+                Dim neg = p.StartsWith("~")
+                If neg Then p = p.Substring(1)
+                Dim sb As New System.Text.StringBuilder()
+                Dim i = 0
+                While i < p.Length
+                    Select Case p(i)
+                        Case "`"c
+                            If i + 1 < p.Length Then i += 1 : sb.Append("[" & p(i) & "]")
+                        Case "@"c : sb.Append("[A-Z]")
+                        Case "."c : sb.Append("[!A-Z0-9]")
+                        Case "["c
+                            sb.Append("[")
+                            If i + 1 < p.Length AndAlso p(i + 1) = "~"c Then sb.Append("!") : i += 1
+                        Case Else : sb.Append(p(i))
+                    End Select
+                    i += 1
+                End While
+                If (t Like sb.ToString()) <> neg Then Return True
             Next
             Return False
         End Function
@@ -281,6 +301,9 @@ Namespace Autodesk.AutoCAD.EditorInput
                 Case TypeOf e Is DBText : Return "TEXT"
                 Case TypeOf e Is DBPoint : Return "POINT"
                 Case TypeOf e Is RasterImage : Return "IMAGE"
+                Case TypeOf e Is Table : Return "ACAD_TABLE"
+                Case TypeOf e Is Autodesk.Civil.DatabaseServices.CogoPoint : Return "AECC_COGO_POINT"
+                Case TypeOf e Is Autodesk.Civil.DatabaseServices.TinSurface : Return "AECC_TIN_SURFACE"
                 Case Else : Return e.GetType().Name.ToUpperInvariant()
             End Select
         End Function
@@ -289,10 +312,10 @@ Namespace Autodesk.AutoCAD.EditorInput
                 Dim v = Convert.ToString(tv.Value, CultureInfo.InvariantCulture)
                 Select Case tv.TypeCode
                     Case DxfCode.Start : If Not Wild(v, DxfName(e)) Then Return False
-                    Case DxfCode.LayerName : If Not Wild(v, e.Layer.ToUpperInvariant()) Then Return False
+                    Case DxfCode.LayerName : If Not Wild(v, e.Layer) Then Return False
                     Case DxfCode.BlockName
                         Dim br = TryCast(e, BlockReference)
-                        If br Is Nothing OrElse Not Wild(v, br.Name.ToUpperInvariant()) Then Return False
+                        If br Is Nothing OrElse Not Wild(v, br.Name) Then Return False
                     Case DxfCode.ExtendedDataRegAppName : If e.GetXDataForApplication(v) Is Nothing Then Return False
                 End Select
             Next

@@ -989,7 +989,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
         Private Function Live() As List(Of ObjectId)
             If owner.db Is Nothing Then Return New List(Of ObjectId)
-            Return owner.atts.Select(Function(x) New ObjectId(owner.db, x)).Where(Function(i) Not i.IsErased).ToList()
+            Return owner.atts.Select(Function(x) New ObjectId(owner.db, x)).Where(Function(i) i.IsLive).ToList()
         End Function
         Public ReadOnly Property Count As Integer
             Get
