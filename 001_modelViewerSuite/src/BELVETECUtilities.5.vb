@@ -98,7 +98,7 @@ Partial Public Class BELVETECUtilities
     Public Shared Function setUniqueGradingName(ByVal prefix As String) As String
 
         Dim myList As New List(Of String)
-        returnAlignmentList(myList)
+        LANTERIXApi.Lists.returnAlignmentList(myList)
         Dim foundOne As Boolean = False
         Dim counter As Integer = 1
         Dim testName As String = ""

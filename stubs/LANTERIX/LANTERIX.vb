@@ -152,8 +152,21 @@ Namespace LANTERIXApi
             Return If(s.Sections.Count > 0, s.Sections.ToList(), s.VertexChainages())
         End Function
 
-        Public Shared Sub returnChainageList(name As String, sectionsList As String, ByRef chainageList As List(Of Double))
-            chainageList = If(sectionsList = "All Sections", returnChainageListAll(name), returnChainageList(name))
+        ''' <summary>The chainages of all the string's sections, or of the named chainage list of that road in the
+        ''' drawing's store, from element 1 on (element 0 left empty).</summary>
+        Public Shared Sub returnChainageList(name As String, sectionsList As String, ByRef chainageList() As modStructures.makeChainageListTYPE)
+            Dim chs As List(Of Double)
+            If sectionsList = "" OrElse sectionsList = "All Sections" Then
+                chs = returnChainageList(name)
+            Else
+                Dim l = ytestRoutineMod1.returnCurrentDrawing().surfaceData.returnchainagelist(name, sectionsList)
+                If l Is Nothing Then Throw New ArgumentException("No chainage list '" & sectionsList & "' of " & name)
+                chs = l.returnChainages()
+            End If
+            ReDim chainageList(chs.Count)
+            For i = 0 To chs.Count - 1
+                chainageList(i + 1).chainage = chs(i)
+            Next
         End Sub
 
         Public Shared Function returnNearestChainage(name As String, chainage As Double) As Double
