@@ -207,7 +207,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             For Each n In {"ByBlock", "ByLayer", "Continuous"}
                 ltt.AddRecord(New LinetypeTableRecord() With {.Name = n})
             Next
-            ids("NOD") = AddObject(New DBDictionary(), ObjectId.Null).h
+            Dim nod As New DBDictionary()
+            ids("NOD") = AddObject(nod, ObjectId.Null).h
+            Dim styles As New DBDictionary()
+            nod.SetAt("ACAD_TABLESTYLE", styles)
+            styles.SetAt("Standard", New TableStyle())
         End Sub
         Private Function NewTable(Of T As SymbolTable)(tbl As T, key As String) As T
             ids(key) = AddObject(tbl, ObjectId.Null).h
@@ -654,6 +658,17 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
         Public Overridable Sub Dispose() Implements IDisposable.Dispose
         End Sub
+    End Class
+
+    ''' <summary>A table style, named by its entry in the ACAD_TABLESTYLE dictionary.</summary>
+    Public Class TableStyle
+        Inherits DBObject
+        Public ReadOnly Property Name As String
+            Get
+                Return If(dictKey, "")
+            End Get
+        End Property
+        Public Property TextHeight As Double = 0.18
     End Class
 
     Public Class Xrecord
