@@ -214,3 +214,13 @@ Namespace ardLibraries
         End Class
     End Class
 End Namespace
+
+Namespace ardLibraries
+    ''' <summary>Vertices for the triangulator: a plan vertex given its level.</summary>
+    Public Module vert
+        Public Function createPoint(v As TriangleNet.Geometry.Vertex, z As Double) As TriangleNet.Geometry.Vertex
+            v.Z = z
+            Return v
+        End Function
+    End Module
+End Namespace
