@@ -154,7 +154,7 @@ Namespace Host
                 Case "arduv7BELVETECUpdateCOGOPointGroups"
                     If manager Is Nothing Then NeedType("BELVETECCogoPointManager")
                     For Each g In DirectCast(manager.GetField("pointGroupList").GetValue(Nothing), IEnumerable).Cast(Of Object).ToList()
-                        g.GetType().GetMethod("update").Invoke(g, {Type.Missing, Type.Missing})
+                        g.GetType().GetMethod("update").Invoke(g, {Nothing, True})
                     Next
                 Case "arduv7BELVETECUpdatePointAttributes"
                     If manager Is Nothing Then NeedType("BELVETECCogoPointManager")
