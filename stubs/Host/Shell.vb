@@ -67,11 +67,39 @@ Namespace Host
             Dim d = CadApp.DocumentManager.MdiActiveDocument
             Say("Drawing: " & _DrawingPath & If(File.Exists(_DrawingPath), "", " (new)"))
             Say("Data folder: " & ardLibraries.modPublics.zdat.filePaths.datafolder)
-            If _ProjectPath Is Nothing Then Return
-            Dim loader = Type.GetType(ProjectLoader)
-            If loader Is Nothing Then Say("Project not loaded: the host platform has no " & ProjectLoader) : Return
-            loader.GetMethod("Load", {GetType(String)}).Invoke(Nothing, {_ProjectPath})
-            Say("Project: " & _ProjectPath)
+            If _ProjectPath IsNot Nothing Then
+                Dim loader = Type.GetType(ProjectLoader)
+                If loader Is Nothing Then
+                    Say("Project not loaded: the host platform has no " & ProjectLoader)
+                Else
+                    loader.GetMethod("Load", {GetType(String)}).Invoke(Nothing, {_ProjectPath})
+                    Say("Project: " & _ProjectPath)
+                End If
+            End If
+            LoadPointData()
+        End Sub
+
+        ''' <summary>With the drawing, the host loads the plug-in's COGO data from the data folder (in the order the
+        ''' plug-in's own forms read it: formats, styles, parameters, string sets, codes, points, groups) and its overrules.</summary>
+        Private Sub LoadPointData()
+            Dim df = ardLibraries.modPublics.zdat.filePaths.datafolder, missing As New List(Of String)
+            Dim manager = FindType("BELVETECCogoPointManager")
+            For Each s In {("BELVETECPointFileFormatManager", "read", New Object() {}), ("BELVETECCogoPointStyleManager", "read", New Object() {False}),
+                           ("pointParamIO", "read", New Object() {}), ("BELVETECSurveyStringSetTableManager", "read", New Object() {df & "surveyStringsSets.dat"}),
+                           ("BELVETECCogoPointManager", "readCodeList", New Object() {df & "cogoCodeSets.dat"}),
+                           ("BELVETECCogoPointManager", "readPoints", New Object() {df & "cogoPoints.dat"}),
+                           ("BELVETECCogoPointManager", "readPointGroups", New Object() {df & "cogoPointGroups.dat", True})}
+                Dim t = FindType(s.Item1)
+                If t Is Nothing OrElse (s.Item1 = "pointParamIO" AndAlso manager Is Nothing) Then missing.Add(s.Item1 & "." & s.Item2) : Continue For
+                Try
+                    Dim r = Invoke(SharedMethods(t).Where(Function(m) m.Name = s.Item2).ToList(), Nothing, s.Item3)
+                    If s.Item1 = "pointParamIO" Then manager.GetField("pointParameters").SetValue(Nothing, r)
+                Catch ex As System.Exception
+                    Say(s.Item1 & "." & s.Item2 & " failed: " & If(ex.InnerException, ex).Message)
+                End Try
+            Next
+            If missing.Count > 0 Then Say("COGO data not loaded (not in the build): " & String.Join(", ", missing.Distinct()))
+            If manager IsNot Nothing Then Run("arduv7AJEBInitOverrules")
         End Sub
 
         ''' <summary>Saves the drawing and (where the platform can write it) the project back to their files.</summary>
