@@ -9,9 +9,11 @@ Public Class HostTests
     <Fact>
     Public Sub Host_DispatchesEntryPointsAndListsTheRest()
         Dim dir = Path.Combine(Path.GetTempPath(), "host-test-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        For Each f In Directory.GetFiles(Path.Combine(AppContext.BaseDirectory, "sample"))
-            File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
+        Dim sample = Path.Combine(AppContext.BaseDirectory, "sample")
+        For Each f In Directory.GetFiles(sample, "*", SearchOption.AllDirectories)
+            Dim target = Path.Combine(dir, f.Substring(sample.Length + 1))
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            File.Copy(f, target)
         Next
         Dim out As New Text.StringBuilder()
         Dim shell As New Host.Shell With {.Output = Sub(s) out.Append(s), .ReadLine = Function(m) Nothing}
@@ -24,6 +26,9 @@ Public Class HostTests
             Assert.Contains("Unknown command NOSUCHCOMMAND", out.ToString())
             Assert.Contains("arduv7AJEBCOGOPointGroups", out.ToString())
             Assert.Contains("BELVETECStringTheoryLoader.", out.ToString())
+            ' A command the plug-in sends (SendStringToExecute) goes through the same command line.
+            Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.SendStringToExecute("NOSUCHSENT ", True, False, False)
+            Assert.Contains("Unknown command NOSUCHSENT", out.ToString())
 
             ' AJEBfrmRecoverPoints (001-36) is in the build: the host opens it modeless, owned by nothing here.
             Assert.True(shell.Run("AJEBfrmRecoverPoints"))
