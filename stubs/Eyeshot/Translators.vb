@@ -1,6 +1,6 @@
 ' Stand-in of devDept Eyeshot: devDept.Eyeshot.Translators, readers and writers run as work units. The scene file (WriteFile/ReadFile),
-' OBJ, STL and LAS are real; DWG/DXF (WriteAutodesk, ReadDWG, ReadDXF), IFC, 3D PDF and WebGL are plain stand-ins that fail with
-' NotSupportedException (the control then raises WorkFailed).
+' OBJ, STL, LAS and DXF writing are real; DWG (WriteAutodesk to .dwg, ReadDWG), DXF reading, IFC, 3D PDF and WebGL are plain
+' stand-ins that fail with NotSupportedException (the control then raises WorkFailed).
 Imports System.Drawing
 Imports System.IO
 Imports System.Text
@@ -440,17 +440,57 @@ Namespace devDept.Eyeshot.Translators
         End Sub
     End Class
 
-    ''' <summary>Plain stand-in: DWG/DXF export is not available.</summary>
+    ''' <summary>ASCII DXF (layers; lines and paths as 3D polylines, meshes as 3DFACEs, points, texts, circles); DWG is a plain stand-in
+    ''' (NotSupportedException).</summary>
     Public Class WriteAutodesk
         Inherits WriteFileAsync
+        Private ReadOnly p As WriteParams
         Public Sub New(params As WriteAutodeskParams, fileName As String)
             MyBase.New(fileName)
+            p = params
         End Sub
         Public Sub New(params As WriteAutodeskParams)
-            MyBase.New(Nothing)
+            Me.New(params, Nothing)
         End Sub
         Public Overrides Sub DoWork()
-            Throw New NotSupportedException("DWG/DXF export is not available in the Eyeshot stand-in.")
+            If Not String.Equals(Path.GetExtension(If(FileName, "")), ".dxf", StringComparison.OrdinalIgnoreCase) Then
+                Throw New NotSupportedException("DWG export is not available in the Eyeshot stand-in; export to .dxf.")
+            End If
+            Dim ci = CultureInfo.InvariantCulture, sb As New StringBuilder()
+            Dim g = Sub(code As Integer, v As Object) sb.Append(code.ToString()).Append(vbLf).Append(Convert.ToString(v, ci)).Append(vbLf)
+            Dim pt = Sub(q As Point3D, k As Integer)
+                         g(10 + k, q.X) : g(20 + k, q.Y) : g(30 + k, q.Z)
+                     End Sub
+            g(0, "SECTION") : g(2, "TABLES") : g(0, "TABLE") : g(2, "LAYER") : g(70, p.Layers.Count)
+            For Each l In p.Layers
+                g(0, "LAYER") : g(2, l.Name) : g(70, 0) : g(62, If(l.Visible, 7, -7)) : g(6, "CONTINUOUS") : g(420, l.Color.ToArgb() And &HFFFFFF)
+            Next
+            g(0, "ENDTAB") : g(0, "ENDSEC") : g(0, "SECTION") : g(2, "ENTITIES")
+            For Each e In p.Flat()
+                Dim head = Sub(kind As String)
+                               g(0, kind) : g(8, If(e.LayerName, "0"))
+                               If e.ColorMethod = colorMethodType.byEntity Then g(62, 7) : g(420, e.Color.ToArgb() And &HFFFFFF)
+                           End Sub
+                Dim v = e.Vertices
+                If TypeOf e Is Mesh Then
+                    For i = 0 To CType(e, Mesh).Triangles.Length - 1
+                        Dim t = CType(e, Mesh).TriangleVertices(i)
+                        head("3DFACE") : pt(t(0), 0) : pt(t(1), 1) : pt(t(2), 2) : pt(t(2), 3)
+                    Next
+                ElseIf TypeOf e Is Text Then
+                    head("TEXT") : pt(v(0), 0) : g(40, CType(e, Text).Height) : g(1, CType(e, Text).TextString)
+                ElseIf TypeOf e Is Circle AndAlso Math.Abs(CType(e, Circle).Plane.AxisZ.Z - 1) < 0.000000001 Then
+                    head("CIRCLE") : pt(CType(e, Circle).Center, 0) : g(40, CType(e, Circle).Radius)
+                ElseIf v.Length = 1 OrElse TypeOf e Is FastPointCloud OrElse TypeOf e Is PointCloud Then
+                    For Each q In v : head("POINT") : pt(q, 0) : Next
+                ElseIf v.Length > 1 Then
+                    head("POLYLINE") : g(66, 1) : g(70, 8) : pt(New Point3D(), 0)
+                    For Each q In v : g(0, "VERTEX") : g(8, If(e.LayerName, "0")) : pt(q, 0) : g(70, 32) : Next
+                    g(0, "SEQEND")
+                End If
+            Next
+            g(0, "ENDSEC") : g(0, "EOF")
+            File.WriteAllText(FileName, sb.ToString())
         End Sub
     End Class
 
