@@ -684,7 +684,11 @@ Namespace LANTERIXApi
             LanterixProject.ModelsRequireRebuild = False
         End Sub
 
-        ' Host windows and drawings that the stand-in has none of: nothing to refresh.
+        Public Shared Sub regenerateDWG()
+            Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument?.Editor.Regen()
+        End Sub
+
+        ' Host windows (tool spaces, section windows, the viewer's host side) that the stand-in has none of.
         Public Shared Sub updateToolspaces()
         End Sub
 
@@ -694,8 +698,6 @@ Namespace LANTERIXApi
         Public Shared Sub refreshModelViewer()
         End Sub
 
-        Public Shared Sub regenerateDWG()
-        End Sub
     End Class
 
     ''' <summary>Picks in the drawing, asked through the CAD stand-in's prompt hook.</summary>

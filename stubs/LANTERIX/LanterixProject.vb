@@ -1,6 +1,7 @@
 ' Plain stand-in of the host road-design platform (LANTERIX = CSD): its design model in memory (strings with coded
 ' points, alignments with chainage/offset, triangulated surfaces, models, templates) and the loader of the stand-in's
-' own plain project file (format below). Call LANTERIXApi.LanterixProject.Load(path) to give the plug-in a design.
+' own plain project file (format below). Call LANTERIXApi.LanterixProject.Load(path) (or Load() for project.lxp in the
+' data folder) to give the plug-in a design.
 '
 ' Project file (text; one record a line; fields split by tabs or blanks; "#" starts a comment; names without blanks):
 '   ALIGNMENT name type startChainage [code]  then V x y z lines: a road centre line (type 1 = road)
@@ -146,8 +147,17 @@ Namespace LANTERIXApi
         ''' <summary>Set when design data changes, cleared when the models are rebuilt.</summary>
         Public Shared ModelsRequireRebuild As Boolean
 
-        ''' <summary>Reads a project file (format at the top of this file) and replaces the open project.</summary>
-        Public Shared Sub Load(path As String)
+        ''' <summary>The project file read when Load is given none: project.lxp in the data folder.</summary>
+        Public Shared ReadOnly Property DefaultFile As String
+            Get
+                Return ardLibraries.modPublics.zdat.filePaths.datafolder & "project.lxp"
+            End Get
+        End Property
+
+        ''' <summary>Reads a project file (format at the top of this file; DefaultFile when none is given) and
+        ''' replaces the open project.</summary>
+        Public Shared Sub Load(Optional path As String = Nothing)
+            If path Is Nothing Then path = DefaultFile
             Dim mysurface = ardLibraries.modPublics.zdat.mysurface
             mysurface.surfaces.RemoveAll(Function(e) Surfaces.Contains(e.name, StringComparer.OrdinalIgnoreCase))
             Strings.Clear() : Surfaces.Clear() : Models.Clear() : Templates.Clear() : ExistingSurface = ""
