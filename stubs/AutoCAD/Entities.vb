@@ -481,7 +481,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Function
         Public Overrides Sub TransformBy(m As Matrix3d)
             Dim s = Segs()(0).Transformed(m)
-            Center = s.C : Radius = s.R : StartAngle = s.A0 : EndAngle = s.A0 + s.SW
+            ' An arc runs counter-clockwise: a mirrored one swaps its ends.
+            Center = s.C : Radius = s.R
+            StartAngle = If(s.SW < 0, s.A0 + s.SW, s.A0) : EndAngle = If(s.SW < 0, s.A0, s.A0 + s.SW)
         End Sub
         Public Overrides Function GetOffsetCurves(offsetDist As Double) As DBObjectCollection
             Return New DBObjectCollection() From {New Arc(Center, Radius + offsetDist, StartAngle, EndAngle) With {.Layer = Layer}}
