@@ -19,6 +19,12 @@ Namespace ardLibraries
             Public Shared layerNameMaker As New layerNames
         End Class
 
+        ''' <summary>The project's data folder (zdat.filePaths.datafolder).</summary>
+        Public ReadOnly Property datafolder As String
+            Get
+                Return zdat.filePaths.datafolder
+            End Get
+        End Property
         Public myalign As New alignmentList
         Public belvetecTrans As New formTranslator
         Public ajebTrans As formTranslator = belvetecTrans
