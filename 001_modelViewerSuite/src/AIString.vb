@@ -25,8 +25,8 @@ Public Class AIString
     Public startingIndex As Integer = 0
 
     Private stringGeom As LineString
-    Private edgeList As New List(Of Edge)
-    Private edgesThatCausedIntersections As New List(Of Edge)
+    Private edgeList As New List(Of BELVETECGeom.Edge)
+    Private edgesThatCausedIntersections As New List(Of BELVETECGeom.Edge)
 
     Const uShortPointStop As UShort = 65534
     Public Sub New(ByVal chromosome() As UInt16, ByVal sourcePointList As List(Of BELVETECCogoPoint), Optional ByVal startIndex As Integer = 0)
@@ -149,7 +149,7 @@ Public Class AIString
         End If
         edgeList.Add(newEdge)
     End Sub
-    Private Sub updateIntersections(ByVal curIndex As Integer, ByVal newEdge As Edge, ByRef newEdgeIntersects As Boolean)
+    Private Sub updateIntersections(ByVal curIndex As Integer, ByVal newEdge As BELVETECGeom.Edge, ByRef newEdgeIntersects As Boolean)
         Try
             Dim firstPointIndex As Integer
             Dim secondPointIndex As Integer

@@ -954,7 +954,7 @@ Public Class AJEBclsVisObjects
     ''' The angle is rise over a run of 1, whatever the horizontal distance. For example, a Z
     ''' difference of 0.1 gives Atan2(0.1, 1) ≈ 0.0997 rad.
     ''' </summary>
-    Private Shared Function getAngleRad(p1 As point, p2 As point)
+    Private Shared Function getAngleRad(p1 As BELVETECGeom.point, p2 As BELVETECGeom.point)
         Return Math.Atan2((p2.Z - p1.Z), 1)
     End Function
 

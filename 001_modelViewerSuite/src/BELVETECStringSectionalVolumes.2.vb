@@ -19,7 +19,7 @@ Partial Public Class BELVETECStringSectionalVolumes
     ''' <param name="subbasePoints">The subbase points to retrieve boundary positions.</param>
     ''' <param name="leftExtents">Reference to the left extents offset to be updated.</param>
     ''' <param name="rightExtents">Reference to the right extents offset to be updated.</param>
-    Public Sub GetExtents(section As BELVETECVolumeSection, subbasePoints As List(Of point), ByRef leftExtents As Double, ByRef rightExtents As Double, ByRef isLeftInCut As Boolean, ByRef isRightInCut As Boolean, ByRef baseLine As LineString)
+    Public Sub GetExtents(section As BELVETECVolumeSection, subbasePoints As List(Of ardLibraries.BELVETECGeom.point), ByRef leftExtents As Double, ByRef rightExtents As Double, ByRef isLeftInCut As Boolean, ByRef isRightInCut As Boolean, ByRef baseLine As LineString)
         ' ±100000 acts as no limit. These values stay when there are too few design points or no
         ' range applies.
         leftExtents = -100000
@@ -88,7 +88,7 @@ Partial Public Class BELVETECStringSectionalVolumes
             rightExtents = 100000
         End If
     End Sub
-    Private Function GetExtents(ByRef subbasePoints As List(Of point), extentsRange As BELVETECSectionalStringExtents,
+    Private Function GetExtents(ByRef subbasePoints As List(Of ardLibraries.BELVETECGeom.point), extentsRange As BELVETECSectionalStringExtents,
                                 chainage As Double) As Double
         If extentsRange.Type = "Full" Then
             If extentsRange.Side = "Left" Then
@@ -137,7 +137,7 @@ Partial Public Class BELVETECStringSectionalVolumes
         End If
     End Function
 
-    Private Function GetSubbasePointX(subbasePoints As List(Of point), isOuter As Boolean, code As String) As Double
+    Private Function GetSubbasePointX(subbasePoints As List(Of ardLibraries.BELVETECGeom.point), isOuter As Boolean, code As String) As Double
         Dim maxLayerIndex As Integer = -1
         Dim curPointX As Double = Double.NaN
 
@@ -190,7 +190,7 @@ Partial Public Class BELVETECStringSectionalVolumes
         End If
     End Sub
 
-    Private Sub FixPointLists(ByRef pointList As List(Of point))
+    Private Sub FixPointLists(ByRef pointList As List(Of ardLibraries.BELVETECGeom.point))
         If pointList.Count > 1 Then
             Dim first = pointList.First
             Dim last = pointList.Last
@@ -431,7 +431,7 @@ Partial Public Class BELVETECStringSectionalVolumes
     ''' Only the X range of the two lists is used, and the band spans level -10000 to 10000. Min and
     ''' Max throw when both lists are empty.
     ''' </summary>
-    Private Function CreateExtentsPolygonFromPoints(topPoints As List(Of point), bottomPoints As List(Of point)) As Polygon
+    Private Function CreateExtentsPolygonFromPoints(topPoints As List(Of ardLibraries.BELVETECGeom.point), bottomPoints As List(Of ardLibraries.BELVETECGeom.point)) As Polygon
         Dim allPoints As New List(Of point)(topPoints)
         allPoints.AddRange(bottomPoints)
 
@@ -473,7 +473,7 @@ Partial Public Class BELVETECStringSectionalVolumes
     ''' point. The outline therefore goes along the top and back along the bottom. An empty top list
     ''' throws.
     ''' </summary>
-    Private Function CreateClosedPolygon(topPoints As List(Of point), bottomPoints As List(Of point)) As Polygon
+    Private Function CreateClosedPolygon(topPoints As List(Of ardLibraries.BELVETECGeom.point), bottomPoints As List(Of ardLibraries.BELVETECGeom.point)) As Polygon
         Dim coords As New List(Of Coordinate)
 
         For Each p In topPoints
@@ -497,7 +497,7 @@ Partial Public Class BELVETECStringSectionalVolumes
     ''' extent of -7.5001 gives an edge point at X -7.5012. Insert at 0 and Add expect the list to
     ''' run left to right.
     ''' </summary>
-    Private Sub TrimPointsToExtents(ByRef points As List(Of point), leftExtent As Double, rightExtent As Double, Optional addInterpolationPoints As Boolean = True)
+    Private Sub TrimPointsToExtents(ByRef points As List(Of ardLibraries.BELVETECGeom.point), leftExtent As Double, rightExtent As Double, Optional addInterpolationPoints As Boolean = True)
         Dim trimmedPoints As New List(Of point)
 
         For Each p In points
@@ -526,7 +526,7 @@ Partial Public Class BELVETECStringSectionalVolumes
     ''' Uses the first segment that spans targetX in either direction. Returns 0 when no segment
     ''' spans it, which includes empty and single-point lists.
     ''' </summary>
-    Private Function GetHeightAtX(pointsForSection As List(Of point), targetX As Double) As Double
+    Private Function GetHeightAtX(pointsForSection As List(Of ardLibraries.BELVETECGeom.point), targetX As Double) As Double
         Dim lowerPoint As point = Nothing
         Dim upperPoint As point = Nothing
 
@@ -553,7 +553,7 @@ Partial Public Class BELVETECStringSectionalVolumes
         End If
     End Function
 
-    Private Function InterpolatePointAtX(points As List(Of point), targetX As Double) As point
+    Private Function InterpolatePointAtX(points As List(Of ardLibraries.BELVETECGeom.point), targetX As Double) As ardLibraries.BELVETECGeom.point
         Dim lowerPoint As point = Nothing
         Dim upperPoint As point = Nothing
 

@@ -11,7 +11,7 @@ Imports devDept.Eyeshot.Entities
 
 Partial Public Class BELVETECStringSectionalVolumes
 
-    Private Sub AppendDesignPointsToSubbasePoints(designPoints As List(Of point), subbasePoints As List(Of point), appendSide As BELVETECSectionSide)
+    Private Sub AppendDesignPointsToSubbasePoints(designPoints As List(Of BELVETECGeom.point), subbasePoints As List(Of BELVETECGeom.point), appendSide As BELVETECSectionSide)
         Dim distance As Func(Of point, point, Double) = Function(p1, p2) Math.Sqrt(Math.Pow(p1.X - p2.X, 2) + Math.Pow(p1.Y - p2.Y, 2))
         Dim tolerance As Double = 0.0001
 
@@ -53,13 +53,13 @@ Partial Public Class BELVETECStringSectionalVolumes
 
     End Sub
 
-    Private Function CalculateDistance(point1 As point, point2 As point) As Double
+    Private Function CalculateDistance(point1 As BELVETECGeom.point, point2 As BELVETECGeom.point) As Double
         Return Math.Sqrt(Math.Pow(point2.X - point1.X, 2) + Math.Pow(point2.Y - point1.Y, 2))
     End Function
 
-    Private Function ResolvePoints(isSubbase As Boolean, points As List(Of point), basePoints As List(Of point),
+    Private Function ResolvePoints(isSubbase As Boolean, points As List(Of BELVETECGeom.point), basePoints As List(Of BELVETECGeom.point),
                                    leftResolveDetails As BELVETECVolumeSectionResolveDetails,
-                                   rightResolveDetails As BELVETECVolumeSectionResolveDetails) As List(Of point)
+                                   rightResolveDetails As BELVETECVolumeSectionResolveDetails) As List(Of BELVETECGeom.point)
 
         ' Works on a copy; the caller's points list is not changed.
         Dim currentPoints As New List(Of point)(points)
@@ -286,7 +286,7 @@ Partial Public Class BELVETECStringSectionalVolumes
         Return intersection IsNot Nothing AndAlso Not intersection.IsEmpty AndAlso intersection.Coordinates.Length > 0
     End Function
 
-    Private Function ExtendBasePoints(basePoints As List(Of point)) As List(Of point)
+    Private Function ExtendBasePoints(basePoints As List(Of BELVETECGeom.point)) As List(Of BELVETECGeom.point)
 
         Dim extendedPoints As New List(Of point)
 

@@ -243,7 +243,7 @@ Public Class BELVETECSubSection
 
     End Function
 
-    Public Function GetBottomRegionPoints() As List(Of point)
+    Public Function GetBottomRegionPoints() As List(Of BELVETECGeom.point)
         Dim leftRegionPoints As New List(Of point)
         Dim rightRegionPoints As New List(Of point)
         ' The extents of -10000 to 10000 take in every region with a usable first X strictly
@@ -276,7 +276,7 @@ Public Class BELVETECSubSection
 
     End Function
 
-    Public Function GetBottomRegionPoints(designLine As NetTopologySuite.Geometries.LineString, isSubbaseRegionEndLeft As Boolean, isSubbaseRegionEndRight As Boolean, leftExtent As Double, rightExtent As Double) As List(Of point)
+    Public Function GetBottomRegionPoints(designLine As NetTopologySuite.Geometries.LineString, isSubbaseRegionEndLeft As Boolean, isSubbaseRegionEndRight As Boolean, leftExtent As Double, rightExtent As Double) As List(Of BELVETECGeom.point)
         Dim leftRegionPoints As New List(Of point)
         Dim rightRegionPoints As New List(Of point)
         Dim RegionLists As RegionLists = GetBottomRegionsWithDefinedEnds(leftExtent, rightExtent)
@@ -619,7 +619,7 @@ Public Class BELVETECSubSection
     ''' coordinates and SectionIntersectGUID takes the breakline's certificate GUID. On a miss,
     ''' both keep their previous values.
     ''' </summary>
-    Public Function SegmentIntersectSectionalBreakline(curSegment As segment, ByRef intPoint As point, isEnd As Boolean) As Boolean
+    Public Function SegmentIntersectSectionalBreakline(curSegment As segment, ByRef intPoint As BELVETECGeom.point, isEnd As Boolean) As Boolean
         Dim xTransoffset As Double = 0.001
         If isEnd = True Then
             xTransoffset = 0

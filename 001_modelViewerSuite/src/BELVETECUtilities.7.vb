@@ -13,7 +13,7 @@ Imports System.Drawing.Drawing2D
 
 Partial Public Class BELVETECUtilities
 
-    Public Shared Sub getBoundingofPoints(ByVal PointList As List(Of point), ByRef BoundingPoints As List(Of point))
+    Public Shared Sub getBoundingofPoints(ByVal PointList As List(Of BELVETECGeom.point), ByRef BoundingPoints As List(Of BELVETECGeom.point))
         Dim yT As Double = -10000000
         Dim xT As Double = -10000000
         Dim yB As Double = 10000000
@@ -46,7 +46,7 @@ Partial Public Class BELVETECUtilities
 
         End Try
     End Sub
-    Public Shared Function returnGridPointstinPolygon(ByVal BoundingPoints As List(Of point), ByVal PolygonPoints As List(Of point), SurfaceName As String, ByVal CalcInterval As Boolean, Optional ByVal Interval As Double = 1.0) As List(Of point)
+    Public Shared Function returnGridPointstinPolygon(ByVal BoundingPoints As List(Of BELVETECGeom.point), ByVal PolygonPoints As List(Of BELVETECGeom.point), SurfaceName As String, ByVal CalcInterval As Boolean, Optional ByVal Interval As Double = 1.0) As List(Of BELVETECGeom.point)
         Dim row As Integer
         Dim column As Integer
         Dim yT As Double = BoundingPoints(0).Y
@@ -91,7 +91,7 @@ Partial Public Class BELVETECUtilities
     End Function
 
 
-    Public Shared Sub returnRandomPointinPolygon(ByVal BoundingPoints As List(Of point), ByVal PolygonPoints As List(Of point), ByRef retPoint As point, ByRef Result As Boolean)
+    Public Shared Sub returnRandomPointinPolygon(ByVal BoundingPoints As List(Of BELVETECGeom.point), ByVal PolygonPoints As List(Of BELVETECGeom.point), ByRef retPoint As BELVETECGeom.point, ByRef Result As Boolean)
 
         Dim yT As Double = BoundingPoints(0).Y
         Dim yB As Double = BoundingPoints(2).Y

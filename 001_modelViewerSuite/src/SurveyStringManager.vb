@@ -276,7 +276,7 @@ Public Class SurveyStringManager
     ''' Offsets the draw points in the XY plane by a signed distance. Z is copied by index from the
     ''' source points, and any extra vertices beyond the source count take the last source Z.
     ''' </summary>
-    Public Shared Function offsetDrawPoints(drawPoints As List(Of point), offset As Double) As List(Of point)
+    Public Shared Function offsetDrawPoints(drawPoints As List(Of ardLibraries.BELVETECGeom.point), offset As Double) As List(Of ardLibraries.BELVETECGeom.point)
         Dim curOffsetPoints As New List(Of point)
         Dim curPointList As New List(Of Point3D)
         For Each curDrawpoint In drawPoints

@@ -35,7 +35,7 @@ Public Class draw
     ''' Any other style adds nothing, but existing warnings are still cleared when asked. Warning
     ''' symbols keep the point's Z.
     ''' </summary>
-    Public Shared Sub addWarningLabels(locations As List(Of point), ByRef myVP As devDept.Eyeshot.Control.Design, style As Enums.warningSymbolStyle, Optional clearExistingWarningLabels As Boolean = True)
+    Public Shared Sub addWarningLabels(locations As List(Of ardLibraries.BELVETECGeom.point), ByRef myVP As devDept.Eyeshot.Control.Design, style As Enums.warningSymbolStyle, Optional clearExistingWarningLabels As Boolean = True)
         If clearExistingWarningLabels = True Then clearWarningLabels(myVP)
         Dim labelList As New List(Of devDept.Eyeshot.Control.Labels.ImageOnly)
         For Each pt In locations
@@ -406,7 +406,7 @@ Public Class draw
     ''' 2·mid(p1,p3) - p2 = p1 + p3 - p2. Example: p1 (0,0), p2 (4,0), p3 (4,3) give (0,3). p2 must
     ''' be the corner between p1 and p3.
     ''' </summary>
-    Public Shared Function getFourthPointOfParallelogram(p1 As BELVETECCogoPoint, p2 As BELVETECCogoPoint, p3 As BELVETECCogoPoint) As point
+    Public Shared Function getFourthPointOfParallelogram(p1 As BELVETECCogoPoint, p2 As BELVETECCogoPoint, p3 As BELVETECCogoPoint) As ardLibraries.BELVETECGeom.point
         Dim mySegment As segment
         mySegment = New segment(p1.pointDetails, p3.pointDetails)
         Dim tmpPoint As point
@@ -440,7 +440,7 @@ Public Class draw
     ''' Same samples kept in world coordinates. Returns an empty list on failure, so callers check
     ''' Count.
     ''' </summary>
-    Public Shared Function getTangentPointsBELVETECGeom(p1 As BELVETECCogoPoint, p2 As BELVETECCogoPoint, sampleRate As Double) As List(Of point)
+    Public Shared Function getTangentPointsBELVETECGeom(p1 As BELVETECCogoPoint, p2 As BELVETECCogoPoint, sampleRate As Double) As List(Of ardLibraries.BELVETECGeom.point)
         Dim myPointList As New List(Of point)
         Dim belvetecPointList As List(Of point)
         Try
@@ -455,7 +455,7 @@ Public Class draw
         Return myPointList
     End Function
 
-    Public Shared Function getArcPointsBELVETECGeom(p1 As BELVETECCogoPoint, p2 As BELVETECCogoPoint, p3 As BELVETECCogoPoint, arcFactor As Double) As List(Of point)
+    Public Shared Function getArcPointsBELVETECGeom(p1 As BELVETECCogoPoint, p2 As BELVETECCogoPoint, p3 As BELVETECCogoPoint, arcFactor As Double) As List(Of ardLibraries.BELVETECGeom.point)
         Dim myPointList As New List(Of point)
         Dim belvetecPointList As List(Of point)
         Try
@@ -1029,7 +1029,7 @@ Public Class draw
         Return geomList
     End Function
 
-    Public Shared Function transformToVCoords(pointList As List(Of point)) As List(Of point)
+    Public Shared Function transformToVCoords(pointList As List(Of ardLibraries.BELVETECGeom.point)) As List(Of ardLibraries.BELVETECGeom.point)
         Dim tmpList As New List(Of point)
         For Each pt In pointList
             tmpList.Add(New point(pt.X - viewerSettings.xTransform, pt.Y - viewerSettings.yTransform, 0))
