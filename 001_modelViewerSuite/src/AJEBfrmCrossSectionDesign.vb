@@ -468,7 +468,7 @@ Public Class AJEBfrmCrossSectionDesign
     ''' With setRegion True, the region is rewritten from the current combo choice or pick. Without
     ''' it, the item's own range is kept.
     ''' </summary>
-    Private Sub setupAndDisplaySubgradeVariation(Optional setRegion As Boolean = False)
+    Protected Sub setupAndDisplaySubgradeVariation(Optional setRegion As Boolean = False)
         Try
             If setRegion = True Then
                 setStartEndChainage(curSubGradeData.StartChainage, curSubGradeData.EndChainage)

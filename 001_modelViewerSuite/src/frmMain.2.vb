@@ -15,7 +15,7 @@ Partial Public Class frmMain
     Public stringDisplay As stringDisplayStatus = stringDisplayStatus.allOn
     Public status As viewStatus = viewStatus.normal
 
-    Public curSurveyStringSet As SurveyStringSet
+    Public curSurveyStringSet As BELVETECSurveyStringSetTable
 
     Public curStringCommand As stringCommand = stringCommand.none
     Public curMouseLocation As point = New point()
