@@ -471,17 +471,17 @@ Partial Public Class AJEBfrmVisualisation
 
         ' One section design form is kept. It is recreated when missing or disposed, and otherwise
         ' updated to the new pick.
-        If xSectDesignForm Is Nothing Then
-            xSectDesignForm = New AJEBfrmCrossSectionDesign(SelString, returnNearestChainage(SelAlignmentName, SelChainage))
+        If BELVETECVisDesignData.xSectDesignForm Is Nothing Then
+            BELVETECVisDesignData.xSectDesignForm = New AJEBfrmCrossSectionDesign(SelString, returnNearestChainage(SelAlignmentName, SelChainage))
         End If
 
-        If xSectDesignForm.IsDisposed Then
-            xSectDesignForm = New AJEBfrmCrossSectionDesign(SelString, returnNearestChainage(SelAlignmentName, SelChainage))
+        If BELVETECVisDesignData.xSectDesignForm.IsDisposed Then
+            BELVETECVisDesignData.xSectDesignForm = New AJEBfrmCrossSectionDesign(SelString, returnNearestChainage(SelAlignmentName, SelChainage))
         Else
-            xSectDesignForm.updateSection(SelString, returnNearestChainage(SelString, SelChainage))
+            BELVETECVisDesignData.xSectDesignForm.updateSection(SelString, returnNearestChainage(SelString, SelChainage))
         End If
 
-        Application.ShowModelessDialog(xSectDesignForm)
+        Application.ShowModelessDialog(BELVETECVisDesignData.xSectDesignForm)
         sectionDesignDataFormOpened = True
     End Sub
 

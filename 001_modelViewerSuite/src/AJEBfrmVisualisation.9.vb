@@ -57,7 +57,7 @@ Partial Public Class AJEBfrmVisualisation
 
     End Sub
 
-    Private Function getBitmap(pCtrl As Control) As Bitmap
+    Private Function getBitmap(pCtrl As System.Windows.Forms.Control) As Bitmap
 
         'Create new bitmap & graphics object
         Dim bm As New Bitmap(pCtrl.Width, pCtrl.Height)

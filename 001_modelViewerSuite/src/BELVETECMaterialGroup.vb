@@ -20,7 +20,7 @@ Public Class BELVETECMaterialGroup
     Public ScaleX, ScaleY As Double
     Public Transparency As Integer
 
-    Public myVertices As New List(Of Point3D)
+    Public myVertices As New List(Of devDept.Geometry.Point3D)
     Public myTriangles As New List(Of IndexTriangle)
     Public myTrianglesColor As New List(Of ColorSmoothTriangle)
 

@@ -204,7 +204,7 @@ Partial Public Class BELVETECUtilities
                 ' Rows 1–3 of each triangle column hold indexes into X and Y. Column 0 is not
                 ' read. Shared vertices are added once per triangle, so polygonPatch holds
                 ' duplicates.
-                For mytriangles = 1 To myUBL
+                For mytriangles As Integer = 1 To myUBL
                     Dim t1(2), t2(2), t3(2) As Double
                     t1(0) = X(surfaceTriangles(1, mytriangles))
                     t1(1) = Y(surfaceTriangles(1, mytriangles))
@@ -415,7 +415,7 @@ Partial Public Class BELVETECUtilities
                 mySurface.returnTriangles(surfaceTriangles, surfaceNeighbours, False)
                 myUBL = UBound(surfaceTriangles, 2)
 
-                For mytriangles = 1 To myUBL
+                For mytriangles As Integer = 1 To myUBL
                     Dim t1(2), t2(2), t3(2) As Double
                     t1(0) = X(surfaceTriangles(1, mytriangles))
                     t1(1) = Y(surfaceTriangles(1, mytriangles))

@@ -144,7 +144,7 @@ Partial Public Class BELVETECUtilities
                 Using outfile As StreamWriter = New StreamWriter(FileSave.FileName)
 
                     ' Header cells are joined with commas, with none after the last.
-                    For y = 1 To DataViewOutput.ColumnCount
+                    For y As Integer = 1 To DataViewOutput.ColumnCount
                         If y = DataViewOutput.ColumnCount Then
                             line = line & DataViewOutput.Columns.Item(y - 1).HeaderText
                         Else
@@ -157,7 +157,7 @@ Partial Public Class BELVETECUtilities
 
                     For i = 0 To DataViewOutput.RowCount - 1
                         Try
-                            For y = 0 To DataViewOutput.ColumnCount - 1
+                            For y As Integer = 0 To DataViewOutput.ColumnCount - 1
                                 If y = DataViewOutput.ColumnCount - 1 Then
                                     line1 = RemoveComma(DataViewOutput.Item(y, i).Value)
                                     line = (line) & DataViewOutput.Item(y, i).Value
