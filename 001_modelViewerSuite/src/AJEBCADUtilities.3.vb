@@ -29,7 +29,7 @@ Partial Public Class AJEBCADUtilities
                     If (Not IsDBNull(objectSE)) Then
 
 
-                        Dim curObject As DBObject = acTrans.GetObject(objectSE.ObjectId, OpenMode.ForRead)
+                        Dim curObject As DBObject = acTrans.GetObject(objectSE.ObjectId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
                         If (TypeOf curObject Is Autodesk.AutoCAD.DatabaseServices.Polyline) Or (TypeOf curObject Is Autodesk.AutoCAD.DatabaseServices.Polyline3d) Then
                             returnList.Add(objectSE.ObjectId)
                         End If
@@ -67,7 +67,7 @@ Partial Public Class AJEBCADUtilities
 
                         selectedObjectID = objectSE.ObjectId
 
-                        Dim curObject As Entity = acTrans.GetObject(objectSE.ObjectId, OpenMode.ForRead)
+                        Dim curObject As Entity = acTrans.GetObject(objectSE.ObjectId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
                         returnLayerName = curObject.Layer
 
                         Return returnLayerName
@@ -132,7 +132,7 @@ Partial Public Class AJEBCADUtilities
         Dim curObjectPOL As DBObject
         Using (acTrans)
             Try
-                curObjectPOL = acTrans.GetObject(polylineObjectID, OpenMode.ForRead)
+                curObjectPOL = acTrans.GetObject(polylineObjectID, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
                 Dim pline As Autodesk.AutoCAD.DatabaseServices.Polyline = TryCast(curObjectPOL, Autodesk.AutoCAD.DatabaseServices.Polyline)
                 If pline IsNot Nothing Then
                     If pline.NumberOfVertices > 1 Then
@@ -220,7 +220,7 @@ Partial Public Class AJEBCADUtilities
 
                 Try
 
-                    curObject = tr.GetObject(objID, OpenMode.ForRead)
+                    curObject = tr.GetObject(objID, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
                     Dim pline As Autodesk.AutoCAD.DatabaseServices.Polyline = TryCast(curObject, Autodesk.AutoCAD.DatabaseServices.Polyline)
 
                     Dim newExtrudeItem As New AJEVisPolylineExtrudeItem
@@ -291,7 +291,7 @@ Partial Public Class AJEBCADUtilities
 
                 Try
 
-                    curObject = tr.GetObject(objID, OpenMode.ForRead)
+                    curObject = tr.GetObject(objID, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
                     Dim pline As Autodesk.AutoCAD.DatabaseServices.Polyline = TryCast(curObject, Autodesk.AutoCAD.DatabaseServices.Polyline)
                     If Not pline Is Nothing Then
                         For segIndex As Short = 0 To pline.NumberOfVertices - 1
@@ -347,7 +347,7 @@ Partial Public Class AJEBCADUtilities
 
                 Try
 
-                    curObject = tr.GetObject(objID, OpenMode.ForRead)
+                    curObject = tr.GetObject(objID, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
                     If (TypeOf curObject Is Autodesk.AutoCAD.DatabaseServices.Polyline) Or (TypeOf curObject Is Autodesk.AutoCAD.DatabaseServices.Polyline3d) Then
                         results.Add(curObject.ObjectId)
                     End If
@@ -382,7 +382,7 @@ Partial Public Class AJEBCADUtilities
 
                 Try
 
-                    curObject = tr.GetObject(objID, OpenMode.ForRead)
+                    curObject = tr.GetObject(objID, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
                     Dim curLine As Autodesk.AutoCAD.DatabaseServices.Line = TryCast(curObject, Autodesk.AutoCAD.DatabaseServices.Line)
                     If Not curLine Is Nothing Then
 
@@ -439,7 +439,7 @@ Partial Public Class AJEBCADUtilities
                 End If
 
                 'Open the Image Definition Dictionary for write
-                Dim imgDict As DBDictionary = DirectCast(acTrans.GetObject(imgDictID, OpenMode.ForWrite), DBDictionary)
+                Dim imgDict As DBDictionary = DirectCast(acTrans.GetObject(imgDictID, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite), DBDictionary)
                 Dim acBlkTbl As BlockTable
                 Dim acBlkTblRec As BlockTableRecord
 
@@ -451,7 +451,7 @@ Partial Public Class AJEBCADUtilities
                     imgDefId = imgDict.GetAt(ImageName)
 
                     'Open the image 
-                    imgDef = DirectCast(acTrans.GetObject(imgDefId, OpenMode.ForWrite), RasterImageDef)
+                    imgDef = DirectCast(acTrans.GetObject(imgDefId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite), RasterImageDef)
                 Else
 
                     'Create the image and add it to the drawing
@@ -475,10 +475,10 @@ Partial Public Class AJEBCADUtilities
 
 
                 'Open the Blocktable for read
-                acBlkTbl = DirectCast(acTrans.GetObject(acCurDb.BlockTableId, OpenMode.ForRead), BlockTable)
+                acBlkTbl = DirectCast(acTrans.GetObject(acCurDb.BlockTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead), BlockTable)
 
                 'Open the model space in WRITE mode
-                acBlkTblRec = DirectCast(acTrans.GetObject(acBlkTbl(BlockTableRecord.ModelSpace), OpenMode.ForWrite), BlockTableRecord)
+                acBlkTblRec = DirectCast(acTrans.GetObject(acBlkTbl(BlockTableRecord.ModelSpace), Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite), BlockTableRecord)
 
 
                 Using acRaster As New RasterImage()
@@ -549,9 +549,9 @@ Partial Public Class AJEBCADUtilities
 
 
                     'Push to the bottom of the draw order
-                    Dim acEnt As Entity = TryCast(acTrans.GetObject(acRaster.ObjectId, OpenMode.ForRead), Entity)
-                    Dim acBlockTR As BlockTableRecord = TryCast(acTrans.GetObject(acEnt.BlockId, OpenMode.ForRead), BlockTableRecord)
-                    Dim drawOrderTable As DrawOrderTable = TryCast(acTrans.GetObject(acBlockTR.DrawOrderTableId, OpenMode.ForWrite), DrawOrderTable)
+                    Dim acEnt As Entity = TryCast(acTrans.GetObject(acRaster.ObjectId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead), Entity)
+                    Dim acBlockTR As BlockTableRecord = TryCast(acTrans.GetObject(acEnt.BlockId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead), BlockTableRecord)
+                    Dim drawOrderTable As DrawOrderTable = TryCast(acTrans.GetObject(acBlockTR.DrawOrderTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite), DrawOrderTable)
                     Dim objIDs As ObjectIdCollection = New ObjectIdCollection()
 
                     objIDs.Add(acRaster.ObjectId)

@@ -881,7 +881,7 @@ Public Class AJEBclsVisObjects
 
 
             If myObject.isAnimated Then
-                Dim animPoint As New point
+                Dim animPoint As New BELVETECGeom.point
                 LANTERIXApi.Alignments.returnPoint(myObject.position.horizontal.referenceAlignment, myObject.position.horizontal.chainage, deltaChainage, animPoint)
 
                 gradeRotationAxis = New Vector3D(point1, New Point3D(animPoint.X - XTransform, animPoint.Y - YTransform, point1.Z))
@@ -900,7 +900,7 @@ Public Class AJEBclsVisObjects
                     future.updateReference()
                     future.horizontal.pointLocation.X = future.horizontal.pointLocation.X - XTransform
                     future.horizontal.pointLocation.Y = future.horizontal.pointLocation.Y - YTransform
-                    AngleStart = getAngleRad(New point(point1.X, point1.Y, point1.Z), New point(future.horizontal.pointLocation.X, future.horizontal.pointLocation.Y, future.vertical.elevation))
+                    AngleStart = getAngleRad(New BELVETECGeom.point(point1.X, point1.Y, point1.Z), New BELVETECGeom.point(future.horizontal.pointLocation.X, future.horizontal.pointLocation.Y, future.vertical.elevation))
                 Else
                     If future.horizontal.chainage - animateDistanceInc < LANTERIXApi.Alignments.returnStartChainage(myObject.position.horizontal.referenceAlignment) Then
                         future.horizontal.chainage = LANTERIXApi.Alignments.returnStartChainage(myObject.position.horizontal.referenceAlignment) + 0.01
@@ -913,7 +913,7 @@ Public Class AJEBclsVisObjects
                     future.horizontal.pointLocation.Y = future.horizontal.pointLocation.Y - YTransform
                     ' When reversing, the points are swapped, so the sign of the grade angle
                     ' follows the direction of travel.
-                    AngleStart = getAngleRad(New point(future.horizontal.pointLocation.X, future.horizontal.pointLocation.Y, future.vertical.elevation), New point(point1.X, point1.Y, point1.Z))
+                    AngleStart = getAngleRad(New BELVETECGeom.point(future.horizontal.pointLocation.X, future.horizontal.pointLocation.Y, future.vertical.elevation), New BELVETECGeom.point(point1.X, point1.Y, point1.Z))
                 End If
 
                 ' The previous grade rotation is undone about the axis it was applied with before
@@ -1240,7 +1240,7 @@ Public Class AJEBclsVisObjects
                     ' the transform, which gives world coordinates. For example, InsertionX 120.5
                     ' with XTransform 400000 gives 400120.5.
                     myObject.position.horizontal.positionType = BELVETECEnums.positionReferenceType.staticXY
-                    myObject.position.horizontal.pointLocation = New point(myObject.InsertionX + XTransform, myObject.InsertionY + YTransform)
+                    myObject.position.horizontal.pointLocation = New BELVETECGeom.point(myObject.InsertionX + XTransform, myObject.InsertionY + YTransform)
                     myObject.position.vertical.elevationType = BELVETECEnums.elevationReferenceType.staticZ
                     myObject.position.vertical.elevation = myObject.InsertionZ
 

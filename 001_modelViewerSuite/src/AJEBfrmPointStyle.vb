@@ -103,7 +103,7 @@ Public Class AJEBfrmPointStyle
                     addBlocktoDrawing(returnActualBlockPath(curPointStyle.blockFileName), txtName.Text & "_cogoPoint")
                 End If
             End If
-            If blockExists(curPointStyle.blockName) Then
+            If AJEBCADUtilities.blockExists(curPointStyle.blockName) Then
                 Dim frm As New AJEBfrmBlockAtrributeMatch(curPointStyle)
                 Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm)
             Else
@@ -115,7 +115,7 @@ Public Class AJEBfrmPointStyle
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         ' Saves the open style's form values, then writes all styles.
         If curPointStyle Is Nothing = False Then curPointStyle.setFromForm(Me)
-        write()
+        BELVETECCogoPointStyleManager.write()
         Me.Close()
     End Sub
 
@@ -153,7 +153,7 @@ Public Class AJEBfrmPointStyle
         lstPointStyles.Items.Clear()
         curPointStyle = New BELVETECCogoPointStyle
         ' The name is computed before the new style is added to cogoPointStyles.
-        Dim uName = setUniqueName("Unnamed Point Style", curPointStyle.GUID)
+        Dim uName = BELVETECCogoPointStyleManager.setUniqueName("Unnamed Point Style", curPointStyle.GUID)
         cogoPointStyles.Add(curPointStyle)
         curPointStyle.styleName = uName
         grpDetails.Enabled = True
@@ -212,7 +212,7 @@ Public Class AJEBfrmPointStyle
         ' Renames on every keystroke, and an empty box leaves the old name in place. refreshList
         ' re-sorts the list to match.
         If txtName.Text <> "" Then
-            curPointStyle.styleName = setUniqueName(txtName.Text, curPointStyle.GUID)
+            curPointStyle.styleName = BELVETECCogoPointStyleManager.setUniqueName(txtName.Text, curPointStyle.GUID)
             refreshList()
         End If
     End Sub
@@ -277,7 +277,7 @@ Public Class AJEBfrmPointStyle
     Private Sub btnSaveCurrent_Click(sender As Object, e As EventArgs) Handles btnSaveCurrent.Click
         If curPointStyle Is Nothing = False Then
             curPointStyle.setFromForm(Me)
-            write()
+            BELVETECCogoPointStyleManager.write()
         End If
     End Sub
 

@@ -208,7 +208,7 @@ Partial Class AJEBfrmSectionalStringVolumes
         SplitContainer3.FixedPanel = FixedPanel.Panel2
         SplitContainer3.Location = New Point(0, 0)
         SplitContainer3.Name = "SplitContainer3"
-        SplitContainer3.Orientation = Orientation.Horizontal
+        SplitContainer3.Orientation = System.Windows.Forms.Orientation.Horizontal
         ' SplitContainer3.Panel1
         SplitContainer3.Panel1.Controls.Add(btnSetIncludesUsingModel)
         SplitContainer3.Panel1.Controls.Add(cboModels)
@@ -272,7 +272,7 @@ Partial Class AJEBfrmSectionalStringVolumes
         SplitContainer2.Dock = DockStyle.Fill
         SplitContainer2.Location = New Point(0, 0)
         SplitContainer2.Name = "SplitContainer2"
-        SplitContainer2.Orientation = Orientation.Horizontal
+        SplitContainer2.Orientation = System.Windows.Forms.Orientation.Horizontal
         ' SplitContainer2.Panel1
         SplitContainer2.Panel1.Controls.Add(TabControl1)
         ' SplitContainer2.Panel2
@@ -308,7 +308,7 @@ Partial Class AJEBfrmSectionalStringVolumes
         SplitContainer4.FixedPanel = FixedPanel.Panel2
         SplitContainer4.Location = New Point(3, 3)
         SplitContainer4.Name = "SplitContainer4"
-        SplitContainer4.Orientation = Orientation.Horizontal
+        SplitContainer4.Orientation = System.Windows.Forms.Orientation.Horizontal
         ' SplitContainer4.Panel1
         SplitContainer4.Panel1.Controls.Add(dgvSectionResults)
         ' SplitContainer4.Panel2

@@ -444,7 +444,7 @@ Public Class AJEBfrmTransformations
         ' The form is hidden so the point can be picked in the drawing. Only its X and Y become
         ' the target.
         Me.Hide()
-        Dim selPoint As BELVETECCogoPoint = selectCOGOPoint()
+        Dim selPoint As BELVETECCogoPoint = BELVETECCogoPointUtilities.selectCOGOPoint()
         If selPoint IsNot Nothing Then
             For Each dgvr As DataGridViewRow In dgvTransformation.Rows
                 ' MultiSelect is off, so at most one row receives the picked point.

@@ -86,7 +86,7 @@ Partial Class AJEBfrmTraverseEditor
         SplitContainer1.Dock = DockStyle.Fill
         SplitContainer1.Location = New Point(0, 0)
         SplitContainer1.Name = "SplitContainer1"
-        SplitContainer1.Orientation = Orientation.Horizontal
+        SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
         ' 
         ' SplitContainer1.Panel1
         ' 

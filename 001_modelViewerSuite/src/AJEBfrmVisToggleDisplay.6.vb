@@ -16,8 +16,8 @@ Partial Public Class AJEBfrmVisToggleDisplay
 
     Private Sub btnDrawDirection_Click(sender As Object, e As EventArgs) Handles btnDrawDirection.Click
         Try
-            Dim ptnt1 As point
-            Dim ptnt2 As point
+            Dim ptnt1 As BELVETECGeom.point
+            Dim ptnt2 As BELVETECGeom.point
             ptnt1 = LANTERIXApi.onScreenPick.pick2dPoint("Select point 1:")
             ' InputBox returns text that is converted to Z on assignment. A non-numeric entry
             ' throws, and the Try exits before any box is filled or the display is updated.

@@ -158,7 +158,7 @@ Partial Public Class AJEBfrmVisualisation
 
             ' The stored setup is read first. Reset then clears the in-memory object, label and
             ' surface lists before the display is rebuilt.
-            read(RefreshFilePath)
+            BELVETECVisLocalMVSettings.read(RefreshFilePath)
             deleteTempCADFiles()
             Reset()
 

@@ -154,7 +154,7 @@ Partial Public Class BELVETECCogoPointManager
                         elevationValue = reader.ReadLine
                         Dim code As String
                         code = reader.ReadLine
-                        cogoPoint.pointDetails = New point(xValue, yValue, elevationValue, code)
+                        cogoPoint.pointDetails = New BELVETECGeom.point(xValue, yValue, elevationValue, code)
                         cogoPoint.useDynamicPosition = Convert.ToBoolean(reader.ReadLine)
                         ' Each dynamic position reads its own run of lines from the same reader.
                         ' Its layout is defined by its read/write pair.
@@ -291,7 +291,7 @@ Partial Public Class BELVETECCogoPointManager
                         elevationValue = reader.ReadLine
                         Dim code As String
                         code = reader.ReadLine
-                        cogoPoint.pointDetails = New point(xValue, yValue, elevationValue, code)
+                        cogoPoint.pointDetails = New BELVETECGeom.point(xValue, yValue, elevationValue, code)
                         cogoPoint.useDynamicPosition = Convert.ToBoolean(reader.ReadLine)
                         cogoPoint.dynamicPosition.read(reader)
                         cogoPoint.useDynamicPositionSecondElevation = Convert.ToBoolean(reader.ReadLine)
@@ -404,7 +404,7 @@ Partial Public Class BELVETECCogoPointManager
                     elevationValue = reader.ReadLine
                     Dim code As String
                     code = reader.ReadLine
-                    cogoPoint.pointDetails = New point(xValue, yValue, elevationValue, code)
+                    cogoPoint.pointDetails = New BELVETECGeom.point(xValue, yValue, elevationValue, code)
                     cogoPoint.useDynamicPosition = Convert.ToBoolean(reader.ReadLine)
                     cogoPoint.dynamicPosition.read(reader)
                     cogoPoint.useDynamicPositionSecondElevation = Convert.ToBoolean(reader.ReadLine)
@@ -507,7 +507,7 @@ Partial Public Class BELVETECCogoPointManager
                     elevationValue = reader.ReadLine
                     Dim code As String
                     code = reader.ReadLine
-                    cogoPoint.pointDetails = New point(xValue, yValue, elevationValue, code)
+                    cogoPoint.pointDetails = New BELVETECGeom.point(xValue, yValue, elevationValue, code)
                     cogoPoint.useDynamicPosition = Convert.ToBoolean(reader.ReadLine)
                     cogoPoint.dynamicPosition.read(reader)
                     cogoPoint.useDynamicPositionSecondElevation = Convert.ToBoolean(reader.ReadLine)

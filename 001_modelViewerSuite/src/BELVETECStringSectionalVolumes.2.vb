@@ -47,7 +47,7 @@ Partial Public Class BELVETECStringSectionalVolumes
                 Else
                     curExtentOffset -= 0.001
                 End If
-                Dim isExtentsInCut As Boolean = IsPointInCut(New point(curExtentOffset,
+                Dim isExtentsInCut As Boolean = IsPointInCut(New BELVETECGeom.point(curExtentOffset,
                                                                        height),
                                                              baseLine)
 
@@ -141,7 +141,7 @@ Partial Public Class BELVETECStringSectionalVolumes
         Dim maxLayerIndex As Integer = -1
         Dim curPointX As Double = Double.NaN
 
-        For Each p As point In subbasePoints
+        For Each p As BELVETECGeom.point In subbasePoints
             Dim breaklineCode1 As String
             Dim breaklineCode2 As String
             Dim layerIndex As String
@@ -207,8 +207,8 @@ Partial Public Class BELVETECStringSectionalVolumes
         ' then compared with the following one, so a whole run of stray points is removed.
         ' Example: X values 0, 5, 400, 10 at one level become 0, 5, 10.
         Do While i < pointList.Count - 1
-            Dim current As point = pointList(i)
-            Dim nextItem As point = pointList(i + 1)
+            Dim current As BELVETECGeom.point = pointList(i)
+            Dim nextItem As BELVETECGeom.point = pointList(i + 1)
 
             Dim distance As Double = Math.Sqrt((nextItem.X - current.X) ^ 2 + (nextItem.Y - current.Y) ^ 2)
 
@@ -296,7 +296,7 @@ Partial Public Class BELVETECStringSectionalVolumes
                     section.IsValid = False
                     Exit Sub
                 End If
-                Dim subbasePoints As List(Of point) = curSubSection.GetBottomRegionPoints()
+                Dim subbasePoints As List(Of BELVETECGeom.point) = curSubSection.GetBottomRegionPoints()
                 Dim leftExtents, rightExtents As Double
                 Dim baseLine As LineString = Nothing
                 GetExtents(section, subbasePoints, leftExtents, rightExtents, leftInCut, rightInCut, baseLine)
@@ -432,7 +432,7 @@ Partial Public Class BELVETECStringSectionalVolumes
     ''' Max throw when both lists are empty.
     ''' </summary>
     Private Function CreateExtentsPolygonFromPoints(topPoints As List(Of ardLibraries.BELVETECGeom.point), bottomPoints As List(Of ardLibraries.BELVETECGeom.point)) As Polygon
-        Dim allPoints As New List(Of point)(topPoints)
+        Dim allPoints As New List(Of BELVETECGeom.point)(topPoints)
         allPoints.AddRange(bottomPoints)
 
         Dim minX As Double = allPoints.Min(Function(p) p.X)
@@ -498,7 +498,7 @@ Partial Public Class BELVETECStringSectionalVolumes
     ''' run left to right.
     ''' </summary>
     Private Sub TrimPointsToExtents(ByRef points As List(Of ardLibraries.BELVETECGeom.point), leftExtent As Double, rightExtent As Double, Optional addInterpolationPoints As Boolean = True)
-        Dim trimmedPoints As New List(Of point)
+        Dim trimmedPoints As New List(Of BELVETECGeom.point)
 
         For Each p In points
             If p.X >= leftExtent And p.X <= rightExtent Then
@@ -509,13 +509,13 @@ Partial Public Class BELVETECStringSectionalVolumes
         ' Add interpolated points at extents if needed
         If addInterpolationPoints Then
             If points.Any(Function(p) p.X < leftExtent) AndAlso points.Any(Function(p) p.X > leftExtent) Then
-                Dim interpData As point = InterpolatePointAtX(points, leftExtent)
-                trimmedPoints.Insert(0, New point(interpData.X - 0.0011, interpData.Y))
+                Dim interpData As BELVETECGeom.point = InterpolatePointAtX(points, leftExtent)
+                trimmedPoints.Insert(0, New BELVETECGeom.point(interpData.X - 0.0011, interpData.Y))
             End If
 
             If points.Any(Function(p) p.X < rightExtent) AndAlso points.Any(Function(p) p.X > rightExtent) Then
-                Dim interpData As point = InterpolatePointAtX(points, rightExtent)
-                trimmedPoints.Add(New point(interpData.X + 0.0011, interpData.Y))
+                Dim interpData As BELVETECGeom.point = InterpolatePointAtX(points, rightExtent)
+                trimmedPoints.Add(New BELVETECGeom.point(interpData.X + 0.0011, interpData.Y))
             End If
         End If
 
@@ -527,8 +527,8 @@ Partial Public Class BELVETECStringSectionalVolumes
     ''' spans it, which includes empty and single-point lists.
     ''' </summary>
     Private Function GetHeightAtX(pointsForSection As List(Of ardLibraries.BELVETECGeom.point), targetX As Double) As Double
-        Dim lowerPoint As point = Nothing
-        Dim upperPoint As point = Nothing
+        Dim lowerPoint As BELVETECGeom.point = Nothing
+        Dim upperPoint As BELVETECGeom.point = Nothing
 
         For i = 0 To pointsForSection.Count - 2
             If (pointsForSection(i).X <= targetX AndAlso pointsForSection(i + 1).X >= targetX) OrElse
@@ -554,8 +554,8 @@ Partial Public Class BELVETECStringSectionalVolumes
     End Function
 
     Private Function InterpolatePointAtX(points As List(Of ardLibraries.BELVETECGeom.point), targetX As Double) As ardLibraries.BELVETECGeom.point
-        Dim lowerPoint As point = Nothing
-        Dim upperPoint As point = Nothing
+        Dim lowerPoint As BELVETECGeom.point = Nothing
+        Dim upperPoint As BELVETECGeom.point = Nothing
 
         For i = 0 To points.Count - 2
             If (points(i).X <= targetX AndAlso points(i + 1).X >= targetX) OrElse
@@ -572,10 +572,10 @@ Partial Public Class BELVETECStringSectionalVolumes
             Dim t As Double = (targetX - lowerPoint.X) / (upperPoint.X - lowerPoint.X)
             Dim interpolatedY As Double = lowerPoint.Y + t * (upperPoint.Y - lowerPoint.Y)
 
-            Return New point(targetX, interpolatedY)
+            Return New BELVETECGeom.point(targetX, interpolatedY)
         Else
             ' Outside the X range of the points, the level is returned as 0.
-            Return New point(targetX, 0)
+            Return New BELVETECGeom.point(targetX, 0)
         End If
     End Function
 

@@ -12,7 +12,7 @@ Imports devDept.Eyeshot.Entities
 Partial Public Class BELVETECStringSectionalVolumes
 
     Private Sub AppendDesignPointsToSubbasePoints(designPoints As List(Of BELVETECGeom.point), subbasePoints As List(Of BELVETECGeom.point), appendSide As BELVETECSectionSide)
-        Dim distance As Func(Of point, point, Double) = Function(p1, p2) Math.Sqrt(Math.Pow(p1.X - p2.X, 2) + Math.Pow(p1.Y - p2.Y, 2))
+        Dim distance As Func(Of BELVETECGeom.point, BELVETECGeom.point, Double) = Function(p1, p2) Math.Sqrt(Math.Pow(p1.X - p2.X, 2) + Math.Pow(p1.Y - p2.Y, 2))
         Dim tolerance As Double = 0.0001
 
         ' Initialize subbasePoints if empty
@@ -40,7 +40,7 @@ Partial Public Class BELVETECStringSectionalVolumes
             End If
 
             ' Combine the points and sort them by X-coordinate
-            Dim newPoints As List(Of point) = (subbasePoints.Concat(codeFilteredPoints)).ToList
+            Dim newPoints As List(Of BELVETECGeom.point) = (subbasePoints.Concat(codeFilteredPoints)).ToList
             ' OrderBy is stable, so at equal X the subbase point stays ahead of the design point;
             ' duplicates are not removed.
             newPoints = newPoints.OrderBy(Function(p) p.X).ToList
@@ -62,7 +62,7 @@ Partial Public Class BELVETECStringSectionalVolumes
                                    rightResolveDetails As BELVETECVolumeSectionResolveDetails) As List(Of BELVETECGeom.point)
 
         ' Works on a copy; the caller's points list is not changed.
-        Dim currentPoints As New List(Of point)(points)
+        Dim currentPoints As New List(Of BELVETECGeom.point)(points)
         Dim geometryFactory As New GeometryFactory
 
         Dim baseLine As LineString = geometryFactory.CreateLineString(VolumeCalculator.ConvertToCoordinateList(basePoints, 0).ToArray)
@@ -70,7 +70,7 @@ Partial Public Class BELVETECStringSectionalVolumes
         Dim ptTolerance As Double = 0.001
 
         If currentPoints.Any() AndAlso basePoints.Any() Then
-            Dim firstPoint As point = currentPoints.First()
+            Dim firstPoint As BELVETECGeom.point = currentPoints.First()
             ' Nothing comes back when the first X lies outside the base line's X span, and then
             ' this side is left unchanged.
             Dim nullableBaseY As Double? = InterpolateYOnLine(baseLine, firstPoint.X)
@@ -106,7 +106,7 @@ Partial Public Class BELVETECStringSectionalVolumes
                         ' down by 1.
                         Dim extensionY As Double = firstPoint.Y + extensionDistance * (If(useCurrentSlope, -currentSlope, extensionSlope) / 100.0)
                         Dim extensionX As Double = firstPoint.X - extensionDistance
-                        Dim extensionPoint As New point(extensionX, extensionY, 0, "LEXT")
+                        Dim extensionPoint As New BELVETECGeom.point(extensionX, extensionY, 0, "LEXT")
                         Dim extensionLine As LineString = geometryFactory.CreateLineString({New Coordinate(firstPoint.X, firstPoint.Y), New Coordinate(extensionX, extensionY)})
 
                         Dim extensionIntersection As Geometry = baseLine.Intersection(extensionLine)
@@ -115,7 +115,7 @@ Partial Public Class BELVETECStringSectionalVolumes
                             ' When the extension reaches the base line only the crossing is kept
                             ' and the tip is dropped; otherwise the tip is added unless it lies
                             ' within 0.001 of the start.
-                            Dim intersectionPoint As New point(extensionIntersection.Coordinate.X, extensionIntersection.Coordinate.Y, 0, "LRES")
+                            Dim intersectionPoint As New BELVETECGeom.point(extensionIntersection.Coordinate.X, extensionIntersection.Coordinate.Y, 0, "LRES")
                             currentPoints.Insert(0, intersectionPoint)
                         Else
 
@@ -130,7 +130,7 @@ Partial Public Class BELVETECStringSectionalVolumes
                     If resolveSlope <> 0 Then
 
 
-                        Dim firstCurrentPoint As point = currentPoints.First()
+                        Dim firstCurrentPoint As BELVETECGeom.point = currentPoints.First()
                         Dim resolveX As Double = firstCurrentPoint.X - 10000
                         ' Slopes are percent over a 10000 run; with resolveSlope forced to zero or
                         ' below, this ray rises as it runs left, e.g. -50 gives a 5000 rise.
@@ -140,7 +140,7 @@ Partial Public Class BELVETECStringSectionalVolumes
                         Dim resolveIntersection As Geometry = baseLine.Intersection(resolveLine)
 
                         If resolveIntersection IsNot Nothing AndAlso Not resolveIntersection.IsEmpty AndAlso resolveIntersection.Coordinates.Length > 0 Then
-                            Dim intersectionPoint As New point(resolveIntersection.Coordinates.Last.X, resolveIntersection.Coordinates.Last.Y, 0, "LRES")
+                            Dim intersectionPoint As New BELVETECGeom.point(resolveIntersection.Coordinates.Last.X, resolveIntersection.Coordinates.Last.Y, 0, "LRES")
                             ' The resolve ray starts at the current first point, which may already
                             ' be the extension's crossing on the base line; the distance check
                             ' keeps that point from being inserted twice.
@@ -157,7 +157,7 @@ Partial Public Class BELVETECStringSectionalVolumes
 
                             resolveIntersection = baseLine.Intersection(resolveLine)
                             If resolveIntersection IsNot Nothing AndAlso Not resolveIntersection.IsEmpty AndAlso resolveIntersection.Coordinates.Length > 0 Then
-                                Dim intersectionPoint As New point(resolveIntersection.Coordinates.Last.X, resolveIntersection.Coordinates.Last.Y, 0, "LRES")
+                                Dim intersectionPoint As New BELVETECGeom.point(resolveIntersection.Coordinates.Last.X, resolveIntersection.Coordinates.Last.Y, 0, "LRES")
                                 If CalculateDistance(firstCurrentPoint, intersectionPoint) > 0.0001 Then
                                     currentPoints.Insert(0, intersectionPoint)
                                 End If
@@ -173,7 +173,7 @@ Partial Public Class BELVETECStringSectionalVolumes
         End If
 
         If currentPoints.Any() AndAlso basePoints.Any() Then
-            Dim lastPoint As point = currentPoints.Last()
+            Dim lastPoint As BELVETECGeom.point = currentPoints.Last()
             Dim nullableBaseY As Double? = InterpolateYOnLine(baseLine, lastPoint.X)
             ' ptTolerance still holds the value picked from the first point's code, so a section
             ' whose first point is "C.L." also tests this end against 0.00001.
@@ -196,13 +196,13 @@ Partial Public Class BELVETECStringSectionalVolumes
 
                         Dim extensionX As Double = lastPoint.X + extensionDistance
                         Dim extensionY As Double = lastPoint.Y + extensionDistance * (If(useCurrentSlope, CalculateCurrentSlope(lastPoint, currentPoints(currentPoints.Count - 2)), extensionSlope) / 100.0)
-                        Dim extensionPoint As New point(extensionX, extensionY, 0, "REXT")
+                        Dim extensionPoint As New BELVETECGeom.point(extensionX, extensionY, 0, "REXT")
                         Dim extensionLine As LineString = geometryFactory.CreateLineString({New Coordinate(lastPoint.X, lastPoint.Y), New Coordinate(extensionX, extensionY)})
 
                         Dim extensionIntersection As Geometry = baseLine.Intersection(extensionLine)
 
                         If extensionIntersection IsNot Nothing AndAlso Not extensionIntersection.IsEmpty AndAlso extensionIntersection.Coordinates.Length > 0 Then
-                            Dim intersectionPoint As New point(extensionIntersection.Coordinates.Last.X, extensionIntersection.Coordinates.Last.Y, 0, "RRES")
+                            Dim intersectionPoint As New BELVETECGeom.point(extensionIntersection.Coordinates.Last.X, extensionIntersection.Coordinates.Last.Y, 0, "RRES")
                             currentPoints.Add(intersectionPoint)
                         Else
 
@@ -219,7 +219,7 @@ Partial Public Class BELVETECStringSectionalVolumes
                     If resolveSlope <> 0 Then
 
 
-                        Dim lastCurrentPoint As point = currentPoints.Last
+                        Dim lastCurrentPoint As BELVETECGeom.point = currentPoints.Last
                         Dim resolveX As Double = lastCurrentPoint.X + 10000
                         ' With resolveSlope forced to zero or above, this ray falls as it runs
                         ' right; the fallback below tries it rising.
@@ -229,7 +229,7 @@ Partial Public Class BELVETECStringSectionalVolumes
                         Dim resolveIntersection As Geometry = baseLine.Intersection(resolveLine)
 
                         If resolveIntersection IsNot Nothing AndAlso Not resolveIntersection.IsEmpty AndAlso resolveIntersection.Coordinates.Length > 0 Then
-                            Dim intersectionPoint As New point(resolveIntersection.Coordinates.Last.X, resolveIntersection.Coordinates.Last.Y, 0, "RRES")
+                            Dim intersectionPoint As New BELVETECGeom.point(resolveIntersection.Coordinates.Last.X, resolveIntersection.Coordinates.Last.Y, 0, "RRES")
                             If CalculateDistance(lastCurrentPoint, intersectionPoint) > 0.001 Then
                                 currentPoints.Add(intersectionPoint)
                             End If
@@ -241,7 +241,7 @@ Partial Public Class BELVETECStringSectionalVolumes
 
                             resolveIntersection = baseLine.Intersection(resolveLine)
                             If resolveIntersection IsNot Nothing AndAlso Not resolveIntersection.IsEmpty AndAlso resolveIntersection.Coordinates.Length > 0 Then
-                                Dim intersectionPoint As New point(resolveIntersection.Coordinates.Last.X, resolveIntersection.Coordinates.Last.Y, 0, "RRES")
+                                Dim intersectionPoint As New BELVETECGeom.point(resolveIntersection.Coordinates.Last.X, resolveIntersection.Coordinates.Last.Y, 0, "RRES")
                                 If CalculateDistance(lastCurrentPoint, intersectionPoint) > 0.001 Then
                                     currentPoints.Add(intersectionPoint)
                                 End If
@@ -260,8 +260,8 @@ Partial Public Class BELVETECStringSectionalVolumes
 
             If isSubbase Then tolerance = tolerance * 5
 
-            Dim firstPoint As point = currentPoints(0)
-            Dim secondPoint As point = currentPoints(1)
+            Dim firstPoint As BELVETECGeom.point = currentPoints(0)
+            Dim secondPoint As BELVETECGeom.point = currentPoints(1)
             ' Math.Atan2(0, 0) is 0, so if the first two points coincide the end is pushed toward
             ' -X.
             Dim leftAngle As Double = Math.Atan2(secondPoint.Y - firstPoint.Y, secondPoint.X - firstPoint.X)
@@ -269,13 +269,13 @@ Partial Public Class BELVETECStringSectionalVolumes
             ' Pushes the end a further tolerance out along its own segment, 0.001 or 0.005 for
             ' subbase, so the section is enclosed as the comment above says. The new point is
             ' built without a code, so the end point's code is not passed on.
-            currentPoints(0) = New point(firstPoint.X - tolerance * Math.Cos(leftAngle), firstPoint.Y - tolerance * Math.Sin(leftAngle))
+            currentPoints(0) = New BELVETECGeom.point(firstPoint.X - tolerance * Math.Cos(leftAngle), firstPoint.Y - tolerance * Math.Sin(leftAngle))
 
-            Dim lastPoint As point = currentPoints(currentPoints.Count - 1)
-            Dim secondLastPoint As point = currentPoints(currentPoints.Count - 2)
+            Dim lastPoint As BELVETECGeom.point = currentPoints(currentPoints.Count - 1)
+            Dim secondLastPoint As BELVETECGeom.point = currentPoints(currentPoints.Count - 2)
             Dim rightAngle As Double = Math.Atan2(lastPoint.Y - secondLastPoint.Y, lastPoint.X - secondLastPoint.X)
 
-            currentPoints(currentPoints.Count - 1) = New point(lastPoint.X + tolerance * Math.Cos(rightAngle), lastPoint.Y + tolerance * Math.Sin(rightAngle))
+            currentPoints(currentPoints.Count - 1) = New BELVETECGeom.point(lastPoint.X + tolerance * Math.Cos(rightAngle), lastPoint.Y + tolerance * Math.Sin(rightAngle))
 
         End If
 
@@ -288,14 +288,14 @@ Partial Public Class BELVETECStringSectionalVolumes
 
     Private Function ExtendBasePoints(basePoints As List(Of BELVETECGeom.point)) As List(Of BELVETECGeom.point)
 
-        Dim extendedPoints As New List(Of point)
+        Dim extendedPoints As New List(Of BELVETECGeom.point)
 
         extendedPoints.AddRange(basePoints)
 
         If basePoints.Count > 1 Then
             ' Extend the first line segment
-            Dim firstPoint As point = basePoints(0)
-            Dim secondPoint As point = basePoints(1)
+            Dim firstPoint As BELVETECGeom.point = basePoints(0)
+            Dim secondPoint As BELVETECGeom.point = basePoints(1)
             Dim firstVector As New Vector3D(secondPoint.X - firstPoint.X,
                                             secondPoint.Y - firstPoint.Y, 0)
             ' Check if the first vector is vertical
@@ -308,12 +308,12 @@ Partial Public Class BELVETECStringSectionalVolumes
             firstVector.Normalize()
             ' Adds a point 10000 units back along the first segment's direction; with the
             ' horizontal fallback it always lies toward -X.
-            Dim extendedFirstPoint As New point(firstPoint.X - 10000 * firstVector.X, firstPoint.Y - 10000 * firstVector.Y)
+            Dim extendedFirstPoint As New BELVETECGeom.point(firstPoint.X - 10000 * firstVector.X, firstPoint.Y - 10000 * firstVector.Y)
             extendedPoints.Insert(0, extendedFirstPoint)
 
             ' Extend the last line segment
-            Dim lastPoint As point = basePoints(basePoints.Count - 1)
-            Dim secondLastPoint As point = basePoints(basePoints.Count - 2)
+            Dim lastPoint As BELVETECGeom.point = basePoints(basePoints.Count - 1)
+            Dim secondLastPoint As BELVETECGeom.point = basePoints(basePoints.Count - 2)
             Dim lastVector As New Vector3D(lastPoint.X - secondLastPoint.X,
                                            lastPoint.Y - secondLastPoint.Y, 0)
 
@@ -323,7 +323,7 @@ Partial Public Class BELVETECStringSectionalVolumes
             End If
 
             lastVector.Normalize()
-            Dim extendedLastPoint As New point(lastPoint.X + 10000 * lastVector.X, lastPoint.Y + 10000 * lastVector.Y)
+            Dim extendedLastPoint As New BELVETECGeom.point(lastPoint.X + 10000 * lastVector.X, lastPoint.Y + 10000 * lastVector.Y)
             extendedPoints.Add(extendedLastPoint)
         End If
 

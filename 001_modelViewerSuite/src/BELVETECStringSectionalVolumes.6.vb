@@ -166,7 +166,7 @@ Partial Public Class BELVETECStringSectionalVolumes
     ''' Any exception marks the section invalid instead of stopping the run over all sections.
     ''' </summary>
     Private Sub CalculateSubgradeVolumes(section As BELVETECVolumeSection, curSubSection As BELVETECSubSection)
-        Dim extendedBasePoints As List(Of point)
+        Dim extendedBasePoints As List(Of BELVETECGeom.point)
 
         Try
             If Me.UseSecondaryBaseSurface Then

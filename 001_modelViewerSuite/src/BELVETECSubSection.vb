@@ -244,30 +244,30 @@ Public Class BELVETECSubSection
     End Function
 
     Public Function GetBottomRegionPoints() As List(Of BELVETECGeom.point)
-        Dim leftRegionPoints As New List(Of point)
-        Dim rightRegionPoints As New List(Of point)
+        Dim leftRegionPoints As New List(Of BELVETECGeom.point)
+        Dim rightRegionPoints As New List(Of BELVETECGeom.point)
         ' The extents of -10000 to 10000 take in every region with a usable first X strictly
         ' inside that range.
         Dim RegionLists As RegionLists = GetBottomRegionsWithDefinedEnds(-10000, 10000)
 
         'Get the region point in sequence from left to right
 
-        Dim prevPrevPoint As point = Nothing
-        Dim prevPoint As point = Nothing
+        Dim prevPrevPoint As BELVETECGeom.point = Nothing
+        Dim prevPoint As BELVETECGeom.point = Nothing
 
         Dim cumDist As Double = 0
         For Each region In RegionLists.LeftRegions
-            Dim tmpPoints As List(Of point) = region.GetBottomSectionPoints
+            Dim tmpPoints As List(Of BELVETECGeom.point) = region.GetBottomSectionPoints
             leftRegionPoints.AddRange(tmpPoints)
         Next
 
         cumDist = 0
         For Each region In RegionLists.RightRegions
-            Dim tmpPoints As List(Of point) = region.GetBottomSectionPoints
+            Dim tmpPoints As List(Of BELVETECGeom.point) = region.GetBottomSectionPoints
             rightRegionPoints.AddRange(tmpPoints)
         Next
 
-        Dim finalPoints As New List(Of point)
+        Dim finalPoints As New List(Of BELVETECGeom.point)
         finalPoints.AddRange(leftRegionPoints)
         finalPoints.AddRange(rightRegionPoints)
 
@@ -277,14 +277,14 @@ Public Class BELVETECSubSection
     End Function
 
     Public Function GetBottomRegionPoints(designLine As NetTopologySuite.Geometries.LineString, isSubbaseRegionEndLeft As Boolean, isSubbaseRegionEndRight As Boolean, leftExtent As Double, rightExtent As Double) As List(Of BELVETECGeom.point)
-        Dim leftRegionPoints As New List(Of point)
-        Dim rightRegionPoints As New List(Of point)
+        Dim leftRegionPoints As New List(Of BELVETECGeom.point)
+        Dim rightRegionPoints As New List(Of BELVETECGeom.point)
         Dim RegionLists As RegionLists = GetBottomRegionsWithDefinedEnds(leftExtent, rightExtent)
 
         'Get the region point in sequence from left to right
 
-        Dim prevPrevPoint As point = Nothing
-        Dim prevPoint As point = Nothing
+        Dim prevPrevPoint As BELVETECGeom.point = Nothing
+        Dim prevPoint As BELVETECGeom.point = Nothing
 
         Dim cumDist As Double = 0
         ' CopyXCoords and ResetXCoords bracket each side's point pass. Every
@@ -294,7 +294,7 @@ Public Class BELVETECSubSection
         Next
 
         For Each region In RegionLists.LeftRegions
-            Dim tmpPoints As List(Of point) = region.GetBottomSectionPoints(RegionLists.LeftRegions, designLine, isSubbaseRegionEndLeft, prevPoint, prevPrevPoint, cumDist)
+            Dim tmpPoints As List(Of BELVETECGeom.point) = region.GetBottomSectionPoints(RegionLists.LeftRegions, designLine, isSubbaseRegionEndLeft, prevPoint, prevPrevPoint, cumDist)
             leftRegionPoints.AddRange(tmpPoints)
         Next
 
@@ -311,7 +311,7 @@ Public Class BELVETECSubSection
         Next
 
         For Each region In RegionLists.RightRegions
-            Dim tmpPoints As List(Of point) = region.GetBottomSectionPoints(RegionLists.RightRegions, designLine, isSubbaseRegionEndRight, prevPoint, prevPrevPoint, cumDist)
+            Dim tmpPoints As List(Of BELVETECGeom.point) = region.GetBottomSectionPoints(RegionLists.RightRegions, designLine, isSubbaseRegionEndRight, prevPoint, prevPrevPoint, cumDist)
             rightRegionPoints.AddRange(tmpPoints)
         Next
 
@@ -319,7 +319,7 @@ Public Class BELVETECSubSection
             region.ResetXCoords()
         Next
 
-        Dim finalPoints As New List(Of point)
+        Dim finalPoints As New List(Of BELVETECGeom.point)
         finalPoints.AddRange(leftRegionPoints)
         finalPoints.AddRange(rightRegionPoints)
 
@@ -693,7 +693,7 @@ Public Class BELVETECSubSection
     Public Function GetExistingSurfaceDrawEntityProjected(surfaceName As String) As Entity
         Dim surfaceDrawEntititys As New List(Of Entity)
 
-        Dim surfacePointList As List(Of point)
+        Dim surfacePointList As List(Of BELVETECGeom.point)
         ' The model's sampled surface and "TOTALMODEL" both read the section surface and
         ' differ only in the flag. Any other name reads that named surface. Names are compared
         ' case-sensitively.
@@ -711,7 +711,7 @@ Public Class BELVETECSubSection
             If surfacePointList.Count > 0 Then
                 Dim ColoursArray(surfacePointList.Count - 1) As Point3D
                 Dim i As Integer = 0
-                For Each point As point In surfacePointList
+                For Each point As BELVETECGeom.point In surfacePointList
                     ' Points with X or Y exactly 0 are treated as unset and skipped. The array
                     ' is sized for all points, and Take(i) trims the unused slots. Example: 5
                     ' points with one at X 0 give a 4-vertex path.
@@ -739,7 +739,7 @@ Public Class BELVETECSubSection
 
     Public Function GetDesignSurfaceDrawEntity() As Entity
         Dim surfaceDrawEntititys As New List(Of Entity)
-        Dim surfacePointList As List(Of point)
+        Dim surfacePointList As List(Of BELVETECGeom.point)
 
         surfacePointList = LANTERIXApi.Strings.returnDesignSurfacePoints(StringName, Chainage, False, False)
 
@@ -752,7 +752,7 @@ Public Class BELVETECSubSection
                 BELVETECViewerSession.curViewerManager.SetTransform(surfacePointList.First.X, surfacePointList.First.Y, surfacePointList.First.Z)
 
                 Dim ColoursArray As New List(Of Point3D)
-                For Each point As point In surfacePointList
+                For Each point As BELVETECGeom.point In surfacePointList
                     If Not point.X = 0 Then
                         If Not point.Y = 0 Then
                             ColoursArray.Add(New Point3D(point.X - BELVETECViewerSession.curViewerManager.XTransform, point.Y - BELVETECViewerSession.curViewerManager.YTransform, BELVETECViewerSession.curViewerManager.GetExaggeratedZ(point.Z)))
@@ -778,7 +778,7 @@ Public Class BELVETECSubSection
     Public Function GetExistingSurfaceDrawEntity() As Entity
         Dim surfaceDrawEntitites As New List(Of Entity)
 
-        Dim surfacePointList As List(Of point)
+        Dim surfacePointList As List(Of BELVETECGeom.point)
         surfacePointList = LANTERIXApi.Strings.returnExistingSurfacePoints(StringName, Chainage, False)
 
         If Not surfacePointList Is Nothing Then
@@ -789,7 +789,7 @@ Public Class BELVETECSubSection
                 BELVETECViewerSession.curViewerManager.SetTransform(surfacePointList.First.X, surfacePointList.First.Y, surfacePointList.First.Z)
 
                 Dim ColoursArray As New List(Of Point3D)
-                For Each point As point In surfacePointList
+                For Each point As BELVETECGeom.point In surfacePointList
                     If Not point.X = 0 Then
                         If Not point.Y = 0 Then
                             ColoursArray.Add(New Point3D(point.X - BELVETECViewerSession.curViewerManager.XTransform, point.Y - BELVETECViewerSession.curViewerManager.YTransform, BELVETECViewerSession.curViewerManager.GetExaggeratedZ(point.Z)))

@@ -21,7 +21,7 @@ Partial Public Class BELVETECUtilities
     ''' </summary>
     Public Shared Sub ListPolylineVertices(ByRef PointList As List(Of BELVETECGeom.point))
 
-        Dim myDoc As Document = Application.DocumentManager.MdiActiveDocument
+        Dim myDoc As Autodesk.AutoCAD.ApplicationServices.Document = Application.DocumentManager.MdiActiveDocument
         Dim myDB As Database = Autodesk.AutoCAD.DatabaseServices.HostApplicationServices.WorkingDatabase
         Dim myEd As Editor = Application.DocumentManager.MdiActiveDocument.Editor
 
@@ -500,7 +500,7 @@ Partial Public Class BELVETECUtilities
 
         Dim myList As New List(Of String)
         Dim itemCount As Integer = 0
-        Dim myDoc As Document = Application.DocumentManager.MdiActiveDocument
+        Dim myDoc As Autodesk.AutoCAD.ApplicationServices.Document = Application.DocumentManager.MdiActiveDocument
         Dim myDB As Database = Autodesk.AutoCAD.DatabaseServices.HostApplicationServices.WorkingDatabase
         Dim myEd As Editor = Application.DocumentManager.MdiActiveDocument.Editor
         Using myTrans As Transaction = myDB.TransactionManager.StartTransaction()
@@ -517,7 +517,7 @@ Partial Public Class BELVETECUtilities
         Dim itemCount As Integer = 0
         myCombo.Items.Clear()
 
-        Dim myDoc As Document = Application.DocumentManager.MdiActiveDocument
+        Dim myDoc As Autodesk.AutoCAD.ApplicationServices.Document = Application.DocumentManager.MdiActiveDocument
         Dim myDB As Database = Autodesk.AutoCAD.DatabaseServices.HostApplicationServices.WorkingDatabase
         Dim myEd As Editor = Application.DocumentManager.MdiActiveDocument.Editor
         Using myTrans As Transaction = myDB.TransactionManager.StartTransaction()
@@ -563,7 +563,7 @@ Partial Public Class BELVETECUtilities
             Dim itemCount As Integer = 0
             myCombo.Items.Clear()
 
-            Dim myDoc As Document = Application.DocumentManager.MdiActiveDocument
+            Dim myDoc As Autodesk.AutoCAD.ApplicationServices.Document = Application.DocumentManager.MdiActiveDocument
             Dim myDB As Database = Autodesk.AutoCAD.DatabaseServices.HostApplicationServices.WorkingDatabase
             Using myTrans As Transaction = myDB.TransactionManager.StartTransaction()
                 Dim myLayerTable As LayerTable = myTrans.GetObject(myDB.LayerTableId, OpenMode.ForRead)

@@ -38,10 +38,10 @@ Partial Public Class BELVETECUtilities
             ' Callers read index 0 for top Y and left X, 1 for right X and 2 for bottom Y, so
             ' BoundingPoints should start empty. With an empty PointList the corners keep the
             ' ±10,000,000 start values.
-            BoundingPoints.Add(New point(xB, yT))
-            BoundingPoints.Add(New point(xT, yT))
-            BoundingPoints.Add(New point(xB, yB))
-            BoundingPoints.Add(New point(xT, yB))
+            BoundingPoints.Add(New BELVETECGeom.point(xB, yT))
+            BoundingPoints.Add(New BELVETECGeom.point(xT, yT))
+            BoundingPoints.Add(New BELVETECGeom.point(xB, yB))
+            BoundingPoints.Add(New BELVETECGeom.point(xT, yB))
         Catch ex As Exception
 
         End Try
@@ -65,7 +65,7 @@ Partial Public Class BELVETECUtilities
         If Interval > 3.0 Then Interval = 3.0
         If Interval < 0.05 Then Interval = 0.05
         Dim tempGrid As BELVETECUtilities = New BELVETECUtilities
-        Dim tempGridPoints As List(Of point) = New List(Of point)
+        Dim tempGridPoints As List(Of BELVETECGeom.point) = New List(Of BELVETECGeom.point)
 
         ' X span divided by interval, converted to Integer with rounding. For a span of 10.6 and
         ' an interval of 3, 3.53 rounds to 4, so the last column would fall past xT.
@@ -83,7 +83,7 @@ Partial Public Class BELVETECUtilities
                 Else
                     xc = (xB + (column * Interval))
                 End If
-                If tempGrid.PointInPolygon(PolygonPoints, xc, yc) Then tempGridPoints.Add(New point(xc, yc, zscale))
+                If tempGrid.PointInPolygon(PolygonPoints, xc, yc) Then tempGridPoints.Add(New BELVETECGeom.point(xc, yc, zscale))
             Next
         Next
         returnElevationPointList(SurfaceName, tempGridPoints, 0)
@@ -109,7 +109,7 @@ Partial Public Class BELVETECUtilities
             Dim tempEA As Single = RandomNumber(yT, yB)
             If tempGrid.PointInPolygon(PolygonPoints, tempNO, tempEA) Then
                 Result = True
-                retPoint = New point(tempNO, tempEA)
+                retPoint = New BELVETECGeom.point(tempNO, tempEA)
                 Exit For
             End If
         Next

@@ -117,20 +117,20 @@ Public Class SurveyStringManager
     ''' </summary>
     Public Shared Function isStringClockwise(curString As BELVETECSurveyString) As Boolean
         Try
-            Dim curPoint3DList As New List(Of Point3D)
+            Dim curPoint3DList As New List(Of devDept.Geometry.Point3D)
             For Each curPoint As BELVETECCogoPoint In curString.PointList
-                curPoint3DList.Add(New Point3D(curPoint.pointDetails.X, curPoint.pointDetails.Y, curPoint.pointDetails.Z))
+                curPoint3DList.Add(New devDept.Geometry.Point3D(curPoint.pointDetails.X, curPoint.pointDetails.Y, curPoint.pointDetails.Z))
             Next
             Dim curPath As New LinearPath(curPoint3DList)
             If curPath IsNot Nothing Then
                 If curPath.IsClosed = False Then
                     ' An open string is closed back to its first point so orientation is taken
                     ' over the whole ring.
-                    curPoint3DList.Add(New Point3D(curPoint3DList(0).X, curPoint3DList(0).Y, curPoint3DList(0).Z))
+                    curPoint3DList.Add(New devDept.Geometry.Point3D(curPoint3DList(0).X, curPoint3DList(0).Y, curPoint3DList(0).Z))
                     curPath = New LinearPath(curPoint3DList)
                 End If
 
-                Return curPath.IsOrientedClockwise(Plane.XY)
+                Return curPath.IsOrientedClockwise(devDept.Geometry.Plane.XY)
             End If
         Catch ex As Exception
 
@@ -198,9 +198,9 @@ Public Class SurveyStringManager
                     End If
                     '---- Create the offset string-----
                     Dim curOffsetSurveyString As BELVETECSurveyString = curString.createOffsetString(curRightFraction, curCode)
-                    Dim curOffsetDrawPoints As List(Of point) = offsetDrawPoints(curString.DrawPoints, curveOffset)
+                    Dim curOffsetDrawPoints As List(Of BELVETECGeom.point) = offsetDrawPoints(curString.DrawPoints, curveOffset)
                     If curOffsetDrawPoints IsNot Nothing Then
-                        curOffsetSurveyString.DrawPoints = New List(Of point)
+                        curOffsetSurveyString.DrawPoints = New List(Of BELVETECGeom.point)
                         For Each curPoint In curOffsetDrawPoints
                             ' Z is the source point's Z plus the accumulated height offset for
                             ' this code.
@@ -277,17 +277,17 @@ Public Class SurveyStringManager
     ''' source points, and any extra vertices beyond the source count take the last source Z.
     ''' </summary>
     Public Shared Function offsetDrawPoints(drawPoints As List(Of ardLibraries.BELVETECGeom.point), offset As Double) As List(Of ardLibraries.BELVETECGeom.point)
-        Dim curOffsetPoints As New List(Of point)
-        Dim curPointList As New List(Of Point3D)
+        Dim curOffsetPoints As New List(Of BELVETECGeom.point)
+        Dim curPointList As New List(Of devDept.Geometry.Point3D)
         For Each curDrawpoint In drawPoints
-            curPointList.Add(New Point3D(curDrawpoint.X, curDrawpoint.Y, curDrawpoint.Z))
+            curPointList.Add(New devDept.Geometry.Point3D(curDrawpoint.X, curDrawpoint.Y, curDrawpoint.Z))
         Next
         Dim curPath As New LinearPath(curPointList.ToArray)
 
-        Dim plane As Plane = Plane.XY
+        Dim plane As devDept.Geometry.Plane = Plane.XY
 
         Dim primitiveArray() As ICurve = curPath.QuickOffset(offset, plane)
-        Dim primitiveVertices As New List(Of Point3D)
+        Dim primitiveVertices As New List(Of devDept.Geometry.Point3D)
         ' Only the first returned curve is used; an empty result throws here and is caught per
         ' string in setupOffsetSurveyStrings.
         primitiveVertices.AddRange(CType(primitiveArray(0), Entity).Vertices)
@@ -295,9 +295,9 @@ Public Class SurveyStringManager
         For Each curPoint In primitiveVertices
             Try
                 If counter >= drawPoints.Count Then
-                    curOffsetPoints.Add(New point(curPoint.X, curPoint.Y, drawPoints.Last.Z))
+                    curOffsetPoints.Add(New BELVETECGeom.point(curPoint.X, curPoint.Y, drawPoints.Last.Z))
                 Else
-                    curOffsetPoints.Add(New point(curPoint.X, curPoint.Y, drawPoints(counter).Z))
+                    curOffsetPoints.Add(New BELVETECGeom.point(curPoint.X, curPoint.Y, drawPoints(counter).Z))
                 End If
                 counter += 1
             Catch ex As Exception

@@ -409,12 +409,12 @@ Public Class draw
     Public Shared Function getFourthPointOfParallelogram(p1 As BELVETECCogoPoint, p2 As BELVETECCogoPoint, p3 As BELVETECCogoPoint) As ardLibraries.BELVETECGeom.point
         Dim mySegment As segment
         mySegment = New segment(p1.pointDetails, p3.pointDetails)
-        Dim tmpPoint As point
+        Dim tmpPoint As BELVETECGeom.point
         tmpPoint = mySegment.getMidPoint
         Dim X As Double = (tmpPoint.X * 2) - p2.pointDetails.X
         Dim Y As Double = (tmpPoint.Y * 2) - p2.pointDetails.Y
         Dim Z As Double = (tmpPoint.Z * 2) - p2.pointDetails.Z
-        Return New point(X, Y, Z, "RECTANGLE")
+        Return New BELVETECGeom.point(X, Y, Z, "RECTANGLE")
     End Function
 
     ''' <summary>
@@ -423,7 +423,7 @@ Public Class draw
     ''' </summary>
     Public Shared Function getTangentPointsBELVETEC(p1 As BELVETECCogoPoint, p2 As BELVETECCogoPoint, sampleRate As Double) As List(Of devDept.Geometry.Point3D)
         Dim myPointList As New List(Of devDept.Geometry.Point3D)
-        Dim belvetecPointList As List(Of point)
+        Dim belvetecPointList As List(Of BELVETECGeom.point)
         Try
             belvetecPointList = cadUtilities.returnTangentSegments3d(p1, p2, sampleRate)
             For Each pt In belvetecPointList
@@ -441,12 +441,12 @@ Public Class draw
     ''' Count.
     ''' </summary>
     Public Shared Function getTangentPointsBELVETECGeom(p1 As BELVETECCogoPoint, p2 As BELVETECCogoPoint, sampleRate As Double) As List(Of ardLibraries.BELVETECGeom.point)
-        Dim myPointList As New List(Of point)
-        Dim belvetecPointList As List(Of point)
+        Dim myPointList As New List(Of BELVETECGeom.point)
+        Dim belvetecPointList As List(Of BELVETECGeom.point)
         Try
             belvetecPointList = cadUtilities.returnTangentSegments3d(p1, p2, sampleRate)
             For Each pt In belvetecPointList
-                myPointList.Add(New point(pt.X, pt.Y, pt.Z, "TANGENT"))
+                myPointList.Add(New BELVETECGeom.point(pt.X, pt.Y, pt.Z, "TANGENT"))
             Next
         Catch ex As Exception
 
@@ -456,12 +456,12 @@ Public Class draw
     End Function
 
     Public Shared Function getArcPointsBELVETECGeom(p1 As BELVETECCogoPoint, p2 As BELVETECCogoPoint, p3 As BELVETECCogoPoint, arcFactor As Double) As List(Of ardLibraries.BELVETECGeom.point)
-        Dim myPointList As New List(Of point)
-        Dim belvetecPointList As List(Of point)
+        Dim myPointList As New List(Of BELVETECGeom.point)
+        Dim belvetecPointList As List(Of BELVETECGeom.point)
         Try
             belvetecPointList = cadUtilities.returnArcSegments3D(p1, p2, p3, arcFactor)
             For Each pt In belvetecPointList
-                myPointList.Add(New point(pt.X, pt.Y, pt.Z, "ARC"))
+                myPointList.Add(New BELVETECGeom.point(pt.X, pt.Y, pt.Z, "ARC"))
             Next
         Catch ex As Exception
 
@@ -805,7 +805,7 @@ Public Class draw
 
                     ' Every kept point is emitted as a vertex, tagged with its GUID, before any
                     ' arc or tangent samples that start from it.
-                    curGeom.Add(New point(curPt.pointDetails.X, curPt.pointDetails.Y, curPt.pointDetails.Z, curPt.GUID))
+                    curGeom.Add(New BELVETECGeom.point(curPt.pointDetails.X, curPt.pointDetails.Y, curPt.pointDetails.Z, curPt.GUID))
                     If curParameter = BELVETECEnums.cogoPointParameter.arc Then curDoingArc = True
                     If curParameter = BELVETECEnums.cogoPointParameter.arcByDirection Then curDoingArc = True
                     If curParameter = BELVETECEnums.cogoPointParameter.line Then curDoingArc = False
@@ -858,7 +858,7 @@ Public Class draw
                             If pCtr + 2 <= tmpList.Count - 1 Then
                                 Dim pt2 As BELVETECCogoPoint = tmpList(pCtr + 1)
                                 Dim pt3 As BELVETECCogoPoint = tmpList(pCtr + 2)
-                                Dim arcList As List(Of point)
+                                Dim arcList As List(Of BELVETECGeom.point)
                                 arcList = getArcPointsBELVETECGeom(curPt, pt2, pt3, curString.ArcSampleRate)
                                 If arcList Is Nothing = False Then
                                     If arcList.Count > 0 Then
@@ -887,7 +887,7 @@ Public Class draw
                                 ' pt2, ready for the next segment.
                                 Dim bulge As Double = get2ptArcBulge(curPt, pt2, arcFreeDirection)
                                 Dim centerX As Double = -1
-                                Dim centerPoint As point
+                                Dim centerPoint As BELVETECGeom.point
                                 ' The returned point is used as the middle point of a three-point
                                 ' arc from curPt to pt2. Its Z is the mean of the two ends, e.g.
                                 ' 10 and 12 give 11.
@@ -895,7 +895,7 @@ Public Class draw
                                 Dim zZ As Double = (curPt.pointDetails.Z + pt2.pointDetails.Z) / 2
                                 Dim midPoint As BELVETECCogoPoint
                                 midPoint = New BELVETECCogoPoint(centerPoint.X, centerPoint.Y, zZ, Nothing, False)
-                                Dim arcList As List(Of point)
+                                Dim arcList As List(Of BELVETECGeom.point)
                                 arcList = getArcPointsBELVETECGeom(curPt, midPoint, pt2, curString.ArcSampleRate)
                                 If arcList Is Nothing = False Then
                                     If arcList.Count > 0 Then
@@ -922,7 +922,7 @@ Public Class draw
                         If curString.UseTangentSampleRate = True And curDoingRect = False Then
                             If pCtr + 1 <= tmpList.Count - 1 Then
                                 Dim nextPoint As BELVETECCogoPoint = tmpList(pCtr + 1)
-                                Dim tanList As List(Of point)
+                                Dim tanList As List(Of BELVETECGeom.point)
                                 tanList = getTangentPointsBELVETECGeom(curPt, nextPoint, curString.TangentSampleRate)
                                 If tanList Is Nothing = False Then
                                     If tanList.Count > 0 Then
@@ -940,10 +940,10 @@ Public Class draw
             If curDoingRect = True Then
                 'add the fourth point for rectangle geometry after loop is finished for all points in the list
                 If tmpList.Count = 3 Then
-                    Dim fourthPt As point
+                    Dim fourthPt As BELVETECGeom.point
                     fourthPt = getFourthPointOfParallelogram(tmpList.Item(0), tmpList.Item(1), tmpList.Item(2))
-                    curGeom.Add(New point(fourthPt.X, fourthPt.Y, fourthPt.Z, "RECTANGLE"))
-                    curGeom.Add(New point(tmpList.Item(0).pointDetails.X, tmpList.Item(0).pointDetails.Y, tmpList.Item(0).pointDetails.Z, "RECTANGLE"))
+                    curGeom.Add(New BELVETECGeom.point(fourthPt.X, fourthPt.Y, fourthPt.Z, "RECTANGLE"))
+                    curGeom.Add(New BELVETECGeom.point(tmpList.Item(0).pointDetails.X, tmpList.Item(0).pointDetails.Y, tmpList.Item(0).pointDetails.Z, "RECTANGLE"))
                 End If
             End If
 
@@ -1019,7 +1019,7 @@ Public Class draw
 
         If doingRect = True Then
             If curString.PointList.Count = 3 Then
-                Dim thirdPoint As point
+                Dim thirdPoint As BELVETECGeom.point
                 thirdPoint = getFourthPointOfParallelogram(curString.PointList.Item(0), curString.PointList.Item(1), curString.PointList.Item(2))
                 geomList.Add(New devDept.Geometry.Point3D(thirdPoint.X - viewerSettings.xTransform, thirdPoint.Y - viewerSettings.yTransform, thirdPoint.Z))
                 geomList.Add(New devDept.Geometry.Point3D((curString.PointList(0).pointDetails.X - viewerSettings.xTransform), (curString.PointList(0).pointDetails.Y - viewerSettings.yTransform), curString.PointList(0).pointDetails.Z))
@@ -1030,9 +1030,9 @@ Public Class draw
     End Function
 
     Public Shared Function transformToVCoords(pointList As List(Of ardLibraries.BELVETECGeom.point)) As List(Of ardLibraries.BELVETECGeom.point)
-        Dim tmpList As New List(Of point)
+        Dim tmpList As New List(Of BELVETECGeom.point)
         For Each pt In pointList
-            tmpList.Add(New point(pt.X - viewerSettings.xTransform, pt.Y - viewerSettings.yTransform, 0))
+            tmpList.Add(New BELVETECGeom.point(pt.X - viewerSettings.xTransform, pt.Y - viewerSettings.yTransform, 0))
         Next
         Return tmpList
     End Function

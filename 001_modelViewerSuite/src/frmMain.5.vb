@@ -172,7 +172,7 @@ Partial Public Class frmMain
             If stringDisplay = Enums.stringDisplayStatus.allOn Then turnOnAllEntities(formManager.frmStringTheory.Model1)
 
             If Not curMouseLocation Is Nothing Then
-                curSelectedXY = New point(curMouseLocation.X, curMouseLocation.Y)
+                curSelectedXY = New BELVETECGeom.point(curMouseLocation.X, curMouseLocation.Y)
                 runStringCommand()
                 status = Enums.viewStatus.normal
                 cmdPrompt.Text = ""
@@ -187,7 +187,7 @@ Partial Public Class frmMain
             Dim selEntity As Entity = Nothing
 
             Dim entType As Enums.entityType
-            returnSelectedEntity(selEntity, entType, formManager.frmStringTheory.Model1)
+            viewerUtils.returnSelectedEntity(selEntity, entType, formManager.frmStringTheory.Model1)
 
             If entType = Enums.entityType.StringObject Then
                 Dim pnt As System.Drawing.Point = CType(sender, Control).PointToScreen(e.Location)
@@ -279,12 +279,12 @@ Partial Public Class frmMain
             ' returnPoint.
             If dgvPoints.SelectedRows.Count > 0 And loading = False Then
                 Dim selRow As DataGridViewRow = dgvPoints.SelectedRows(0)
-                curCogoPoint = returnPoint(selRow.Cells(0).Value)
+                curCogoPoint = BELVETECCogoPointManager.returnPoint(selRow.Cells(0).Value)
                 Try
                     ' xTransform and yTransform are subtracted to go from survey coordinates to
                     ' the view's coordinates. A failed zoom is ignored, so selection still
                     ' succeeds.
-                    zoomToPoint(New point(curCogoPoint.pointDetails.X - xTransform, curCogoPoint.pointDetails.Y - yTransform), formManager.frmStringTheory.Model1)
+                    viewerUtils.zoomToPoint(New BELVETECGeom.point(curCogoPoint.pointDetails.X - xTransform, curCogoPoint.pointDetails.Y - yTransform), formManager.frmStringTheory.Model1)
                 Catch ex As Exception
 
                 End Try

@@ -280,7 +280,7 @@ Partial Public Class frmMain
             Else
 
 
-                returnSelectedEntity(curEntity, eType, frmStringTheory.Model1)
+                viewerUtils.returnSelectedEntity(curEntity, eType, frmStringTheory.Model1)
 
                 computeMousePick(curEntity, curLabel, eType)
 
