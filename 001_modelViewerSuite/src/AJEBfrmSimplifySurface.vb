@@ -42,7 +42,7 @@ Public Class AJEBfrmSimplifySurface
                 If ardLibraries.modPublics.zdat.mysurface.iscivil3d(surfaceIndex) = True Then
                     modsurf = BELVETECSurfaceUtilities.convertCivil3DSurfaceToKato(selectedSurface, False, False, False, True)
                 Else
-                    modsurf = BELVETECSurfaceUtilities.convertCSDSurfaceToKato(selectedSurface, False, False, False, True)
+                    modsurf = BELVETECSurfaceUtilities.convertLANTERIXSurfaceToKato(selectedSurface, False, False, False, True)
                 End If
                 lblInfo.Text = "Original point count: " & modsurf.eyeShotMesh.Vertices.Count
                 Dim cloud As New devDept.Eyeshot.Entities.PointCloud(modsurf.eyeShotMesh.Vertices)

@@ -148,7 +148,7 @@ Partial Public Class AJEBfrmSubgradeEditor
 
     Private Sub ribBtnPipeNetworks_Click(sender As Object, e As EventArgs) Handles ribBtnPipeNetworks.Click
         If curSubModel IsNot Nothing Then
-            Dim frmObj As New AJEBfrmVisPipePitDisplay(eyeshotModelType.subgradeEditor)
+            Dim frmObj As New AJEBfrmVisPipePitDisplay(BELVETECEnums.eyeshotModelType.subgradeEditor)
             CADApp.ShowModalDialog(frmObj)
 
             ' curSubModel is tested again after the modal dialog returns, before it is redrawn.
@@ -216,7 +216,7 @@ Partial Public Class AJEBfrmSubgradeEditor
     End Sub
 
     Private Sub ribBtnManageCAD_Click(sender As Object, e As EventArgs) Handles ribBtnManageCAD.Click
-        Dim frmObj As New AJEBfrmVisManageCAD(eyeshotModelType.subgradeEditor)
+        Dim frmObj As New AJEBfrmVisManageCAD(BELVETECEnums.eyeshotModelType.subgradeEditor)
         CADApp.ShowModalDialog(frmObj)
     End Sub
 

@@ -215,7 +215,7 @@ Public Class AJEBfrmSubgradeSectionStyle
         LANTERIXApi.Model.setupSubgradeData(True, False)
 
         Dim featureLines = LANTERIXApi.Model.returnModelStringsAsFeatureLines(modelName, False)
-        Dim includedStrings As List(Of String) = BELVETECSubUtils.GetIncludedCSDStrings(featureLines, modelLayerOnly)
+        Dim includedStrings As List(Of String) = BELVETECSubUtils.GetIncludedLANTERIXStrings(featureLines, modelLayerOnly)
 
         For Each curString In includedStrings
             Dim chainages = LANTERIXApi.Strings.returnChainageListAll(curString)

@@ -27,7 +27,7 @@ Partial Public Class AJEBfrmVisualisation
     Private Sub Reset()
         Try
 
-            RefreshFilePath = datafolder & "modelViewer.dat"
+            RefreshFilePath = zdat.filePaths.datafolder & "modelViewer.dat"
 
             RunLocally = False
             XTransform = -9999
@@ -148,7 +148,7 @@ Partial Public Class AJEBfrmVisualisation
     Public Sub LoadModelViewer(ShowToggleDisplay As Boolean)
 
         AJEBDPIScaling.RescaleToolStripControls(Me.StatusStrip1)
-        RefreshFilePath = datafolder & "modelViewer.dat"
+        RefreshFilePath = zdat.filePaths.datafolder & "modelViewer.dat"
         InitRibbon(Me.Ribbon1, Me)
 
         BELVETECTimers.init()
@@ -164,17 +164,17 @@ Partial Public Class AJEBfrmVisualisation
 
             If RunLocally Then
                 Me.ToolStripStatusLabel1.Text = "All data loaded locally."
-                AJEBclsModelStyle.MaterialGroupsPath = datafolder & "Visualisation\MaterialGroups.xml"
-                AJEBclsModelStyle.StylesPath = datafolder & "Visualisation\Styles\"
-                AJEBclsModelStyle.TexturesPath = datafolder & "Visualisation\Textures\"
-                AJEBclsModelStyle.DefaultsPath = datafolder & "Visualisation\"
-                AJEBclsVisLabels.LabelStylePath = datafolder & "Visualisation\Label Styles\"
+                AJEBclsModelStyle.MaterialGroupsPath = zdat.filePaths.datafolder & "Visualisation\MaterialGroups.xml"
+                AJEBclsModelStyle.StylesPath = zdat.filePaths.datafolder & "Visualisation\Styles\"
+                AJEBclsModelStyle.TexturesPath = zdat.filePaths.datafolder & "Visualisation\Textures\"
+                AJEBclsModelStyle.DefaultsPath = zdat.filePaths.datafolder & "Visualisation\"
+                AJEBclsVisLabels.LabelStylePath = zdat.filePaths.datafolder & "Visualisation\Label Styles\"
 
             End If
 
             ' A stored status of "Computing" means the last update did not finish. The display
             ' settings dialog opens before refreshing, so the surface setup can be changed first.
-            If status = "Computing" Then
+            If BELVETECVisLocalMVSettings.status = "Computing" Then
 
                 MsgBox("Model Viewer has detected a problem when last updating the model. Please review the surface display settings." & vbNewLine & vbNewLine & "Note: This issue might be occurring due to how some surfaces are trimming the Base Surface", MsgBoxStyle.Information, "Model Viewer")
                 Dim f As New AJEBfrmVisToggleDisplay

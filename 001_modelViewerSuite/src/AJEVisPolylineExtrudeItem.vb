@@ -8,3 +8,12 @@ Public Class AJEVisPolylineExtrudeItem
     Public closed As Boolean = True
     Public maxHeight As Double = 0
 End Class
+
+''' <summary>
+''' The winding number of a closed polyline (AJEBCADUtilities.polyWindingNumber): traced
+''' anticlockwise it turns through +2π, clockwise through −2π.
+''' </summary>
+Public Enum Winding
+    Clockwise = -1
+    AntiClockwise = 1
+End Enum

@@ -16,11 +16,11 @@ Public Class BELVETECVolumeSection
     ''' CalculateStrippingArea sums only the list.
     ''' </summary>
     Private _strippingPolygon As Polygon
-    Private _designPoints As New List(Of point)
-    Private _basePoints As New List(Of point)
-    Private _ogBasePoints As New List(Of point)
-    Private _secondaryBasePoints As New List(Of point)
-    Private _subbaseBaseMergePoints As New List(Of point)
+    Private _designPoints As New List(Of BELVETECGeom.point)
+    Private _basePoints As New List(Of BELVETECGeom.point)
+    Private _ogBasePoints As New List(Of BELVETECGeom.point)
+    Private _secondaryBasePoints As New List(Of BELVETECGeom.point)
+    Private _subbaseBaseMergePoints As New List(Of BELVETECGeom.point)
     ''' <summary>
     ''' Unlike the other lists, cut and fill start as Nothing, so CutPolygons and FillPolygons must
     ''' be assigned before CalculateCutArea or CalculateFillArea is called, or the loop throws.
@@ -157,19 +157,19 @@ Public Class BELVETECVolumeSection
     ''' The setter stores the caller's list itself, so later changes to that list show up in this
     ''' section.
     ''' </summary>
-    Public Property DesignPoints As List(Of point)
+    Public Property DesignPoints As List(Of BELVETECGeom.point)
         Get
             Return _designPoints
         End Get
-        Set(value As List(Of point))
+        Set(value As List(Of BELVETECGeom.point))
             _designPoints = value
         End Set
     End Property
-    Public Property BasePoints As List(Of point)
+    Public Property BasePoints As List(Of BELVETECGeom.point)
         Get
             Return _basePoints
         End Get
-        Set(value As List(Of point))
+        Set(value As List(Of BELVETECGeom.point))
             _basePoints = value
         End Set
     End Property
@@ -262,11 +262,11 @@ Public Class BELVETECVolumeSection
             _subgradeDifferencePolygons = value
         End Set
     End Property
-    Public Property SubbaseBaseMergePoints As List(Of point)
+    Public Property SubbaseBaseMergePoints As List(Of BELVETECGeom.point)
         Get
             Return _subbaseBaseMergePoints
         End Get
-        Set(value As List(Of point))
+        Set(value As List(Of BELVETECGeom.point))
             _subbaseBaseMergePoints = value
         End Set
     End Property
@@ -310,19 +310,19 @@ Public Class BELVETECVolumeSection
             _materialCumulative = value
         End Set
     End Property
-    Public Property OgBasePoints As List(Of point)
+    Public Property OgBasePoints As List(Of BELVETECGeom.point)
         Get
             Return _ogBasePoints
         End Get
-        Set(value As List(Of point))
+        Set(value As List(Of BELVETECGeom.point))
             _ogBasePoints = value
         End Set
     End Property
-    Public Property SecondaryBasePoints As List(Of point)
+    Public Property SecondaryBasePoints As List(Of BELVETECGeom.point)
         Get
             Return _secondaryBasePoints
         End Get
-        Set(value As List(Of point))
+        Set(value As List(Of BELVETECGeom.point))
             _secondaryBasePoints = value
         End Set
     End Property

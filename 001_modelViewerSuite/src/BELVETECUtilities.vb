@@ -346,7 +346,7 @@ Partial Public Class BELVETECUtilities
             Dim newSurface As Boolean = False
             If ShowDialog = True Then
 
-                Dim frm As New AJEBfrmLANTERIXSurface(NamePrefix)
+                Dim frm As New AJEBfrmCSDSurface(NamePrefix)
                 ' Points arrive as a flat list of triangle corners, three per triangle, so 300
                 ' points show as 100 triangles.
                 frm.TotalTriangles = CInt(myPoints.Count / 3)

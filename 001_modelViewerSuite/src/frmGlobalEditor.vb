@@ -43,7 +43,7 @@ Public Class frmGlobalEditor
             If Not curPoint Is Nothing Then
                 Dim nextAvailablePointNumber As Long = 0
                 Dim nextAvailableStringNumber As Integer = 0
-                Dim firstParameter As cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.firstCode)
+                Dim firstParameter As BELVETECEnums.cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.firstCode)
                 Dim removedFirstParameterCode As String = BELVETECCogoPointManager.pointParameters.returnRemovedPointParameterFromCode(curPoint.firstCode)
                 Dim firstString As BELVETECSurveyString = getStringContainingPoint(pointGroup, curPoint)
                 Dim firstStringNumber As Integer = 0
@@ -76,11 +76,11 @@ Public Class frmGlobalEditor
                         dgvPoints.Rows.Add()
                         ' Rows.Add appends, so the new row is the last one.
                         Dim curRow As DataGridViewRow = dgvPoints.Rows(dgvPoints.RowCount - 1)
-                        Dim firstParameter As cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.firstCode)
+                        Dim firstParameter As BELVETECEnums.cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.firstCode)
 
-                        Dim secondParameter As cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.secondCode)
-                        Dim thirdParameter As cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.thirdCode)
-                        Dim fourthParameter As cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.fourthCode)
+                        Dim secondParameter As BELVETECEnums.cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.secondCode)
+                        Dim thirdParameter As BELVETECEnums.cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.thirdCode)
+                        Dim fourthParameter As BELVETECEnums.cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.fourthCode)
                         Dim removedFirstParameterCode As String = BELVETECCogoPointManager.pointParameters.returnRemovedPointParameterFromCode(curPoint.firstCode)
                         Dim removedSecondParameterCode As String = BELVETECCogoPointManager.pointParameters.returnRemovedPointParameterFromCode(curPoint.secondCode)
                         Dim removedThirdParameterCode As String = BELVETECCogoPointManager.pointParameters.returnRemovedPointParameterFromCode(curPoint.thirdCode)
@@ -257,7 +257,7 @@ Public Class frmGlobalEditor
 
         If (cboFilterOption.Text = "All") Or (cboFilterOption.Text = "First Parameter") Then
             Try
-                Dim firstParameter As cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.firstCode)
+                Dim firstParameter As BELVETECEnums.cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.firstCode)
                 If BELVETECCogoPointManager.pointParameters.returnParameterAsString(firstParameter).Contains(txtFilter.Text) Then Return True
             Catch ex As Exception
             End Try
@@ -271,7 +271,7 @@ Public Class frmGlobalEditor
         End If
         If (cboFilterOption.Text = "All") Or (cboFilterOption.Text = "Second Parameter") Then
             Try
-                Dim Parameter As cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.secondCode)
+                Dim Parameter As BELVETECEnums.cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.secondCode)
                 If BELVETECCogoPointManager.pointParameters.returnParameterAsString(Parameter).Contains(txtFilter.Text) Then Return True
             Catch ex As Exception
             End Try
@@ -285,7 +285,7 @@ Public Class frmGlobalEditor
         End If
         If (cboFilterOption.Text = "All") Or (cboFilterOption.Text = "Third Parameter") Then
             Try
-                Dim Parameter As cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.thirdCode)
+                Dim Parameter As BELVETECEnums.cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.thirdCode)
                 If BELVETECCogoPointManager.pointParameters.returnParameterAsString(Parameter).Contains(txtFilter.Text) Then Return True
             Catch ex As Exception
             End Try
@@ -300,7 +300,7 @@ Public Class frmGlobalEditor
         End If
         If (cboFilterOption.Text = "All") Or (cboFilterOption.Text = "Fourth Parameter") Then
             Try
-                Dim Parameter As cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.fourthCode)
+                Dim Parameter As BELVETECEnums.cogoPointParameter = BELVETECCogoPointManager.pointParameters.returnPointParameterFromCode(curPoint.fourthCode)
                 If BELVETECCogoPointManager.pointParameters.returnParameterAsString(Parameter).Contains(txtFilter.Text) Then Return True
             Catch ex As Exception
             End Try

@@ -451,12 +451,12 @@ Partial Public Class frmMain
     ''' The display flag is set before updateSurfaceDisplay, which reads it when redrawing.
     ''' </summary>
     Private Sub ribChkShowTriangles_CheckBoxCheckChanged(sender As Object, e As EventArgs) Handles ribChkShowTriangles.CheckBoxCheckChanged
-        showTriangles = ribChkShowTriangles.Checked
+        viewerSettings.showTriangles = ribChkShowTriangles.Checked
         updateSurfaceDisplay(curPointGroup, formManager.frmStringTheory.Model1)
     End Sub
 
     Private Sub ribChkShowContours_CheckBoxCheckChanged(sender As Object, e As EventArgs) Handles ribChkShowContours.CheckBoxCheckChanged
-        showContours = ribChkShowContours.Checked
+        viewerSettings.showContours = ribChkShowContours.Checked
         updateSurfaceDisplay(curPointGroup, formManager.frmStringTheory.Model1)
     End Sub
 
