@@ -155,8 +155,8 @@ Namespace ardLibraries
             Return groups.Keys.ToList()
         End Function
 
-        ''' <summary>Whether the selected object is a COGO point; if so its number (or its GUID when the numbers are not
-        ''' used as point numbers) and position.</summary>
+        ''' <summary>Whether the selected object is a COGO point; if so its number and position (a point's name is its
+        ''' number here, so useNumberAsPN gives the same).</summary>
         Public Shared Function isCivil3DPoint(selected As SelectedObject, ByRef pointNumber As String, useNumberAsPN As Boolean, ByRef location As point) As Boolean
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
             Using tr = doc.Database.TransactionManager.StartTransaction()
@@ -164,7 +164,7 @@ Namespace ardLibraries
                 Dim xd = If(p Is Nothing, Nothing, p.GetXDataForApplication(CogoApp))
                 If xd Is Nothing Then Return False
                 Dim v = xd.AsArray()
-                pointNumber = If(useNumberAsPN OrElse CStr(v(3).Value) = "", CStr(v(1).Value), CStr(v(3).Value))
+                pointNumber = CStr(v(1).Value)
                 location = New point(p.Position.X, p.Position.Y, p.Position.Z, CStr(v(2).Value))
                 Return True
             End Using

@@ -4,6 +4,8 @@
 Imports DelaunayTriangulationBuilder = NetTopologySuite.Triangulate.DelaunayTriangulationBuilder
 Imports ConformingDelaunayTriangulationBuilder = NetTopologySuite.Triangulate.ConformingDelaunayTriangulationBuilder
 Imports Coordinate = NetTopologySuite.Geometries.Coordinate
+Imports Envelope = NetTopologySuite.Geometries.Envelope
+Imports NetTopologySuite.Index.Strtree
 Imports GeometryFactory = NetTopologySuite.Geometries.GeometryFactory
 Imports Geometry = NetTopologySuite.Geometries.Geometry
 Imports ardLibraries.BELVETECGeom
@@ -100,9 +102,27 @@ Namespace ardLibraries
             Next
         End Sub
 
+        <NonSerialized> Private index As STRtree(Of Integer)
+        <NonSerialized> Private indexed As Integer = -1
+
+        ''' <summary>0-based numbers of the triangles whose extents hold (x, y) (an R-tree, rebuilt when the lists change).</summary>
+        Private Function candidates(x As Double, y As Double) As IList(Of Integer)
+            If index Is Nothing OrElse indexed <> triangles.Count * 7919 + points.Count Then
+                index = New STRtree(Of Integer)()
+                For k = 0 To triangles.Count - 1
+                    Dim t = triangles(k), a = points(t.V1), b = points(t.V2), c = points(t.V3)
+                    index.Insert(New Envelope(Math.Min(a.X, Math.Min(b.X, c.X)), Math.Max(a.X, Math.Max(b.X, c.X)), Math.Min(a.Y, Math.Min(b.Y, c.Y)), Math.Max(a.Y, Math.Max(b.Y, c.Y))), k)
+                Next
+                If triangles.Count > 0 Then index.Build()
+                indexed = triangles.Count * 7919 + points.Count
+            End If
+            If triangles.Count = 0 Then Return New List(Of Integer)
+            Return index.Query(New Envelope(x, x, y, y)).OrderBy(Function(k) k).ToList()
+        End Function
+
         ''' <summary>1-based number of the triangle holding (x, y), 0 when the point is off the surface.</summary>
         Public Function findStartingTriangle(x As Double, y As Double) As Integer
-            For k = 0 To triangles.Count - 1
+            For Each k In candidates(x, y)
                 Dim w = weights(triangles(k), x, y)
                 If w IsNot Nothing Then Return k + 1
             Next
@@ -127,8 +147,8 @@ Namespace ardLibraries
 
         ''' <summary>The surface's level at (x, y) on the plane of its triangle; -9999 with outside True off the surface.</summary>
         Public Function FindElevationAtXY(x As Double, y As Double, Optional ByRef outside As Boolean = False) As Double
-            For Each t In triangles
-                Dim w = weights(t, x, y)
+            For Each k In candidates(x, y)
+                Dim t = triangles(k), w = weights(t, x, y)
                 If w IsNot Nothing Then
                     outside = False
                     Return w(0) * points(t.V1).Z + w(1) * points(t.V2).Z + w(2) * points(t.V3).Z
