@@ -814,15 +814,24 @@ Namespace devDept.Eyeshot.Control
         End Sub
         ''' <summary>Whether camera moves are animated (the plain renderer moves at once).</summary>
         Public Property AnimateCamera As Boolean
-        ''' <summary>Runs a work unit now and raises WorkCompleted, or WorkFailed with the exception.</summary>
+        ''' <summary>Runs a work unit, then raises WorkCompleted (or WorkFailed with the exception) once the caller's code has
+        ''' returned to the message loop, as after background work; at once when the control has no window yet.</summary>
         Public Sub StartWork(w As devDept.WorkUnit)
+            Dim failure As Exception = Nothing
             Try
                 w.DoWork()
+            Catch ex As Exception
+                failure = ex
+            End Try
+            If IsHandleCreated Then BeginInvoke(New Action(Sub() FinishWork(w, failure))) Else FinishWork(w, failure)
+        End Sub
+        Private Sub FinishWork(w As devDept.WorkUnit, failure As Exception)
+            If failure Is Nothing Then
                 w.WorkCompleted(Me)
                 RaiseEvent WorkCompleted(Me, New devDept.WorkCompletedEventArgs(w))
-            Catch ex As Exception
-                RaiseEvent WorkFailed(Me, New devDept.WorkFailedEventArgs(w, ex))
-            End Try
+            Else
+                RaiseEvent WorkFailed(Me, New devDept.WorkFailedEventArgs(w, failure))
+            End If
             Invalidate()
         End Sub
         Public Sub DoWork(w As devDept.WorkUnit)
