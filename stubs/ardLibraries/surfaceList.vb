@@ -167,8 +167,8 @@ Namespace ardLibraries
             If b IsNot Nothing Then surfaces(i - 1).boundaries.AddRange(b)
         End Sub
 
-        ''' <summary>Contour lines as point pairs (one pair a piece) at the style's minor and major intervals, and
-        ''' the vertices as spot levels.</summary>
+        ''' <summary>Contour lines as point pairs (one pair a piece, drawn as separate lines) at the style's minor and
+        ''' major intervals, and spot levels as small crosses (point pairs) on the surface's highs and lows.</summary>
         Public Sub AJEBreturnContoursOverRule(surfaceName As String, ByRef minor As List(Of point), ByRef major As List(Of point), ByRef spots As List(Of point))
             Dim e = byName(surfaceName), s = e.surface
             If minor Is Nothing Then minor = New List(Of point)
@@ -195,8 +195,21 @@ Namespace ardLibraries
                     level += e.style.minorInterval
                 Loop
             Next
-            For Each p In s.points
-                spots.Add(p.clone())
+            ' spot levels: a cross (two point pairs, half a metre each way) on every vertex higher or lower than all its neighbours
+            Dim nb As New Dictionary(Of Integer, HashSet(Of Integer))
+            For Each t In s.triangles
+                For Each ed In {({t.V1, t.V2}), ({t.V2, t.V3}), ({t.V3, t.V1})}
+                    For Each pair In {ed, ({ed(1), ed(0)})}
+                        If Not nb.ContainsKey(pair(0)) Then nb(pair(0)) = New HashSet(Of Integer)
+                        nb(pair(0)).Add(pair(1))
+                    Next
+                Next
+            Next
+            For Each kv In nb
+                Dim p = s.points(kv.Key)
+                If kv.Value.All(Function(o) s.points(o).Z < p.Z) OrElse kv.Value.All(Function(o) s.points(o).Z > p.Z) Then
+                    spots.AddRange({New point(p.X - 0.5, p.Y, p.Z), New point(p.X + 0.5, p.Y, p.Z), New point(p.X, p.Y - 0.5, p.Z), New point(p.X, p.Y + 0.5, p.Z)})
+                End If
             Next
         End Sub
 
