@@ -246,9 +246,9 @@ Namespace devDept.Eyeshot.Entities
                 Return PointAt(0.5)
             End Get
         End Property
-        ''' <summary>Point at parameter t (0 = start, 1 = end).</summary>
+        ''' <summary>Point at distance t from the start (the line's domain is 0 to Length).</summary>
         Public Function PointAt(t As Double) As Point3D
-            Return New Segment3D(StartPoint, EndPoint).PointAt(t)
+            Return StartPoint + Vector3D.Subtract(EndPoint, StartPoint) * If(Length = 0, 0, t / Length)
         End Function
         ''' <summary>Copy moved sideways by amount in the plane (positive to the left).</summary>
         ''' <summary>The copy moved sideways by amount (positive to the left of the direction, seen along normal).</summary>
@@ -265,7 +265,7 @@ Namespace devDept.Eyeshot.Entities
         ''' <summary>Points every interval along the line, start and end included.</summary>
         Public Function GetPointsByLength(interval As Double) As Point3D()
             Dim n = Math.Max(1, CInt(Math.Ceiling(Length / interval)))
-            Return Enumerable.Range(0, n + 1).Select(Function(i) PointAt(Math.Min(1, i * interval / Length))).ToArray()
+            Return Enumerable.Range(0, n + 1).Select(Function(i) PointAt(Math.Min(Length, i * interval))).ToArray()
         End Function
     End Class
 
@@ -296,20 +296,28 @@ Namespace devDept.Eyeshot.Entities
                 Return Enumerable.Range(0, Math.Max(0, Vertices.Length - 1)).Sum(Function(i) Vertices(i).DistanceTo(Vertices(i + 1)))
             End Get
         End Property
-        ''' <summary>Point at parameter t, counted in segments (1.5 = middle of the second segment).</summary>
+        ''' <summary>Point at distance t along the path (the domain is 0 to Length; beyond it the end segments extend).</summary>
         Public Function PointAt(t As Double) As Point3D
             If Vertices.Length = 1 Then Return Vertices(0)
-            Dim i = CInt(Math.Max(0, Math.Min(Vertices.Length - 2, Math.Floor(t))))
-            Return New Segment3D(Vertices(i), Vertices(i + 1)).PointAt(t - i)
+            Dim acc = 0.0
+            For i = 0 To Vertices.Length - 2
+                Dim l = Vertices(i).DistanceTo(Vertices(i + 1))
+                If t <= acc + l OrElse i = Vertices.Length - 2 Then
+                    Return Vertices(i) + Vector3D.Subtract(Vertices(i + 1), Vertices(i)) * If(l = 0, 0, (t - acc) / l)
+                End If
+                acc += l
+            Next
+            Return Vertices(0)
         End Function
-        ''' <summary>Closest point on the path; t gets its parameter in segments.</summary>
+        ''' <summary>Closest point on the path; t gets its distance along the path.</summary>
         Public Function ClosestPointTo(p As Point3D, ByRef t As Double) As Boolean
             If Vertices.Length < 2 Then Return False
-            Dim best = Double.MaxValue
+            Dim best = Double.MaxValue, acc = 0.0
             For i = 0 To Vertices.Length - 2
                 Dim s As New Segment3D(Vertices(i), Vertices(i + 1))
                 Dim u = Math.Max(0, Math.Min(1, s.Project(p))), d = s.PointAt(u).DistanceTo(p)
-                If d < best Then best = d : t = i + u
+                If d < best Then best = d : t = acc + u * s.Length
+                acc += s.Length
             Next
             Return True
         End Function
