@@ -317,16 +317,17 @@ Namespace ardLibraries
             Return shown & " (" & FormatNumber(startIngStation(n), decimals) & " - " & FormatNumber(endingStation(n), decimals) & ")"
         End Function
         ''' <summary>Radius of the curve through the vertices about that chainage (0 on a straight).</summary>
-        Public Function getRadius(index As Integer, chainage As Double) As Double
+        Public Sub getRadius(index As Integer, chainage As Double, ByRef radius As Double)
             Dim a = alignments(index - 1), d = chainage - a.startChainage
+            radius = 0
+            If a.vertices.Count < 3 Then Return
             Dim i = 1
             Do While i < a.vertices.Count - 1 AndAlso d > PointHelper.Distance2D(a.vertices(i - 1), a.vertices(i))
                 d -= PointHelper.Distance2D(a.vertices(i - 1), a.vertices(i)) : i += 1
             Loop
-            If a.vertices.Count < 3 Then Return 0
             i = Math.Min(Math.Max(i, 1), a.vertices.Count - 2)
-            Return modCurves.circumRadius(a.vertices(i - 1), a.vertices(i), a.vertices(i + 1))
-        End Function
+            radius = modCurves.circumRadius(a.vertices(i - 1), a.vertices(i), a.vertices(i + 1))
+        End Sub
     End Class
 
 End Namespace

@@ -18,7 +18,9 @@ Public Class ardLibrariesTests
         Dim arcPts = Enumerable.Range(0, 91).Select(Function(d) New point(50 * Math.Cos(d * Math.PI / 180), 50 * Math.Sin(d * Math.PI / 180))).ToList()
         Dim roads As New alignmentList
         Dim n = roads.add("Arc", arcPts, 100)
-        Assert.Equal(50.0, roads.getRadius(n, 130), 3)
+        Dim radius As Double
+        roads.getRadius(n, 130, radius)
+        Assert.Equal(50.0, radius, 3)
         Assert.Equal(100 + 25 * Math.PI, roads.endingStation(n), 2)
         Dim x, y, brg, ch, off, outside As Double
         roads.pointLocation(n, 110, 2, x, y, brg)
