@@ -416,7 +416,8 @@ Namespace devDept.Eyeshot.Entities
         Public Property Accelerated As Boolean
         Public Property AnisotropicFiltering As Boolean
         Public Property MinifyingFunction As textureFilteringFunctionType
-        Public Sub New(pl As Plane, origin As Point2D, width As Double, height As Double, image As Object)
+        ''' <summary>The image on the plane's axes with its first corner at the world point origin.</summary>
+        Public Sub New(pl As Plane, origin As Point3D, width As Double, height As Double, image As Object)
             Plane = pl : Me.Width = width : Me.Height = height
             If TypeOf image Is Bitmap Then
                 Me.Image = CType(image, Bitmap)
@@ -425,11 +426,11 @@ Namespace devDept.Eyeshot.Entities
                     Me.Image = New Bitmap(ms)
                 End Using
             End If
-            Dim o = pl.PointAt(origin.X, origin.Y)
+            Dim o = CType(origin.Clone(), Point3D)
             Vertices = {o, o + pl.AxisX * width, o + pl.AxisX * width + pl.AxisY * height, o + pl.AxisY * height}
         End Sub
         Public Sub New(pl As Plane, width As Double, height As Double, image As Object)
-            Me.New(pl, New Point2D(0, 0), width, height, image)
+            Me.New(pl, pl.Origin, width, height, image)
         End Sub
         Public Sub New(another As Picture)
             MyBase.New(another)

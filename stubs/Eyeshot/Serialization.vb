@@ -190,7 +190,7 @@ Namespace devDept.Serialization
                     Dim t As New Text(pts(0), d.Text, d.Height, CType(d.Alignment, Text.alignmentType))
                     t.Plane = ToPlane(d.Plane) : e = t
                 Case "Picture"
-                    Dim p As New Picture(ToPlane(d.Plane), New Point2D(0, 0), d.Width, d.Height, d.Bytes)
+                    Dim p As New Picture(ToPlane(d.Plane), pts(0), d.Width, d.Height, d.Bytes)
                     p.Vertices = pts : e = p
                 Case "Circle" : e = New Circle(ToPlane(d.Plane), ToPlane(d.Plane).Origin, d.Width)
                 Case "Region" : e = New Entities.Region(pts)
