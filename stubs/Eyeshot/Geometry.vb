@@ -379,10 +379,13 @@ Namespace devDept.Geometry
         Public Sub New(normal As Vector3D)
             Me.New(Point3D.Origin, normal)
         End Sub
+        ''' <summary>Plane through origin with the given normal; its X axis is world X projected on it (world Y for a vertical X normal).</summary>
         Public Sub New(origin As Point3D, normal As Vector3D)
             Dim z = CType(normal.Clone(), Vector3D)
             z.Normalize()
-            Dim x = z.GetNormal()
+            Dim ref = If(Math.Abs(z.X) > 0.999999, Vector3D.AxisY, Vector3D.AxisX)
+            Dim x = ref - z * Vector3D.Dot(ref, z)
+            x.Normalize()
             Me.Origin = origin : AxisX = x : AxisY = Vector3D.Cross(z, x)
         End Sub
         Public Sub New(p0 As Point3D, p1 As Point3D, p2 As Point3D)
