@@ -183,6 +183,5 @@ End Namespace
 Namespace ardLibraries
     ''' <summary>The variable terms of one stringer (a chainage-list file of the road); the plug-in only lists them.</summary>
     <Serializable> Public Class clsVariableTerms0
-        Public name As String = ""
     End Class
 End Namespace

@@ -34,8 +34,6 @@ Namespace ardLibraries
         End Enum
         Public Enum BELVETECStringReferenceMethod
             matchRL
-            matchOffset
-            matchOffsetAndRL
         End Enum
         Public Enum BELVETECCodeBeforeOrAfter
             before
@@ -43,11 +41,9 @@ Namespace ardLibraries
         End Enum
         Public Enum BELVETECInsertCodeMethod
             atChainageandOffset
-            atOffsetFromCode
         End Enum
         Public Enum BELVETECWidenMethod
             straightLine
-            matchAlignment
         End Enum
     End Class
 

@@ -126,9 +126,6 @@ Namespace ardLibraries
     Public Module modEnums
         Public Enum LayerCreationPlaces
             BELVETEC_Surface_Borders
-            BELVETEC_Surface_Contours
-            BELVETEC_Cogo_Points
-            BELVETEC_Strings
         End Enum
     End Module
 
