@@ -22,9 +22,6 @@ Namespace Autodesk.AutoCAD.ApplicationServices.Core
             If sysvars.TryGetValue(name, v) Then Return v
             Throw New ArgumentException("Unknown system variable " & name)
         End Function
-        Public Shared Sub SetSystemVariable(name As String, value As Object)
-            sysvars(name) = value
-        End Sub
         ''' <summary>Redraws: every entity of the current space is drawn again through the overrules.</summary>
         Public Shared Sub UpdateScreen()
             DocumentManager.MdiActiveDocument?.Editor.Regen()
@@ -75,11 +72,6 @@ Namespace Autodesk.AutoCAD.ApplicationServices.Core
                 Return New Interop.AcadApplication()
             End Get
         End Property
-        Public Shared ReadOnly Property Version As Version
-            Get
-                Return New Version(24, 3)
-            End Get
-        End Property
         ''' <summary>Raised when a document sends a command string to run (the host's command line runs it).</summary>
         Public Shared Event CommandSent As EventHandler(Of CommandEventArgs)
         Friend Shared Sub RaiseCommand(d As Document, text As String)
@@ -120,31 +112,11 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             Set(value As Document)
                 If value IsNot Nothing AndAlso Not list.Contains(value) Then list.Add(value)
                 active = value
-                RaiseEvent DocumentActivated(Me, EventArgs.Empty)
             End Set
-        End Property
-        Public ReadOnly Property CurrentDocument As Document
-            Get
-                Return MdiActiveDocument
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return list.Count
-            End Get
         End Property
         Friend Sub Add(d As Document)
             list.Add(d)
         End Sub
-        Public Function Add(template As String) As Document
-            Dim d As New Document(New Database(True, False))
-            list.Add(d)
-            Return d
-        End Function
-        Public Function Open(fileName As String, Optional forReadOnly As Boolean = False) As Document
-            Return Core.Application.OpenDrawing(fileName)
-        End Function
-        Public Event DocumentActivated As EventHandler
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return list.GetEnumerator()
         End Function
@@ -162,12 +134,6 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         End Sub
     End Class
 
-    Public Enum DocumentLockMode
-        NotLocked = 0
-        AutoWrite = 1
-        Write = 4
-        ExclusiveWrite = 8
-    End Enum
 
     ''' <summary>An open drawing with its editor.</summary>
     Public Class Document
@@ -188,15 +154,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
                 Return Database.TransactionManager
             End Get
         End Property
-        Public ReadOnly Property IsLocked As Boolean
-            Get
-                Return locks > 0
-            End Get
-        End Property
         Public Function LockDocument() As DocumentLock
-            Return New DocumentLock(Me)
-        End Function
-        Public Function LockDocument(mode As DocumentLockMode, globalCommandName As String, localCommandName As String, promptIfFails As Boolean) As DocumentLock
             Return New DocumentLock(Me)
         End Function
         ''' <summary>Hands the text to the host's command line (Application.CommandSent).</summary>
@@ -255,13 +213,6 @@ Namespace Autodesk.AutoCAD.Interop
                 Return New AcadDocument(ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument)
             End Get
         End Property
-        Public ReadOnly Property Documents As Object
-            Get
-                Return ApplicationServices.Core.Application.DocumentManager
-            End Get
-        End Property
-        Public Sub ZoomExtents()
-        End Sub
     End Class
 
     ''' <summary>The automation view of a document: its dictionaries by name.</summary>
@@ -280,9 +231,6 @@ Namespace Autodesk.AutoCAD.Interop
                 Return New Common.AcadDictionaries(doc.Database, doc.Database.NamedObjectsDictionaryId)
             End Get
         End Property
-        Public Sub SendCommand(command As String)
-            doc.SendStringToExecute(command, True, False, False)
-        End Sub
     End Class
 
 End Namespace
@@ -298,11 +246,6 @@ Namespace Autodesk.AutoCAD.Interop.Common
             Get
                 Dim o = id.Obj
                 Return If(TypeOf o Is SymbolTableRecord, DirectCast(o, SymbolTableRecord).Name, If(o?.dictKey, ""))
-            End Get
-        End Property
-        Public ReadOnly Property Handle As String
-            Get
-                Return id.Handle.ToString()
             End Get
         End Property
     End Class
@@ -331,11 +274,6 @@ Namespace Autodesk.AutoCAD.Interop.Common
             If String.Equals(Name, "ACAD_TABLESTYLE", StringComparison.OrdinalIgnoreCase) Then Return New AcadTableStyle(db, e)
             Return New AcadObject(db, e)
         End Function
-        Public ReadOnly Property Count As Integer
-            Get
-                Return DirectCast(id.Obj, DBDictionary).Count
-            End Get
-        End Property
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return DirectCast(id.Obj, DBDictionary).Cast(Of DBDictionaryEntry)().Select(Function(e) Wrap(e.Value)).ToList().GetEnumerator()
         End Function

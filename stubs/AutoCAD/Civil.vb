@@ -23,8 +23,6 @@ Namespace Autodesk.Aec.PropertyData.DatabaseServices
         Public Property Id As Integer
         Public Property DataType As DataType = DataType.Text
         Public Property DefaultData As Object
-        Public Property Description As String = ""
-        Public Property IsVisible As Boolean = True
     End Class
 
     Public Class PropertyDefinitionCollection
@@ -50,9 +48,6 @@ Namespace Autodesk.Aec.PropertyData.DatabaseServices
             owner.defs.Add(pd)
             Return owner.defs.Count - 1
         End Function
-        Public Sub Remove(pd As PropertyDefinition)
-            owner.defs.Remove(pd)
-        End Sub
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return owner.defs.ToList().GetEnumerator()
         End Function
@@ -66,7 +61,6 @@ Namespace Autodesk.Aec.PropertyData.DatabaseServices
         Public Property AlternateName As String = ""
         Public Property Description As String = ""
         Public Property IsVisible As Boolean = True
-        Public Property AppliesToAll As Boolean = True
         Public Property Name As String
             Get
                 Return If(_name, If(dictKey, ""))
@@ -82,7 +76,7 @@ Namespace Autodesk.Aec.PropertyData.DatabaseServices
         End Property
         ''' <summary>Starts as an empty, visible definition that applies to every object.</summary>
         Public Sub SetToStandard(db As Database)
-            defs.Clear() : AppliesToAll = True : IsVisible = True
+            defs.Clear() : IsVisible = True
         End Sub
         Public Sub SubSetDatabaseDefaults(db As Database)
         End Sub
@@ -113,11 +107,6 @@ Namespace Autodesk.Aec.PropertyData.DatabaseServices
                 Return New ObjectId(db, defH)
             End Get
         End Property
-        Public ReadOnly Property PropertySetDefinitionName As String
-            Get
-                Return If(Def()?.Name, "")
-            End Get
-        End Property
         Private Function Def() As Autodesk.Aec.PropertyData.DatabaseServices.PropertySetDefinition
             Return TryCast(New ObjectId(db, defH).Obj, Autodesk.Aec.PropertyData.DatabaseServices.PropertySetDefinition)
         End Function
@@ -141,11 +130,6 @@ Namespace Autodesk.Aec.PropertyData.DatabaseServices
             openedBy?.Snap(Me)
             values(id) = value
         End Sub
-        Public Function PropertyNameToId(name As String) As Integer
-            Dim p = Def()?.defs.FirstOrDefault(Function(x) String.Equals(x.Name, name, StringComparison.OrdinalIgnoreCase))
-            If p Is Nothing Then Throw New AutoCAD.Runtime.Exception(AutoCAD.Runtime.ErrorStatus.KeyNotFound)
-            Return p.Id
-        End Function
     End Class
 
     Public Class PropertyDataServices
@@ -158,21 +142,12 @@ Namespace Autodesk.Aec.PropertyData.DatabaseServices
             Next
             Return r
         End Function
-        Public Shared Function GetPropertySet(obj As DBObject, definitionId As ObjectId) As ObjectId
-            For Each id In GetPropertySets(obj)
-                If DirectCast(id.Obj, PropertySet).defH = definitionId.h Then Return id
-            Next
-            Throw New AutoCAD.Runtime.Exception(AutoCAD.Runtime.ErrorStatus.KeyNotFound)
-        End Function
         ''' <summary>Attaches a new property set of the definition (the top transaction drops it on Abort).</summary>
         Public Shared Sub AddPropertySet(obj As DBObject, definitionId As ObjectId)
             If obj.db Is Nothing Then Throw New AutoCAD.Runtime.Exception(AutoCAD.Runtime.ErrorStatus.NotInDatabase)
             If Not TypeOf definitionId.Obj Is PropertySetDefinition Then Throw New AutoCAD.Runtime.Exception(AutoCAD.Runtime.ErrorStatus.WrongObjectType)
             If GetPropertySets(obj).Any(Function(i) DirectCast(i.Obj, PropertySet).defH = definitionId.h) Then Return
             obj.db.AddObject(New PropertySet() With {.defH = definitionId.h}, obj.ObjectId)
-        End Sub
-        Public Shared Sub RemovePropertySet(obj As DBObject, definitionId As ObjectId)
-            GetPropertySet(obj, definitionId).Obj.Erase()
         End Sub
     End Class
 

@@ -77,19 +77,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return o IsNot Nothing AndAlso o.IsErased
             End Get
         End Property
-        Public ReadOnly Property ObjectClass As Runtime.RXClass
-            Get
-                Dim o = Obj
-                Return If(o Is Nothing, Nothing, Runtime.RXObject.GetClass(o.GetType()))
-            End Get
-        End Property
-        ''' <summary>Opens the object in the top transaction of its database (or directly if there is none).</summary>
-        Public Function GetObject(mode As OpenMode, Optional openErased As Boolean = False) As DBObject
-            If db Is Nothing Then Throw New Runtime.Exception(Runtime.ErrorStatus.NullObjectId)
-            Dim t = db.TransactionManager.TopTransaction
-            If t IsNot Nothing Then Return t.GetObject(Me, mode, openErased)
-            Return Obj
-        End Function
         Public Shared Operator =(a As ObjectId, b As ObjectId) As Boolean
             Return a.h = b.h AndAlso (a.h = 0 OrElse a.db Is b.db)
         End Operator
@@ -331,11 +318,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Drawing.Load(Me, fileName)
             Filename = fileName
         End Sub
-        Public Event ObjectAppended As EventHandler(Of ObjectEventArgs)
         Public Event ObjectModified As EventHandler(Of ObjectEventArgs)
-        Friend Sub OnObjectAppended(o As DBObject)
-            RaiseEvent ObjectAppended(Me, New ObjectEventArgs(o))
-        End Sub
         Friend Sub OnObjectModified(o As DBObject)
             RaiseEvent ObjectModified(Me, New ObjectEventArgs(o))
         End Sub
@@ -362,19 +345,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return If(stack.Count = 0, Nothing, stack(stack.Count - 1))
             End Get
         End Property
-        Public ReadOnly Property NumberOfActiveTransactions As Integer
-            Get
-                Return stack.Count
-            End Get
-        End Property
-        Public Function GetObject(id As ObjectId, mode As OpenMode, Optional openErased As Boolean = False) As DBObject
-            Dim t = TopTransaction
-            If t Is Nothing Then Throw New Runtime.Exception(Runtime.ErrorStatus.NoActiveTransactions)
-            Return t.GetObject(id, mode, openErased)
-        End Function
-        Public Sub AddNewlyCreatedDBObject(o As DBObject, add As Boolean)
-            TopTransaction?.AddNewlyCreatedDBObject(o, add)
-        End Sub
         ''' <summary>Tells the document that the drawing changed: the overrules draw what changed.</summary>
         Public Sub QueueForGraphicsFlush()
             Drawing.RaiseChanged(db)
@@ -457,12 +427,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
     End Class
 
-    Public Class OpenCloseTransaction
-        Inherits Transaction
-        Friend Sub New(db As Database, tm As TransactionManager)
-            MyBase.New(db, tm)
-        End Sub
-    End Class
 
     Public Enum DxfCode
         Invalid = -9999
@@ -586,24 +550,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return erased
             End Get
         End Property
-        Public ReadOnly Property IsNewObject As Boolean
-            Get
-                Return db Is Nothing
-            End Get
-        End Property
-        Public ReadOnly Property IsWriteEnabled As Boolean
-            Get
-                Return writeEnabled
-            End Get
-        End Property
         Public Sub UpgradeOpen()
             openedBy?.Snap(Me)
             writeEnabled = True
-        End Sub
-        Public Sub DowngradeOpen()
-            writeEnabled = False
-        End Sub
-        Public Sub Close()
         End Sub
         Public Sub [Erase]()
             [Erase](True)
@@ -668,7 +617,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return If(dictKey, "")
             End Get
         End Property
-        Public Property TextHeight As Double = 0.18
     End Class
 
     Public Class Xrecord
@@ -703,9 +651,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Function Contains(key As String) As Boolean
             Return IndexOf(key) >= 0
         End Function
-        Public Function Contains(id As ObjectId) As Boolean
-            Return entries.Any(Function(e) e.Value = id.h)
-        End Function
         Public Function GetAt(key As String) As ObjectId
             Dim i = IndexOf(key)
             If i < 0 Then Throw New Runtime.Exception(Runtime.ErrorStatus.KeyNotFound)
@@ -714,11 +659,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Default Public ReadOnly Property Item(key As String) As ObjectId
             Get
                 Return GetAt(key)
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return entries.Where(Function(e) New ObjectId(db, e.Value).IsLive).Count()
             End Get
         End Property
         ''' <summary>Adds (or replaces) an entry; a new object joins the drawing.</summary>
@@ -732,11 +672,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             If i >= 0 Then entries(i) = kv Else entries.Add(kv)
             Return value.ObjectId
         End Function
-        Public Sub Remove(key As String)
-            openedBy?.Snap(Me)
-            Dim i = IndexOf(key)
-            If i >= 0 Then entries.RemoveAt(i)
-        End Sub
         Friend Overrides Sub DropChild(id As ObjectId)
             entries.RemoveAll(Function(e) e.Value = id.h)
         End Sub
@@ -778,9 +713,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Function
         Public Function Has(name As String) As Boolean
             Return Rec(name) IsNot Nothing
-        End Function
-        Public Function Has(id As ObjectId) As Boolean
-            Return recs.Contains(id.h) AndAlso id.IsLive
         End Function
         Default Public ReadOnly Property Item(name As String) As ObjectId
             Get
@@ -829,13 +761,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     End Class
     Public Class LinetypeTableRecord
         Inherits SymbolTableRecord
-        Public Property AsciiDescription As String = ""
     End Class
     Public Class TextStyleTableRecord
         Inherits SymbolTableRecord
-        Public Property FileName As String = "txt"
-        Public Property TextSize As Double
-        Public Property XScale As Double = 1
     End Class
 
     Public Class LayerTableRecord
@@ -843,12 +771,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Color As Colors.Color = Colors.Color.FromColorIndex(Colors.ColorMethod.ByAci, 7)
         Public Property LinetypeObjectId As ObjectId
         Public Property IsPlottable As Boolean = True
-        Public Property IsOff As Boolean
-        Public Property IsFrozen As Boolean
-        Public Property IsLocked As Boolean
-        Public Property LineWeight As LineWeight = LineWeight.ByLineWeightDefault
         Public Property Transparency As Colors.Transparency
-        Public Property Description As String = ""
     End Class
 
     ''' <summary>A block definition: its entities in drawing order.</summary>
@@ -859,14 +782,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Const PaperSpace As String = "*Paper_Space"
         Friend ents As New List(Of Long)
         Private drawOrderH As Long
-        Public Property Origin As Point3d
-        Public Property Comments As String = ""
         Public Function AppendEntity(ent As Entity) As ObjectId
             If db Is Nothing Then Throw New Runtime.Exception(Runtime.ErrorStatus.NotInDatabase)
             openedBy?.Snap(Me)
             db.AddObject(ent, ObjectId)
             ents.Add(ent.h)
-            Drawing.RaiseAppended(ent)
             Return ent.ObjectId
         End Function
         Friend Overrides Sub DropChild(id As ObjectId)
@@ -875,11 +795,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public ReadOnly Property IsLayout As Boolean
             Get
                 Return Name.StartsWith("*Model_Space", StringComparison.OrdinalIgnoreCase) OrElse Name.StartsWith("*Paper_Space", StringComparison.OrdinalIgnoreCase)
-            End Get
-        End Property
-        Public ReadOnly Property IsAnonymous As Boolean
-            Get
-                Return Name.StartsWith("*") AndAlso Not IsLayout
             End Get
         End Property
         Public ReadOnly Property HasAttributeDefinitions As Boolean
@@ -921,13 +836,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Dim hs = ids.Select(Function(i) i.h).Where(Function(x) b.ents.Contains(x)).ToList()
             b.ents.RemoveAll(Function(x) hs.Contains(x))
             b.ents.InsertRange(0, hs)
-        End Sub
-        Public Sub MoveToTop(ids As ObjectIdCollection)
-            Dim b = Owner()
-            b.openedBy?.Snap(b)
-            Dim hs = ids.Select(Function(i) i.h).Where(Function(x) b.ents.Contains(x)).ToList()
-            b.ents.RemoveAll(Function(x) hs.Contains(x))
-            b.ents.AddRange(hs)
         End Sub
     End Class
 

@@ -22,9 +22,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Private ReadOnly inv As CultureInfo = CultureInfo.InvariantCulture
         Private ReadOnly fieldCache As New Dictionary(Of Type, FieldInfo())
 
-        Friend Sub RaiseAppended(e As Entity)
-            e.db?.OnObjectAppended(e)
-        End Sub
         ''' <summary>After a commit: the drawing's overrules draw the changed entities and the document hears of it.</summary>
         Friend Sub RaiseChanged(db As Database, Optional changed As IEnumerable(Of DBObject) = Nothing)
             If changed IsNot Nothing Then

@@ -46,37 +46,22 @@ Namespace Autodesk.AutoCAD.EditorInput
     Public Class PromptOptions
         Public Property Message As String = ""
         Public Property AllowNone As Boolean
-        Public Property AppendKeywordsToMessage As Boolean = True
         Public ReadOnly Property Keywords As New KeywordCollection()
         Public Sub New()
         End Sub
         Public Sub New(message As String)
             Me.Message = message
         End Sub
-        Public Sub SetMessageAndKeywords(messageAndKeywords As String, globalKeywords As String)
-            Message = messageAndKeywords
-            For Each k In globalKeywords.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
-                Keywords.Add(k)
-            Next
-        End Sub
         Friend Function FullMessage() As String
-            If Keywords.Count = 0 OrElse Not AppendKeywordsToMessage Then Return Message
+            If Keywords.Count = 0 Then Return Message
             Return Message & " [" & String.Join("/", Keywords.Select(Function(k) k.DisplayName)) & "]"
         End Function
     End Class
 
     Public Class PromptPointOptions
         Inherits PromptOptions
-        Public Property BasePoint As Point3d
-        Public Property UseBasePoint As Boolean
-        Public Property UseDashedLine As Boolean
-        Public Property AllowArbitraryInput As Boolean
         Public Sub New(message As String)
             MyBase.New(message)
-        End Sub
-        Public Sub New(message As String, globalKeywords As String)
-            MyBase.New(message)
-            SetMessageAndKeywords(message, globalKeywords)
         End Sub
     End Class
 
@@ -84,7 +69,6 @@ Namespace Autodesk.AutoCAD.EditorInput
         Inherits PromptOptions
         Friend ReadOnly allowed As New List(Of KeyValuePair(Of Type, Boolean))
         Friend rejectMessage As String = ""
-        Public Property AllowObjectOnLockedLayer As Boolean
         Public Sub New(message As String)
             MyBase.New(message)
         End Sub
@@ -93,9 +77,6 @@ Namespace Autodesk.AutoCAD.EditorInput
         End Sub
         Public Sub AddAllowedClass(type As Type, exactMatch As Boolean)
             allowed.Add(New KeyValuePair(Of Type, Boolean)(type, exactMatch))
-        End Sub
-        Public Sub RemoveAllowedClass(type As Type)
-            allowed.RemoveAll(Function(kv) kv.Key Is type)
         End Sub
         Friend Function Accepts(o As DBObject) As Boolean
             If allowed.Count = 0 Then Return True
@@ -106,17 +87,10 @@ Namespace Autodesk.AutoCAD.EditorInput
     Public Class PromptSelectionOptions
         Inherits PromptOptions
         Public Property MessageForAdding As String = "Select objects:"
-        Public Property MessageForRemoval As String = "Remove objects:"
-        Public Property SingleOnly As Boolean
-        Public Property AllowDuplicates As Boolean
-        Public Property RejectObjectsOnLockedLayers As Boolean
     End Class
 
     Public Class PromptStringOptions
         Inherits PromptOptions
-        Public Property AllowSpaces As Boolean = True
-        Public Property DefaultValue As String = ""
-        Public Property UseDefaultValue As Boolean
         Public Sub New(message As String)
             MyBase.New(message)
         End Sub
@@ -127,44 +101,10 @@ Namespace Autodesk.AutoCAD.EditorInput
         Public Sub New(message As String)
             MyBase.New(message)
         End Sub
-        Public Sub New(messageAndKeywords As String, globalKeywords As String)
-            MyBase.New(messageAndKeywords)
-            SetMessageAndKeywords(messageAndKeywords, globalKeywords)
-        End Sub
-    End Class
-
-    Public Class PromptNumericalOptions
-        Inherits PromptOptions
-        Public Property AllowNegative As Boolean = True
-        Public Property AllowZero As Boolean = True
-        Public Property UseDefaultValue As Boolean
-        Public Sub New(message As String)
-            MyBase.New(message)
-        End Sub
     End Class
 
     Public Class PromptDoubleOptions
-        Inherits PromptNumericalOptions
-        Public Property DefaultValue As Double
-        Public Sub New(message As String)
-            MyBase.New(message)
-        End Sub
-    End Class
-
-    Public Class PromptIntegerOptions
-        Inherits PromptNumericalOptions
-        Public Property DefaultValue As Integer
-        Public Property LowerLimit As Integer = Integer.MinValue
-        Public Property UpperLimit As Integer = Integer.MaxValue
-        Public Sub New(message As String)
-            MyBase.New(message)
-        End Sub
-    End Class
-
-    Public Class PromptDistanceOptions
-        Inherits PromptDoubleOptions
-        Public Property BasePoint As Point3d
-        Public Property UseBasePoint As Boolean
+        Inherits PromptOptions
         Public Sub New(message As String)
             MyBase.New(message)
         End Sub
@@ -190,10 +130,9 @@ Namespace Autodesk.AutoCAD.EditorInput
     Public Class PromptEntityResult
         Inherits PromptResult
         Public ReadOnly Property ObjectId As ObjectId
-        Public ReadOnly Property PickedPoint As Point3d
-        Friend Sub New(status As PromptStatus, text As String, id As ObjectId, picked As Point3d)
+        Friend Sub New(status As PromptStatus, text As String, id As ObjectId)
             MyBase.New(status, text)
-            _ObjectId = id : _PickedPoint = picked
+            _ObjectId = id
         End Sub
     End Class
 
@@ -201,15 +140,6 @@ Namespace Autodesk.AutoCAD.EditorInput
         Inherits PromptResult
         Public ReadOnly Property Value As Double
         Friend Sub New(status As PromptStatus, text As String, value As Double)
-            MyBase.New(status, text)
-            _Value = value
-        End Sub
-    End Class
-
-    Public Class PromptIntegerResult
-        Inherits PromptResult
-        Public ReadOnly Property Value As Integer
-        Friend Sub New(status As PromptStatus, text As String, value As Integer)
             MyBase.New(status, text)
             _Value = value
         End Sub
@@ -261,9 +191,6 @@ Namespace Autodesk.AutoCAD.EditorInput
         Public Sub New(values As TypedValue())
             Me.values = values
         End Sub
-        Public Function GetFilter() As TypedValue()
-            Return values
-        End Function
         ''' <summary>The host's wildcards: * ? # @ (a letter) . (not a letter or digit) [..] [~..] ~ (not) ` (escape), comma-separated alternatives.</summary>
         Friend Shared Function Wild(pattern As String, text As String) As Boolean
             Dim t = text.ToUpperInvariant()
@@ -345,18 +272,10 @@ Namespace Autodesk.AutoCAD.EditorInput
     Public Class JigPromptOptions
         Public Property Message As String = ""
         Public Property UserInputControls As UserInputControls
-        Public ReadOnly Property Keywords As New KeywordCollection()
     End Class
 
     Public Class JigPromptPointOptions
         Inherits JigPromptOptions
-        Public Property BasePoint As Point3d
-        Public Property UseBasePoint As Boolean
-        Public Sub New()
-        End Sub
-        Public Sub New(message As String)
-            Me.Message = message
-        End Sub
     End Class
 
     ''' <summary>What a jig asks for while dragging; the answers come from Editor.PromptAnswer.</summary>
@@ -366,9 +285,7 @@ Namespace Autodesk.AutoCAD.EditorInput
             Me.ed = ed
         End Sub
         Public Function AcquirePoint(options As JigPromptPointOptions) As PromptPointResult
-            Dim po As New PromptPointOptions(options.Message)
-            For Each k In options.Keywords : po.Keywords.Add(k.GlobalName, k.LocalName, k.DisplayName) : Next
-            Return ed.GetPoint(po)
+            Return ed.GetPoint(New PromptPointOptions(options.Message))
         End Function
     End Class
 
@@ -391,9 +308,6 @@ Namespace Autodesk.AutoCAD.EditorInput
                 Return _entity
             End Get
         End Property
-        Public Function GetEntity() As Entity
-            Return _entity
-        End Function
         Protected MustOverride Function Update() As Boolean
         Friend Function RunUpdate() As Boolean
             Return Update()
@@ -414,11 +328,6 @@ Namespace Autodesk.AutoCAD.EditorInput
         Friend Sub New(d As ApplicationServices.Document)
             doc = d
         End Sub
-        Public ReadOnly Property Document As ApplicationServices.Document
-            Get
-                Return doc
-            End Get
-        End Property
         ''' <summary>Null in the model tab; the paper space viewport otherwise.</summary>
         Public ReadOnly Property CurrentViewportObjectId As ObjectId
             Get
@@ -436,16 +345,14 @@ Namespace Autodesk.AutoCAD.EditorInput
         Private Shared Function Num(s As String, ByRef v As Double) As Boolean
             Return Double.TryParse(s, NumberStyles.Float, CultureInfo.InvariantCulture, v)
         End Function
-        ''' <summary>"x,y" or "x,y,z" (relative to the base point with a leading @), in the current UCS.</summary>
-        Friend Function ParsePoint(text As String, basePt As Point3d?, ByRef p As Point3d) As Boolean
-            Dim rel = text.StartsWith("@")
-            Dim parts = text.TrimStart("@"c).Split(","c)
+        ''' <summary>"x,y" or "x,y,z" in the current UCS.</summary>
+        Private Function ParsePoint(text As String, ByRef p As Point3d) As Boolean
+            Dim parts = text.Split(","c)
             If parts.Length < 2 OrElse parts.Length > 3 Then Return False
             Dim x, y, z As Double
             If Not Num(parts(0), x) OrElse Not Num(parts(1), y) Then Return False
             If parts.Length = 3 AndAlso Not Num(parts(2), z) Then Return False
             p = New Point3d(x, y, z).TransformBy(CurrentUserCoordinateSystem)
-            If rel AndAlso basePt.HasValue Then p = basePt.Value + p.GetAsVector()
             Return True
         End Function
 
@@ -458,8 +365,8 @@ Namespace Autodesk.AutoCAD.EditorInput
             Dim kw = options.Keywords.Match(a)
             If kw IsNot Nothing Then Return New PromptPointResult(PromptStatus.Keyword, kw, Point3d.Origin)
             Dim p As Point3d
-            If ParsePoint(a, If(options.UseBasePoint, options.BasePoint, CType(Nothing, Point3d?)), p) Then Return New PromptPointResult(PromptStatus.OK, a, p)
-            Return New PromptPointResult(If(options.AllowArbitraryInput, PromptStatus.Keyword, PromptStatus.Error), a, Point3d.Origin)
+            If ParsePoint(a, p) Then Return New PromptPointResult(PromptStatus.OK, a, p)
+            Return New PromptPointResult(PromptStatus.Error, a, Point3d.Origin)
         End Function
 
         Private Function ByHandle(text As String) As ObjectId
@@ -477,9 +384,9 @@ Namespace Autodesk.AutoCAD.EditorInput
         Public Function GetEntity(options As PromptEntityOptions) As PromptEntityResult
             For attempt = 1 To 3
                 Dim a = Ask(options.FullMessage())
-                If String.IsNullOrEmpty(a) Then Return New PromptEntityResult(If(options.AllowNone AndAlso a IsNot Nothing, PromptStatus.None, PromptStatus.Cancel), "", ObjectId.Null, Point3d.Origin)
+                If String.IsNullOrEmpty(a) Then Return New PromptEntityResult(If(options.AllowNone AndAlso a IsNot Nothing, PromptStatus.None, PromptStatus.Cancel), "", ObjectId.Null)
                 Dim kw = options.Keywords.Match(a)
-                If kw IsNot Nothing Then Return New PromptEntityResult(PromptStatus.Keyword, kw, ObjectId.Null, Point3d.Origin)
+                If kw IsNot Nothing Then Return New PromptEntityResult(PromptStatus.Keyword, kw, ObjectId.Null)
                 Dim id = ByHandle(a)
                 Dim ent = TryCast(id.Obj, Entity)
                 If ent Is Nothing Then
@@ -487,11 +394,10 @@ Namespace Autodesk.AutoCAD.EditorInput
                 ElseIf Not options.Accepts(ent) Then
                     WriteMessage(If(options.rejectMessage, "") & vbLf)
                 Else
-                    Dim pick = If(ent.Bounds().Cast(Of Point3d?)().FirstOrDefault(), Point3d.Origin)
-                    Return New PromptEntityResult(PromptStatus.OK, a, id, pick)
+                    Return New PromptEntityResult(PromptStatus.OK, a, id)
                 End If
             Next
-            Return New PromptEntityResult(PromptStatus.Error, "", ObjectId.Null, Point3d.Origin)
+            Return New PromptEntityResult(PromptStatus.Error, "", ObjectId.Null)
         End Function
 
         Private Function SpaceEntities() As IEnumerable(Of Entity)
@@ -519,7 +425,6 @@ Namespace Autodesk.AutoCAD.EditorInput
                 ents = a.Split({" "c, ","c, ";"c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(t) TryCast(ByHandle(t).Obj, Entity)).Where(Function(e) e IsNot Nothing)
             End If
             Dim ids = ents.Where(Function(e) filter Is Nothing OrElse filter.Accepts(e)).Select(Function(e) e.ObjectId).Distinct().ToList()
-            If options.SingleOnly AndAlso ids.Count > 1 Then ids = ids.Take(1).ToList()
             If ids.Count = 0 Then Return New PromptSelectionResult(PromptStatus.Error, Nothing)
             Return New PromptSelectionResult(PromptStatus.OK, New SelectionSet(ids))
         End Function
@@ -528,10 +433,6 @@ Namespace Autodesk.AutoCAD.EditorInput
             Dim ids = SpaceEntities().Where(Function(e) filter Is Nothing OrElse filter.Accepts(e)).Select(Function(e) e.ObjectId).ToList()
             If ids.Count = 0 Then Return New PromptSelectionResult(PromptStatus.Error, Nothing)
             Return New PromptSelectionResult(PromptStatus.OK, New SelectionSet(ids))
-        End Function
-        Public Function SelectImplied() As PromptSelectionResult
-            If implied.Count = 0 Then Return New PromptSelectionResult(PromptStatus.Error, Nothing)
-            Return New PromptSelectionResult(PromptStatus.OK, New SelectionSet(implied))
         End Function
         ''' <summary>Selects the objects and shows their grips (the grip overrules give them).</summary>
         Public Sub SetImpliedSelection(selectedObjects As ObjectId())
@@ -605,8 +506,6 @@ Namespace Autodesk.AutoCAD.EditorInput
         Public Function GetString(options As PromptStringOptions) As PromptResult
             Dim a = Ask(options.FullMessage())
             If a Is Nothing Then Return New PromptResult(PromptStatus.Cancel, "")
-            If a = "" AndAlso options.UseDefaultValue Then a = options.DefaultValue
-            If Not options.AllowSpaces AndAlso a.Contains(" ") Then a = a.Substring(0, a.IndexOf(" "c))
             Return New PromptResult(PromptStatus.OK, a)
         End Function
 
@@ -623,40 +522,16 @@ Namespace Autodesk.AutoCAD.EditorInput
             Return If(kw Is Nothing, New PromptResult(PromptStatus.Error, a), New PromptResult(PromptStatus.OK, kw))
         End Function
 
-        Private Function AskNumber(o As PromptNumericalOptions, def As Double, ByRef status As PromptStatus, ByRef text As String) As Double
-            Dim a = Ask(o.FullMessage())
-            text = If(a, "")
-            If a = "" AndAlso a IsNot Nothing AndAlso o.UseDefaultValue Then status = PromptStatus.OK : Return def
-            If String.IsNullOrEmpty(a) Then status = If(o.AllowNone AndAlso a IsNot Nothing, PromptStatus.None, PromptStatus.Cancel) : Return 0
-            Dim kw = o.Keywords.Match(a)
-            If kw IsNot Nothing Then status = PromptStatus.Keyword : text = kw : Return 0
-            Dim v As Double
-            If Not Num(a, v) OrElse (v < 0 AndAlso Not o.AllowNegative) OrElse (v = 0 AndAlso Not o.AllowZero) Then status = PromptStatus.Error : Return 0
-            status = PromptStatus.OK
-            Return v
-        End Function
         Public Function GetDouble(message As String) As PromptDoubleResult
             Return GetDouble(New PromptDoubleOptions(message))
         End Function
         Public Function GetDouble(options As PromptDoubleOptions) As PromptDoubleResult
-            Dim st As PromptStatus, t As String = ""
-            Dim v = AskNumber(options, options.DefaultValue, st, t)
-            Return New PromptDoubleResult(st, t, v)
-        End Function
-        Public Function GetDistance(message As String) As PromptDoubleResult
-            Return GetDouble(New PromptDistanceOptions(message))
-        End Function
-        Public Function GetDistance(options As PromptDistanceOptions) As PromptDoubleResult
-            Return GetDouble(options)
-        End Function
-        Public Function GetInteger(message As String) As PromptIntegerResult
-            Return GetInteger(New PromptIntegerOptions(message))
-        End Function
-        Public Function GetInteger(options As PromptIntegerOptions) As PromptIntegerResult
-            Dim st As PromptStatus, t As String = ""
-            Dim v = AskNumber(options, options.DefaultValue, st, t)
-            If st = PromptStatus.OK AndAlso (v <> Math.Floor(v) OrElse v < options.LowerLimit OrElse v > options.UpperLimit) Then st = PromptStatus.Error
-            Return New PromptIntegerResult(st, t, If(st = PromptStatus.OK, CInt(v), 0))
+            Dim a = Ask(options.FullMessage())
+            If String.IsNullOrEmpty(a) Then Return New PromptDoubleResult(If(options.AllowNone AndAlso a IsNot Nothing, PromptStatus.None, PromptStatus.Cancel), "", 0)
+            Dim kw = options.Keywords.Match(a)
+            If kw IsNot Nothing Then Return New PromptDoubleResult(PromptStatus.Keyword, kw, 0)
+            Dim v As Double
+            Return If(Num(a, v), New PromptDoubleResult(PromptStatus.OK, a, v), New PromptDoubleResult(PromptStatus.Error, a, 0))
         End Function
 
         ''' <summary>Runs a jig: its sampler reads one answer; unless it cancels, Update reshapes the entity.</summary>
@@ -673,9 +548,6 @@ Namespace Autodesk.AutoCAD.EditorInput
             For Each e In SpaceEntities().ToList()
                 GraphicsInterface.Display.DrawEntity(e, CurrentViewportObjectId)
             Next
-        End Sub
-        Public Sub UpdateScreen()
-            Regen()
         End Sub
     End Class
 

@@ -19,22 +19,13 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         ExtendBoth = 3
     End Enum
 
-    Public Structure Extents3d
-        Public ReadOnly Property MinPoint As Point3d
-        Public ReadOnly Property MaxPoint As Point3d
-        Public Sub New(min As Point3d, max As Point3d)
-            _MinPoint = min : _MaxPoint = max
-        End Sub
-    End Structure
 
     Public MustInherit Class Entity
         Inherits DBObject
         Private _layer As String = "0"
         Private _color As Colors.Color = Colors.Color.FromColorIndex(Colors.ColorMethod.ByLayer, 256)
-        Public Property Linetype As String = "ByLayer"
         Public Property LinetypeScale As Double = 1
         Public Property LineWeight As LineWeight = LineWeight.ByLayer
-        Public Property Transparency As Colors.Transparency
         Public Property Visible As Boolean = True
 
         Public Property Layer As String
@@ -46,13 +37,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 _layer = value
             End Set
         End Property
-        Public Property LayerId As ObjectId
+        Public ReadOnly Property LayerId As ObjectId
             Get
                 Return If(db Is Nothing, ObjectId.Null, SymbolTable.Lookup(db.LayerTableId, _layer))
             End Get
-            Set(value As ObjectId)
-                _layer = DirectCast(value.Obj, LayerTableRecord).Name
-            End Set
         End Property
         Public Property Color As Colors.Color
             Get
@@ -60,14 +48,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             End Get
             Set(value As Colors.Color)
                 _color = value
-            End Set
-        End Property
-        Public Property ColorIndex As Integer
-            Get
-                Return _color.ColorIndex
-            End Get
-            Set(value As Integer)
-                _color = Colors.Color.FromColorIndex(If(value = 256, Colors.ColorMethod.ByLayer, If(value = 0, Colors.ColorMethod.ByBlock, Colors.ColorMethod.ByAci)), CShort(value))
             End Set
         End Property
         ''' <summary>The owning block definition (model space for most entities).</summary>
@@ -88,7 +68,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Dim l = TryCast(d.Clayer.Obj, LayerTableRecord)
             If l IsNot Nothing Then _layer = l.Name
             _color = Colors.Color.FromColorIndex(Colors.ColorMethod.ByLayer, 256)
-            Linetype = "ByLayer" : LineWeight = LineWeight.ByLayer : LinetypeScale = 1
+            LineWeight = LineWeight.ByLayer : LinetypeScale = 1
         End Sub
         Public Overridable Sub TransformBy(m As Matrix3d)
         End Sub
@@ -96,13 +76,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Overridable Function Bounds() As IEnumerable(Of Point3d)
             Return New Point3d() {}
         End Function
-        Public ReadOnly Property GeometricExtents As Extents3d
-            Get
-                Dim ps = Bounds().ToList()
-                If ps.Count = 0 Then Throw New Runtime.Exception(Runtime.ErrorStatus.InvalidExtents)
-                Return New Extents3d(New Point3d(ps.Min(Function(p) p.X), ps.Min(Function(p) p.Y), ps.Min(Function(p) p.Z)), New Point3d(ps.Max(Function(p) p.X), ps.Max(Function(p) p.Y), ps.Max(Function(p) p.Z)))
-            End Get
-        End Property
         ''' <summary>Intersections in plan (XY) between two curves; Z is taken from this entity.</summary>
         Public Sub IntersectWith(other As Entity, intType As Intersect, points As Point3dCollection, thisGsMarker As IntPtr, otherGsMarker As IntPtr)
             Dim a = TryCast(Me, Curve), b = TryCast(other, Curve)
@@ -126,9 +99,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                     End If
                 Next
             Next
-        End Sub
-        Public Sub IntersectWith(other As Entity, intType As Intersect, points As Point3dCollection, thisGsMarker As Long, otherGsMarker As Long)
-            IntersectWith(other, intType, points, IntPtr.Zero, IntPtr.Zero)
         End Sub
         Public Overrides Function WorldDraw(wd As GraphicsInterface.WorldDraw) As Boolean
             wd.Geometry.Draw(Me)
@@ -258,16 +228,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return Segs().Sum(Function(s) s.Length)
             End Get
         End Property
-        Public ReadOnly Property Area As Double
-            Get
-                Dim c = Chords(), a As Double = 0
-                For i = 0 To c.Count - 1
-                    Dim p = c(i), q = c((i + 1) Mod c.Count)
-                    a += p.X * q.Y - q.X * p.Y
-                Next
-                Return Math.Abs(a) / 2
-            End Get
-        End Property
         Private Sub Locate(param As Double, ByRef i As Integer, ByRef t As Double)
             Dim ss = Segs()
             If ss.Count = 0 Then Throw New Runtime.Exception(Runtime.ErrorStatus.DegenerateGeometry)
@@ -389,8 +349,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 p1 = value
             End Set
         End Property
-        Public Property Normal As Vector3d = Vector3d.ZAxis
-        Public Property Thickness As Double
         Public Sub New()
         End Sub
         Public Sub New(pointer1 As Point3d, pointer2 As Point3d)
@@ -399,7 +357,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Overrides Function Segs() As List(Of Seg)
             Return New List(Of Seg) From {Seg.Line(StartPoint, EndPoint)}
         End Function
-        Public ReadOnly Property Delta As Vector3d
+        Private ReadOnly Property Delta As Vector3d
             Get
                 Return EndPoint - StartPoint
             End Get
@@ -434,16 +392,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Overrides Function Segs() As List(Of Seg)
             Return New List(Of Seg) From {New Seg With {.A = Center + New Vector3d(Radius, 0, 0), .B = Center + New Vector3d(Radius, 0, 0), .IsArc = True, .C = Center, .R = Radius, .A0 = 0, .SW = 2 * Math.PI}}
         End Function
-        Public ReadOnly Property Diameter As Double
-            Get
-                Return 2 * Radius
-            End Get
-        End Property
-        Public ReadOnly Property Circumference As Double
-            Get
-                Return 2 * Math.PI * Radius
-            End Get
-        End Property
         Public Overrides Sub TransformBy(m As Matrix3d)
             Dim e = (Center + New Vector3d(Radius, 0, 0)).TransformBy(m)
             Center = Center.TransformBy(m)
@@ -461,7 +409,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Radius As Double
         Public Property StartAngle As Double
         Public Property EndAngle As Double
-        Public Property Normal As Vector3d = Vector3d.ZAxis
         Public Sub New()
         End Sub
         Public Sub New(center As Point3d, radius As Double, startAngle As Double, endAngle As Double)
@@ -509,10 +456,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Private verts As New List(Of PolylineVertex)
         Public Property Elevation As Double
         Public Property Normal As Vector3d = Vector3d.ZAxis
-        Public Property Thickness As Double
         Public Sub New()
-        End Sub
-        Public Sub New(vertices As Integer)
         End Sub
         Public Overrides ReadOnly Property EndParam As Double
             Get
@@ -531,10 +475,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             If index < 0 OrElse index > verts.Count Then Throw New Runtime.Exception(Runtime.ErrorStatus.InvalidIndex)
             verts.Insert(index, New PolylineVertex With {.Pt = pt, .Bulge = bulge, .StartWidth = startWidth, .EndWidth = endWidth})
         End Sub
-        Public Sub RemoveVertexAt(index As Integer)
-            Check(index)
-            verts.RemoveAt(index)
-        End Sub
         ''' <summary>Keeps the first numVerts vertices when reuse is True, none otherwise.</summary>
         Public Sub Reset(reuse As Boolean, numVerts As Integer)
             If Not reuse Then
@@ -551,36 +491,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Check(index)
             Return New Point3d(verts(index).Pt.X, verts(index).Pt.Y, Elevation)
         End Function
-        Public Sub SetPointAt(index As Integer, pt As Point2d)
-            Check(index)
-            Dim v = verts(index) : v.Pt = pt : verts(index) = v
-        End Sub
-        Public Function GetBulgeAt(index As Integer) As Double
-            Check(index)
-            Return verts(index).Bulge
-        End Function
-        Public Sub SetBulgeAt(index As Integer, bulge As Double)
-            Check(index)
-            Dim v = verts(index) : v.Bulge = bulge : verts(index) = v
-        End Sub
-        Public Function GetStartWidthAt(index As Integer) As Double
-            Check(index)
-            Return verts(index).StartWidth
-        End Function
-        Public Function GetEndWidthAt(index As Integer) As Double
-            Check(index)
-            Return verts(index).EndWidth
-        End Function
-        Public Property ConstantWidth As Double
-            Get
-                Return If(verts.Count = 0, 0, verts(0).StartWidth)
-            End Get
-            Set(value As Double)
-                For i = 0 To verts.Count - 1
-                    Dim v = verts(i) : v.StartWidth = value : v.EndWidth = value : verts(i) = v
-                Next
-            End Set
-        End Property
         Friend Overrides Function Segs() As List(Of Seg)
             Dim r As New List(Of Seg)
             Dim n = verts.Count
@@ -606,10 +516,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Function GetArcSegment2dAt(index As Integer) As CircularArc2d
             If GetSegmentType(index) <> SegmentType.Arc Then Throw New Runtime.Exception(Runtime.ErrorStatus.InvalidInput)
             Return New CircularArc2d(verts(index).Pt, verts((index + 1) Mod verts.Count).Pt, verts(index).Bulge, False)
-        End Function
-        Public Function GetLineSegmentAt(index As Integer) As LineSegment3d
-            Dim s = GetLineSegment2dAt(index)
-            Return New LineSegment3d(New Point3d(s.StartPoint.X, s.StartPoint.Y, Elevation), New Point3d(s.EndPoint.X, s.EndPoint.Y, Elevation))
         End Function
         Public ReadOnly Property IsPlanar As Boolean
             Get
@@ -704,22 +610,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         QuadSplinePoly = 1
         CubicSplinePoly = 2
     End Enum
-    Public Enum Poly2dType
-        SimplePoly = 0
-        FitCurvePoly = 1
-        QuadSplinePoly = 2
-        CubicSplinePoly = 3
-    End Enum
-    Public Enum Vertex3dType
-        SimpleVertex = 0
-        ControlVertex = 1
-        FitVertex = 2
-    End Enum
 
     Public Class PolylineVertex3d
         Inherits Entity
         Public Property Position As Point3d
-        Public Property VertexType As Vertex3dType
         Public Sub New()
         End Sub
         Public Sub New(position As Point3d)
@@ -802,11 +696,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
     Public Class Polyline3d
         Inherits VertexPolyline(Of PolylineVertex3d)
-        Public Property PolyType As Poly3dType
         Public Sub New()
         End Sub
         Public Sub New(type As Poly3dType, vertices As Point3dCollection, closed As Boolean)
-            PolyType = type : Me.Closed = closed
+            Me.Closed = closed
             For Each p In vertices
                 pending.Add(New PolylineVertex3d(p))
             Next
@@ -825,16 +718,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
     Public Class Polyline2d
         Inherits VertexPolyline(Of Vertex2d)
-        Public Property PolyType As Poly2dType
         Public Property Elevation As Double
-        Public Property Normal As Vector3d = Vector3d.ZAxis
         Public Sub New()
-        End Sub
-        Public Sub New(type As Poly2dType, vertices As Point3dCollection, elevation As Double, closed As Boolean, startWidth As Double, endWidth As Double, bulges As Double())
-            PolyType = type : Me.Elevation = elevation : Me.Closed = closed
-            For i = 0 To vertices.Count - 1
-                pending.Add(New Vertex2d(vertices(i), If(bulges IsNot Nothing AndAlso i < bulges.Length, bulges(i), 0), startWidth, endWidth, 0))
-            Next
         End Sub
         Friend Overrides Function Segs() As List(Of Seg)
             Dim vs = Vertices().ToList()
@@ -851,7 +736,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     Public Class DBPoint
         Inherits Entity
         Public Property Position As Point3d
-        Public Property Thickness As Double
         Public Sub New()
         End Sub
         Public Sub New(position As Point3d)
@@ -873,22 +757,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         TextMid = 4
         TextFit = 5
     End Enum
+
     Public Enum TextVerticalMode
         TextBase = 0
         TextBottom = 1
         TextVerticalMid = 2
         TextTop = 3
-    End Enum
-    Public Enum AttachmentPoint
-        TopLeft = 1
-        TopCenter = 2
-        TopRight = 3
-        MiddleLeft = 4
-        MiddleCenter = 5
-        MiddleRight = 6
-        BottomLeft = 7
-        BottomCenter = 8
-        BottomRight = 9
     End Enum
 
     Public Class DBText
@@ -899,12 +773,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Height As Double = 0.2
         Public Property Rotation As Double
         Public Property WidthFactor As Double = 1
-        Public Property Oblique As Double
         Public Property HorizontalMode As TextHorizontalMode
         Public Property VerticalMode As TextVerticalMode
-        Public Property TextStyleId As ObjectId
         Public Property TextStyleName As String = "Standard"
-        Public Property Normal As Vector3d = Vector3d.ZAxis
+        Public Property TextStyleId As ObjectId
         Public Overrides Sub TransformBy(m As Matrix3d)
             Dim x = Vector3d.XAxis.TransformBy(m)
             Position = Position.TransformBy(m) : AlignmentPoint = AlignmentPoint.TransformBy(m)
@@ -921,17 +793,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Location As Point3d
         Public Property Contents As String = ""
         Public Property TextHeight As Double = 0.2
-        Public Property Width As Double
         Public Property Rotation As Double
-        Public Property Attachment As AttachmentPoint = AttachmentPoint.TopLeft
         Public Property TextStyleId As ObjectId
-        ''' <summary>The contents without format codes.</summary>
-        Public ReadOnly Property Text As String
-            Get
-                Dim s = System.Text.RegularExpressions.Regex.Replace(Contents, "\\[A-Za-z][^;\\{}]*;|\\P|[{}]", Function(m) If(m.Value = "\P", vbLf, ""))
-                Return s
-            End Get
-        End Property
         Public Overrides Sub TransformBy(m As Matrix3d)
             Dim x = Vector3d.XAxis.TransformBy(m)
             Location = Location.TransformBy(m)
@@ -949,8 +812,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Prompt As String = ""
         Public Property Constant As Boolean
         Public Property Invisible As Boolean
-        Public Property Verifiable As Boolean
-        Public Property Preset As Boolean
         Public Sub New()
         End Sub
         Public Sub New(position As Point3d, text As String, tag As String, prompt As String, style As ObjectId)
@@ -962,22 +823,15 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Inherits DBText
         Public Property Tag As String = ""
         Public Property Invisible As Boolean
-        Public Property IsConstant As Boolean
         Public Sub New()
-        End Sub
-        Public Sub New(position As Point3d, text As String, tag As String, style As ObjectId)
-            Me.Position = position : TextString = text : Me.Tag = tag : TextStyleId = style
         End Sub
         ''' <summary>Takes tag, text and style of the definition, placed by the block's transform.</summary>
         Public Sub SetAttributeFromBlock(def As AttributeDefinition, blockTransform As Matrix3d)
             Tag = def.Tag : TextString = def.TextString : Height = def.Height : Rotation = def.Rotation
             WidthFactor = def.WidthFactor : HorizontalMode = def.HorizontalMode : VerticalMode = def.VerticalMode
-            TextStyleId = def.TextStyleId : Invisible = def.Invisible : IsConstant = def.Constant
+            TextStyleId = def.TextStyleId : Invisible = def.Invisible
             Layer = def.Layer : Color = def.Color
             Position = def.Position : AlignmentPoint = def.AlignmentPoint
-            TransformBy(blockTransform)
-        End Sub
-        Public Sub SetAttributeFromBlock(blockTransform As Matrix3d)
             TransformBy(blockTransform)
         End Sub
     End Class
@@ -1023,7 +877,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Position As Point3d
         Public Property Rotation As Double
         Public Property ScaleFactors As New Scale3d(1, 1, 1)
-        Public Property Normal As Vector3d = Vector3d.ZAxis
         Public Sub New()
         End Sub
         Public Sub New(position As Point3d, blockTableRecord As ObjectId)
@@ -1120,8 +973,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property PatternType As HatchPatternType
         Public Property PatternName As String = ""
         Public Property Associative As Boolean
-        Public Property PatternScale As Double = 1
-        Public Property PatternAngle As Double
         Private loops As New List(Of List(Of Long))
         Public Sub SetHatchPattern(type As HatchPatternType, name As String)
             PatternType = type : PatternName = name
@@ -1129,25 +980,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Sub AppendLoop(loopType As HatchLoopTypes, ids As ObjectIdCollection)
             loops.Add(ids.Select(Function(i) i.h).ToList())
         End Sub
-        Public ReadOnly Property NumberOfLoops As Integer
-            Get
-                Return loops.Count
-            End Get
-        End Property
-        Public Function GetAssociatedObjectIds() As ObjectIdCollection
-            Return New ObjectIdCollection(loops.SelectMany(Function(l) l).Select(Function(x) New ObjectId(db, x)).ToArray())
-        End Function
-        ''' <summary>Plan area of the outer loop less the others.</summary>
-        Public ReadOnly Property Area As Double
-            Get
-                Dim a As Double = 0
-                For k = 0 To loops.Count - 1
-                    Dim la = loops(k).Select(Function(x) TryCast(New ObjectId(db, x).Obj, Curve)).Where(Function(c) c IsNot Nothing).Sum(Function(c) c.Area)
-                    a += If(k = 0, la, -la)
-                Next
-                Return a
-            End Get
-        End Property
         Friend Overrides Function Bounds() As IEnumerable(Of Point3d)
             Return loops.SelectMany(Function(l) l).Select(Function(x) TryCast(New ObjectId(db, x).Obj, Entity)).Where(Function(e) e IsNot Nothing).SelectMany(Function(e) e.Bounds())
         End Function
@@ -1162,11 +994,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Get
                 Dim f = HostApplicationServices.Current.FindFile(SourceFileName, db, FindFileHint.Default)
                 Return If(f = "", SourceFileName, f)
-            End Get
-        End Property
-        Public ReadOnly Property IsLoaded As Boolean
-            Get
-                Return loadedW > 0
             End Get
         End Property
         Public Sub Load()
@@ -1243,15 +1070,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     ''' <summary>A paper space viewport: its scale and twist.</summary>
     Public Class Viewport
         Inherits Entity
-        Public Property CenterPoint As Point3d
-        Public Property Width As Double = 1
-        Public Property Height As Double = 1
         Public Property CustomScale As Double = 1
         Public Property TwistAngle As Double
-        Public Property ViewCenter As Point2d
-        Public Property ViewDirection As Vector3d = Vector3d.ZAxis
-        Public Property [On] As Boolean = True
-        Public Property Number As Integer
     End Class
 
     ''' <summary>A table of text cells.</summary>
@@ -1262,22 +1082,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Sub SetSize(rows As Integer, columns As Integer)
             cells = Enumerable.Range(0, rows).Select(Function(r) Enumerable.Repeat("", columns).ToList()).ToList()
         End Sub
-        Public ReadOnly Property NumRows As Integer
-            Get
-                Return cells.Count
-            End Get
-        End Property
-        Public ReadOnly Property NumColumns As Integer
-            Get
-                Return If(cells.Count = 0, 0, cells(0).Count)
-            End Get
-        End Property
         Public Sub SetTextString(row As Integer, col As Integer, text As String)
             cells(row)(col) = text
         End Sub
-        Public Function TextString(row As Integer, col As Integer) As String
-            Return cells(row)(col)
-        End Function
         Public Overrides Sub TransformBy(m As Matrix3d)
             Position = Position.TransformBy(m)
         End Sub

@@ -36,9 +36,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Function Add(v As Vector2d) As Point2d
             Return Me + v
         End Function
-        Public Function Convert3d(Optional z As Double = 0) As Point3d
-            Return New Point3d(X, Y, z)
-        End Function
         Public Shared Operator +(p As Point2d, v As Vector2d) As Point2d
             Return New Point2d(p.X + v.X, p.Y + v.Y)
         End Operator
@@ -98,9 +95,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Function DotProduct(v As Vector2d) As Double
             Return X * v.X + Y * v.Y
         End Function
-        Public Function GetPerpendicularVector() As Vector2d
-            Return New Vector2d(-Y, X)
-        End Function
         Public Shared Operator +(a As Vector2d, b As Vector2d) As Vector2d
             Return New Vector2d(a.X + b.X, a.Y + b.Y)
         End Operator
@@ -151,12 +145,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Function Add(v As Vector3d) As Point3d
             Return Me + v
         End Function
-        Public Function Subtract(v As Vector3d) As Point3d
-            Return Me - v
-        End Function
-        Public Function Convert2d(Optional pl As Plane = Nothing) As Point2d
-            Return New Point2d(X, Y)
-        End Function
         Public Function IsEqualTo(p As Point3d, Optional tol As Tolerance = Nothing) As Boolean
             Return DistanceTo(p) <= If(tol, Tolerance.Global).EqualPoint
         End Function
@@ -167,9 +155,6 @@ Namespace Autodesk.AutoCAD.Geometry
             If Math.Abs(den) < 0.000000000001 Then Throw New Runtime.Exception(Runtime.ErrorStatus.InvalidInput)
             Dim t = n.DotProduct(GetVectorTo(pl.PointOnPlane)) / den
             Return Me + dir * t
-        End Function
-        Public Function OrthoProject(pl As Plane) As Point3d
-            Return Project(pl, pl.Normal)
         End Function
         Public Shared Operator +(p As Point3d, v As Vector3d) As Point3d
             Return New Point3d(p.X + v.X, p.Y + v.Y, p.Z + v.Z)
@@ -245,16 +230,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Function TransformBy(m As Matrix3d) As Vector3d
             Return m.Apply(X, Y, Z, 0).GetAsVector()
         End Function
-        Public Function GetPerpendicularVector() As Vector3d
-            If Math.Abs(X) < Math.Abs(Z) OrElse Math.Abs(Y) < Math.Abs(Z) Then Return New Vector3d(-Y, X, 0).GetNormal()
-            Return New Vector3d(0, -Z, Y).GetNormal()
-        End Function
-        Public Function IsParallelTo(v As Vector3d, Optional tol As Tolerance = Nothing) As Boolean
-            Return CrossProduct(v).Length <= If(tol, Tolerance.Global).EqualVector * Length * v.Length
-        End Function
-        Public Function Convert2d(Optional pl As Plane = Nothing) As Vector2d
-            Return New Vector2d(X, Y)
-        End Function
         Public Shared Operator +(a As Vector3d, b As Vector3d) As Vector3d
             Return New Vector3d(a.X + b.X, a.Y + b.Y, a.Z + b.Z)
         End Operator
@@ -304,9 +279,6 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return If(n.Length = 0, Vector3d.ZAxis, n)
             End Get
         End Property
-        Public Function DistanceTo(p As Point3d) As Double
-            Return Math.Abs(Normal.DotProduct(PointOnPlane.GetVectorTo(p)))
-        End Function
     End Structure
 
     Public Structure CoordinateSystem3d
@@ -371,32 +343,16 @@ Namespace Autodesk.AutoCAD.Geometry
             Dim rot As New Matrix3d(r)
             Return Displacement(center.GetAsVector()) * rot * Displacement(-center.GetAsVector())
         End Function
-        Public Shared Function Mirroring(pl As Plane) As Matrix3d
-            Dim n = pl.Normal, d = n.DotProduct(pl.PointOnPlane.GetAsVector())
-            Return New Matrix3d(New Double() {1 - 2 * n.X * n.X, -2 * n.X * n.Y, -2 * n.X * n.Z, 2 * d * n.X,
-                -2 * n.X * n.Y, 1 - 2 * n.Y * n.Y, -2 * n.Y * n.Z, 2 * d * n.Y,
-                -2 * n.X * n.Z, -2 * n.Y * n.Z, 1 - 2 * n.Z * n.Z, 2 * d * n.Z, 0, 0, 0, 1})
-        End Function
-        ''' <summary>Maps world coordinates onto the given coordinate system (its axes as columns).</summary>
-        Public Shared Function AlignCoordinateSystem(fromOrigin As Point3d, fromX As Vector3d, fromY As Vector3d, fromZ As Vector3d,
-                                                     toOrigin As Point3d, toX As Vector3d, toY As Vector3d, toZ As Vector3d) As Matrix3d
-            Dim f As New Matrix3d(New Double() {fromX.X, fromY.X, fromZ.X, fromOrigin.X, fromX.Y, fromY.Y, fromZ.Y, fromOrigin.Y, fromX.Z, fromY.Z, fromZ.Z, fromOrigin.Z, 0, 0, 0, 1})
-            Dim t As New Matrix3d(New Double() {toX.X, toY.X, toZ.X, toOrigin.X, toX.Y, toY.Y, toZ.Y, toOrigin.Y, toX.Z, toY.Z, toZ.Z, toOrigin.Z, 0, 0, 0, 1})
-            Return t * f.Inverse()
-        End Function
         Public ReadOnly Property CoordinateSystem3d As CoordinateSystem3d
             Get
                 Dim a = Me.A
                 Return New CoordinateSystem3d(New Point3d(a(3), a(7), a(11)), New Vector3d(a(0), a(4), a(8)), New Vector3d(a(1), a(5), a(9)))
             End Get
         End Property
-        Public Function Translation() As Vector3d
-            Return New Vector3d(A(3), A(7), A(11))
-        End Function
-        Public Function GetScale() As Double
+        Friend Function GetScale() As Double
             Return New Vector3d(A(0), A(4), A(8)).Length
         End Function
-        Public Function Determinant() As Double
+        Private Function Determinant() As Double
             Dim a = Me.A
             Return a(0) * (a(5) * a(10) - a(6) * a(9)) - a(1) * (a(4) * a(10) - a(6) * a(8)) + a(2) * (a(4) * a(9) - a(5) * a(8))
         End Function
@@ -412,12 +368,6 @@ Namespace Autodesk.AutoCAD.Geometry
             r(11) = -(r(8) * a(3) + r(9) * a(7) + r(10) * a(11))
             r(15) = 1
             Return New Matrix3d(r)
-        End Function
-        Public Function PostMultiplyBy(b As Matrix3d) As Matrix3d
-            Return Me * b
-        End Function
-        Public Function PreMultiplyBy(b As Matrix3d) As Matrix3d
-            Return b * Me
         End Function
         Public Shared Operator *(x As Matrix3d, y As Matrix3d) As Matrix3d
             Dim a = x.A, b = y.A, r(15) As Double
@@ -446,9 +396,6 @@ Namespace Autodesk.AutoCAD.Geometry
         End Sub
     End Class
 
-    Public Class Point2dCollection
-        Inherits ObjectModel.Collection(Of Point2d)
-    End Class
 
     Public Class Vector3dCollection
         Inherits ObjectModel.Collection(Of Vector3d)
@@ -510,16 +457,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public ReadOnly Property Length As Double
             Get
                 Return p0.GetDistanceTo(p1)
-            End Get
-        End Property
-        Public ReadOnly Property Direction As Vector2d
-            Get
-                Return p0.GetVectorTo(p1).GetNormal()
-            End Get
-        End Property
-        Public ReadOnly Property MidPoint As Point2d
-            Get
-                Return EvaluatePoint(0.5)
             End Get
         End Property
         Protected Overrides ReadOnly Property StartParam As Double

@@ -21,13 +21,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             DragImageGrip = 3
         End Enum
         Public Property GripPoint As Point3d
-        Public Property AppData As IntPtr
         Public Overridable Function ViewportDraw(vd As GraphicsInterface.ViewportDraw, entityId As ObjectId, type As DrawType, imageGripPoint As Point3d?, gripSize As Integer) As Boolean
             vd.Geometry.Circle(GripPoint, gripSize, Vector3d.ZAxis)
             Return True
-        End Function
-        Public Overridable Function WorldDraw(wd As GraphicsInterface.WorldDraw, entityId As ObjectId, type As DrawType, imageGripPoint As Point3d?, dGripSize As Double) As Boolean
-            Return False
         End Function
     End Class
 
@@ -52,10 +48,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Enum
         Public Property ModeId As UInteger
         Public Property DisplayString As String = ""
-        Public Property ToolTip As String = ""
         Public Property CommandString As String = ""
         Public Property Action As ActionType
-        Public Property CLIPromptString As String = ""
     End Class
 
     Public Class GripModeCollection

@@ -45,29 +45,9 @@ Namespace Autodesk.AutoCAD.Runtime
         Friend Sub New(t As Type)
             _Type = t
         End Sub
-        Public ReadOnly Property Name As String
-            Get
-                Return Type.Name
-            End Get
-        End Property
-        Public Function IsDerivedFrom(other As RXClass) As Boolean
-            Return other.Type.IsAssignableFrom(Type)
-        End Function
         Public Sub AddX(peClass As RXClass, pe As Object)
             xs(peClass) = pe
         End Sub
-        Public Sub DelX(peClass As RXClass)
-            xs.Remove(peClass)
-        End Sub
-        ''' <summary>The protocol extension of this class or its nearest base.</summary>
-        Public Function GetX(peClass As RXClass) As Object
-            Dim c = Me
-            While c IsNot Nothing
-                If c.xs.ContainsKey(peClass) Then Return c.xs(peClass)
-                c = If(c.Type.BaseType Is Nothing, Nothing, RXObject.GetClass(c.Type.BaseType))
-            End While
-            Return Nothing
-        End Function
     End Class
 
     Public MustInherit Class RXObject
@@ -87,14 +67,12 @@ Namespace Autodesk.AutoCAD.Runtime
         Inherits RXObject
         Friend Shared ReadOnly registry As New List(Of KeyValuePair(Of RXClass, Overrule))
         Public Shared Property Overruling As Boolean
-        Private xdataApp As String
         Public Shared Sub AddOverrule(targetClass As RXClass, overrule As Overrule, addAtHead As Boolean)
             Dim kv = New KeyValuePair(Of RXClass, Overrule)(targetClass, overrule)
             If addAtHead Then registry.Insert(0, kv) Else registry.Add(kv)
         End Sub
-        Public Shared Sub RemoveOverrule(targetClass As RXClass, overrule As Overrule)
-            registry.RemoveAll(Function(kv) kv.Key Is targetClass AndAlso kv.Value Is overrule)
-        End Sub
+        Private xdataApp As String
+        ''' <summary>The overrule then acts only on objects with XData of that application.</summary>
         Public Sub SetXDataFilter(appName As String)
             xdataApp = appName
         End Sub
@@ -109,24 +87,6 @@ Namespace Autodesk.AutoCAD.Runtime
         End Function
     End Class
 
-    <AttributeUsage(AttributeTargets.Method, AllowMultiple:=True)>
-    Public Class CommandMethodAttribute
-        Inherits Attribute
-        Public ReadOnly Property GlobalName As String
-        Public Sub New(globalName As String)
-            _GlobalName = globalName
-        End Sub
-        Public Sub New(globalName As String, flags As CommandFlags)
-            _GlobalName = globalName
-        End Sub
-    End Class
-    <Flags> Public Enum CommandFlags
-        Modal = 0
-        Transparent = 1
-        UsePickSet = 2
-        Redraw = 4
-        Session = 8
-    End Enum
 
 End Namespace
 
@@ -215,27 +175,6 @@ Namespace Autodesk.AutoCAD.Colors
                 Return System.Drawing.Color.FromArgb(v >> 16 And 255, v >> 8 And 255, v And 255)
             End Get
         End Property
-        Public ReadOnly Property Red As Byte
-            Get
-                Return ColorValue.R
-            End Get
-        End Property
-        Public ReadOnly Property Green As Byte
-            Get
-                Return ColorValue.G
-            End Get
-        End Property
-        Public ReadOnly Property Blue As Byte
-            Get
-                Return ColorValue.B
-            End Get
-        End Property
-        Public Overrides Function ToString() As String
-            If IsByLayer Then Return "BYLAYER"
-            If IsByBlock Then Return "BYBLOCK"
-            If ColorMethod = ColorMethod.ByColor Then Return Red & "," & Green & "," & Blue
-            Return ColorIndex.ToString()
-        End Function
     End Class
 
     Public Structure Transparency
@@ -272,9 +211,6 @@ Namespace Autodesk.AutoCAD.GraphicsInterface
     End Class
 
     Public Class DrawableTraits
-        Public Property Color As Short
-        Public Property Layer As ObjectId
-        Public Property LineWeight As LineWeight
     End Class
 
     ''' <summary>Records what is drawn (no pixels): drawables, circles and polylines under the current model transform.</summary>
@@ -292,14 +228,6 @@ Namespace Autodesk.AutoCAD.GraphicsInterface
         End Function
         Public Function Circle(center As Point3d, radius As Double, normal As Vector3d) As Boolean
             Drawn.Add(New Circle(center.TransformBy(ModelTransform), normal, radius * ModelTransform.GetScale()))
-            Return True
-        End Function
-        Public Function Polyline(points As Point3dCollection, normal As Vector3d, subEntityMarker As IntPtr) As Boolean
-            Drawn.Add(New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection(points.Select(Function(p) p.TransformBy(ModelTransform)).ToArray()), False))
-            Return True
-        End Function
-        Public Function WorldLine(p1 As Point3d, p2 As Point3d) As Boolean
-            Drawn.Add(New Line(p1.TransformBy(ModelTransform), p2.TransformBy(ModelTransform)))
             Return True
         End Function
         Public Function PushModelTransform(m As Matrix3d) As Boolean
@@ -324,7 +252,6 @@ Namespace Autodesk.AutoCAD.GraphicsInterface
     Public Class WorldDrawContext
         Public ReadOnly Property Database As Database
         Public Property IsNesting As Boolean
-        Public Property IsDragging As Boolean
         Friend Sub New(db As Database)
             _Database = db
         End Sub
@@ -383,7 +310,7 @@ Namespace Autodesk.AutoCAD.GraphicsInterface
         Public Function DrawEntity(e As Entity, viewportId As ObjectId) As List(Of Object)
             Dim drawn As New List(Of Object)
             Dim ovs = Runtime.Overrule.Applying(Of DrawableOverrule)(e)
-            Dim traits As New DrawableTraits() With {.Color = e.Color.ColorIndex, .Layer = e.LayerId, .LineWeight = e.LineWeight}
+            Dim traits As New DrawableTraits()
             Dim wd As New WorldDraw(e.Database)
             Dim vd As New ViewportDraw(e.Database, viewportId)
             If ovs.Count = 0 Then
