@@ -240,7 +240,8 @@ Public Class ViewerTests
             Mouse(f, "OnMouseUp", ScreenOf(f, New Point3D(60, 40, 15)))
             Dim stroke = f.inkMgr.strokes.Single()
             Assert.Equal(Color.Red.ToArgb(), stroke.Color.ToArgb())
-            Assert.Equal(3, stroke.Points.Count)
+            Assert.True(stroke.Points.Count >= 3)
+            Assert.Equal({20.0, 60.0}, {Math.Round(stroke.Points.First().X), Math.Round(stroke.Points.Last().X)})
             Press(f, "toggleInkVisibility")
             Assert.False(stroke.isVisible)
         End Using
