@@ -88,22 +88,26 @@ Namespace ardLibraries
             End Sub
         End Class
 
-        ''' <summary>A triangle edge between vertex indices V1 and V2 and its one or two triangles (-1 = none).</summary>
-        <Serializable> Public Class edge
+        ''' <summary>A triangle edge between vertex indices V1 and V2 and its one or two triangles (-1 = none). It is
+        ''' also a NetTopologySuite graph edge, for the segment-intersection sweeps made on edges given by coordinates.</summary>
+        Public Class edge
+            Inherits NetTopologySuite.GeometriesGraph.Edge
             Public V1, V2 As Integer
             Public Tri1 As Integer = -1, Tri2 As Integer = -1
             Public triNetIndex1, triNetIndex2 As Integer
             Public triInsideEnv, found, addAsBreakline, dontAddAsBreakline As Boolean
-            Public name As String = ""
-            Public Sub New()
-            End Sub
             ''' <summary>From an edge key "V1|V2".</summary>
             Public Sub New(edgeKey As String)
+                MyBase.New(New NetTopologySuite.Geometries.Coordinate() {})
                 Dim parts = edgeKey.Split("|"c)
-                V1 = CInt(parts(0)) : V2 = CInt(parts(1)) : name = edgeKey
+                V1 = CInt(parts(0)) : V2 = CInt(parts(1)) : Name = edgeKey
             End Sub
             Public Sub New(v1 As Integer, v2 As Integer)
-                Me.V1 = v1 : Me.V2 = v2 : name = v1 & "|" & v2
+                MyBase.New(New NetTopologySuite.Geometries.Coordinate() {})
+                Me.V1 = v1 : Me.V2 = v2 : Name = v1 & "|" & v2
+            End Sub
+            Public Sub New(coordinates As NetTopologySuite.Geometries.Coordinate())
+                MyBase.New(coordinates)
             End Sub
         End Class
 
