@@ -87,7 +87,7 @@ Public Class BELVETECPipePitManager
                     ' Only the subgrade editor tags each mesh with a new certificate and layer.
                     If modelViewType = BELVETECEnums.eyeshotModelType.subgradeEditor Then
                         For Each curMesh In meshToBeAdded
-                            curMesh.EntityData = New BELVETECEntityCertificate(BELVETECUtilities.GenerateGUID(), AJEBSubEnums.entityType.pipeNetwork, "")
+                            curMesh.EntityData = New BELVETECEntityCertificate(BELVETECUtilities.GenerateGUID(), BELVETECSubEnums.entityType.pipeNetwork, "")
                             curMesh.LayerName = "pipeNetworks"
                         Next
                     End If

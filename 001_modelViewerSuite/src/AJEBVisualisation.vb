@@ -686,7 +686,7 @@ Public Class BELVETECVisualisation
     ''' Solid counterpart of the Mesh overload, without the texture-mapping step. Any failure is
     ''' swallowed.
     ''' </summary>
-    Shared Sub ApplyMaterial(ByRef mySolid As devDept.Eyeshot.Entities.Solid, Style As String, isBaseSurface As Boolean)
+    Shared Sub ApplyMaterial(ByRef mySolid As devDept.Eyeshot.Entities.Solid, Style As String, Optional isBaseSurface As Boolean = False)
         Try
             If Style = "NONE" Then
                 Dim myTransparency As Integer = 255 - (255 * (AJEBclsModelStyle.NoneMateralGroup.Transparency / 100))
@@ -723,7 +723,7 @@ Public Class BELVETECVisualisation
     ''' Any failure, such as a style with no material group, is swallowed and leaves the mesh as it
     ''' was.
     ''' </summary>
-    Shared Sub ApplyMaterial(ByRef myMesh As devDept.Eyeshot.Entities.Mesh, Style As String, isBaseSurface As Boolean)
+    Shared Sub ApplyMaterial(ByRef myMesh As devDept.Eyeshot.Entities.Mesh, Style As String, Optional isBaseSurface As Boolean = False)
         Try
             ' Surface analysis has no material group of its own, so it is drawn with the none
             ' group's settings.

@@ -66,7 +66,7 @@ Public Class AJEBclsVisTrees
         Next
     End Sub
 
-    Public Shared Function setCurrentPlane(myVP As Eyeshot.Control.Design, ForceUpdate As Boolean, fullPlaneRotate As Boolean) As Boolean
+    Public Shared Function setCurrentPlane(myVP As Eyeshot.Control.Design, Optional ForceUpdate As Boolean = False, Optional fullPlaneRotate As Boolean = False) As Boolean
         Try
             Dim sightLine As Line
             If fullPlaneRotate Then

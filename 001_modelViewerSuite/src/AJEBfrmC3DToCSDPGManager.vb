@@ -13,7 +13,7 @@ Public Class AJEBfrmC3DToCSDPGManager
         For Each curRow In pointGroupList
             ' Entries are "name|handle"; any entry that does not split into exactly two parts is
             ' skipped, so a name holding "|" is never matched.
-            Dim splitList() = curRow.Split("|", StringSplitOptions.None)
+            Dim splitList() = curRow.Split({"|"}, StringSplitOptions.None)
             If splitList.Count() = 2 Then
                 Dim pgName As String = splitList(0)
                 Dim handle As String = splitList(1)
@@ -72,7 +72,7 @@ Public Class AJEBfrmC3DToCSDPGManager
 
         If pointGroupList IsNot Nothing Then
             For Each curRow In pointGroupList
-                Dim splitList() = curRow.Split("|", StringSplitOptions.None)
+                Dim splitList() = curRow.Split({"|"}, StringSplitOptions.None)
                 If splitList.Count() = 2 Then
                     Dim pgName As String = splitList(0)
                     Dim handle As String = splitList(1)

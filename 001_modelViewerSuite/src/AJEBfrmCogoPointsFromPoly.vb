@@ -114,7 +114,7 @@ Public Class AJEBfrmCogoPointsFromPoly
         ' written last.
         If chkCalcRearage.Checked = True Then
             BELVETECCogoPointManager.updatePointPositions()
-            BELVETECCogoPointManager.updateCOGOPointScaleAndPosition(Nothing)
+            BELVETECCogoPointManager.updateCOGOPointScaleAndPosition()
             BELVETECCogoPointManager.updatePointAttributes()
             For Each pg In BELVETECCogoPointManager.pointGroupList
                 pg.update(Nothing, True)

@@ -154,8 +154,8 @@ Public Class AJEBfrmSubUserBreaklines
     End Sub
     Private Sub btnPickChainages_Click(sender As Object, e As EventArgs) Handles btnPickChainages.Click
         If dgvUserBreaklines.SelectedRows.Count > 0 Then
-            Dim curStartChainage As Double = pickChainage(curSubBreakline.StringName, "Pick start chainage: ")
-            Dim curEndChainage As Double = pickChainage(curSubBreakline.StringName, "Pick end chainage: ")
+            Dim curStartChainage As Double = LANTERIXApi.onScreenPick.pickChainage(curSubBreakline.StringName, "Pick start chainage: ")
+            Dim curEndChainage As Double = LANTERIXApi.onScreenPick.pickChainage(curSubBreakline.StringName, "Pick end chainage: ")
             ' The chainage is stored as text rounded to 3 decimals, e.g. 123.4567 becomes
             ' "123.457". It is converted back to Double on OK.
             dgvUserBreaklines.SelectedRows(0).Cells(1).Value = FormatNumber(curStartChainage, 3)

@@ -273,7 +273,7 @@ Public Class AJEBfrmSubgradeSectionStyle
             End If
 
 
-            For Each region In GetRegionsFromModel(modelName)
+            For Each region As BELVETECSubRegion In GetRegionsFromModel(modelName)
 
                 Dim curKey = region.GetRegionKey()
                 If curKeys.Contains(curKey) = False Then

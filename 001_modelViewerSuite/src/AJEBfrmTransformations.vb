@@ -301,7 +301,7 @@ Public Class AJEBfrmTransformations
 
         If curPointGroup IsNot Nothing Then
             If curPointGroup.isCivil3D = False Then
-                Call updateCOGOPointScaleAndPosition(Nothing)
+                Call updateCOGOPointScaleAndPosition()
                 Call updatePointAttributes()
             End If
         End If

@@ -82,7 +82,7 @@ Public Class AJEBfrmVisSightReportSettings
         ' is refreshed only after the save.
         NewReport.AddfromFrom(Me)
         Call NewReport.SaveReport()
-        frmSightReport.UpdateReport()
+        AJEBclsSightDistance.frmSightReport.UpdateReport()
         Me.Close()
     End Sub
 

@@ -64,10 +64,10 @@ Partial Public Class AJEBfrmVisualisation
         Dim gr As Graphics = Graphics.FromImage(bm)
 
         'Get screen point of control
-        Dim screenPoint As Point = pCtrl.Parent.PointToScreen(pCtrl.Location)
+        Dim screenPoint As System.Drawing.Point = pCtrl.Parent.PointToScreen(pCtrl.Location)
         ' This copies pixels from the screen, so any window overlapping the control is captured as
         ' well.
-        gr.CopyFromScreen(screenPoint, Point.Empty, bm.Size)
+        gr.CopyFromScreen(screenPoint, System.Drawing.Point.Empty, bm.Size)
 
         gr.Dispose()
 

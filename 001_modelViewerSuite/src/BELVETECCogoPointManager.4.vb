@@ -355,7 +355,7 @@ Partial Public Class BELVETECCogoPointManager
     ''' The first line picks the reader. An unrecognised version string matches no case, so nothing
     ''' is loaded and no error is added.
     ''' </summary>
-    Public Shared Sub readPointGroups(filePath As String, addToPointGroupManager As Boolean)
+    Public Shared Sub readPointGroups(filePath As String, Optional addToPointGroupManager As Boolean = True)
         Dim versionNumber As String = returnFileFormatVersionPointGroup(filePath)
 
         Select Case versionNumber

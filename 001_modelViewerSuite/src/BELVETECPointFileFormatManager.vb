@@ -15,7 +15,7 @@ Public Class BELVETECPointFileFormatManager
     ''' </summary>
     Public Shared Function returnDefaultDescriptionFormat() As BELVETECPointFileFormat
 
-        For Each format In fileFormats
+        For Each format As BELVETECPointFileFormat In fileFormats
 
             If format.pointDescriptionType Then
 
@@ -422,7 +422,7 @@ Public Class BELVETECPointFileFormatManager
     ''' </summary>
     Public Shared Function returnFileFormatGUID(guid As String) As BELVETECPointFileFormat
 
-        For Each format In fileFormats
+        For Each format As BELVETECPointFileFormat In fileFormats
 
             If Not format.GUID = guid Then Continue For
 
@@ -440,7 +440,7 @@ Public Class BELVETECPointFileFormatManager
     ''' </summary>
     Public Shared Function returnFileFormat(name As String) As BELVETECPointFileFormat
 
-        For Each format In fileFormats
+        For Each format As BELVETECPointFileFormat In fileFormats
 
             If Not format.name = name Then Continue For
 

@@ -71,7 +71,7 @@ Public Class BELVETECPointGroupUtilities
             For Each curPGName As String In pgList
                 Dim pgName As String
                 Dim pgHandle As String
-                Dim nameArray() As String = curPGName.Split("|", StringSplitOptions.None)
+                Dim nameArray() As String = curPGName.Split({"|"}, StringSplitOptions.None)
                 If nameArray.Count = 2 Then
                     pgName = nameArray(0)
                     pgHandle = nameArray(1)

@@ -663,7 +663,7 @@ Public Class BELVETECPolylineUtils
         End If
         Return (returnValue)
     End Function
-    Public Function returnPointAtVertex(ByRef curPolyline As Polyline, index As Integer, ByRef found As Boolean) As ardLibraries.BELVETECGeom.point
+    Public Function returnPointAtVertex(ByRef curPolyline As Polyline, index As Integer, Optional ByRef found As Boolean = False) As ardLibraries.BELVETECGeom.point
         If curPolyline Is Nothing Then curPolyline = curPoly
         If curPolyline IsNot Nothing Then
             curPoly = curPolyline

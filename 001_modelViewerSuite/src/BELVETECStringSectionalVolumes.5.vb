@@ -557,7 +557,7 @@ Partial Public Class BELVETECStringSectionalVolumes
 
     Public Sub OutputSurface(applyBdyRetraction As Boolean, triLength As Double)
         ' A blank default style falls back to "Standard".
-        Dim surfstyle As String = myDefaults.cboSurfaceStyleAUTOCADBM
+        Dim surfstyle As String = zdat.myDefaults.cboSurfaceStyleAUTOCADBM
         If surfstyle = "" Then
             surfstyle = "Standard"
         End If

@@ -58,7 +58,7 @@ Partial Public Class BELVETECUtilities
         Return myReturn
 
     End Function
-    Public Shared Function isPointinSurface(Name As String, X As Double, Y As Double, C3DSurfaceBoundaries As List(Of MVC3DSurfaceBoundaries), useElevation As Boolean) As Boolean
+    Public Shared Function isPointinSurface(Name As String, X As Double, Y As Double, C3DSurfaceBoundaries As List(Of MVC3DSurfaceBoundaries), Optional useElevation As Boolean = False) As Boolean
 
         Dim surfaceWriteName As String
         Dim I As Integer, localSurfaceNo As Integer
@@ -423,7 +423,7 @@ Partial Public Class BELVETECUtilities
 
 
     End Sub
-    Public Shared Function returnCentroid(myPoints As List(Of Point2D), Transform As Boolean) As Point2D
+    Public Shared Function returnCentroid(myPoints As List(Of Point2D), Optional Transform As Boolean = False) As Point2D
         Dim XSum As Double
         Dim YSum As Double
         Dim count As Integer
@@ -450,7 +450,7 @@ Partial Public Class BELVETECUtilities
 
         Return New Point2D(X, Y)
     End Function
-    Public Shared Function returnCentroid(myPoints As List(Of BELVETECGeom.point), Transform As Boolean) As BELVETECGeom.point
+    Public Shared Function returnCentroid(myPoints As List(Of BELVETECGeom.point), Optional Transform As Boolean = False) As BELVETECGeom.point
         Dim XSum As Double
         Dim YSum As Double
         Dim ZSum As Double
@@ -500,7 +500,7 @@ Partial Public Class BELVETECUtilities
 
         Return New Point3D(X, Y, z)
     End Function
-    Public Shared Function returnCentroid(myPoints As List(Of Point3D), Transform As Boolean) As Point2D
+    Public Shared Function returnCentroid(myPoints As List(Of Point3D), Optional Transform As Boolean = False) As Point2D
         Dim XSum As Double
         Dim YSum As Double
 

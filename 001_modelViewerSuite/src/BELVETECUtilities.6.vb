@@ -828,7 +828,7 @@ ByVal Cx As Single, ByVal Cy As Single) As Single
             ' Settings are re-read first so the X/Y transforms below are current. Z is never
             ' shifted.
             BELVETECVisLocalMVSettings.read(zdat.filePaths.datafolder & "modelViewer.dat")
-            Dim sradSurface As katoSurface = BELVETECSurfaceUtilities.convertCivil3DSurfaceToKato(surfaceName)
+            Dim sradSurface As katoSurface = BELVETECSurfaceUtilities.convertCivil3DSurfaceToKato(surfaceName, False, True)
             Dim pointList As New List(Of BELVETECGeom.point)
 
             ' Each triangle adds its three corners in V1, V2, V3 order and shared vertices are

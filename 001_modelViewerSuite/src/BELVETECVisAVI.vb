@@ -1026,15 +1026,15 @@ Public Class BELVETECVisAVI
 
             ' Make the PointF array giving the image's corners.
             Dim corners() As PointF = {
-                New Point(0, 0),
-                New Point(bmp.Width, 0),
-                New Point(0, bmp.Height)
+                New System.Drawing.Point(0, 0),
+                New System.Drawing.Point(bmp.Width, 0),
+                New System.Drawing.Point(0, bmp.Height)
             }
 
             ' Draw the image onto the new bitmap.
             Using gr As Graphics = Graphics.FromImage(new_bm)
                 gr.Clear(Color.Transparent)
-                gr.DrawImage(bmp, corners, New RectangleF(Point.Empty, bmp.Size),
+                gr.DrawImage(bmp, corners, New RectangleF(System.Drawing.Point.Empty, bmp.Size),
                     GraphicsUnit.Pixel, image_attributes)
             End Using
         End Using
@@ -1187,11 +1187,11 @@ Public Class BELVETECVisAVI
         Dim MyGraph As Graphics = Graphics.FromImage(MyBounds)
 
         ' The control's screen position comes from its parent, so it must have one.
-        Dim MyPoint As Point = pCtrl.Parent.PointToScreen(pCtrl.Location)
+        Dim MyPoint As System.Drawing.Point = pCtrl.Parent.PointToScreen(pCtrl.Location)
 
         ' Copies pixels from the screen, so the control must be visible, and anything covering it
         ' is captured too.
-        MyGraph.CopyFromScreen(MyPoint, Point.Empty, MyBounds.Size)
+        MyGraph.CopyFromScreen(MyPoint, System.Drawing.Point.Empty, MyBounds.Size)
         MyGraph.Dispose()
         'we return the formatted image
         Return MyBounds

@@ -17,7 +17,7 @@ Public Class BELVETECVisTree
     Public referencesCogoPoint As Boolean = False
     Public ID As String
 
-    Public Sub New(_FileName As String, _Width As Double, _Height As Double, _X As Double, _Y As Double, _SurfaceName As String, _VerticalOffset As Double, Optional isSightDistanceCheck As Boolean = False)
+    Public Sub New(_FileName As String, _Width As Double, _Height As Double, _X As Double, _Y As Double, _SurfaceName As String, Optional _VerticalOffset As Double = 0, Optional isSightDistanceCheck As Boolean = False)
         Filename = _FileName
         Width = _Width
         Height = _Height

@@ -428,7 +428,7 @@ Public Class frmGlobalEditor
                         Else
                             curFourthCode = curRow.Cells(10).Value & curRow.Cells(11).Value & BELVETECCogoPointManager.pointParameters.Symbol & curRow.Cells(12).Value
                         End If
-                        replaceCodes(curPoint, curFirstCode, curSecondCode, curThirdCode, curFourthCode, False)
+                        CodeEdits.replaceCodes(curPoint, curFirstCode, curSecondCode, curThirdCode, curFourthCode, False)
                         updatedPoints.Add(curPoint)
 
                     End If
@@ -450,7 +450,7 @@ Public Class frmGlobalEditor
                     formManager.frmStringTheory.updateStringSelfIntersectCheck()
                 End If
                 BELVETECCogoPointManager.updatePointPositions()
-                BELVETECCogoPointManager.updateCOGOPointScaleAndPosition(Nothing)
+                BELVETECCogoPointManager.updateCOGOPointScaleAndPosition()
                 BELVETECCogoPointManager.updatePointAttributes()
 
             Catch ex As Exception

@@ -251,7 +251,7 @@ Public Class frmStringerAttributesObjectCodeMap
         If loading Then Exit Sub
         Try
             Dim tables = StringerAttributeManager.GetTablesFromDatabase()
-            For Each str In tables
+            For Each str As String In tables
                 If Not tableNames.Contains(str, StringComparer.OrdinalIgnoreCase) Then
                     tableNames.Add(str)
                 End If
