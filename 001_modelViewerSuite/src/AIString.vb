@@ -25,8 +25,8 @@ Public Class AIString
     Public startingIndex As Integer = 0
 
     Private stringGeom As LineString
-    Private edgeList As New List(Of BELVETECGeom.Edge)
-    Private edgesThatCausedIntersections As New List(Of BELVETECGeom.Edge)
+    Private edgeList As New List(Of NetTopologySuite.GeometriesGraph.Edge)
+    Private edgesThatCausedIntersections As New List(Of NetTopologySuite.GeometriesGraph.Edge)
 
     Const uShortPointStop As UShort = 65534
     Public Sub New(ByVal chromosome() As UInt16, ByVal sourcePointList As List(Of BELVETECCogoPoint), Optional ByVal startIndex As Integer = 0)
@@ -141,7 +141,7 @@ Public Class AIString
         Dim coordCur As New Coordinate(curPoint.pointDetails.X, curPoint.pointDetails.Y)
         tmpArray.Add(coordPrev)
         tmpArray.Add(coordCur)
-        Dim newEdge As New BELVETECGeom.Edge(tmpArray.ToArray)
+        Dim newEdge As New NetTopologySuite.GeometriesGraph.Edge(tmpArray.ToArray)
         newEdge.Name = (curIndex - 1) & "|" & curIndex
 
         If checkIntersections Then
@@ -149,7 +149,7 @@ Public Class AIString
         End If
         edgeList.Add(newEdge)
     End Sub
-    Private Sub updateIntersections(ByVal curIndex As Integer, ByVal newEdge As BELVETECGeom.Edge, ByRef newEdgeIntersects As Boolean)
+    Private Sub updateIntersections(ByVal curIndex As Integer, ByVal newEdge As NetTopologySuite.GeometriesGraph.Edge, ByRef newEdgeIntersects As Boolean)
         Try
             Dim firstPointIndex As Integer
             Dim secondPointIndex As Integer
@@ -158,14 +158,14 @@ Public Class AIString
             Dim minIndexOfIntersect As Integer = 1000000
             Dim lastIntersectIndex As Integer = secondPointIndex
             newEdgeIntersects = False
-            Dim checkEdge As New List(Of BELVETECGeom.Edge)
+            Dim checkEdge As New List(Of NetTopologySuite.GeometriesGraph.Edge)
             checkEdge.Add(newEdge)
-            Dim testEdgeList As New List(Of BELVETECGeom.Edge)
-            For Each testEdge As BELVETECGeom.Edge In edgeList
+            Dim testEdgeList As New List(Of NetTopologySuite.GeometriesGraph.Edge)
+            For Each testEdge As NetTopologySuite.GeometriesGraph.Edge In edgeList
                 Dim tmpArray As New List(Of Coordinate)
                 tmpArray.Add(testEdge.Coordinates(0))
                 tmpArray.Add(testEdge.Coordinates(1))
-                Dim newCompEdge As New BELVETECGeom.Edge(tmpArray.ToArray)
+                Dim newCompEdge As New NetTopologySuite.GeometriesGraph.Edge(tmpArray.ToArray)
                 newCompEdge.Name = testEdge.Name
                 testEdgeList.Add(newCompEdge)
             Next
@@ -174,7 +174,7 @@ Public Class AIString
             Dim si2 As NetTopologySuite.GeometriesGraph.Index.SegmentIntersector = New NetTopologySuite.GeometriesGraph.Index.SegmentIntersector(li2, True, False)
             lsi2.ComputeIntersections(testEdgeList, checkEdge, si2)
             For i As Integer = 0 To testEdgeList.Count - 2
-                Dim compEdge As BELVETECGeom.Edge = testEdgeList(i)
+                Dim compEdge As NetTopologySuite.GeometriesGraph.Edge = testEdgeList(i)
                 returnEdgePointIndex(compEdge.Name, firstPointIndex, secondPointIndex)
                 If compEdge.EdgeIntersectionList.Count > 0 Then
                     For Each edgeIntersect As EdgeIntersection In compEdge.EdgeIntersectionList

@@ -78,7 +78,7 @@ Public Class BELVETECHorizontalReference
     ''' The point stays fixed at X, Y, and referenceAlignment is used only to derive the rotation in
     ''' update.
     ''' </summary>
-    Sub New(X As Double, Y As Double, referenceAlignment As String, addedAngle As Double, Optional useAlignmentRotation As Boolean = True)
+    Sub New(X As Double, Y As Double, Optional referenceAlignment As String = "", Optional addedAngle As Double = 0, Optional useAlignmentRotation As Boolean = True)
         If IsNumeric(X) = False Then X = 0
         If IsNumeric(Y) = False Then Y = 0
         If IsNumeric(addedAngle) = False Then addedAngle = 0
