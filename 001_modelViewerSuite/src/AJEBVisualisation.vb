@@ -1237,10 +1237,10 @@ Public Class BELVETECVisualisation
         ' Adds a square frame at ±1000001 around all the data, with its edges constrained under
         ' label 4, so the triangulation fills the area around the data. Triangles touching the
         ' frame are removed again below.
-        aData.Points.Add(vert.createPoint(New TriangleNet.Geometry.Vertex(-1000001, -1000001)))
-        aData.Points.Add(vert.createPoint(New TriangleNet.Geometry.Vertex(-1000001, 1000001)))
-        aData.Points.Add(vert.createPoint(New TriangleNet.Geometry.Vertex(1000001, 1000001)))
-        aData.Points.Add(vert.createPoint(New TriangleNet.Geometry.Vertex(1000001, -1000001)))
+        aData.Points.Add(vert.createPoint(New TriangleNet.Geometry.Vertex(-1000001, -1000001), 0))
+        aData.Points.Add(vert.createPoint(New TriangleNet.Geometry.Vertex(-1000001, 1000001), 0))
+        aData.Points.Add(vert.createPoint(New TriangleNet.Geometry.Vertex(1000001, 1000001), 0))
+        aData.Points.Add(vert.createPoint(New TriangleNet.Geometry.Vertex(1000001, -1000001), 0))
         aData.Segments.Add(New TriangleNet.Geometry.Segment(aData.Points(p1), aData.Points(p2), 4))
         aData.Segments.Add(New TriangleNet.Geometry.Segment(aData.Points(p2), aData.Points(p3), 4))
         aData.Segments.Add(New TriangleNet.Geometry.Segment(aData.Points(p3), aData.Points(p4), 4))

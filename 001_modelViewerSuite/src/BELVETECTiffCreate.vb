@@ -159,7 +159,7 @@ Public Class BELVETECTiffCreate
     ''' </summary>
     Private Sub TagExtender(tif As Tiff)
         Dim tiffFieldInfo As TiffFieldInfo() = New TiffFieldInfo() {
-New TiffFieldInfo(GDAL_NODATA, TiffFieldInfo.Variable, TiffFieldInfo.Variable, TiffType.ASCII, 65, True, False, "GDAL_NODATA")}
+New TiffFieldInfo(GDAL_NODATA, BitMiracle.LibTiff.Classic.TiffFieldInfo.Variable, BitMiracle.LibTiff.Classic.TiffFieldInfo.Variable, TiffType.ASCII, 65, True, False, "GDAL_NODATA")}
 
         tif.MergeFieldInfo(tiffFieldInfo, tiffFieldInfo.Length)
         If m_parentExtender IsNot Nothing Then
