@@ -361,7 +361,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Sub AddNew(o As DBObject)
             If addedSet.Add(o) Then added.Add(o)
         End Sub
-        Friend ReadOnly snaps As New Dictionary(Of DBObject, String)
+        Friend ReadOnly snaps As New Dictionary(Of DBObject, Object())
         Private done As Boolean
         Friend Sub New(db As Database, tm As TransactionManager)
             Me.db = db : Me.tm = tm
@@ -384,7 +384,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return
             End If
             If o.db Is Nothing OrElse snaps.ContainsKey(o) OrElse addedSet.Contains(o) Then Return
-            snaps(o) = Drawing.Encode(o)
+            snaps(o) = Drawing.Snapshot(o)
         End Sub
         Public Sub AddNewlyCreatedDBObject(o As DBObject, add As Boolean)
             If add AndAlso o.db Is db Then AddNew(o)
@@ -419,7 +419,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 End If
             Next
             For Each kv In snaps
-                If kv.Key.db IsNot Nothing Then Drawing.DecodeInto(kv.Key, kv.Value)
+                If kv.Key.db IsNot Nothing Then Drawing.Restore(kv.Key, kv.Value)
             Next
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose

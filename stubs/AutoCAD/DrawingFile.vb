@@ -214,6 +214,24 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Return o
         End Function
 
+        ''' <summary>A copy of the object's saved fields (lists and dictionaries copied), for Restore.</summary>
+        Friend Function Snapshot(o As DBObject) As Object()
+            Return Fields(o.GetType()).Select(Function(f) CopyOf(f.GetValue(o))).ToArray()
+        End Function
+        Friend Sub Restore(o As DBObject, values As Object())
+            Dim fs = Fields(o.GetType())
+            For k = 0 To fs.Length - 1
+                fs(k).SetValue(o, CopyOf(values(k)))
+            Next
+        End Sub
+        Private Function CopyOf(v As Object) As Object
+            If v Is Nothing Then Return Nothing
+            Dim t = v.GetType()
+            If t.IsArray Then Return DirectCast(v, Array).Clone()
+            If t.IsGenericType AndAlso (t.GetGenericTypeDefinition() Is GetType(List(Of )) OrElse t.GetGenericTypeDefinition() Is GetType(Dictionary(Of ,))) Then Return Activator.CreateInstance(t, v)
+            Return v
+        End Function
+
         ''' <summary>The object's fields as "name=value" separated by tabs.</summary>
         Friend Function Encode(o As DBObject) As String
             Return String.Join(vbTab, Fields(o.GetType()).Select(Function(f) f.Name & "=" & Enc(f.GetValue(o), f.FieldType)))
