@@ -127,14 +127,17 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
-    Public Sub Job002_12_HideSelectedHidesTheSelectionAndUnticksItsNode()
+    Public Sub Job002_12_BoxSelectedObjectsAreHiddenAndUntickedInTheTree()
         Using f = Open(ModelFile())
-            Dim road = f.MainDesign.Entities.OfType(Of LinearPath).Single()
-            road.Selected = True
+            f.MainDesign.ToolBar.Buttons(2).PerformClick()
+            Assert.Equal(actionType.SelectVisibleByBox, f.MainDesign.ActionMode)
+            Mouse(f, "OnMouseDown", ScreenOf(f, New Point3D(-5, 105, 0)))
+            Mouse(f, "OnMouseMove", ScreenOf(f, New Point3D(105, -5, 0)))
+            Mouse(f, "OnMouseUp", ScreenOf(f, New Point3D(105, -5, 0)))
             f.MainDesign.ToolBar.Buttons(3).PerformClick()
-            Assert.False(road.Visible)
-            Dim node = f.treeObjectGroup.Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)).First(Function(n) n.Text = "String 1")
-            Assert.False(node.Checked)
+            Assert.All(f.MainDesign.Entities, Sub(e) Assert.False(e.Visible))
+            Dim items = f.treeObjectGroup.Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode))
+            Assert.Equal({"String 1", "Surface 1"}, items.Where(Function(n) Not n.Checked).Select(Function(n) n.Text).OrderBy(Function(t) t))
         End Using
     End Sub
 
