@@ -382,7 +382,8 @@ Namespace devDept.Eyeshot
         Public Property Specular As Color = Color.Black
         Public Property Shininess As Single
         Public Property Transparency As Single
-        Public Property TextureImage As Bitmap
+        ''' <summary>The texture as encoded image bytes (PNG, JPEG...).</summary>
+        Public Property TextureImage As Byte()
         Public Property Environment As Single
         Public Sub New()
         End Sub
@@ -393,7 +394,7 @@ Namespace devDept.Eyeshot
             Me.Name = name : Me.Diffuse = diffuse
         End Sub
         Public Sub New(name As String, texture As Bitmap)
-            Me.Name = name : TextureImage = texture
+            Me.Name = name : TextureImage = devDept.Serialization.FileSerializer.ImageBytes(texture)
         End Sub
         Public Sub New(name As String, ambient As Color, diffuse As Color, specular As Color)
             Me.Name = name : Me.Ambient = ambient : Me.Diffuse = diffuse : Me.Specular = specular

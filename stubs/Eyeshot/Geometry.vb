@@ -582,6 +582,10 @@ Namespace devDept.Geometry
         End Sub
     End Class
 
+    Public Class Identity
+        Inherits Transformation
+    End Class
+
     ''' <summary>Rotation by an angle in radians about an axis through a centre (Rodrigues).</summary>
     Public Class Rotation
         Inherits Transformation
@@ -671,9 +675,9 @@ Namespace devDept.Geometry
     End Class
 
     Public Class IndexTriangle
-        Public V1 As Integer
-        Public V2 As Integer
-        Public V3 As Integer
+        Public Property V1 As Integer
+        Public Property V2 As Integer
+        Public Property V3 As Integer
         Public Sub New()
         End Sub
         Public Sub New(v1 As Integer, v2 As Integer, v3 As Integer)
@@ -689,29 +693,41 @@ Namespace devDept.Geometry
 
     Public Class ColorSmoothTriangle
         Inherits IndexTriangle
-        Public Property Color As Color
+        Public Property Color As Color = Color.Black
         Public Sub New()
         End Sub
         Public Sub New(v1 As Integer, v2 As Integer, v3 As Integer, color As Color)
             MyBase.New(v1, v2, v3) : Me.Color = color
         End Sub
+        Public Sub New(v1 As Integer, v2 As Integer, v3 As Integer, r As Byte, g As Byte, b As Byte)
+            Me.New(v1, v2, v3, Color.FromArgb(r, g, b))
+        End Sub
         Public Overrides Function Clone() As Object
             Return New ColorSmoothTriangle(V1, V2, V3, Color)
         End Function
-        Public ReadOnly Property R As Byte
+        Public Property R As Byte
             Get
                 Return Color.R
             End Get
+            Set(v As Byte)
+                Color = Color.FromArgb(Color.A, v, Color.G, Color.B)
+            End Set
         End Property
-        Public ReadOnly Property G As Byte
+        Public Property G As Byte
             Get
                 Return Color.G
             End Get
+            Set(v As Byte)
+                Color = Color.FromArgb(Color.A, Color.R, v, Color.B)
+            End Set
         End Property
-        Public ReadOnly Property B As Byte
+        Public Property B As Byte
             Get
                 Return Color.B
             End Get
+            Set(v As Byte)
+                Color = Color.FromArgb(Color.A, Color.R, Color.G, v)
+            End Set
         End Property
     End Class
 

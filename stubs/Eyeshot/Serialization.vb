@@ -80,7 +80,7 @@ Namespace devDept.Serialization
             dto.Layers = doc.Layers.Select(Function(l) New LayerDto With {.Name = l.Name, .Color = l.Color.ToArgb(), .Visible = l.Visible, .LineWeight = l.LineWeight, .Description = l.Description}).ToList()
             dto.Materials = doc.Materials.Select(Function(m) New MaterialDto With {.Name = m.Name, .Description = m.Description, .Diffuse = m.Diffuse.ToArgb(),
                                                      .Ambient = m.Ambient.ToArgb(), .Specular = m.Specular.ToArgb(), .Shininess = m.Shininess, .Transparency = m.Transparency,
-                                                     .Texture = ImageBytes(m.TextureImage)}).ToList()
+                                                     .Texture = m.TextureImage}).ToList()
             dto.Blocks = doc.Blocks.Select(Function(b) New BlockDto With {.Name = b.Name, .BasePoint = Coords({b.BasePoint}), .Entities = b.Entities.Select(Function(e) ToDto(e)).ToList()}).ToList()
             dto.Entities = doc.Entities.Select(Function(e) ToDto(e)).ToList()
             s.Write(Magic, 0, Magic.Length) : s.WriteByte(CByte(If(withLengthPrefix, 1, 0)))
@@ -115,7 +115,7 @@ Namespace devDept.Serialization
             If Not doc.Layers.Contains("0") Then doc.Layers.Add(New Layer("0"))
             For Each m In dto.Materials
                 doc.Materials.AddOrReplace(New Material(m.Name, Color.FromArgb(m.Ambient), Color.FromArgb(m.Diffuse), Color.FromArgb(m.Specular), m.Shininess, m.Transparency) With
-                                           {.Description = m.Description, .TextureImage = ToImage(m.Texture)})
+                                           {.Description = m.Description, .TextureImage = m.Texture})
             Next
             For Each b In dto.Blocks
                 Dim blk As New Block(b.Name, Points(b.BasePoint).FirstOrDefault())
