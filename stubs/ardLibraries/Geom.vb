@@ -222,7 +222,7 @@ End Namespace
 Namespace ardLibraries
     ''' <summary>Vertices for the triangulator: a plan vertex given its level.</summary>
     Public Module vert
-        Public Function createPoint(v As TriangleNet.Geometry.Vertex, z As Double) As TriangleNet.Geometry.Vertex
+        Public Function createPoint(v As TriangleNet.Geometry.Vertex, Optional z As Double = 0) As TriangleNet.Geometry.Vertex
             v.Z = z
             Return v
         End Function

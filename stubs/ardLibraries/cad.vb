@@ -164,6 +164,13 @@ Namespace ardLibraries
         End Sub
     End Class
 
+    Partial Public Module modStandardRoutines
+        ''' <summary>The active drawing as the automation interface sees it.</summary>
+        Public Function acadDWG() As Autodesk.AutoCAD.Interop.AcadDocument
+            Return New Autodesk.AutoCAD.Interop.AcadApplication().ActiveDocument
+        End Function
+    End Module
+
     ''' <summary>A plan boundary as a list of points.</summary>
     <Serializable> Public Class cls3DBoundary0
         Public points As New List(Of clsXYPoint)

@@ -1,8 +1,8 @@
 ' Stand-in of the maker's library ardLibraries: Civil 3D COGO points and surfaces as the CAD stand-in holds them.
 ' A COGO point is a drawing point with XData "AECC_COGO": number, raw description (code), GUID; its user-defined
-' properties are XData "AJEB_UDP" (name, value pairs). A point's point group (named by the plug-in's group GUID)
-' is a fifth XData value; "_All Points" holds every point. Civil 3D surfaces are the surfaces of zdat.mysurface
-' marked isCivil3D.
+' properties are XData "AJEB_UDP" (name, value pairs). A point group is an Xrecord (name -> the numbers of its
+' points) in the drawing's dictionary "AECC_POINT_GROUPS", known by its handle; "_All Points" holds every point.
+' Civil 3D surfaces are the surfaces of zdat.mysurface marked isCivil3D.
 Imports System.IO
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.EditorInput
@@ -12,22 +12,22 @@ Imports point = ardLibraries.BELVETECGeom.point
 
 Namespace ardLibraries
 
-    Public Class AJEBC3DCogoPointUtils
+    Public Module AJEBC3DCogoPointUtils
         Public Const CogoApp As String = "AECC_COGO", UdpApp As String = "AJEB_UDP", UdpClassKey As String = "AJEB_UDP_CLASS"
         ''' <summary>Set while the plug-in itself changes points, so that the change events are not taken as edits.</summary>
-        Public Shared dynamicTimerOn As Boolean
-        Public Shared cogoPointErased As Boolean
+        Public dynamicTimerOn As Boolean
+        Public cogoPointErased As Boolean
         ''' <summary>Numbers of the points edited in the drawing since the plug-in last looked.</summary>
-        Public Shared editedPointsList As New List(Of Long)
+        Public editedPointsList As New List(Of String)
         ''' <summary>Whether the points' properties are copied to the Civil 3D points as user-defined properties.</summary>
-        Public Shared applyUDPS As Boolean = True
-        Private Shared groups As New SortedDictionary(Of String, List(Of Long))(StringComparer.OrdinalIgnoreCase)
+        Public applyUDPS As Boolean = True
+        Public Const GroupsKey As String = "AECC_POINT_GROUPS", AllPoints As String = "_All Points"
         ''' <summary>The numbers of the points last sent to the drawing, which updateC3DPointGroup puts in a group.</summary>
-        Private Shared lastSent As New List(Of Long)
-        Private Shared watched As New HashSet(Of Database)
+        Private lastSent As New List(Of Long)
+        Private watched As New HashSet(Of Database)
 
         ''' <summary>Each COGO point of the current drawing with its data, inside one open transaction.</summary>
-        Private Shared Iterator Function cogoPoints(tr As Transaction, mode As OpenMode) As IEnumerable(Of Tuple(Of DBPoint, Long, String, String, String))
+        Private Iterator Function cogoPoints(tr As Transaction, mode As OpenMode) As IEnumerable(Of Tuple(Of DBPoint, Long, String, String))
             Dim db = AcApp.DocumentManager.MdiActiveDocument.Database
             Dim ms = DirectCast(tr.GetObject(db.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord)
             For Each id As ObjectId In ms
@@ -35,11 +35,11 @@ Namespace ardLibraries
                 Dim xd = If(p Is Nothing, Nothing, p.GetXDataForApplication(CogoApp))
                 If xd Is Nothing Then Continue For
                 Dim v = xd.AsArray()
-                Yield Tuple.Create(p, Convert.ToInt64(v(1).Value), CStr(v(2).Value), CStr(v(3).Value), If(v.Length > 4, CStr(v(4).Value), ""))
+                Yield Tuple.Create(p, Convert.ToInt64(v(1).Value), CStr(v(2).Value), CStr(v(3).Value))
             Next
         End Function
 
-        Private Shared Sub ensureApp(tr As Transaction, name As String)
+        Private Sub ensureApp(tr As Transaction, name As String)
             Dim db = AcApp.DocumentManager.MdiActiveDocument.Database
             Dim apps = DirectCast(tr.GetObject(db.RegAppTableId, OpenMode.ForWrite), RegAppTable)
             If apps.Has(name) Then Return
@@ -47,30 +47,28 @@ Namespace ardLibraries
             apps.Add(r) : tr.AddNewlyCreatedDBObject(r, True)
         End Sub
 
-        Private Shared Function cogoXData(number As Long, code As String, guid As String, group As String) As ResultBuffer
+        Private Function cogoXData(number As Long, code As String, guid As String) As ResultBuffer
             Return New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, CogoApp), New TypedValue(DxfCode.ExtendedDataInteger32, CInt(number)),
-                                    New TypedValue(DxfCode.ExtendedDataAsciiString, code), New TypedValue(DxfCode.ExtendedDataAsciiString, guid), New TypedValue(DxfCode.ExtendedDataAsciiString, group))
+                                    New TypedValue(DxfCode.ExtendedDataAsciiString, code), New TypedValue(DxfCode.ExtendedDataAsciiString, guid))
         End Function
 
         ''' <summary>A point's code is "code|GUID" where the plug-in passes its GUID along.</summary>
-        Private Shared Sub splitCode(p As point, ByRef code As String, ByRef guid As String)
+        Private Sub splitCode(p As point, ByRef code As String, ByRef guid As String)
             Dim parts = If(p.code, "").Split("|"c)
             code = parts(0) : guid = If(parts.Length > 1, parts(1), "")
         End Sub
 
         ''' <summary>Adds the points to the drawing as COGO points; a point without a number takes the next free one.</summary>
-        Public Shared Sub createCivil3DPoints(pts As List(Of point), Optional addToGroups As Boolean = False, Optional zoomTo As Boolean = False)
+        Public Sub createCivil3DPoints(pts As List(Of point), Optional addToGroups As Boolean = False, Optional zoomTo As Boolean = False)
             setCogoPointDetails(pts, False, True)
         End Sub
 
         ''' <summary>Moves and recodes the COGO points of the same numbers, and adds those not in the drawing.</summary>
-        Public Shared Sub setCogoPointDetails(pts As List(Of point), updatePosition As Boolean, useNumbers As Boolean)
+        Public Sub setCogoPointDetails(pts As List(Of point), updatePosition As Boolean, useNumbers As Boolean)
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
             Using lock = doc.LockDocument(), tr = doc.Database.TransactionManager.StartTransaction()
                 ensureApp(tr, CogoApp)
-                Dim all = cogoPoints(tr, OpenMode.ForWrite).ToList()
-                Dim existing = all.GroupBy(Function(c) c.Item2).ToDictionary(Function(g) g.Key, Function(g) g.First.Item1)
-                Dim groupOf = all.GroupBy(Function(c) c.Item2).ToDictionary(Function(g) g.Key, Function(g) g.First.Item5)
+                Dim existing = cogoPoints(tr, OpenMode.ForWrite).GroupBy(Function(c) c.Item2).ToDictionary(Function(g) g.Key, Function(g) g.First.Item1)
                 lastSent.Clear()
                 Dim nextNumber = If(existing.Count = 0, 1L, existing.Keys.Max() + 1)
                 Dim ms = DirectCast(tr.GetObject(doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord)
@@ -86,7 +84,7 @@ Namespace ardLibraries
                         ms.AppendEntity(dbp) : tr.AddNewlyCreatedDBObject(dbp, True)
                         existing(number) = dbp
                     End If
-                    dbp.XData = cogoXData(number, code, guid, If(groupOf.ContainsKey(number), groupOf(number), ""))
+                    dbp.XData = cogoXData(number, code, guid)
                     lastSent.Add(number)
                     nextNumber = Math.Max(nextNumber, number + 1)
                 Next
@@ -95,69 +93,100 @@ Namespace ardLibraries
             updateAllPointGroups()
         End Sub
 
-        ''' <summary>Rebuilds the point groups from the drawing's COGO points.</summary>
-        Public Shared Sub updateAllPointGroups()
-            groups.Clear()
+        ''' <summary>The point groups of the drawing (name -> Xrecord of point numbers), made when missing.</summary>
+        Private Function groupDictionary(tr As Transaction) As DBDictionary
+            Dim db = AcApp.DocumentManager.MdiActiveDocument.Database
+            Dim nod = DirectCast(tr.GetObject(db.NamedObjectsDictionaryId, OpenMode.ForWrite), DBDictionary)
+            If nod.Contains(GroupsKey) Then Return DirectCast(tr.GetObject(nod.GetAt(GroupsKey), OpenMode.ForWrite), DBDictionary)
+            Dim d As New DBDictionary
+            nod.SetAt(GroupsKey, d) : tr.AddNewlyCreatedDBObject(d, True)
+            Return d
+        End Function
+        Private Iterator Function groupRecords(tr As Transaction) As IEnumerable(Of Tuple(Of String, Xrecord))
+            For Each en As DBDictionaryEntry In groupDictionary(tr)
+                Yield Tuple.Create(en.Key, DirectCast(tr.GetObject(en.Value, OpenMode.ForWrite), Xrecord))
+            Next
+        End Function
+        Private Function members(rec As Xrecord) As List(Of Long)
+            Return If(rec.Data Is Nothing, New List(Of Long), rec.Data.AsArray().Select(Function(v) Convert.ToInt64(v.Value)).ToList())
+        End Function
+        Private Sub setMembers(rec As Xrecord, numbers As IEnumerable(Of Long))
+            rec.Data = New ResultBuffer(numbers.Distinct().Select(Function(n) New TypedValue(DxfCode.Int32, CInt(n))).ToArray())
+        End Sub
+
+        ''' <summary>Brings the point groups up to date: "_All Points" holds every COGO point (made when there are
+        ''' points), and the other groups drop the numbers of points no longer in the drawing.</summary>
+        Public Sub updateAllPointGroups()
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
-            Using tr = doc.Database.TransactionManager.StartTransaction()
-                For Each c In cogoPoints(tr, OpenMode.ForRead)
-                    For Each g In {"_All Points", c.Item5}.Where(Function(x) x <> "")
-                        If Not groups.ContainsKey(g) Then groups(g) = New List(Of Long)
-                        groups(g).Add(c.Item2)
-                    Next
+            Using lock = doc.LockDocument(), tr = doc.Database.TransactionManager.StartTransaction()
+                Dim numbers = cogoPoints(tr, OpenMode.ForRead).Select(Function(c) c.Item2).ToList()
+                Dim groups = groupDictionary(tr)
+                If numbers.Count > 0 AndAlso Not groups.Contains(AllPoints) Then
+                    Dim r As New Xrecord
+                    groups.SetAt(AllPoints, r) : tr.AddNewlyCreatedDBObject(r, True)
+                End If
+                For Each g In groupRecords(tr).ToList()
+                    setMembers(g.Item2, If(g.Item1 = AllPoints, numbers, members(g.Item2).Where(Function(n) numbers.Contains(n))))
                 Next
                 tr.Commit()
             End Using
         End Sub
 
-        ''' <summary>Puts the points last sent to the drawing in the point group of that name.</summary>
-        Public Shared Sub updateC3DPointGroup(groupName As String)
+        ''' <summary>The point groups as "name|handle".</summary>
+        Public Function getPointGroups() As List(Of String)
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
             Using lock = doc.LockDocument(), tr = doc.Database.TransactionManager.StartTransaction()
-                For Each c In cogoPoints(tr, OpenMode.ForWrite).Where(Function(x) lastSent.Contains(x.Item2)).ToList()
-                    c.Item1.XData = cogoXData(c.Item2, c.Item3, c.Item4, groupName)
-                Next
+                Dim result = groupRecords(tr).Select(Function(g) g.Item1 & "|" & g.Item2.Handle.ToString()).ToList()
+                tr.Commit()
+                Return result
+            End Using
+        End Function
+
+        ''' <summary>Puts the points last sent to the drawing in the point group of that handle.</summary>
+        Public Sub updateC3DPointGroup(groupHandle As String)
+            Dim doc = AcApp.DocumentManager.MdiActiveDocument
+            Using lock = doc.LockDocument(), tr = doc.Database.TransactionManager.StartTransaction()
+                Dim g = groupRecords(tr).FirstOrDefault(Function(x) x.Item2.Handle.ToString() = groupHandle)
+                If g IsNot Nothing Then setMembers(g.Item2, members(g.Item2).Concat(lastSent))
                 tr.Commit()
             End Using
-            updateAllPointGroups()
         End Sub
 
         ''' <summary>Gives the COGO points the numbers of the points (as in the point list) and their codes.</summary>
-        Public Shared Sub updateC3DPointNameUsingPNNumbers(pts As List(Of point))
+        Public Sub updateC3DPointNameUsingPNNumbers(pts As List(Of point))
             setCogoPointDetails(pts, False, True)
         End Sub
 
-        ''' <summary>The points of the point group of that name: position, number and description ("code|GUID").</summary>
-        Public Shared Function getCogoPointsUsingHandle(groupName As String, useNumberAsPN As Boolean) As List(Of point)
+        ''' <summary>The points of the point group of that handle: position, number and description ("code|GUID").</summary>
+        Public Function getCogoPointsUsingHandle(groupHandle As String, useNumberAsPN As Boolean) As List(Of point)
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
-            Using tr = doc.Database.TransactionManager.StartTransaction()
-                Return cogoPoints(tr, OpenMode.ForRead).Where(Function(c) String.Equals(c.Item5, groupName, StringComparison.OrdinalIgnoreCase)).
+            Using lock = doc.LockDocument(), tr = doc.Database.TransactionManager.StartTransaction()
+                Dim g = groupRecords(tr).FirstOrDefault(Function(x) x.Item2.Handle.ToString() = groupHandle)
+                Dim inGroup = If(g Is Nothing, New List(Of Long), members(g.Item2))
+                Dim result = cogoPoints(tr, OpenMode.ForRead).Where(Function(c) inGroup.Contains(c.Item2)).
                     Select(Function(c) New point(c.Item1.Position.X, c.Item1.Position.Y, c.Item1.Position.Z, If(c.Item4 = "", c.Item3, c.Item3 & "|" & c.Item4)) With {.pointNumber = c.Item2}).ToList()
+                tr.Commit()
+                Return result
             End Using
         End Function
 
         ''' <summary>Watches the drawing: COGO points changed while the plug-in is not changing them are listed in
         ''' editedPointsList, and an erased one sets cogoPointErased.</summary>
-        Public Shared Sub updateCogoPointHandlers()
+        Public Sub updateCogoPointHandlers()
             Dim db = AcApp.DocumentManager.MdiActiveDocument.Database
             If Not watched.Add(db) Then Return
             AddHandler db.ObjectModified, Sub(sender, e)
                                               Dim xd = If(TypeOf e.DBObject Is DBPoint, e.DBObject.GetXDataForApplication(CogoApp), Nothing)
                                               If xd Is Nothing OrElse dynamicTimerOn Then Return
                                               If e.DBObject.IsErased Then cogoPointErased = True
-                                              Dim n = Convert.ToInt64(xd.AsArray()(1).Value)
+                                              Dim n = CStr(xd.AsArray()(1).Value)
                                               If Not editedPointsList.Contains(n) Then editedPointsList.Add(n)
                                           End Sub
         End Sub
 
-        Public Shared Function getPointGroups() As List(Of String)
-            If groups.Count = 0 Then updateAllPointGroups()
-            Return groups.Keys.ToList()
-        End Function
-
         ''' <summary>Whether the selected object is a COGO point; if so its number and position (a point's name is its
         ''' number here, so useNumberAsPN gives the same).</summary>
-        Public Shared Function isCivil3DPoint(selected As SelectedObject, ByRef pointNumber As String, useNumberAsPN As Boolean, ByRef location As point) As Boolean
+        Public Function isCivil3DPoint(selected As SelectedObject, ByRef pointNumber As String, useNumberAsPN As Boolean, ByRef location As point) As Boolean
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
             Using tr = doc.Database.TransactionManager.StartTransaction()
                 Dim p = TryCast(tr.GetObject(selected.ObjectId, OpenMode.ForRead), DBPoint)
@@ -171,7 +200,7 @@ Namespace ardLibraries
         End Function
 
         ''' <summary>The COGO point of that number, ObjectId.Null when there is none.</summary>
-        Public Shared Function GetC3DPointObjectIdByValue(number As Long, Optional includeErased As Boolean = False, Optional select1 As Boolean = False) As ObjectId
+        Public Function GetC3DPointObjectIdByValue(number As Long, Optional includeErased As Boolean = False, Optional select1 As Boolean = False) As ObjectId
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
             Using tr = doc.Database.TransactionManager.StartTransaction()
                 Dim hit = cogoPoints(tr, OpenMode.ForRead).FirstOrDefault(Function(c) c.Item2 = number)
@@ -181,7 +210,7 @@ Namespace ardLibraries
 
         ''' <summary>The block of each code by the description key set: code=block lines of descriptionKeys.txt in the
         ''' common folder; a code without a key uses a block of its own name.</summary>
-        Public Shared Function getCodeBlockNameFromDKS(codes As List(Of String)) As Dictionary(Of String, String)
+        Public Function getCodeBlockNameFromDKS(codes As List(Of String)) As Dictionary(Of String, String)
             Dim keys As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
             Dim f = modPublics.zdat.filePaths.commonFolder & "descriptionKeys.txt"
             If File.Exists(f) Then
@@ -198,7 +227,7 @@ Namespace ardLibraries
         End Function
 
         ''' <summary>Whether the drawing holds the class of user-defined properties.</summary>
-        Public Shared ReadOnly Property doesUDPClassExist As Boolean
+        Public ReadOnly Property doesUDPClassExist As Boolean
             Get
                 Dim db = AcApp.DocumentManager.MdiActiveDocument.Database
                 Using tr = db.TransactionManager.StartTransaction()
@@ -208,7 +237,7 @@ Namespace ardLibraries
         End Property
 
         ''' <summary>Stores the names of the user-defined properties in the drawing.</summary>
-        Public Shared Sub createUpdateUDPClass(propertyNames As List(Of String))
+        Public Sub createUpdateUDPClass(propertyNames As List(Of String))
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
             Using lock = doc.LockDocument(), tr = doc.Database.TransactionManager.StartTransaction()
                 Dim nod = DirectCast(tr.GetObject(doc.Database.NamedObjectsDictionaryId, OpenMode.ForWrite), DBDictionary)
@@ -219,7 +248,7 @@ Namespace ardLibraries
         End Sub
 
         ''' <summary>Writes each list's properties onto the COGO point of the same GUID.</summary>
-        Public Shared Sub syncUDP(lists As List(Of AJEBCSDUDPList))
+        Public Sub syncUDP(lists As List(Of AJEBCSDUDPList))
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
             Using lock = doc.LockDocument(), tr = doc.Database.TransactionManager.StartTransaction()
                 ensureApp(tr, UdpApp)
@@ -237,7 +266,7 @@ Namespace ardLibraries
                 tr.Commit()
             End Using
         End Sub
-    End Class
+    End Module
 
     Public Class AJEBC3DSurfaceUtils
         Public Shared Function returnCivil3DSurfaces() As List(Of String)

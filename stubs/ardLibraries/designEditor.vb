@@ -9,7 +9,7 @@ Namespace ardLibraries
         ReadOnly Property fID As String
         ReadOnly Property startChainage As Double
         Function makeFormString() As String
-        Function make3dString() As String
+        Function make3dString() As List(Of String)
         Sub writePanel(panel As Control, fromChainage As Double, toChainage As Double)
     End Interface
 
@@ -23,9 +23,9 @@ Namespace ardLibraries
         Public Function makeFormString() As String Implements IDataStore.makeFormString
             Return fID & " " & startChainage & " - " & endChainage & If(values.Count > 0, ": " & String.Join(", ", values), "")
         End Function
-        ''' <summary>The setting as one line for labels in the 3D view: key|start|end|values...</summary>
-        Public Function make3dString() As String Implements IDataStore.make3dString
-            Return String.Join("|", {fID, CStr(startChainage), CStr(endChainage)}.Concat(values))
+        ''' <summary>The setting as the lines of its label in the 3D view: key, chainage range, then each value.</summary>
+        Public Function make3dString() As List(Of String) Implements IDataStore.make3dString
+            Return {fID, startChainage & " - " & endChainage}.Concat(values).ToList()
         End Function
         ''' <summary>Adds a line for this setting to the panel when its range meets fromChainage..toChainage.</summary>
         Public Sub writePanel(panel As Control, fromChainage As Double, toChainage As Double) Implements IDataStore.writePanel

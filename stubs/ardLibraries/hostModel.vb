@@ -143,6 +143,34 @@ Namespace ardLibraries
         End Function
     End Class
 
+    ''' <summary>The pipes and pits of the roads' drainage networks: pipes (any order) and pits keyed
+    ''' "networkGUID|pitID" (addPit), as the drainage design hands them over.</summary>
+    Public Class pipeCollection
+        Public ReadOnly pipes As New List(Of RoadsDrainsCommunicator.clsCommonPipe)
+        Public ReadOnly pits As New Dictionary(Of String, RoadsDrainsCommunicator.clsCommonPit)
+        Private listed As New Dictionary(Of String, RoadsDrainsCommunicator.clsCommonPipe)
+        Public Sub addPit(networkGUID As String, pitID As Integer, pit As RoadsDrainsCommunicator.clsCommonPit)
+            pits(networkGUID & "|" & pitID) = pit
+        End Sub
+        ''' <summary>Lists the pipes whose two pits are known, keyed "networkGUID|pipeID".</summary>
+        Public Sub listPipes()
+            listed = New Dictionary(Of String, RoadsDrainsCommunicator.clsCommonPipe)
+            For Each p In pipes
+                If pits.ContainsKey(p.networkGUID & "|" & p.pitUS1) AndAlso pits.ContainsKey(p.networkGUID & "|" & p.pitDS2) Then listed(p.networkGUID & "|" & p.pipeID) = p
+            Next
+        End Sub
+        Public ReadOnly Property returnListOfPipes As Dictionary(Of String, RoadsDrainsCommunicator.clsCommonPipe)
+            Get
+                Return listed
+            End Get
+        End Property
+        Public ReadOnly Property returnListOfPits As Dictionary(Of String, RoadsDrainsCommunicator.clsCommonPit)
+            Get
+                Return New Dictionary(Of String, RoadsDrainsCommunicator.clsCommonPit)(pits)
+            End Get
+        End Property
+    End Class
+
     ''' <summary>The pipe networks are the host's drainage design: update asks it (the handlers of
     ''' UpdateRequested) to hand over its current networks.</summary>
     Public Class AJEBUpdatePipeNetworks

@@ -25,7 +25,15 @@ Namespace ardLibraries
                 Return zdat.filePaths.datafolder
             End Get
         End Property
+        ''' <summary>The project's defaults (zdat.myDefaults).</summary>
+        Public ReadOnly Property myDefaults As defaultSettings
+            Get
+                Return zdat.myDefaults
+            End Get
+        End Property
         Public myalign As New alignmentList
+        ''' <summary>The drainage networks of the roads, filled by whoever loads the drainage design.</summary>
+        Public pipeCollectionRoads As New pipeCollection
         Public belvetecTrans As New formTranslator
         Public ajebTrans As formTranslator = belvetecTrans
         Public country As New countryOfUse

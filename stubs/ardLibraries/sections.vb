@@ -6,6 +6,8 @@ Namespace ardLibraries
 
     <Serializable> Public Class clsXYPoint
         Public x, y As Double
+        ''' <summary>The x before the section was shifted (kept to shift it back).</summary>
+        Public ogX As Double
         Public Sub New()
         End Sub
         Public Sub New(x As Double, y As Double)
