@@ -1050,6 +1050,10 @@ Namespace devDept.Eyeshot.Control
             End Try
         End Sub
         Private sceneCache As Bitmap, sceneKey As String
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing AndAlso sceneCache IsNot Nothing Then sceneCache.Dispose() : sceneCache = Nothing
+            MyBase.Dispose(disposing)
+        End Sub
         ''' <summary>What the drawn scene depends on: view, size, display, layers and every entity's state and coordinates.</summary>
         Private Function SceneSignature(size As Size) As String
             Dim vp = ActiveViewport, h = 0.0

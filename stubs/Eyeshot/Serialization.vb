@@ -242,12 +242,6 @@ Namespace devDept.Serialization
                 Return ms.ToArray()
             End Using
         End Function
-        Private Shared Function ToImage(b As Byte()) As Bitmap
-            If b Is Nothing OrElse b.Length = 0 Then Return Nothing
-            Using ms As New MemoryStream(b)
-                Return New Bitmap(ms)
-            End Using
-        End Function
     End Class
 
     <ProtoContract>
