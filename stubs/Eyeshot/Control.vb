@@ -1076,7 +1076,14 @@ Namespace devDept.Eyeshot.Control
                     cg.FillRectangle(bg, 0, 0, bmp.Width, bmp.Height)
                     paintCtx = New RenderContextBase(cg, size.Height)
                     Try
-                        For Each en In AllVisibleEntities(False) : DrawEntity(cg, en) : Next
+                        For Each en In AllVisibleEntities(False)
+                            Try
+                                DrawEntity(cg, en)
+                            Catch ex As Exception
+                                ' An entity that cannot be drawn (indices outside its vertices...) is reported and skipped.
+                                RaiseEvent ErrorOccurred(Me, New ErrorOccurredEventArgs(ex))
+                            End Try
+                        Next
                     Finally
                         paintCtx = Nothing
                     End Try

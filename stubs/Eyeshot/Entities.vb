@@ -74,8 +74,8 @@ Namespace devDept.Eyeshot.Entities
             Regen(CType(Nothing, RegenParams))
         End Sub
         Public Overridable Sub UpdateBoundingBox()
-            Dim v = Vertices
-            If v Is Nothing OrElse v.Length = 0 Then BoxMin = Nothing : BoxMax = Nothing : Return
+            Dim v = If(Vertices, New Point3D() {}).Where(Function(p) p IsNot Nothing).ToArray()
+            If v.Length = 0 Then BoxMin = Nothing : BoxMax = Nothing : Return
             BoxMin = New Point3D(v.Min(Function(p) p.X), v.Min(Function(p) p.Y), v.Min(Function(p) p.Z))
             BoxMax = New Point3D(v.Max(Function(p) p.X), v.Max(Function(p) p.Y), v.Max(Function(p) p.Z))
         End Sub
