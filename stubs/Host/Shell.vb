@@ -64,7 +64,6 @@ Namespace Host
             Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) ReadLine?.Invoke(m)
             AddHandler CadApp.CommandSent, AddressOf OnCommandSent
             If File.Exists(_DrawingPath) Then CadApp.OpenDrawing(_DrawingPath)
-            Dim d = CadApp.DocumentManager.MdiActiveDocument
             Say("Drawing: " & _DrawingPath & If(File.Exists(_DrawingPath), "", " (new)"))
             Say("Data folder: " & ardLibraries.modPublics.zdat.filePaths.datafolder)
             If _ProjectPath IsNot Nothing Then
