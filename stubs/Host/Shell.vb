@@ -12,8 +12,6 @@ Imports CadApp = Autodesk.AutoCAD.ApplicationServices.Core.Application
 Namespace Host
 
     Public Class Shell
-        ''' <summary>The host platform's project loader: Shared Load(path) and, where it has one, Save(path).</summary>
-        Public Const ProjectLoader As String = "LANTERIXApi.LanterixProject, LANTERIX"
         ''' <summary>The host commands that the plug-in's code sends or names, with what the host runs for each.</summary>
         Public Shared ReadOnly HostCommands As String() = {"arduv7AJEBCOGOPointGroups", "arduv7BELVETECEditCOGOPointSelect",
             "arduv7BELVETECUpdateCOGOPoints", "arduv7BELVETECUpdateCOGOPointGroups", "arduv7BELVETECUpdatePointAttributes", "arduv7AJEBInitOverrules"}
@@ -67,13 +65,8 @@ Namespace Host
             Say("Drawing: " & _DrawingPath & If(File.Exists(_DrawingPath), "", " (new)"))
             Say("Data folder: " & ardLibraries.modPublics.zdat.filePaths.datafolder)
             If _ProjectPath IsNot Nothing Then
-                Dim loader = Type.GetType(ProjectLoader)
-                If loader Is Nothing Then
-                    Say("Project not loaded: the host platform has no " & ProjectLoader)
-                Else
-                    loader.GetMethod("Load", {GetType(String)}).Invoke(Nothing, {_ProjectPath})
-                    Say("Project: " & _ProjectPath)
-                End If
+                LANTERIXApi.LanterixProject.Load(_ProjectPath)
+                Say("Project: " & _ProjectPath)
             End If
             LoadPointData()
         End Sub
@@ -101,10 +94,10 @@ Namespace Host
             If manager IsNot Nothing Then Run("arduv7AJEBInitOverrules")
         End Sub
 
-        ''' <summary>Saves the drawing and (where the platform can write it) the project back to their files.</summary>
+        ''' <summary>Saves the drawing and (where the platform can write it: a Shared Save(path)) the project back to their files.</summary>
         Public Sub Save()
             CadApp.SaveDrawing(_DrawingPath)
-            Dim save = Type.GetType(ProjectLoader)?.GetMethod("Save", {GetType(String)})
+            Dim save = GetType(LANTERIXApi.LanterixProject).GetMethod("Save", {GetType(String)})
             If save IsNot Nothing AndAlso _ProjectPath IsNot Nothing Then save.Invoke(Nothing, {_ProjectPath})
         End Sub
 
@@ -230,7 +223,7 @@ Namespace Host
                 If TypeOf m Is ConstructorInfo Then Return DirectCast(m, ConstructorInfo).Invoke(values)
                 Return m.Invoke(target, BindingFlags.OptionalParamBinding Or BindingFlags.InvokeMethod, Nothing, values, CultureInfo.InvariantCulture)
             Next
-            Throw If(lastError, New ArgumentException("Arguments: " & String.Join("; ", candidates.Select(AddressOf Signature))))
+            Throw If(lastError, New ArgumentException("takes: " & String.Join("; ", candidates.Select(AddressOf Signature))))
         End Function
 
         ''' <summary>A typed argument as the parameter's type: text, numbers, booleans, enums, a point "x,y[,z]", a COGO point by GUID.</summary>
