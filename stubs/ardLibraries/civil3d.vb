@@ -103,6 +103,8 @@ Namespace ardLibraries
             Return d
         End Function
         Private Iterator Function groupRecords(tr As Transaction) As IEnumerable(Of Tuple(Of String, Xrecord))
+            Dim db = AcApp.DocumentManager.MdiActiveDocument.Database
+            If Not DirectCast(tr.GetObject(db.NamedObjectsDictionaryId, OpenMode.ForRead), DBDictionary).Contains(GroupsKey) Then Return
             For Each en As DBDictionaryEntry In groupDictionary(tr)
                 Yield Tuple.Create(en.Key, DirectCast(tr.GetObject(en.Value, OpenMode.ForWrite), Xrecord))
             Next
@@ -120,10 +122,9 @@ Namespace ardLibraries
             Dim doc = AcApp.DocumentManager.MdiActiveDocument
             Using lock = doc.LockDocument(), tr = doc.Database.TransactionManager.StartTransaction()
                 Dim numbers = cogoPoints(tr, OpenMode.ForRead).Select(Function(c) c.Item2).ToList()
-                Dim groups = groupDictionary(tr)
-                If numbers.Count > 0 AndAlso Not groups.Contains(AllPoints) Then
+                If numbers.Count > 0 AndAlso Not groupRecords(tr).Any(Function(g) g.Item1 = AllPoints) Then
                     Dim r As New Xrecord
-                    groups.SetAt(AllPoints, r) : tr.AddNewlyCreatedDBObject(r, True)
+                    groupDictionary(tr).SetAt(AllPoints, r) : tr.AddNewlyCreatedDBObject(r, True)
                 End If
                 For Each g In groupRecords(tr).ToList()
                     setMembers(g.Item2, If(g.Item1 = AllPoints, numbers, members(g.Item2).Where(Function(n) numbers.Contains(n))))

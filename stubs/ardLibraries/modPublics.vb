@@ -14,7 +14,14 @@ Namespace ardLibraries
             ''' <summary>The data folders (see clsFilePaths).</summary>
             Public Shared filePaths As New clsFilePaths
             Public Shared mysurface As New surfaceList
-            Public Shared myDefaults As New defaultSettings
+            Private Shared _defaults As defaultSettings
+            ''' <summary>The defaults, read from the data folder when first asked for.</summary>
+            Public Shared ReadOnly Property myDefaults As defaultSettings
+                Get
+                    If _defaults Is Nothing Then _defaults = New defaultSettings
+                    Return _defaults
+                End Get
+            End Property
             Public Shared localRoadCodeLayerColour As New roadCodeLayerColours
             Public Shared layerNameMaker As New layerNames
         End Class
