@@ -1045,11 +1045,18 @@ Namespace devDept.Eyeshot.Control
             MyBase.OnPaint(e)
             Try
                 PaintScene(e.Graphics, ClientSize, True)
+                If Not entityFailed Then lastError = Nothing
             Catch ex As Exception
-                RaiseEvent ErrorOccurred(Me, New ErrorOccurredEventArgs(ex))
+                ReportError(ex)
             End Try
         End Sub
-        Private sceneCache As Bitmap, sceneKey As String
+        Private sceneCache As Bitmap, sceneKey As String, lastError As String, entityFailed As Boolean
+        ''' <summary>Raises ErrorOccurred, once for an error that repeats on the following paints.</summary>
+        Private Sub ReportError(ex As Exception)
+            If ex.Message = lastError Then Return
+            lastError = ex.Message
+            RaiseEvent ErrorOccurred(Me, New ErrorOccurredEventArgs(ex))
+        End Sub
         Protected Overrides Sub Dispose(disposing As Boolean)
             If disposing AndAlso sceneCache IsNot Nothing Then sceneCache.Dispose() : sceneCache = Nothing
             MyBase.Dispose(disposing)
@@ -1071,6 +1078,7 @@ Namespace devDept.Eyeshot.Control
             Dim animating = animTimer IsNot Nothing AndAlso animTimer.Enabled
             Dim key = If(overlays AndAlso Not animating, SceneSignature(size), Nothing)
             If key Is Nothing OrElse key <> sceneKey OrElse sceneCache Is Nothing Then
+                entityFailed = False
                 Dim bmp As New Bitmap(Math.Max(1, size.Width), Math.Max(1, size.Height))
                 Using cg = System.Drawing.Graphics.FromImage(bmp), bg As New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, bmp.Width, bmp.Height), vp.Background.TopColor, vp.Background.BottomColor, 90.0F)
                     cg.FillRectangle(bg, 0, 0, bmp.Width, bmp.Height)
@@ -1081,7 +1089,8 @@ Namespace devDept.Eyeshot.Control
                                 DrawEntity(cg, en)
                             Catch ex As Exception
                                 ' An entity that cannot be drawn (indices outside its vertices...) is reported and skipped.
-                                RaiseEvent ErrorOccurred(Me, New ErrorOccurredEventArgs(ex))
+                                entityFailed = True
+                                ReportError(ex)
                             End Try
                         Next
                     Finally
