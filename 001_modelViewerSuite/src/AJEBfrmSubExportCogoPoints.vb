@@ -120,7 +120,7 @@ Public Class AJEBfrmSubExportCogoPoints
                     End If
                 Next
 
-                Dim newPoints As List(Of BELVETECCogoPoint) = BELVETECCogoPointUtilities.createPointsFromList(style, codeSet, pointsList, "", Nothing)
+                BELVETECCogoPointUtilities.createPointsFromList(style, codeSet, pointsList, "", Nothing)
             End If
         End If
 

@@ -210,7 +210,7 @@ Public Class AJEBfrmCogoPointEdit
                 ' Wrapped in a one-item list to feed the list-based Civil 3D update.
                 Dim tempList As New List(Of BELVETECCogoPoint)(New BELVETECCogoPoint() {curPoint})
                 updatePointsToCivil3D(tempList)
-                updateAllPointGroups()
+                AJEBC3DCogoPointUtils.updateAllPointGroups()
             End If
 
             'update survey strings
