@@ -23,7 +23,7 @@ Partial Public Class BELVETECUtilities
         ' rest of that base triangle's checks and the loop carries on.
         For Each triangle As devDept.Geometry.IndexTriangle In baseMesh.Triangles
             Try
-                Dim V1 As devDept.Geometry.Point3D = baseMesh.Vertices(triangle.V1())
+                Dim V1 As devDept.Geometry.Point3D = baseMesh.Vertices(triangle.V1)
                 Dim V2 As devDept.Geometry.Point3D = baseMesh.Vertices(triangle.V2)
                 Dim V3 As devDept.Geometry.Point3D = baseMesh.Vertices(triangle.V3)
                 Dim LineList As New List(Of devDept.Geometry.Segment3D) From {
