@@ -21,6 +21,7 @@ Public Class HostTests
         Try
             shell.Open(Path.Combine(dir, "sample.dwgtxt"), Path.Combine(dir, "sample.project"))
             Assert.True(Directory.Exists(Path.Combine(dir, "data")))
+            Assert.Equal(5, LANTERIXApi.LanterixProject.Strings("KERB-L").X.Count)
 
             Assert.False(shell.Run("NOSUCHCOMMAND 1 2"))
             Assert.Contains("Unknown command NOSUCHCOMMAND", out.ToString())
@@ -30,9 +31,9 @@ Public Class HostTests
             Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.SendStringToExecute("NOSUCHSENT ", True, False, False)
             Assert.Contains("Unknown command NOSUCHSENT", out.ToString())
 
-            ' AJEBfrmRecoverPoints (001-36) is in the build: the host opens it modeless, owned by nothing here.
-            Assert.True(shell.Run("AJEBfrmRecoverPoints"))
-            Dim form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.GetType().Name = "AJEBfrmRecoverPoints")
+            ' AJEBfrmCogoPointCreate (001-23) is in the build: the host opens it modeless.
+            Assert.True(shell.Run("AJEBfrmCogoPointCreate"))
+            Dim form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.GetType().Name = "AJEBfrmCogoPointCreate")
             form.Close()
 
             shell.Save()
