@@ -165,8 +165,13 @@ Namespace ardLibraries
             If text IsNot Nothing AndAlso lookup().TryGetValue(text, t) Then Return t
             Return text
         End Function
+        ''' <summary>Translates the captions of the form and (includeChildren) of its controls; what users type (text
+        ''' and combo boxes, lists, grids) is left alone, and a caption is only set when its translation differs.</summary>
         Public Sub evaluateForm(frm As Control, Optional includeChildren As Boolean = True)
-            frm.Text = translate(frm.Text)
+            If Not (TypeOf frm Is TextBoxBase OrElse TypeOf frm Is ListControl OrElse TypeOf frm Is UpDownBase OrElse TypeOf frm Is DataGridView) Then
+                Dim t = translate(frm.Text)
+                If t <> frm.Text Then frm.Text = t
+            End If
             If includeChildren Then
                 For Each c As Control In frm.Controls
                     evaluateForm(c, True)
@@ -185,7 +190,9 @@ Namespace ardLibraries
                 End If
             Next
             Dim tp = ribbonOrTab.GetType.GetProperty("Text")
-            If tp IsNot Nothing AndAlso tp.CanWrite Then tp.SetValue(ribbonOrTab, translate(CStr(tp.GetValue(ribbonOrTab, Nothing))), Nothing)
+            If tp Is Nothing OrElse Not tp.CanWrite Then Return
+            Dim before = CStr(tp.GetValue(ribbonOrTab, Nothing)), after = translate(before)
+            If after <> before Then tp.SetValue(ribbonOrTab, after, Nothing)
         End Sub
     End Class
 
