@@ -33,6 +33,7 @@ Public Class HostTests
 
             ' AJEBfrmCogoPointCreate (001-23) is in the build: the host opens it modeless.
             Assert.True(shell.Run("AJEBfrmCogoPointCreate"))
+            Assert.Contains("AJEBfrmCogoPointCreate opened.", out.ToString())
             Dim form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.GetType().Name = "AJEBfrmCogoPointCreate")
             form.Close()
 
