@@ -96,16 +96,17 @@ Namespace ardLibraries
             If Not IsHighDPI() OrElse tab Is Nothing Then Return
             For Each panel In children(tab, "Panels")
                 For Each item In children(panel, "Items")
-                    Dim p = item.GetType.GetProperty("Image")
+                    Dim p = item.GetType.GetProperties().FirstOrDefault(Function(x) x.Name = "Image" AndAlso x.GetIndexParameters().Length = 0)
                     If p IsNot Nothing AndAlso p.CanWrite Then p.SetValue(item, scaled(TryCast(p.GetValue(item, Nothing), Image)), Nothing)
                 Next
             Next
         End Sub
 
         Private Function children(owner As Object, name As String) As IEnumerable(Of Object)
-            Dim p = owner.GetType.GetProperty(name)
-            If p Is Nothing Then Return New Object() {}
-            Return CType(p.GetValue(owner, Nothing), IEnumerable).Cast(Of Object)().ToList()
+            Dim p = owner.GetType.GetProperties().FirstOrDefault(Function(x) x.Name = name AndAlso x.GetIndexParameters().Length = 0)
+            Dim items = If(p Is Nothing, Nothing, TryCast(p.GetValue(owner, Nothing), IEnumerable))
+            If items Is Nothing Then Return New Object() {}
+            Return items.Cast(Of Object)().ToList()
         End Function
 
         ''' <summary>Scales a form's size for the screen's DPI.</summary>

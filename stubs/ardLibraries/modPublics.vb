@@ -180,16 +180,17 @@ Namespace ardLibraries
         End Sub
         ''' <summary>Translates the texts of ribbon tabs, panels and items (any object with a Text property).</summary>
         Public Sub evaluateRibbonTabs(ribbonOrTab As Object)
-            Dim items As IEnumerable = Nothing
+            Dim prop = Function(n As String) ribbonOrTab.GetType.GetProperties().FirstOrDefault(Function(x) x.Name = n AndAlso x.GetIndexParameters().Length = 0)
             For Each name In {"Tabs", "Panels", "Items"}
-                Dim p = ribbonOrTab.GetType.GetProperty(name)
-                If p IsNot Nothing Then
-                    For Each child In CType(p.GetValue(ribbonOrTab, Nothing), IEnumerable)
+                Dim p = prop(name)
+                Dim children = If(p Is Nothing, Nothing, TryCast(p.GetValue(ribbonOrTab, Nothing), IEnumerable))
+                If children IsNot Nothing Then
+                    For Each child In children
                         evaluateRibbonTabs(child)
                     Next
                 End If
             Next
-            Dim tp = ribbonOrTab.GetType.GetProperty("Text")
+            Dim tp = prop("Text")
             If tp Is Nothing OrElse Not tp.CanWrite Then Return
             Dim before = CStr(tp.GetValue(ribbonOrTab, Nothing)), after = translate(before)
             If after <> before Then tp.SetValue(ribbonOrTab, after, Nothing)
