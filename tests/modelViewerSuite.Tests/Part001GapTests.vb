@@ -37,4 +37,12 @@ Public Class Part001GapTests
         Assert.Equal(New Byte() {20, 30, 40, 1, 2, 3}, mfp.ColorArray)
     End Sub
 
+    <Fact>
+    Public Sub Resources_ImagesOfMyResourcesAndOfTheFormsShipInTheAssembly()
+        Dim asm = GetType(BELVETECEnums).Assembly
+        Dim manager As New Resources.ResourceManager("modelViewerSuite.Resources", asm)
+        Assert.IsType(Of System.Drawing.Bitmap)(manager.GetObject("Add"))
+        Assert.Contains("modelViewerSuite.AJEBfrmPointStyle.resources", asm.GetManifestResourceNames())
+    End Sub
+
 End Class
