@@ -13,7 +13,7 @@ Imports point = ardLibraries.BELVETECGeom.point
 Namespace ardLibraries
 
     Public Module AJEBC3DCogoPointUtils
-        Public Const CogoApp As String = "AECC_COGO", UdpApp As String = "AJEB_UDP", UdpClassKey As String = "AJEB_UDP_CLASS"
+        Private Const CogoApp As String = "AECC_COGO", UdpApp As String = "AJEB_UDP", UdpClassKey As String = "AJEB_UDP_CLASS"
         ''' <summary>Set while the plug-in itself changes points, so that the change events are not taken as edits.</summary>
         Public dynamicTimerOn As Boolean
         Public cogoPointErased As Boolean
@@ -21,7 +21,7 @@ Namespace ardLibraries
         Public editedPointsList As New List(Of String)
         ''' <summary>Whether the points' properties are copied to the Civil 3D points as user-defined properties.</summary>
         Public applyUDPS As Boolean = True
-        Public Const GroupsKey As String = "AECC_POINT_GROUPS", AllPoints As String = "_All Points"
+        Private Const GroupsKey As String = "AECC_POINT_GROUPS", AllPoints As String = "_All Points"
         ''' <summary>The numbers of the points last sent to the drawing, which updateC3DPointGroup puts in a group.</summary>
         Private lastSent As New List(Of Long)
         Private watched As New HashSet(Of Database)
