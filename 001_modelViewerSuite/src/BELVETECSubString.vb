@@ -6,7 +6,7 @@ Imports devDept.Geometry
 ''' The subgrade of one design string in a sub model. It holds a BELVETECSubSection per design
 ''' section, keyed by its chainage to 3 decimals, and the linear breaklines that join the bottom
 ''' corners of each region from section to section: one per code, region and side, in chainage
-''' order. Update reads the string's subgrade layers from the host at each section; the
+''' order (placed in plan from the layer's own section). Update reads the string's subgrade layers from the host at each section; the
 ''' breaklines keep their user settings (omitted, surface resolves) across updates by GetID.
 ''' </summary>
 <Serializable>
@@ -154,14 +154,15 @@ Public Class BELVETECSubString
         Dim creationIndex As Integer = 0
         For Each curSection In _subSectionList.Values
             For Each curRegion As BELVETECSubRegion In curSection.SubRegionList
-                Dim code1Point As BELVETECGeom.point = Nothing
-                Dim code2Point As BELVETECGeom.point = Nothing
-                curRegion.GetBottomStartEndPoints(code1Point, code2Point)
-                If code1Point Is Nothing OrElse code2Point Is Nothing Then Continue For
-                For Each side In {New With {.Code = curRegion.Code1, .Point = code1Point, .IsOuter = False},
-                                  New With {.Code = curRegion.Code2, .Point = code2Point, .IsOuter = True}}
-                    Dim worldPoint As BELVETECGeom.point = BELVETECSubUtils.GetWorldPointFromProjected(StringName, curSection.Chainage, side.Point)
-                    If worldPoint Is Nothing Then Continue For
+                If curRegion.SectionSubGradeData Is Nothing Then Continue For
+                Dim bottom = curRegion.SectionSubGradeData.layerData.rawBottom.points
+                If bottom Is Nothing OrElse bottom.Count = 0 Then Continue For
+                For Each side In {New With {.Code = curRegion.Code1, .Raw = bottom.First, .IsOuter = False},
+                                  New With {.Code = curRegion.Code2, .Raw = bottom.Last, .IsOuter = True}}
+                    ' Section form holds the offset in x and the level in y; computeXY places it in plan.
+                    Dim worldPoint As New BELVETECGeom.point
+                    curRegion.SectionSubGradeData.layerData.section.computeXY(side.Raw.x, worldPoint.X, worldPoint.Y)
+                    worldPoint.Z = side.Raw.y
                     worldPoint.chainage = curSection.Chainage
                     Dim id As String = side.Code & "|" & curRegion.ID & "|" & True & "|" & side.IsOuter
                     Dim curLine As BELVETECSubBreakline = Nothing
