@@ -356,7 +356,7 @@ Public Class BELVETECSubString
     End Function
 
     ''' <summary>
-    ''' Lists the breaklines in the editor grid: code, region, then the cells that
+    ''' Lists the breaklines in the editor grid: code, bottom flag, then the cells that
     ''' BELVETECSubBreakline.SetFromDGV reads back (2 to 9), and the GUID. filterType is the
     ''' index of BELVETECSubEnums.subBreaklineParamFilterType (none, code, isBottom, isOmitted).
     ''' </summary>
@@ -373,7 +373,7 @@ Public Class BELVETECSubString
                 Case 3
                     If Not b.IsOmitted Then Continue For
             End Select
-            dgv.Rows.Add(b.Code, b.RegionID, b.IsOmitted, b.IsResovesToSurface,
+            dgv.Rows.Add(b.Code, b.IsBottomBreakline, b.IsOmitted, b.IsResovesToSurface,
                          b.CutSurfaceResolve.SurfaceName, b.CutSurfaceResolve.SlopeToSurface, b.CutSurfaceResolve.DepthOffset,
                          b.FillSurfaceResolve.SurfaceName, b.FillSurfaceResolve.SlopeToSurface, b.FillSurfaceResolve.DepthOffset, b.GUID)
         Next
