@@ -390,6 +390,7 @@ Partial Public Class frmMain
     ''' return stringDisplay to allOn.
     ''' </summary>
     Private Sub ribChkShowStrings_CheckBoxCheckChanged(sender As Object, e As EventArgs) Handles ribChkShowStrings.CheckBoxCheckChanged
+        If loading Then Exit Sub
         viewerSettings.showStrings = ribChkShowStrings.Checked
         If viewerSettings.showStrings = False Then
             stringDisplay = Enums.stringDisplayStatus.allOn

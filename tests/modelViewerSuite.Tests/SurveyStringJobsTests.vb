@@ -1,0 +1,118 @@
+Imports modelViewerSuite
+Imports System.IO
+Imports System.Windows.Forms
+
+' 001-A Survey strings: the Survey Strings Manager (frmMain) and its dialogs, run as the host starts them.
+Public Class SurveyStringJobsTests
+    Implements IDisposable
+
+    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "p001-str-" & Guid.NewGuid().ToString("N"))
+    Private group As BELVETECCogoPointGroup
+
+    Public Sub New()
+        Directory.CreateDirectory(dir)
+        ardLibraries.modPublics.zdat.filePaths.datafolder = dir & Path.DirectorySeparatorChar
+        BELVETECCogoPointManager.pointList.Clear()
+        BELVETECCogoPointManager.pointGroupList.Clear()
+        Dim style As New BELVETECCogoPointStyle With {.styleName = "Default", .layerName = "0"}
+        BELVETECCogoPointStyleManager.cogoPointStyles.Clear()
+        BELVETECCogoPointStyleManager.cogoPointStyles.Add(style)
+        group = New BELVETECCogoPointGroup("Survey") With {.includeAllPoints = True}
+        ' Kerb points 1-5 and edge points 6-9, coded as a surveyor does in the field.
+        For Each p In {({1, 0, 0, 10, "KB"}), ({2, 10, 0.5, 10.2, "KB"}), ({3, 20, 0, 10.4, "KB"}), ({4, 30, 0.2, 10.6, "KB"}), ({5, 40, 0, 10.8, "KB"}),
+                       ({6, 0, 5, 10, "EB"}), ({7, 10, 5, 10.1, "EB"}), ({8, 20, 5, 10.2, "EB"}), ({9, 30, 5, 10.3, "EB"})}
+            Dim pt As New BELVETECCogoPoint(CDbl(p(1)), CDbl(p(2)), CDbl(p(3)), style)
+            pt.pointNumber = CLng(p(0))
+            pt.pointDetails.code = CStr(p(4))
+            pt.firstCode = CStr(p(4))
+        Next
+        BELVETECCogoPointManager.pointGroupList.Add(group)
+        Dim table As New BELVETECSurveyStringSetTable With {.Name = "Roads"}
+        For Each c In {"KB", "EB"}
+            table.SurveyStringsList.Add(New BELVETECSurveyStringStyle With {.Code = c, .AddAsBreakline = True, .Layer2D = "0", .Layer3D = "0"})
+        Next
+        BELVETECSurveyStringSetTableManager.surveyStringSetTableList.Clear()
+        BELVETECSurveyStringSetTableManager.surveyStringSetTableList.Add(table)
+        BELVETECSurveyStringSetTableManager.write(dir & Path.DirectorySeparatorChar & "surveyStringsSets.dat")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+        Try
+            Directory.Delete(dir, True)
+        Catch
+        End Try
+    End Sub
+
+    Private Sub CreateStrings()
+        Using g As New ModalGuard(DialogResult.OK)
+            Using f As New AJEBfrmCreateSurveyStrings()
+                f.Show()
+                f.cboPointGroups.Text = "Survey"
+                f.cboStringSetTable.Text = "Roads"
+                f.btnCreateSurveryStrings.PerformClick()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job001_02_CreateStringsJoinsCodedPointsIntoOneStringPerCode()
+        CreateStrings()
+        Assert.Equal({"EB", "KB"}, group.surveyStringsList.Select(Function(s) s.Code).OrderBy(Function(c) c).ToArray())
+        Assert.Equal({1L, 2L, 3L, 4L, 5L}, group.returnSurveyString("KB").PointList.Select(Function(p) p.pointNumber).ToArray())
+    End Sub
+
+    Private Function OpenManager() As frmMain
+        CreateStrings()
+        BELVETECStringTheoryLoader.loadStringTheory()
+        Application.DoEvents()
+        Return formManager.frmStringTheory
+    End Function
+
+    Private Function Cells(dgv As DataGridView, col As Integer) As String()
+        Return dgv.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(col).Value)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Job001_01_LoaderOpensOneManagerOnTheGroupWithStrings()
+        Using g As New ModalGuard(DialogResult.OK)
+            Dim f = OpenManager()
+            Assert.True(f.Visible)
+            Assert.Equal("Survey", f.cboPointGroups.Text)
+            Assert.Equal({"EB", "KB"}, Cells(f.dgvStrings, 0).OrderBy(Function(c) c).ToArray())
+            ' A second start while it is open leaves the one window.
+            BELVETECStringTheoryLoader.loadStringTheory()
+            Assert.Same(f, formManager.frmStringTheory)
+            Assert.Equal(New String() {}, g.Captions.ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job001_01_WithoutStringsTheLoaderOffersToCreateThem()
+        Using g As New ModalGuard(DialogResult.No)
+            BELVETECStringTheoryLoader.loadStringTheory()
+            Assert.Equal({"Create Survey Lines"}, g.Captions.ToArray())
+            Assert.False(BELVETECStringTheoryLoader.IsStringTheoryLoaded())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job001_03_PickingAStringListsItsPointsAndShowsItAlone()
+        Using g As New ModalGuard(DialogResult.OK)
+            Dim f = OpenManager()
+            Dim kb = f.dgvStrings.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "KB")
+            f.dgvStrings.ClearSelection()
+            kb.Selected = True
+            Assert.Equal({"1", "2", "3", "4", "5"}, Cells(f.dgvPoints, 0))
+            f.btnStringDisplay.PerformClick()
+            Dim shown = f.Model1.Entities.Where(Function(e) e.Visible AndAlso TypeOf e.EntityData Is String).Select(Function(e) CStr(e.EntityData)).ToList()
+            Assert.Contains(group.returnSurveyString("KB").GUID, shown)
+            Assert.DoesNotContain(group.returnSurveyString("EB").GUID, shown)
+            f.ribChkShowStrings.PerformClick()
+            Assert.False(viewerSettings.showStrings)
+        End Using
+    End Sub
+
+End Class
