@@ -1,0 +1,90 @@
+Imports modelViewerSuite
+Imports System.IO
+Imports System.Windows.Forms
+Imports devDept.Eyeshot
+Imports devDept.Eyeshot.Entities
+Imports devDept.Geometry
+Imports devDept.Serialization
+Imports devDept.Eyeshot.Translators
+
+' 001-78 .. 001-85: conformance report, attribute database, other features and the Model Review file format.
+Public Class ReportAttributeFormatJobsTests
+
+    Private Shared Function TempDir() As String
+        Dim dir = Path.Combine(Path.GetTempPath(), "p001-jobsE-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data") & Path.DirectorySeparatorChar
+        Return dir
+    End Function
+
+    <Fact>
+    Public Sub Job001_78_PointToSurfaceReportComputesLevelsAgainstTheDesign()
+        Dim dir = TempDir()
+        Dim group As New BELVETECCogoPointGroup("Survey") With {.includeAllPoints = True}
+        Dim points As New List(Of BELVETECCogoPoint)
+        Try
+            Dim project = Path.Combine(dir, "design.project")
+            File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 0 50 100", "V 100 50 101",
+                                         "SURFACE DESIGN", "S 0 0 100", "S 100 0 101", "S 100 100 101", "S 0 100 100"})
+            LANTERIXApi.LanterixProject.Load(project)
+            For Each p In {({10.0, 40.0, 100.15}), ({60.0, 55.0, 100.5})}
+                points.Add(New BELVETECCogoPoint(p(0), p(1), p(2), Nothing) With {.pointNumber = 101 + points.Count})
+            Next
+            group.pointList.AddRange(points)
+            BELVETECCogoPointManager.pointGroupList.Add(group)
+
+            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmConformanceReport()
+                form.Show()
+                form.lstReports.SelectedItem = "Point to Surface"
+                ' The panel's inputs: point group (the first one chosen), surface and alignment (the user picks).
+                Dim inputs = BELVETECConformanceReportManager.getReport("Point to Surface").displayPanel.Controls(0).Controls.OfType(Of ComboBox)().ToList()
+                Assert.Equal("Survey", inputs(0).Text)
+                inputs(1).SelectedItem = "DESIGN"
+                inputs(2).SelectedItem = "MC01"
+                form.btnCompute.PerformClick()
+                Dim rows = form.dgvReport.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).ToList()
+                Assert.Equal(2, rows.Count)
+                Assert.Equal({"101", "10.000", "40.000", "100.150", "100.100", "0.050", "10.000", "10.000"}, rows(0).Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))
+                Assert.Equal({"100.600", "-0.100", "60.000", "-5.000"}, rows(1).Cells.Cast(Of DataGridViewCell)().Skip(4).Select(Function(c) CStr(c.Value)))
+            End Using
+        Finally
+            BELVETECCogoPointManager.pointGroupList.Remove(group)
+            For Each p In points : BELVETECCogoPointManager.pointList.Remove(p) : Next
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_85_ModelReviewFileKeepsEntitiesAndTheirMVSData()
+        Dim file = Path.GetTempFileName()
+        Try
+            Dim doc As New Document()
+            doc.Layers.Add(New Layer("Design", Drawing.Color.Red))
+            Dim mesh As New Mesh({New Point3D(0, 0, 1), New Point3D(10, 0, 2), New Point3D(0, 10, 3)}, {New IndexTriangle(0, 1, 2)})
+            mesh.LayerName = "Design"
+            mesh.EntityData = New MVSBase("DESIGN", "Design surface", MVSType.DesignSurface, "Design", "", "cut=2")
+            Dim line As New LinearPath({New Point3D(0, 0, 0), New Point3D(5, 5, 0)})
+            line.EntityData = New MVSBase("MC01", "Road centre", MVSType.Alignment, "Design", "id-7")
+            doc.Entities.AddRange({mesh, line})
+            Dim params As New WriteFileParams(doc, contentType.GeometryAndTessellation, serializationType.WithLengthPrefix, False, True, False)
+            Call New WriteFile(params, file, New MVSFileSerializer()).DoWork()
+
+            Dim reader As New ReadFile(file, New MVSFileSerializer(), False)
+            reader.DoWork()
+            Assert.True(reader.Result)
+            Dim m = Assert.IsType(Of Mesh)(reader.Entities(0))
+            Assert.Equal(3.0, m.Vertices(2).Z)
+            Assert.Equal("Design", m.LayerName)
+            Dim data = Assert.IsType(Of MVSBase)(m.EntityData)
+            Assert.Equal({"DESIGN", "Design surface", "Design", "cut=2"}, {data.Name, data.Description, data.Layer, data.UserData})
+            Assert.Equal(MVSType.DesignSurface, data.Type)
+            Assert.Equal(36, data.ID.Length)
+            Dim lineData = Assert.IsType(Of MVSBase)(reader.Entities(1).EntityData)
+            Assert.Equal({"MC01", "id-7", ""}, {lineData.Name, lineData.ID, lineData.UserData})
+            Assert.Equal(MVSType.Alignment, lineData.Type)
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+End Class
