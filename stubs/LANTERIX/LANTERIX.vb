@@ -268,8 +268,9 @@ Namespace LANTERIXApi
             Return Enumerable.Range(0, t.Codes.Count).Where(Function(i) side < 0 OrElse (side = 0 AndAlso t.Offsets(i) < 0) OrElse (side = 1 AndAlso t.Offsets(i) >= 0)).Select(Function(i) t.Codes(i)).ToList()
         End Function
 
+        ''' <summary>The templates a road can use, by name (the stand-in keeps templates project-wide).</summary>
         Public Shared Function returnLocalTemplate(road As String) As List(Of String)
-            Return returnTemplateCodes(road)
+            Return returnTemplateList()
         End Function
 
 

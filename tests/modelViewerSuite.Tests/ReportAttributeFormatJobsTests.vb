@@ -55,6 +55,42 @@ Public Class ReportAttributeFormatJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_82_TemplateLabelsAreSavedAndLabelTheRoadWhenTheFormOpensAgain()
+        Dim dir = TempDir()
+        Try
+            Dim project = Path.Combine(dir, "ml.project")
+            File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "ALIGNMENT KB01 2 0", "V 0 5 10", "V 100 5 11",
+                                         "ALIGNMENT GR-100 1 0", "V 0 9 10", "V 100 9 11", "TEMPLATE URB", "C C.L. 0 0", "C EB 3.5 -0.03",
+                                         "TEMPLATE RUR", "C C.L. 0 0", "USETEMPLATE MC01 URB"})
+            LANTERIXApi.LanterixProject.Load(project)
+            Using form As New frmMLCollectData()
+                form.Show()
+                Assert.Equal({"URB", "RUR"}, form.dgvTemplates.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                ' A grading string ("GR-...") is no road to label.
+                Assert.Equal({"MC01", "KB01"}, form.dgvAlignments.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                Assert.Equal("None of these options", form.dgvAlignments.Rows(0).Cells(1).Value)
+                form.dgvTemplates.Rows(0).Cells(1).Value = "Urban"
+                mlDataCollection.saveTemplateData(form.dgvTemplates)
+            End Using
+            Using form As New frmMLCollectData()
+                form.Show()
+                Assert.Equal({"Urban", "None of these options"}, form.dgvTemplates.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(1).Value)))
+                Assert.Equal("Urban road string", form.dgvAlignments.Rows(0).Cells(1).Value)
+            End Using
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_84_StandardsCheckOpensAsAnEmptyShell()
+        Using form As New frmStandardsCheck()
+            form.Show()
+            Assert.True(form.Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job001_85_ModelReviewFileKeepsEntitiesAndTheirMVSData()
         Dim file = Path.GetTempFileName()
         Try
