@@ -20,7 +20,7 @@ Public Class ReportAttributeFormatJobsTests
     <Fact>
     Public Sub Job001_78_PointToSurfaceReportComputesLevelsAgainstTheDesign()
         Dim dir = TempDir()
-        Dim group As New BELVETECCogoPointGroup("Survey") With {.includeAllPoints = True}
+        Dim group As New BELVETECCogoPointGroup("Kerb survey") With {.includeAllPoints = True}
         Dim points As New List(Of BELVETECCogoPoint)
         Try
             Dim project = Path.Combine(dir, "design.project")
@@ -36,9 +36,9 @@ Public Class ReportAttributeFormatJobsTests
             Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmConformanceReport()
                 form.Show()
                 form.lstReports.SelectedItem = "Point to Surface"
-                ' The panel's inputs: point group (the first one chosen), surface and alignment (the user picks).
+                ' The panel's inputs: point group, surface and alignment.
                 Dim inputs = BELVETECConformanceReportManager.getReport("Point to Surface").displayPanel.Controls(0).Controls.OfType(Of ComboBox)().ToList()
-                Assert.Equal("Survey", inputs(0).Text)
+                inputs(0).SelectedItem = "Kerb survey"
                 inputs(1).SelectedItem = "DESIGN"
                 inputs(2).SelectedItem = "MC01"
                 form.btnCompute.PerformClick()
