@@ -953,7 +953,7 @@ Namespace devDept.Eyeshot.Control
             Dim lbls = ActiveViewport.Labels
             For i = lbls.Count - 1 To 0 Step -1
                 Dim s = ActiveViewport.ToClient(lbls(i).AnchorPoint)
-                If lbls(i).Visible AndAlso Math.Abs(s.X - pt.X) <= 10 AndAlso Math.Abs(s.Y - pt.Y) <= 10 Then Return i
+                If lbls(i).Visible AndAlso (Not selectableOnly OrElse lbls(i).Selectable) AndAlso Math.Abs(s.X - pt.X) <= 10 AndAlso Math.Abs(s.Y - pt.Y) <= 10 Then Return i
             Next
             Return -1
         End Function
@@ -1019,7 +1019,11 @@ Namespace devDept.Eyeshot.Control
             If dragStart.HasValue Then
                 Dim r = Rectangle.FromLTRB(Math.Min(dragStart.Value.X, e.X), Math.Min(dragStart.Value.Y, e.Y), Math.Max(dragStart.Value.X, e.X), Math.Max(dragStart.Value.Y, e.Y))
                 dragStart = Nothing
-                If ActionMode = actionType.RubberBandZoom Then
+                If ActionMode = actionType.RubberBandZoom AndAlso r.Width < 3 AndAlso r.Height < 3 Then
+                    ' A click without a drag spans no area to zoom to: it picks what is under the cursor.
+                    Dim i = GetEntityUnderMouseCursor(e.Location)
+                    SelectEntities(If(i >= 0, {i}, New Integer() {}), ModifierKeys = Keys.Control)
+                ElseIf ActionMode = actionType.RubberBandZoom Then
                     Dim a = ActiveViewport.ScreenToPlan(r.Location), b = ActiveViewport.ScreenToPlan(New Point(r.Right, r.Bottom))
                     ActiveViewport.ZoomFit(New List(Of Entity) From {New Line(a, b)})
                 Else
@@ -1267,7 +1271,7 @@ Namespace devDept.Eyeshot.Control.Labels
         Public Property LabelData As Object
         Public Property Visible As Boolean = True
         Public Property Selected As Boolean
-        Public Property Selectable As Boolean = True
+        Public Property Selectable As Boolean
         Public Property Alignment As ContentAlignment = ContentAlignment.MiddleCenter
         Public Property Color As Color = Color.Black
         Public Property FillColor As Color = Color.Transparent

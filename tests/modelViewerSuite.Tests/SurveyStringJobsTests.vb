@@ -19,7 +19,7 @@ Public Class SurveyStringJobsTests
         BELVETECCogoPointStyleManager.cogoPointStyles.Add(style)
         group = New BELVETECCogoPointGroup("Survey") With {.includeAllPoints = True}
         ' Kerb points 1-5 and edge points 6-9, coded as a surveyor does in the field.
-        For Each p In {({1, 0, 0, 10, "KB"}), ({2, 10, 0.5, 10.2, "KB"}), ({3, 20, 0, 10.4, "KB"}), ({4, 30, 0.2, 10.6, "KB"}), ({5, 40, 0, 10.8, "KB"}),
+        For Each p In {({1, 0, 0, 10, "KB"}), ({2, 20, 0.5, 10.2, "KB"}), ({3, 10, 0, 10.4, "KB"}), ({4, 30, 0.2, 10.6, "KB"}), ({5, 40, 0, 10.8, "KB"}),
                        ({6, 0, 5, 10, "EB"}), ({7, 10, 5, 10.1, "EB"}), ({8, 20, 5, 10.2, "EB"}), ({9, 30, 5, 10.3, "EB"})}
             Dim pt As New BELVETECCogoPoint(CDbl(p(1)), CDbl(p(2)), CDbl(p(3)), style)
             pt.pointNumber = CLng(p(0))
@@ -112,6 +112,40 @@ Public Class SurveyStringJobsTests
             Assert.DoesNotContain(group.returnSurveyString("EB").GUID, shown)
             f.ribChkShowStrings.PerformClick()
             Assert.False(viewerSettings.showStrings)
+        End Using
+    End Sub
+
+    ' A user's left click on the label of a point in the manager's 3D view.
+    Private Sub Pick(f As frmMain, pointNumber As Long)
+        Dim p = BELVETECCogoPointManager.returnPoint(pointNumber).pointDetails
+        Dim s = f.Model1.WorldToScreen(New devDept.Geometry.Point3D(p.X - viewerSettings.xTransform, p.Y - viewerSettings.yTransform, 0))
+        Dim at As New MouseEventArgs(MouseButtons.Left, 1, CInt(s.X), f.Model1.ClientSize.Height - CInt(s.Y), 0)
+        For Each m In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(m, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.Model1, {at})
+        Next
+    End Sub
+
+    Private Function Order(s As String) As Long()
+        Return group.returnSurveyString(s).PointList.Select(Function(p) p.pointNumber).ToArray()
+    End Function
+
+    Private Function SelectString(f As frmMain, code As String) As frmMain
+        f.dgvStrings.ClearSelection()
+        f.dgvStrings.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = code).Selected = True
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub Job001_04_OrderByDistanceFromAPickedPointThenReset()
+        Using g As New ModalGuard(DialogResult.OK)
+            Dim f = SelectString(OpenManager(), "KB")
+            Assert.Equal({1L, 2L, 3L, 4L, 5L}, Order("KB"))
+            f.ribBtnOrderByDistanceToNext.PerformClick()
+            Pick(f, 1)
+            Assert.Equal({1L, 3L, 2L, 4L, 5L}, Order("KB"))
+            Assert.Equal({"1", "3", "2", "4", "5"}, Cells(f.dgvPoints, 0))
+            f.ribBtnReset.PerformClick()
+            Assert.Equal({1L, 2L, 3L, 4L, 5L}, Order("KB"))
         End Using
     End Sub
 
