@@ -180,7 +180,7 @@ Partial Public Class AJEBfrmCogoPointGroups
 
     End Sub
 
-    Private Sub AJEBfrmCogoPointGroups_Load(sender As Object, e As EventArgs)
+    Private Sub AJEBfrmCogoPointGroups_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         lstPointGroups.Height = ardLibraries.AJEBDPIScaling.ScaleValue(482)
         ardLibraries.AJEBDPIScaling.RescaleButtonImages(Me)
         ardLibraries.AJEBDPIScaling.FixWrongScalingInGroupBoxes(Me)

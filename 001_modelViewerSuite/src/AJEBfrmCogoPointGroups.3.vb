@@ -132,7 +132,7 @@ Partial Public Class AJEBfrmCogoPointGroups
     Private Sub dgvPointList_DataError(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles dgvPointList.DataError
     End Sub
 
-    Private Sub AJEBfrmCogoPointGroups_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub AJEBfrmCogoPointGroups_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Call LANTERIXApi.Utilities.updateToolspaces()
         BELVETECCogoPointManager.writePointGroups(modPublics.zdat.filePaths.datafolder & "cogoPointGroups.dat", False)
     End Sub

@@ -530,8 +530,8 @@ Friend Class BELVETECQuadrantBearing
         Dim angleRadians As Double = azimuth * (Math.PI / 180.0)
 
         ' Calculate the change in easting (dx) and northing (dy)
-        Dim deltaEasting As Double = Math.Cos(angleRadians) * distance
-        Dim deltaNorthing As Double = Math.Sin(angleRadians) * distance
+        Dim deltaEasting As Double = Math.Sin(angleRadians) * distance
+        Dim deltaNorthing As Double = Math.Cos(angleRadians) * distance
 
         ' Calculate the new easting and northing coordinates
         Dim newEasting As Double = refEasting + deltaEasting

@@ -1,0 +1,156 @@
+Imports modelViewerSuite
+Imports System.IO
+Imports System.Windows.Forms
+Imports Autodesk.AutoCAD.DatabaseServices
+Imports Autodesk.AutoCAD.ApplicationServices
+
+' 001-B COGO points and point groups: each job run from its form or host call, on a fresh drawing and data folder.
+Public Class CogoPointJobsTests
+    Implements IDisposable
+
+    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "p001-cogo-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(dir)
+        ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
+        ' A drawing with the point symbol block SURVEYPT, and one point style that inserts it on layer SURVEY.
+        Dim db As New Database(True, True)
+        Core.Application.DocumentManager.MdiActiveDocument = New Document(db)
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim bt As BlockTable = tr.GetObject(db.BlockTableId, OpenMode.ForWrite)
+            Dim symbol As New BlockTableRecord With {.Name = "SURVEYPT"}
+            bt.Add(symbol)
+            tr.AddNewlyCreatedDBObject(symbol, True)
+            tr.Commit()
+        End Using
+        BELVETECCogoPointStyleManager.cogoPointStyles.Clear()
+        BELVETECCogoPointStyleManager.cogoPointStyles.Add(New BELVETECCogoPointStyle With {.styleName = "Default", .blockName = "SURVEYPT", .layerName = "SURVEY"})
+        BELVETECCogoPointStyleManager.write()
+        BELVETECCogoPointManager.checkDataFolder()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
+        Try
+            Directory.Delete(dir, True)
+        Catch
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_16_PointGroupManagerAddsGroupByCodeRuleAndSavesIt()
+        AddPoints(0, 0, 10, "TREE", 5, 0, 11, "FENCE", 10, 0, 12, "TREE")
+        Using g As New ModalGuard(DialogResult.Yes), f As New AJEBfrmCogoPointGroups
+            f.Show()
+            f.btnAdd.PerformClick()
+            f.txtName.Text = "Trees"
+            f.grpTabs.SelectedTab = f.TabPage2
+            f.btnAddInclude.PerformClick()
+            Dim r = f.dgvIncludeConditions.Rows(0)
+            r.Cells(0).Value = "Code" : r.Cells(2).Value = "TREE"
+            f.curPointGroup.setFromForm(f)
+            f.btnRefresh.PerformClick()
+            Assert.Equal(2, f.dgvPointList.Rows.Count)
+            f.btnClose.PerformClick()
+        End Using
+        BELVETECCogoPointManager.pointGroupList.Clear()
+        BELVETECCogoPointManager.readPointGroups(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPointGroups.dat", True)
+        Dim group = BELVETECCogoPointManager.returnPointGroup("Trees")
+        group.update(Nothing, True)
+        Assert.Equal({10.0, 12.0}, group.pointList.Select(Function(p) CDbl(p.pointDetails.Z)).OrderBy(Function(z) z))
+    End Sub
+
+    <Fact>
+    Public Sub Job001_24_GridPointsFillThePickedExtents()
+        Project("SURFACE GROUND", "S 0 0 100", "S 1000 0 200", "S 0 1000 100", "S 1000 1000 200")
+        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmCogoGridPoints
+            f.Show()
+            f.cboSurfaceList.Text = "GROUND"
+            Answer("100,200", "120,210")
+            f.btnSelectBottomLeft.PerformClick()
+            f.btnSelectTopRight.PerformClick()
+            f.cboDefaultPointStyle.Text = "Default" : f.txtPointCode.Text = "GRID" : f.txtXSpacing.Text = "10" : f.txtYSpacing.Text = "5" : f.chkDynamic.Checked = False
+            f.btnCreatePoint.PerformClick()
+        End Using
+        ' Columns at 100 and 110, rows at 200 and 205 (the far edges start no column or row); heights from the surface.
+        Dim pts = DrawingPoints()
+        Assert.Equal(4, pts.Count)
+        Assert.Contains(pts, Function(p) Math.Abs(p.X - 110) < 0.000001 AndAlso Math.Abs(p.Y - 205) < 0.000001 AndAlso Math.Abs(p.Z - 111) < 0.000001)
+        BELVETECCogoPointManager.pointList.Clear()
+        BELVETECCogoPointManager.readPoints(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False)
+        Assert.Equal(4, BELVETECCogoPointManager.pointList.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_28_QuadrantBearingCreatesPointAndChainsOn()
+        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmQuadrantBearing
+            f.Show()
+            f.txtEasting.Text = "1000" : f.txtNorthing.Text = "5000" : f.txtElevation.Text = "12.5"
+            f.cboDefaultPointStyle.Text = "Default" : f.cboQuadrant.Text = "South East" : f.txtBearing.Text = "30" : f.txtDistance.Text = "100" : f.txtCode.Text = "TREE"
+            f.btnCreatePoint.PerformClick()
+            Dim pt = BELVETECCogoPointManager.pointList.Last()
+            Assert.Equal(1000 + 100 * Math.Sin(Math.PI / 6), pt.pointDetails.X, 6)
+            Assert.Equal(5000 - 100 * Math.Cos(Math.PI / 6), pt.pointDetails.Y, 6)
+            Assert.Equal(f.txtEasting.Text, CStr(pt.pointDetails.X))
+            Assert.Contains(DrawingPoints(), Function(p) Math.Abs(p.X - 1050) < 0.000001 AndAlso Math.Abs(p.Z - 12.5) < 0.000001)
+            Assert.Empty(g.Captions)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job001_32_InquiryReportsDistanceBearingAndSlopeBetweenTwoPoints()
+        Dim pts = AddPoints(0, 0, 10, "A", 30, 40, 15, "B")
+        Using f As New AJEBfrmCogoPointInquiryTool
+            f.Show()
+            f.rdoCogoPoint.Checked = True
+            f.txtPointNumber1.Text = CStr(pts(0).pointNumber)
+            f.txtPointNumber2.Text = CStr(pts(1).pointNumber)
+            Assert.Contains("2D Distance: 50.00", f.txtResults.Text)
+            Assert.Contains("Height Difference: 5.00", f.txtResults.Text)
+            Assert.Contains("Midpoint: (X: 15.00, Y: 20.00, Z: 12.50)", f.txtResults.Text)
+        End Using
+    End Sub
+
+    ''' <summary>Points made the way the creating forms make them (createStaticCOGOPoint, then drawn and saved).</summary>
+    Private Shared Function AddPoints(ParamArray xyzCode As Object()) As List(Of BELVETECCogoPoint)
+        Dim made As New List(Of BELVETECCogoPoint)
+        For i = 0 To xyzCode.Length - 1 Step 4
+            Dim pt As New BELVETECCogoPoint With {.pointDetails = New ardLibraries.BELVETECGeom.point(CDbl(xyzCode(i)), CDbl(xyzCode(i + 1)), CDbl(xyzCode(i + 2)))}
+            pt.pointDetails.code = CStr(xyzCode(i + 3))
+            BELVETECCogoPointUtilities.createStaticCOGOPoint(pt, BELVETECCogoPointStyleManager.returnPointStyle("Default"), Nothing, "", Nothing)
+            made.Add(pt)
+        Next
+        BELVETECCogoPointManager.drawCOGOPoints()
+        BELVETECCogoPointManager.writePoints(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False)
+        Return made
+    End Function
+
+    ''' <summary>Loads a design (the host platform's project file) with the given lines.</summary>
+    Private Sub Project(ParamArray lines As String())
+        Dim file = Path.Combine(dir, "design.project")
+        System.IO.File.WriteAllLines(file, lines)
+        LANTERIXApi.LanterixProject.Load(file)
+    End Sub
+
+    ''' <summary>Where the point symbols stand in the drawing's model space.</summary>
+    Private Shared Function DrawingPoints() As List(Of Autodesk.AutoCAD.Geometry.Point3d)
+        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
+        Dim found As New List(Of Autodesk.AutoCAD.Geometry.Point3d)
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim bt As BlockTable = tr.GetObject(db.BlockTableId, OpenMode.ForRead)
+            Dim ms As BlockTableRecord = tr.GetObject(bt(BlockTableRecord.ModelSpace), OpenMode.ForRead)
+            For Each id As ObjectId In ms
+                Dim p = TryCast(tr.GetObject(id, OpenMode.ForRead), BlockReference)
+                If p IsNot Nothing AndAlso Not p.IsErased AndAlso p.Name = "SURVEYPT" Then found.Add(p.Position)
+            Next
+        End Using
+        Return found
+    End Function
+
+    ''' <summary>Answers the CAD prompts in turn.</summary>
+    Private Shared Sub Answer(ParamArray answers As String())
+        Dim queue As New Queue(Of String)(answers)
+        Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) If(queue.Count > 0, queue.Dequeue(), Nothing)
+    End Sub
+
+End Class
