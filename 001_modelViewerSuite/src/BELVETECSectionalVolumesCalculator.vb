@@ -74,7 +74,7 @@ Public Class BELVETECSectionalVolumesCalculator
                 ' would be one object holding the last point.
                 coordinates.Add(New Coordinate(currentCoordinate.X, currentCoordinate.Y))
                 ' Update previousCoordinate to a copy of the current coordinate
-                previousCoordinate = ProtoBuf.Serializer.DeepClone(currentCoordinate)
+                previousCoordinate = currentCoordinate.Copy()
             End If
         Next
 

@@ -1,0 +1,47 @@
+Imports modelViewerSuite
+Imports System.IO
+Imports System.Windows.Forms
+
+' 001-D Subgrade models, 001-E Volumes, 001-F Surfaces and terrain: each job run from its start as the host joins it.
+Public Class SubgradeVolumeSurfaceJobsTests
+
+    ' A 20 m road (chainage 0-20) 10 m wide at level 100 whose batters fall 1 in 1 to a flat existing ground at
+    ' level 99: by hand, each section fills a trapezoid (10 m + 12 m) / 2 × 1 m = 11 m², so 20 m of road fills 220 m³.
+    Private Shared ReadOnly tinyDesign As String() = {
+        "ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1010 5000 100", "V 1020 5000 100",
+        "TEMPLATE T1", "C B1 -7 -0.2857142857142857", "C E1 -5 0", "C C.L. 0 0", "C E2 5 0", "C B2 7 -0.2857142857142857", "USETEMPLATE MC01 T1",
+        "SURFACE EG", "S 980 4980 99", "S 1040 4980 99", "S 1040 5020 99", "S 980 5020 99", "EXISTING EG"}
+
+    Private Shared Function loadDesign(lines As String()) As String
+        Dim dir = Path.Combine(Path.GetTempPath(), "p001-jobsD-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
+        Dim project = Path.Combine(dir, "tiny.project")
+        File.WriteAllLines(project, lines)
+        LANTERIXApi.LanterixProject.Load(project)
+        ' The section style the user keeps in the common folder (001-68 makes it).
+        BELVETECSubgradeSectionStylesManager.SectionStyles = New List(Of BELVETECSubgradeSectionStyle) From {New BELVETECSubgradeSectionStyle("Default")}
+        BELVETECSubgradeSectionStylesManager.Write()
+        Return dir
+    End Function
+
+    <Fact>
+    Public Sub Job001_72_SectionalVolumesOfTheDesignStringMatchTheHandComputation()
+        Dim dir = loadDesign(tinyDesign)
+        Try
+            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmSectionalVolumes()
+                form.Show()
+                form.cboStringName.Text = "MC01"
+                form.cboBaseSurface.Text = "EG"
+                form.btnRecalculate.PerformClick()
+                Assert.Equal("MC01|EG|String|0", form.cboStringName.Text & "|" & form.cboBaseSurface.Text & "|" & form.cboDesign.Text & "|" & form.cboChainage.Text & String.Join("|", g.Captions))
+                Assert.Equal(0, CDbl(form.txtTotalCut.Text), 3)
+                Assert.Equal(220, CDbl(form.txtTotalFill.Text), 3)
+                Assert.Equal(11, CDbl(form.txtSectionFillArea.Text), 3)
+            End Using
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+End Class
