@@ -44,4 +44,30 @@ Public Class SubgradeVolumeSurfaceJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Job001_73_SurfaceSectionalVolumesMatchTheHandComputation()
+        ' A design plane that rises across the road from 98 (right, 5 m) to 100 (left, 5 m) over a flat ground at 99:
+        ' by hand each section cuts a triangle 5 m × 1 m / 2 = 2.5 m² and fills the same, plus at each edge the
+        ' sliver of the default 10000 % resolve slope to the ground (1 m × 0.01 m / 2 = 0.005 m²): 2.505 m² each,
+        ' and 20 m of road cut 50.1 m³ and fill 50.1 m³.
+        Dim dir = loadDesign(tinyDesign.Concat({"SURFACE DES", "S 995 4995 98", "S 1025 4995 98", "S 1025 5005 100", "S 995 5005 100"}).ToArray())
+        Try
+            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmSurfaceSectionalVolumes()
+                form.Show()
+                form.cboStringName.Text = "MC01"
+                form.cboDesign.Text = "DES"
+                form.cboBaseSurface.Text = "EG"
+                form.btnRecalculate.PerformClick()
+                Assert.Equal("MC01|DES|EG", form.cboStringName.Text & "|" & form.cboDesign.Text & "|" & form.cboBaseSurface.Text & String.Join("|", g.Captions))
+                Assert.Equal(3, form.dgvResults.Rows.Count)
+                Assert.Equal(2.505, CDbl(form.dgvResults.Rows(1).Cells(1).Value), 3)
+                Assert.Equal(2.505, CDbl(form.dgvResults.Rows(1).Cells(2).Value), 3)
+                Assert.Equal(50.1, CDbl(form.txtTotalCut.Text), 3)
+                Assert.Equal(50.1, CDbl(form.txtTotalFill.Text), 3)
+            End Using
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
 End Class
