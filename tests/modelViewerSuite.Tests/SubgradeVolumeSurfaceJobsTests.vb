@@ -70,4 +70,27 @@ Public Class SubgradeVolumeSurfaceJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Job001_71_StringSectionalVolumesOfTheRoadMatchTheHandComputation()
+        ' The road of 001-72, where the string calculation also resolves the batters' ends (1 m below the ground
+        ' at offsets ±7) back up to the ground at 10000 %: each side cuts 1 m × 1 m / 2 + 1 m × 0.01 m / 2 =
+        ' 0.505 m², so a section cuts 1.01 m² and fills 11 m²; over 20 m, 20.2 m³ cut and 220 m³ fill.
+        Dim dir = loadDesign(tinyDesign)
+        Try
+            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmSectionalStringVolumes()
+                form.Show()
+                form.btnRecalculate.PerformClick()
+                Assert.Equal("", String.Join("|", g.Captions))
+                ' One row for each section but the last: chainage, cut area, cut volume, fill area, fill volume.
+                Assert.Equal({"0.000", "1.010", "10.100", "11.000", "110.000"}, form.dgvSectionResults.Rows(0).Cells.Cast(Of DataGridViewCell).Take(5).Select(Function(c) CStr(c.Value)).ToArray())
+                Assert.Equal(2, form.dgvSectionResults.Rows.Count)
+                Assert.Equal(20.2, CDbl(form.txtTotalCut.Text), 3)
+                Assert.Equal(220, CDbl(form.txtTotalFill.Text), 3)
+                Assert.Equal(199.8, CDbl(form.txtNetVolume.Text), 3)
+            End Using
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
 End Class
