@@ -36,13 +36,17 @@ Namespace Accord.Genetic
         Implements IChromosome
         Protected Shared rand As New Random()
         Protected val() As UShort
+        ' The length the chromosome was made with: mutation swaps within it even when a subclass puts more values in val.
+        Protected length As Integer
 
         Public Sub New(length As Integer)
+            Me.length = length
             val = Enumerable.Range(0, length).Select(Function(i) CUShort(i)).OrderBy(Function(i) rand.Next()).ToArray()
         End Sub
 
         Protected Sub New(source As PermutationChromosome)
             val = CType(source.val.Clone(), UShort())
+            length = source.length
             _Fitness = source.Fitness
         End Sub
 
@@ -55,7 +59,7 @@ Namespace Accord.Genetic
         Public ReadOnly Property Fitness As Double Implements IChromosome.Fitness
 
         Public Overridable Function CreateNew() As IChromosome Implements IChromosome.CreateNew
-            Return New PermutationChromosome(val.Length)
+            Return New PermutationChromosome(length)
         End Function
 
         Public Overridable Function Clone() As IChromosome Implements IChromosome.Clone
@@ -63,7 +67,7 @@ Namespace Accord.Genetic
         End Function
 
         Public Overridable Sub Mutate() Implements IChromosome.Mutate
-            Dim i = rand.Next(val.Length), j = rand.Next(val.Length)
+            Dim i = rand.Next(length), j = rand.Next(length)
             Dim t = val(i) : val(i) = val(j) : val(j) = t
         End Sub
 

@@ -18,8 +18,8 @@ Public Class SurveyStringJobsTests
         BELVETECCogoPointStyleManager.cogoPointStyles.Clear()
         BELVETECCogoPointStyleManager.cogoPointStyles.Add(style)
         group = New BELVETECCogoPointGroup("Survey") With {.includeAllPoints = True}
-        ' Kerb points 1-5 and edge points 6-9, coded as a surveyor does in the field.
-        For Each p In {({1, 0, 0, 10, "KB"}), ({2, 20, 0.5, 10.2, "KB"}), ({3, 10, 0, 10.4, "KB"}), ({4, 30, 0.2, 10.6, "KB"}), ({5, 40, 0, 10.8, "KB"}),
+        ' Kerb points 1-5 (numbered out of order: 2 lies beyond 3, so 1-2 crosses 3-4) and edge points 6-9.
+        For Each p In {({1, 0, 0, 10, "KB"}), ({2, 20, 1, 10.2, "KB"}), ({3, 10, 1, 10.4, "KB"}), ({4, 30, 0.2, 10.6, "KB"}), ({5, 40, 0, 10.8, "KB"}),
                        ({6, 0, 5, 10, "EB"}), ({7, 10, 5, 10.1, "EB"}), ({8, 20, 5, 10.2, "EB"}), ({9, 30, 5, 10.3, "EB"})}
             Dim pt As New BELVETECCogoPoint(CDbl(p(1)), CDbl(p(2)), CDbl(p(3)), style)
             pt.pointNumber = CLng(p(0))
@@ -147,6 +147,70 @@ Public Class SurveyStringJobsTests
             f.ribBtnReset.PerformClick()
             Assert.Equal({1L, 2L, 3L, 4L, 5L}, Order("KB"))
         End Using
+    End Sub
+
+    ' Runs act on the first modal dialog of type T that opens (its buttons clicked as a user does);
+    ' any other modal window (a message box) is answered OK.
+    Private Class OnDialog(Of T As Form)
+        Implements IDisposable
+        Private WithEvents ticker As New Timer With {.Interval = 50}
+        Private act As Action(Of T)
+        Public Sub New(act As Action(Of T))
+            Me.act = act
+            ticker.Start()
+        End Sub
+        Private Sub Tick(sender As Object, e As EventArgs) Handles ticker.Tick
+            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                If act IsNot Nothing AndAlso TypeOf f Is T Then
+                    Dim a = act
+                    act = Nothing
+                    a(DirectCast(f, T))
+                ElseIf Not TypeOf f Is T Then
+                    f.DialogResult = DialogResult.OK
+                End If
+            Next
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
+
+    Private Function DrawnVertices(f As frmMain, code As String) As Integer
+        Dim guid = group.returnSurveyString(code).GUID
+        Return f.Model1.Entities.Where(Function(e) Equals(e.EntityData, guid)).Sum(Function(e) e.Vertices.Length)
+    End Function
+
+    <Fact>
+    Public Sub Job001_05_ArcTagOnAPickedPointCurvesTheString()
+        Using g As New ModalGuard(DialogResult.OK)
+            Dim f = SelectString(OpenManager(), "EB")
+            Dim before = DrawnVertices(f, "EB")
+            f.dgvPoints.ClearSelection()
+            f.dgvPoints.Rows(1).Selected = True
+            f.ribBtnArc.PerformClick()
+            Assert.Equal("EB.F", BELVETECCogoPointManager.returnPoint(7).firstCode)
+            Assert.True(DrawnVertices(f, "EB") > before)
+            f.ribBtnRemoveParam.PerformClick()
+            Assert.Equal("EB", BELVETECCogoPointManager.returnPoint(7).firstCode)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job001_06_AISolverUntanglesACrossingString()
+        Dim f As frmMain
+        Using g As New ModalGuard(DialogResult.OK)
+            f = OpenManager()
+        End Using
+        Dim listed As String() = Nothing
+        Using d As New OnDialog(Of frmAISolver)(Sub(s)
+                                                     listed = Cells(s.dgvAISolver, 1)
+                                                     s.btnSolve.PerformClick()
+                                                 End Sub)
+            f.ribBtnAISolve.PerformClick()
+        End Using
+        Assert.Equal({"KB"}, listed)
+        Assert.Equal({1L, 3L, 2L, 4L, 5L}, Order("KB"))
+        Assert.Equal(0, New AIString(group.returnSurveyString("KB").PointList, 0, False).intersectionCount)
     End Sub
 
 End Class
