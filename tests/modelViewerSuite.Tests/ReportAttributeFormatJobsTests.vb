@@ -54,6 +54,58 @@ Public Class ReportAttributeFormatJobsTests
         End Try
     End Sub
 
+    ''' <summary>The attribute database as a user sets it up (001-80): a table "Trees" made in the schema editor,
+    ''' codes TR* mapped to it, then the project settings' OK, which copies the schema into the data folder and
+    ''' gives each mapped point a record with the defaults. Returns the tree point.</summary>
+    Private Shared Function SetUpAttributes() As BELVETECCogoPoint
+        ardLibraries.modPublics.zdat.filePaths.commonFolder = Nothing
+        StringerAttributeManager.ProjectSettings = Nothing
+        Dim tree As New BELVETECCogoPoint(10, 20, 5, New BELVETECCogoPointStyle()) With {.pointNumber = 7}
+        tree.pointDetails.code = "TREE1"
+        Using g As New ModalGuard(DialogResult.OK)
+            ' The empty table that the editor's Add Table saves (its InputBox does not show under Mono).
+            Dim schema = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Connect" & Path.DirectorySeparatorChar
+            Directory.CreateDirectory(schema)
+            Using db As New LiteDB.LiteDatabase(schema & "DefaultSchema.db")
+                db.GetCollection(Of TableDefinition)("Tables").Insert(New TableDefinition With {._id = "Trees", .TableName = "Trees"})
+            End Using
+            Using editor As New frmStringerSchemaEditor()
+                editor.Show()
+                editor.dgvColumns.Rows.Add("Species", "TEXT", "", "gum", "None")
+                editor.dgvColumns.Rows.Add("Height", "REAL", "", "0", "None")
+                editor.btnSaveTable.PerformClick()
+            End Using
+            Dim map As New StringerAttributesObjectMapping()
+            map.ObjectMaps.Add(New StringerAttributeObjectMap("Survey codes", New Dictionary(Of String, String) From {{"TR*", "Trees"}}))
+            map.SaveToFile(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Connect\CogoPointObjectMapping.json")
+            Using settings As New frmStringerAttributesProjectSettings()
+                settings.Show()
+                settings.btnOK.PerformClick()
+            End Using
+        End Using
+        Return tree
+    End Function
+
+    <Fact>
+    Public Sub Job001_80_DatabaseSetupGivesEachMappedPointARecordWithTheDefaults()
+        Dim dir = TempDir()
+        Dim tree As BELVETECCogoPoint = Nothing
+        Try
+            tree = SetUpAttributes()
+            Assert.True(File.Exists(ardLibraries.modPublics.zdat.filePaths.datafolder & "DefaultSchema.db"))
+            StringerAttributeManager.ProjectSettings = Nothing
+            StringerAttributeManager.LoadProjectSettings()
+            Assert.Equal({"DefaultSchema", "Survey codes"}, {StringerAttributeManager.ProjectSettings.SchemaFileName, StringerAttributeManager.ProjectSettings.CogoPointsTableMapping})
+            Assert.Equal("Trees", StringerAttributeManager.GetTable(tree.GUID))
+            Dim record = StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()
+            Assert.Equal({"gum", "0", "7"}, {record("Species").AsString, record("Height").AsString, record("PointNumber").AsString})
+        Finally
+            BELVETECCogoPointManager.pointList.Remove(tree)
+            StringerAttributeManager.ProjectSettings = Nothing
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Job001_82_TemplateLabelsAreSavedAndLabelTheRoadWhenTheFormOpensAgain()
         Dim dir = TempDir()
