@@ -107,6 +107,50 @@ Public Class ReportAttributeFormatJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_79_TableViewerShowsThePointsRecordAndSavesAnEdit()
+        Dim dir = TempDir()
+        Dim tree As BELVETECCogoPoint = Nothing
+        Try
+            tree = SetUpAttributes()
+            Using viewer As New frmStringerAttributesTableViewer()
+                viewer.Show()
+                Assert.Equal("Trees", viewer.cboTables.Text)
+                Dim row = viewer.dgvTable.Rows.Cast(Of DataGridViewRow)().Single(Function(r) Not r.IsNewRow)
+                Assert.Equal({"7", "TREE1", "gum"}, {CStr(row.Cells("PointNumber").Value), CStr(row.Cells("Code").Value), CStr(row.Cells("Species").Value)})
+                row.Cells("Species").Value = "red gum"
+            End Using
+            Assert.Equal("7", StringerAttributeManager.GetRecordsWhere("Trees", "Species", "= red gum").Single()("PointNumber").AsString)
+        Finally
+            BELVETECCogoPointManager.pointList.Remove(tree)
+            StringerAttributeManager.ProjectSettings = Nothing
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_81_BackupExportAndRestoreTheAttributeDatabase()
+        Dim dir = TempDir()
+        Dim tree As BELVETECCogoPoint = Nothing
+        Try
+            tree = SetUpAttributes()
+            Dim backup = Path.Combine(dir, "backup.db"), csv = Path.Combine(dir, "trees.csv")
+            StringerAttributeManager.BackupDatabase(backup)
+            StringerAttributeManager.UpdateAttributeField(tree.GUID, "Trees", "Species", "box")
+            StringerAttributeManager.ExportAttributesToCSV("Trees", csv)
+            Dim lines = File.ReadAllLines(csv)
+            Dim header = lines(0).Split(","c).ToList()
+            Assert.Equal("box", lines(1).Split(","c)(header.IndexOf("Species")))
+            Assert.Equal("7", lines(1).Split(","c)(header.IndexOf("PointNumber")))
+            StringerAttributeManager.RestoreDatabase(backup)
+            Assert.Equal("gum", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()("Species").AsString)
+        Finally
+            BELVETECCogoPointManager.pointList.Remove(tree)
+            StringerAttributeManager.ProjectSettings = Nothing
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_82_TemplateLabelsAreSavedAndLabelTheRoadWhenTheFormOpensAgain()
         Dim dir = TempDir()
         Try
