@@ -179,6 +179,26 @@ Public Class ReportAttributeFormatJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_83_DesignDataEditorListsTheRoadsSettingsAndBuildsTheTemplateEditor()
+        Dim dir = TempDir()
+        Try
+            Dim project = Path.Combine(dir, "dsn.project")
+            File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "SETTING MC01 Dat01 0 60 T1", "SETTING MC01 Var068 40 100 2.5 KERB"})
+            LANTERIXApi.LanterixProject.Load(project)
+            Using form As New MIROVANBfrmVisDesignDataEdit()
+                form.Show()
+                form.LoadDesignData("MC01")
+                Assert.Equal({"Dat01 0 - 60: T1", "Var068 40 - 100: 2.5, KERB"}, form.flexPanel.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                Assert.Equal(2, form.Panel1.Controls.Count)
+                Assert.Equal(1, form.findTabNum("Dat01"))
+                Assert.Equal("Templates", form.GroupBox3.Text)
+            End Using
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_84_StandardsCheckOpensAsAnEmptyShell()
         Using form As New frmStandardsCheck()
             form.Show()
