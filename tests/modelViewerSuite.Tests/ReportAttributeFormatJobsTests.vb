@@ -141,10 +141,49 @@ Public Class ReportAttributeFormatJobsTests
             Dim header = lines(0).Split(","c).ToList()
             Assert.Equal("box", lines(1).Split(","c)(header.IndexOf("Species")))
             Assert.Equal("7", lines(1).Split(","c)(header.IndexOf("PointNumber")))
+            Using g As New ModalGuard(DialogResult.OK)
+                StringerAttributeManager.ExportSHPByTable(Path.Combine(dir, "export.shp"))
+                Assert.Single(g.Captions)
+            End Using
+            Dim feature = NetTopologySuite.IO.Esri.Shapefile.ReadAllFeatures(Path.Combine(dir, "export_Trees_Points.shp")).Single()
+            Assert.Equal({10.0, 20.0}, {feature.Geometry.Coordinate.X, feature.Geometry.Coordinate.Y})
+            Assert.Equal({"box", "Trees"}, {CStr(feature.Attributes("Species")), CStr(feature.Attributes("DBTable"))})
             StringerAttributeManager.RestoreDatabase(backup)
             Assert.Equal("gum", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()("Species").AsString)
         Finally
             BELVETECCogoPointManager.pointList.Remove(tree)
+            StringerAttributeManager.ProjectSettings = Nothing
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_81_XDataCarriesTheRecordToTheDrawingAndAnEditBack()
+        Dim dir = TempDir()
+        Dim others = BELVETECCogoPointManager.pointList.ToList()
+        BELVETECCogoPointManager.pointList.Clear()
+        Try
+            Dim tree = SetUpAttributes()
+            Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+            Dim marker As New Autodesk.AutoCAD.DatabaseServices.DBPoint(New Autodesk.AutoCAD.Geometry.Point3d(10, 20, 5))
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim ms As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord = tr.GetObject(db.CurrentSpaceId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite)
+                tree.objectIDBlock = ms.AppendEntity(marker)
+                tr.AddNewlyCreatedDBObject(marker, True)
+                tr.Commit()
+            End Using
+            StringerAttributeManager.SyncToXData()
+            Dim values = marker.XData.AsArray().Select(Function(v) CStr(v.Value)).ToList()
+            Assert.Equal("Trees", values(0))
+            Assert.Equal("gum", values(values.IndexOf("Species") + 1))
+            ' The drawing's copy is edited, then read back into the database.
+            values(values.IndexOf("Species") + 1) = "ironbark"
+            marker.XData = New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(values.Select(Function(v, i) New Autodesk.AutoCAD.DatabaseServices.TypedValue(If(i = 0, 1001, 1000), v)).ToArray())
+            StringerAttributeManager.SyncFromXData()
+            Assert.Equal("ironbark", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()("Species").AsString)
+        Finally
+            BELVETECCogoPointManager.pointList.Clear()
+            BELVETECCogoPointManager.pointList.AddRange(others)
             StringerAttributeManager.ProjectSettings = Nothing
             Directory.Delete(dir, True)
         End Try
