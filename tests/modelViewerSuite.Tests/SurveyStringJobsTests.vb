@@ -14,21 +14,26 @@ Public Class SurveyStringJobsTests
         ardLibraries.modPublics.zdat.filePaths.datafolder = dir & Path.DirectorySeparatorChar
         BELVETECCogoPointManager.pointList.Clear()
         BELVETECCogoPointManager.pointGroupList.Clear()
+        viewerSettings.showStrings = True
         Dim style As New BELVETECCogoPointStyle With {.styleName = "Default", .layerName = "0"}
         BELVETECCogoPointStyleManager.cogoPointStyles.Clear()
         BELVETECCogoPointStyleManager.cogoPointStyles.Add(style)
+        ' Point descriptions as a point file gives them: up to two codes split by a blank.
+        Dim description As New BELVETECPointFileFormat With {.delimitedByChar = " "}
+        description.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty("Code", "Code"))
+        description.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty("Code 2", "Code"))
         group = New BELVETECCogoPointGroup("Survey") With {.includeAllPoints = True}
         ' Kerb points 1-5 (numbered out of order: 2 lies beyond 3, so 1-2 crosses 3-4) and edge points 6-9.
         For Each p In {({1, 0, 0, 10, "KB"}), ({2, 20, 1, 10.2, "KB"}), ({3, 10, 1, 10.4, "KB"}), ({4, 30, 0.2, 10.6, "KB"}), ({5, 40, 0, 10.8, "KB"}),
                        ({6, 0, 5, 10, "EB"}), ({7, 10, 5, 10.1, "EB"}), ({8, 20, 5, 10.2, "EB"}), ({9, 30, 5, 10.3, "EB"})}
             Dim pt As New BELVETECCogoPoint(CDbl(p(1)), CDbl(p(2)), CDbl(p(3)), style)
             pt.pointNumber = CLng(p(0))
+            description.setPropertyValuesFromCode(CStr(p(4)), pt)
             pt.pointDetails.code = CStr(p(4))
-            pt.firstCode = CStr(p(4))
         Next
         BELVETECCogoPointManager.pointGroupList.Add(group)
         Dim table As New BELVETECSurveyStringSetTable With {.Name = "Roads"}
-        For Each c In {"KB", "EB"}
+        For Each c In {"KB*", "EB*"}
             table.SurveyStringsList.Add(New BELVETECSurveyStringStyle With {.Code = c, .AddAsBreakline = True, .Layer2D = "0", .Layer3D = "0"})
         Next
         BELVETECSurveyStringSetTableManager.surveyStringSetTableList.Clear()
@@ -118,7 +123,11 @@ Public Class SurveyStringJobsTests
     ' A user's left click on the label of a point in the manager's 3D view.
     Private Sub Pick(f As frmMain, pointNumber As Long)
         Dim p = BELVETECCogoPointManager.returnPoint(pointNumber).pointDetails
-        Dim s = f.Model1.WorldToScreen(New devDept.Geometry.Point3D(p.X - viewerSettings.xTransform, p.Y - viewerSettings.yTransform, 0))
+        Pick(f, p.X, p.Y)
+    End Sub
+
+    Private Sub Pick(f As frmMain, x As Double, y As Double)
+        Dim s = f.Model1.WorldToScreen(New devDept.Geometry.Point3D(x - viewerSettings.xTransform, y - viewerSettings.yTransform, 0))
         Dim at As New MouseEventArgs(MouseButtons.Left, 1, CInt(s.X), f.Model1.ClientSize.Height - CInt(s.Y), 0)
         For Each m In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
             GetType(Control).GetMethod(m, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.Model1, {at})
@@ -211,6 +220,22 @@ Public Class SurveyStringJobsTests
         Assert.Equal({"KB"}, listed)
         Assert.Equal({1L, 3L, 2L, 4L, 5L}, Order("KB"))
         Assert.Equal(0, New AIString(group.returnSurveyString("KB").PointList, 0, False).intersectionCount)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_07_SplitAtAPickedPointThenJoinBack()
+        Using g As New ModalGuard(DialogResult.OK)
+            Dim f = SelectString(OpenManager(), "KB")
+            f.ribBtnSplitString.PerformClick()
+            Pick(f, 3)
+            Assert.Equal({1L, 2L, 3L}, Order("KB"))
+            Assert.Equal({3L, 4L, 5L}, Order("KB1"))
+            ' Join: the current string KB, then a pick on KB1 between points 4 and 5.
+            SelectString(f, "KB").ribBtnJoinStrings.PerformClick()
+            Pick(f, 35, 0.5)
+            Assert.Equal({1L, 2L, 3L, 4L, 5L}, Order("KB"))
+            Assert.Null(group.returnSurveyString("KB1"))
+        End Using
     End Sub
 
 End Class
