@@ -54,6 +54,26 @@ Public Class ReportAttributeFormatJobsTests
         End Try
     End Sub
 
+    ''' <summary>Answers a modal window: types Answer into its text box (an InputBox) and presses OK.</summary>
+    Private Class Typist
+        Implements IDisposable
+        Private WithEvents ticker As New Timer With {.Interval = 50}
+        Public Answer As String
+        Public Sub New(answer As String)
+            Me.Answer = answer
+            ticker.Start()
+        End Sub
+        Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
+            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                For Each box In f.Controls.OfType(Of TextBox)() : box.Text = Answer : Next
+                f.DialogResult = DialogResult.OK
+            Next
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
+
     ''' <summary>The attribute database as a user sets it up (001-80): a table "Trees" made in the schema editor,
     ''' codes TR* mapped to it, then the project settings' OK, which copies the schema into the data folder and
     ''' gives each mapped point a record with the defaults. Returns the tree point.</summary>
@@ -62,22 +82,22 @@ Public Class ReportAttributeFormatJobsTests
         StringerAttributeManager.ProjectSettings = Nothing
         Dim tree As New BELVETECCogoPoint(10, 20, 5, New BELVETECCogoPointStyle()) With {.pointNumber = 7}
         tree.pointDetails.code = "TREE1"
-        Using g As New ModalGuard(DialogResult.OK)
-            ' The empty table that the editor's Add Table saves (its InputBox does not show under Mono).
-            Dim schema = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Connect" & Path.DirectorySeparatorChar
-            Directory.CreateDirectory(schema)
-            Using db As New LiteDB.LiteDatabase(schema & "DefaultSchema.db")
-                db.GetCollection(Of TableDefinition)("Tables").Insert(New TableDefinition With {._id = "Trees", .TableName = "Trees"})
-            End Using
+        ' Typed answers for the InputBoxes (table name, map name); a message box is answered OK.
+        Using typist As New Typist("Trees")
             Using editor As New frmStringerSchemaEditor()
                 editor.Show()
+                editor.btnAddTable.PerformClick()
                 editor.dgvColumns.Rows.Add("Species", "TEXT", "", "gum", "None")
                 editor.dgvColumns.Rows.Add("Height", "REAL", "", "0", "None")
                 editor.btnSaveTable.PerformClick()
             End Using
-            Dim map As New StringerAttributesObjectMapping()
-            map.ObjectMaps.Add(New StringerAttributeObjectMap("Survey codes", New Dictionary(Of String, String) From {{"TR*", "Trees"}}))
-            map.SaveToFile(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Connect\CogoPointObjectMapping.json")
+            typist.Answer = "Survey codes"
+            Using codeMap As New frmStringerAttributesObjectCodeMap(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Connect\CogoPointObjectMapping.json")
+                codeMap.Show()
+                codeMap.btnAddTable.PerformClick()
+                codeMap.dgvCodeMap.Rows.Add("TR*", "Trees")
+                codeMap.btnOK.PerformClick()
+            End Using
             Using settings As New frmStringerAttributesProjectSettings()
                 settings.Show()
                 settings.btnOK.PerformClick()
