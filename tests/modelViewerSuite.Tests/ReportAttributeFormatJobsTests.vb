@@ -78,6 +78,8 @@ Public Class ReportAttributeFormatJobsTests
     ''' codes TR* mapped to it, then the project settings' OK, which copies the schema into the data folder and
     ''' gives each mapped point a record with the defaults. Returns the tree point.</summary>
     Private Shared Function SetUpAttributes() As BELVETECCogoPoint
+        otherPoints = BELVETECCogoPointManager.pointList.ToList()
+        BELVETECCogoPointManager.pointList.Clear()
         ardLibraries.modPublics.zdat.filePaths.commonFolder = Nothing
         StringerAttributeManager.ProjectSettings = Nothing
         Dim tree As New BELVETECCogoPoint(10, 20, 5, New BELVETECCogoPointStyle()) With {.pointNumber = 7}
@@ -106,12 +108,21 @@ Public Class ReportAttributeFormatJobsTests
         Return tree
     End Function
 
+    Private Shared otherPoints As New List(Of BELVETECCogoPoint)
+
+    ''' <summary>Gives back the points of the other tests and forgets the attribute project.</summary>
+    Private Shared Sub EndAttributes(dir As String)
+        BELVETECCogoPointManager.pointList.Clear()
+        BELVETECCogoPointManager.pointList.AddRange(otherPoints)
+        StringerAttributeManager.ProjectSettings = Nothing
+        Directory.Delete(dir, True)
+    End Sub
+
     <Fact>
     Public Sub Job001_80_DatabaseSetupGivesEachMappedPointARecordWithTheDefaults()
         Dim dir = TempDir()
-        Dim tree As BELVETECCogoPoint = Nothing
         Try
-            tree = SetUpAttributes()
+            Dim tree = SetUpAttributes()
             Assert.True(File.Exists(ardLibraries.modPublics.zdat.filePaths.datafolder & "DefaultSchema.db"))
             StringerAttributeManager.ProjectSettings = Nothing
             StringerAttributeManager.LoadProjectSettings()
@@ -120,18 +131,15 @@ Public Class ReportAttributeFormatJobsTests
             Dim record = StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()
             Assert.Equal({"gum", "0", "7"}, {record("Species").AsString, record("Height").AsString, record("PointNumber").AsString})
         Finally
-            BELVETECCogoPointManager.pointList.Remove(tree)
-            StringerAttributeManager.ProjectSettings = Nothing
-            Directory.Delete(dir, True)
+            EndAttributes(dir)
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_79_TableViewerShowsThePointsRecordAndSavesAnEdit()
         Dim dir = TempDir()
-        Dim tree As BELVETECCogoPoint = Nothing
         Try
-            tree = SetUpAttributes()
+            SetUpAttributes()
             Using viewer As New frmStringerAttributesTableViewer()
                 viewer.Show()
                 Assert.Equal("Trees", viewer.cboTables.Text)
@@ -141,18 +149,15 @@ Public Class ReportAttributeFormatJobsTests
             End Using
             Assert.Equal("7", StringerAttributeManager.GetRecordsWhere("Trees", "Species", "= red gum").Single()("PointNumber").AsString)
         Finally
-            BELVETECCogoPointManager.pointList.Remove(tree)
-            StringerAttributeManager.ProjectSettings = Nothing
-            Directory.Delete(dir, True)
+            EndAttributes(dir)
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_81_BackupExportAndRestoreTheAttributeDatabase()
         Dim dir = TempDir()
-        Dim tree As BELVETECCogoPoint = Nothing
         Try
-            tree = SetUpAttributes()
+            Dim tree = SetUpAttributes()
             Dim backup = Path.Combine(dir, "backup.db"), csv = Path.Combine(dir, "trees.csv")
             StringerAttributeManager.BackupDatabase(backup)
             StringerAttributeManager.UpdateAttributeField(tree.GUID, "Trees", "Species", "box")
@@ -171,17 +176,13 @@ Public Class ReportAttributeFormatJobsTests
             StringerAttributeManager.RestoreDatabase(backup)
             Assert.Equal("gum", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()("Species").AsString)
         Finally
-            BELVETECCogoPointManager.pointList.Remove(tree)
-            StringerAttributeManager.ProjectSettings = Nothing
-            Directory.Delete(dir, True)
+            EndAttributes(dir)
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_81_XDataCarriesTheRecordToTheDrawingAndAnEditBack()
         Dim dir = TempDir()
-        Dim others = BELVETECCogoPointManager.pointList.ToList()
-        BELVETECCogoPointManager.pointList.Clear()
         Try
             Dim tree = SetUpAttributes()
             Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
@@ -202,10 +203,7 @@ Public Class ReportAttributeFormatJobsTests
             StringerAttributeManager.SyncFromXData()
             Assert.Equal("ironbark", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()("Species").AsString)
         Finally
-            BELVETECCogoPointManager.pointList.Clear()
-            BELVETECCogoPointManager.pointList.AddRange(others)
-            StringerAttributeManager.ProjectSettings = Nothing
-            Directory.Delete(dir, True)
+            EndAttributes(dir)
         End Try
     End Sub
 
