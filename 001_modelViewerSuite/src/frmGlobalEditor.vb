@@ -129,14 +129,14 @@ Public Class frmGlobalEditor
                         ' A string number of 0 means no string was found and is shown as a blank
                         ' cell. For the first code, applyChanges then stores a string number of 0,
                         ' because a blank is not numeric.
-                        If firstStringNumber = 0 Then
+                        If firstStringNumber <= 0 Then
                             curRow.Cells(2).Value = ""
                         Else
                             curRow.Cells(2).Value = getFormattedNumericStringNumber(removedFirstParameterCode, firstStringNumber)
                         End If
                         curRow.Cells(3).Value = BELVETECCogoPointManager.pointParameters.returnParameterAsString(firstParameter)
                         curRow.Cells(4).Value = removedSecondParameterCode
-                        If secondStringNumber = 0 Then
+                        If secondStringNumber <= 0 Then
                             curRow.Cells(5).Value = ""
                         Else
                             curRow.Cells(5).Value = getFormattedNumericStringNumber(removedSecondParameterCode, secondStringNumber)
@@ -148,14 +148,14 @@ Public Class frmGlobalEditor
                         curRow.Cells(5).Style.BackColor = Color.LightGray
                         curRow.Cells(6).Style.BackColor = Color.LightGray
                         curRow.Cells(7).Value = removedThirdParameterCode
-                        If thirdStringNumber = 0 Then
+                        If thirdStringNumber <= 0 Then
                             curRow.Cells(8).Value = ""
                         Else
                             curRow.Cells(8).Value = getFormattedNumericStringNumber(removedThirdParameterCode, thirdStringNumber)
                         End If
                         curRow.Cells(9).Value = BELVETECCogoPointManager.pointParameters.returnParameterAsString(thirdParameter)
                         curRow.Cells(10).Value = removedFourthParameterCode
-                        If fourthStringNumber = 0 Then
+                        If fourthStringNumber <= 0 Then
                             curRow.Cells(11).Value = ""
                         Else
                             curRow.Cells(11).Value = getFormattedNumericStringNumber(removedFourthParameterCode, fourthStringNumber)

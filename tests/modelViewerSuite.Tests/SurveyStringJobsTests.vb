@@ -32,6 +32,7 @@ Public Class SurveyStringJobsTests
             pt.pointDetails.code = CStr(p(4))
         Next
         BELVETECCogoPointManager.pointGroupList.Add(group)
+        group.update(Nothing, False)
         Dim table As New BELVETECSurveyStringSetTable With {.Name = "Roads"}
         For Each c In {"KB*", "EB*"}
             table.SurveyStringsList.Add(New BELVETECSurveyStringStyle With {.Code = c, .AddAsBreakline = True, .Layer2D = "0", .Layer3D = "0"})
@@ -235,6 +236,63 @@ Public Class SurveyStringJobsTests
             Pick(f, 35, 0.5)
             Assert.Equal({1L, 2L, 3L, 4L, 5L}, Order("KB"))
             Assert.Null(group.returnSurveyString("KB1"))
+        End Using
+    End Sub
+
+    Private Function SelectPoint(f As frmMain, pointNumber As Long) As frmMain
+        f.dgvPoints.ClearSelection()
+        f.dgvPoints.Rows.Cast(Of DataGridViewRow)().First(Function(r) CLng(r.Cells(0).Value) = pointNumber).Selected = True
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub Job001_08_EditedCodeMovesThePointToThatString()
+        Dim f As frmMain
+        Using g As New ModalGuard(DialogResult.OK)
+            f = SelectPoint(SelectString(OpenManager(), "EB"), 9)
+        End Using
+        Using d As New OnDialog(Of frmEditCode)(Sub(x)
+                                                    x.txtCode1.Text = "KB"
+                                                    x.Button1.PerformClick()
+                                                End Sub)
+            f.ribBtnEditCode.PerformClick()
+        End Using
+        Assert.Equal("KB", BELVETECCogoPointManager.returnPoint(9).pointDetails.code)
+        Assert.Equal({6L, 7L, 8L}, Order("EB"))
+        Assert.Equal({1L, 2L, 3L, 4L, 5L, 9L}, Order("KB"))
+    End Sub
+
+    Private Function Editor() As frmGlobalEditor
+        Return Application.OpenForms.OfType(Of frmGlobalEditor)().Single()
+    End Function
+
+    <Fact>
+    Public Sub Job001_09_CodeEditorGivesPointsANewStringNumber()
+        Using g As New ModalGuard(DialogResult.OK)
+            Dim f = OpenManager()
+            f.ribCodeEditor.PerformClick()
+            Dim ed = Editor()
+            ed.dgvPoints.ClearSelection()
+            For Each r In ed.dgvPoints.Rows.Cast(Of DataGridViewRow)().Where(Function(x) {"8", "9"}.Contains(CStr(x.Cells(0).Value)))
+                r.Selected = True
+            Next
+            ed.cboReplaceOption.Text = "String Number"
+            ed.txtReplace.Text = "2"
+            ed.btnApplyReplace.PerformClick()
+            Assert.Equal({6L, 7L}, Order("EB"))
+            Assert.Equal({8L, 9L}, Order("EB2"))
+            ' Codes without a string number are written back unchanged.
+            Assert.Equal("KB", BELVETECCogoPointManager.returnPoint(1).pointDetails.code)
+            Assert.Equal({1L, 2L, 3L, 4L, 5L}, Order("KB"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job001_14_HostCodeEditorListsThePickedGroupsPoints()
+        Using g As New ModalGuard(DialogResult.OK)
+            BELVETECStringTheoryLoader.loadCodeEditor()
+            Dim ed = Editor()
+            Assert.Equal(Enumerable.Range(1, 9).Select(Function(n) CStr(n)).ToArray(), Cells(ed.dgvPoints, 0).OrderBy(Function(n) CInt(n)).ToArray())
         End Using
     End Sub
 
