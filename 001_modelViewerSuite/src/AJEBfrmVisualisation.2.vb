@@ -60,6 +60,7 @@ Partial Public Class AJEBfrmVisualisation
         BELVETECVisualisation.visform = Me
         ' datafolder is joined with no separator, so it must already end with one.
         BELVETECVisualisation.RefreshFilePath = zdat.filePaths.datafolder & "modelViewer.dat"
+        FirstTimeLoad = True
     End Sub
 
 

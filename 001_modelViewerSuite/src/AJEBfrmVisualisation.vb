@@ -96,7 +96,7 @@ Partial Public Class AJEBfrmVisualisation
 
     Public DefaultDriveTimer As Integer
 
-    Public allMesh As EntityList
+    Public allMesh As New EntityList
 
     Public SelString As String
 

@@ -501,6 +501,7 @@ Namespace devDept.Eyeshot.Control
         Public Property PixelScale As Double = 1
         Public Sub New()
             SavedViews = New SavedViewsManager()
+            Grids.Add(New Grid())
         End Sub
         Public Sub New(ParamArray v As Object())
             Me.New()
@@ -509,7 +510,7 @@ Namespace devDept.Eyeshot.Control
                 If TypeOf o Is BackgroundSettings Then Background = CType(o, BackgroundSettings)
                 If TypeOf o Is ToolBar() Then ToolBars.AddRange(CType(o, ToolBar()))
                 If TypeOf o Is Legend() Then Legends = CType(o, Legend())
-                If TypeOf o Is Grid() Then Grids.AddRange(CType(o, Grid()))
+                If TypeOf o Is Grid() Then Grids = New List(Of Grid)(CType(o, Grid()))
                 If TypeOf o Is OriginSymbol() Then OriginSymbols.AddRange(CType(o, OriginSymbol()))
                 If TypeOf o Is displayType Then DisplayMode = CType(o, displayType)
                 If TypeOf o Is RotateSettings Then Rotate = CType(o, RotateSettings)
