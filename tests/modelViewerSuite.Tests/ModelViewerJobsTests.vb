@@ -130,6 +130,7 @@ Public Class ModelViewerJobsTests
                 Assert.Equal({-3.0, 3.0}, ZRange(form))
             End Using
         Finally
+            BELVETECVisLocalMVSettings.Exaggeration = 1
             Directory.Delete(dir, True)
         End Try
     End Sub
