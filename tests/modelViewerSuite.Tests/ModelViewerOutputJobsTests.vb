@@ -1,0 +1,177 @@
+Imports modelViewerSuite
+Imports System.IO
+Imports System.Windows.Forms
+
+' 001-C Model Viewer, output and design jobs (001-63 .. 001-65): each run from the window as the host opens it
+' (New AJEBfrmVisualisation, Init, Show -> LoadModelViewer) on a design loaded with LanterixProject.Load.
+Public Class ModelViewerOutputJobsTests
+
+    Private Shared Function OpenViewer(dir As String) As AJEBfrmVisualisation
+        ' The ribbon's icons, as an install ships them: a blank image under each name the ribbon reads.
+        BELVETECVisRibbon.ImagePath = Path.Combine(dir, "icons") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(BELVETECVisRibbon.ImagePath)
+        Dim root = AppDomain.CurrentDomain.BaseDirectory
+        While Not File.Exists(Path.Combine(root, "ModelViewer.slnx")) : root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar)) : End While
+        Using blank As New System.Drawing.Bitmap(16, 16)
+            For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(File.ReadAllText(Path.Combine(root, "001_modelViewerSuite", "src", "BELVETECVisRibbon.vb")), "ImagePath & ""([^""]+\.(png|ico))""")
+                blank.Save(BELVETECVisRibbon.ImagePath & m.Groups(1).Value, System.Drawing.Imaging.ImageFormat.Png)
+            Next
+        End Using
+        ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data") & Path.DirectorySeparatorChar
+        Dim project = Path.Combine(dir, "site.project")
+        File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2",
+                                     "SURFACE EXIST", "S 990 4990 99", "S 1130 4990 100", "S 1130 5040 101", "S 990 5040 100", "S 1060 5010 99.5",
+                                     "EXISTING EXIST"})
+        LANTERIXApi.LanterixProject.Load(project)
+        Dim form As New AJEBfrmVisualisation()
+        form.Init()
+        Using g As New ModalGuard(DialogResult.OK)
+            form.Show()
+            Application.DoEvents()
+        End Using
+        Return form
+    End Function
+
+    Private Shared Sub InTempDir(body As Action(Of String))
+        Dim dir = Path.Combine(Path.GetTempPath(), "mvout-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Try
+            body(dir)
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    ' A right click in the viewport over the plan point (x, y) of the design, as the user picks a road, after
+    ' zooming to the design surface (the base surface reaches far beyond the site).
+    Private Shared Sub RightClick(form As AJEBfrmVisualisation, x As Double, y As Double)
+        Dim v = form.eyeVisualisation
+        v.ZoomFit(v.Entities.Where(Function(en) CType(en.EntityData, MVSBase).Type = MVSType.DesignSurface).ToList(), False)
+        Dim s = v.WorldToScreen(New devDept.Geometry.Point3D(x - BELVETECVisLocalMVSettings.XTransform, y - BELVETECVisLocalMVSettings.YTransform, 0))
+        Dim args As New MouseEventArgs(MouseButtons.Right, 1, CInt(s.X), CInt(v.ClientSize.Height - s.Y), 0)
+        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {args})
+    End Sub
+
+    ' Works a modal window of type T that a job opens (the action gets it) and answers every other modal
+    ' window (message boxes) with OK, recording its caption.
+    Private Class OnModal(Of T As Form)
+        Implements IDisposable
+        Private WithEvents ticker As New Timer With {.Interval = 50}
+        Private ReadOnly work As Action(Of T)
+        Private ReadOnly seen As New HashSet(Of Form)
+        Public ReadOnly Captions As New List(Of String)
+        Public Sub New(work As Action(Of T))
+            Me.work = work
+            ticker.Start()
+        End Sub
+        Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
+            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso seen.Add(x)).ToList()
+                If TypeOf f Is T Then
+                    f.BeginInvoke(New Action(Sub() work(DirectCast(f, T))))
+                Else
+                    Captions.Add(f.Text)
+                    f.DialogResult = DialogResult.OK
+                End If
+            Next
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
+
+    Private Shared Function Item(form As AJEBfrmVisualisation, tab As String, text As String) As RibbonItem
+        Return form.Ribbon1.Tabs.First(Function(t) t.Text = tab).Panels.SelectMany(Function(p) p.Items).First(Function(x) x.Text = text)
+    End Function
+
+    ' The drawing's model-space entities of type E.
+    Private Shared Function Drawn(Of E As Autodesk.AutoCAD.DatabaseServices.Entity)() As List(Of E)
+        Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim bt As Autodesk.AutoCAD.DatabaseServices.BlockTable = tr.GetObject(db.BlockTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+            Dim ms As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord = tr.GetObject(bt(Autodesk.AutoCAD.DatabaseServices.BlockTableRecord.ModelSpace), Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+            Return ms.Cast(Of Autodesk.AutoCAD.DatabaseServices.ObjectId)().Select(Function(id) TryCast(tr.GetObject(id, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead), E)).Where(Function(x) x IsNot Nothing AndAlso Not x.IsErased).ToList()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Job001_64_ViewerObjectIsWrittenToTheDrawingAsItsBlock()
+        InTempDir(Sub(dir)
+                      Dim common = Path.Combine(dir, "common") & Path.DirectorySeparatorChar
+                      ardLibraries.modPublics.zdat.filePaths.commonFolder = common
+                      ' The install's CAD block for the object (a drawing file of the CAD stand-in) and the dialog's icons
+                      ' (Mono checks the mapped path, then GDI+ opens the path as written: both are there).
+                      Directory.CreateDirectory(common & "Visualisation\Blocks")
+                      Dim blockDb As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
+                      blockDb.SaveAs(common & "Visualisation\Blocks\tree.dwg")
+                      Using blank As New System.Drawing.Bitmap(16, 16)
+                          Directory.CreateDirectory(common & "Visualisation\Ribbon")
+                          For Each icon In {"Save.ico", "Open.ico"}
+                              blank.Save(common & "Visualisation\Ribbon\" & icon, System.Drawing.Imaging.ImageFormat.Png)
+                              blank.Save(Path.Combine(common, "Visualisation", "Ribbon", icon), System.Drawing.Imaging.ImageFormat.Png)
+                          Next
+                      End Using
+                      Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
+                      Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
+                      AJEBCADUtilities.createLayers(New List(Of String) From {"TREES"})
+                      Try
+                          Using form = OpenViewer(dir)
+                              ' A tree placed in the scene at (1050, 5020) from its STL file, as the object import does (the only object).
+                              AJEBclsVisObjects.ObjectList.Clear()
+                              Dim stl = Path.Combine(dir, "tree.stl")
+                              File.WriteAllLines(stl, {"solid t", "facet normal 0 0 1", "outer loop", "vertex 0 0 0", "vertex 1 0 0", "vertex 0 1 2", "endloop", "endfacet", "endsolid t"})
+                              Dim tree3d As New SolmeFenObject With {.BlockName = "tree", .Filename = stl, .StartX = 1050, .StartY = 5020, .StartZ = 100, .ScaleX = 1, .ScaleY = 1, .ScaleZ = 1}
+                              tree3d.position.horizontal.pointLocation.X = 1050
+                              tree3d.position.horizontal.pointLocation.Y = 5020
+                              tree3d.position.vertical.elevation = 100
+                              AJEBclsVisObjects.CreateBlockReference(tree3d, form.eyeVisualisation, False, False, False, False)
+                              ' Outputs "CAD Output": objects ticked, the tree row on layer TREES with block "tree", Output.
+                              Using m As New OnModal(Of AJEBfrmVisCADOutput)(Sub(f)
+                                                                                  f.chkObjects.Checked = True
+                                                                                  Dim row = f.dgvObjTable.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(1).Value) = "tree.stl")
+                                                                                  row.Cells(2).Value = "TREES"
+                                                                                  row.Cells(3).Value = "tree"
+                                                                                  f.btnOutput.PerformClick()
+                                                                              End Sub)
+                                  DirectCast(Item(form, "Outputs", "CAD Output"), RibbonButton).PerformClick()
+                                  Assert.Empty(m.Captions)
+                              End Using
+                              Dim tree = Assert.Single(Drawn(Of Autodesk.AutoCAD.DatabaseServices.BlockReference)())
+                              Assert.Equal("tree", tree.Name)
+                              Assert.Equal("TREES", tree.Layer)
+                              Assert.Equal(1050, tree.Position.X, 6)
+                              Assert.Equal(5020, tree.Position.Y, 6)
+                          End Using
+                      Finally
+                          ardLibraries.modPublics.zdat.filePaths.commonFolder = Nothing
+                      End Try
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_65_PickedRoadGoesToTheHostAndSectionDesignStaysBehindTheLicence()
+        InTempDir(Sub(dir)
+                      Dim calls As New List(Of String)
+                      LANTERIXApi.OpenLANTERIXCommand.Handler = Sub(c, a) calls.Add(c & " " & String.Join(" ", a))
+                      Try
+                          Using form = OpenViewer(dir)
+                              RightClick(form, 1030, 5002)
+                              Assert.Equal("MC01", form.SelAlignmentName)
+                              Assert.InRange(form.SelChainage, 29.5, 30.5)
+                              form.ContextMenuStrip1.Close()
+                              For Each menuItem In {form.ToolStripMenuItem1, form.ToolStripMenuItem5, form.ToolStripMenuItem6, form.ModelBuilderToolStripMenuItem}
+                                  menuItem.PerformClick()
+                              Next
+                              Assert.Equal({"openVGE MC01", "openLongSectionPlot MC01", "openCrossSectionPlot MC01", "openModelBuilder "}, calls)
+                              ' Section design and design data edits are refused without a licence: no form opens.
+                              form.ToolStripMenuItem8.PerformClick()
+                              form.InsertSectionToolStripMenuItem1.PerformClick()
+                              Assert.Null(BELVETECVisDesignData.xSectDesignForm)
+                              Assert.Empty(Application.OpenForms.OfType(Of AJEBfrmCrossSectionDesign)())
+                          End Using
+                      Finally
+                          LANTERIXApi.OpenLANTERIXCommand.Handler = Nothing
+                      End Try
+                  End Sub)
+    End Sub
+
+End Class
