@@ -130,6 +130,14 @@ Public Class ReportAttributeFormatJobsTests
             Assert.Equal("Trees", StringerAttributeManager.GetTable(tree.GUID))
             Dim record = StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()
             Assert.Equal({"gum", "0", "7"}, {record("Species").AsString, record("Height").AsString, record("PointNumber").AsString})
+            ' One object's attributes, edited from its point (the point editor's attributes button).
+            Using typist As New Typist(""), edit As New frmStringerAttributesObjectEdit(tree.GUID)
+                edit.Show()
+                Assert.Equal("gum", CStr(edit.dgvTable.Rows(0).Cells("Species").Value))
+                edit.dgvTable.Rows(0).Cells("Height").Value = "12.5"
+                edit.btnSave.PerformClick()
+            End Using
+            Assert.Equal("gum", StringerAttributeManager.GetRecordsWhere("Trees", "Height", "= 12.5").Single()("Species").AsString)
         Finally
             EndAttributes(dir)
         End Try
@@ -175,6 +183,9 @@ Public Class ReportAttributeFormatJobsTests
             Assert.Equal({"box", "Trees"}, {CStr(feature.Attributes("Species")), CStr(feature.Attributes("DBTable"))})
             StringerAttributeManager.RestoreDatabase(backup)
             Assert.Equal("gum", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()("Species").AsString)
+            ' The point's own properties take the record's values.
+            StringerAttributeManager.UpdateAllCogoPointProperties()
+            Assert.Equal("gum", tree.style.returnPropertyValue("Species"))
         Finally
             EndAttributes(dir)
         End Try
@@ -261,6 +272,15 @@ Public Class ReportAttributeFormatJobsTests
             form.Show()
             Assert.True(form.Visible)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConformanceColoursByTheFirstMatchingRangeOnAbsoluteValues()
+        Dim ranges As New List(Of jalvotecAnalysisRange) From {
+            New jalvotecAnalysisRange(0, 0.05, Drawing.Color.Green, True), New jalvotecAnalysisRange(0.05, 0.1, Drawing.Color.Orange, True)}
+        Assert.Equal(Drawing.Color.Green, AJEBfrmConformanceReport.returnColorFromRange(-0.05F, ranges))
+        Assert.Equal(Drawing.Color.Orange, AJEBfrmConformanceReport.returnColorFromRange(0.07F, ranges))
+        Assert.Equal(Drawing.Color.White, AJEBfrmConformanceReport.returnColorFromRange(-0.2F, ranges))
     End Sub
 
     <Fact>
