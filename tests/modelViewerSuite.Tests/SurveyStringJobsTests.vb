@@ -23,9 +23,11 @@ Public Class SurveyStringJobsTests
         description.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty("Code", "Code"))
         description.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty("Code 2", "Code"))
         group = New BELVETECCogoPointGroup("Survey") With {.includeAllPoints = True}
-        ' Kerb points 1-5 (numbered out of order: 2 lies beyond 3, so 1-2 crosses 3-4) and edge points 6-9.
+        ' Kerb points 1-5 (numbered out of order: 2 lies beyond 3, so 1-2 crosses 3-4), edge points 6-9, and a drain
+        ' 10-11 that crosses the kerb only.
         For Each p In {({1, 0, 0, 10, "KB"}), ({2, 20, 1, 10.2, "KB"}), ({3, 10, 1, 10.4, "KB"}), ({4, 30, 0.2, 10.6, "KB"}), ({5, 40, 0, 10.8, "KB"}),
-                       ({6, 0, 5, 10, "EB"}), ({7, 10, 5, 10.1, "EB"}), ({8, 20, 5, 10.2, "EB"}), ({9, 30, 5, 10.3, "EB"})}
+                       ({6, 0, 5, 10, "EB"}), ({7, 10, 5, 10.1, "EB"}), ({8, 20, 5, 10.2, "EB"}), ({9, 30, 5, 10.3, "EB"}),
+                       ({10, 35, -2, 10, "DR"}), ({11, 35, 7, 10, "DR"})}
             Dim pt As New BELVETECCogoPoint(CDbl(p(1)), CDbl(p(2)), CDbl(p(3)), style)
             pt.pointNumber = CLng(p(0))
             description.setPropertyValuesFromCode(CStr(p(4)), pt)
@@ -34,7 +36,7 @@ Public Class SurveyStringJobsTests
         BELVETECCogoPointManager.pointGroupList.Add(group)
         group.update(Nothing, False)
         Dim table As New BELVETECSurveyStringSetTable With {.Name = "Roads"}
-        For Each c In {"KB*", "EB*"}
+        For Each c In {"KB*", "EB*", "DR*"}
             table.SurveyStringsList.Add(New BELVETECSurveyStringStyle With {.Code = c, .AddAsBreakline = True, .Layer2D = "0", .Layer3D = "0"})
         Next
         BELVETECSurveyStringSetTableManager.surveyStringSetTableList.Clear()
@@ -66,7 +68,7 @@ Public Class SurveyStringJobsTests
     <Fact>
     Public Sub Job001_02_CreateStringsJoinsCodedPointsIntoOneStringPerCode()
         CreateStrings()
-        Assert.Equal({"EB", "KB"}, group.surveyStringsList.Select(Function(s) s.Code).OrderBy(Function(c) c).ToArray())
+        Assert.Equal({"DR", "EB", "KB"}, group.surveyStringsList.Select(Function(s) s.Code).OrderBy(Function(c) c).ToArray())
         Assert.Equal({1L, 2L, 3L, 4L, 5L}, group.returnSurveyString("KB").PointList.Select(Function(p) p.pointNumber).ToArray())
     End Sub
 
@@ -87,7 +89,7 @@ Public Class SurveyStringJobsTests
             Dim f = OpenManager()
             Assert.True(f.Visible)
             Assert.Equal("Survey", f.cboPointGroups.Text)
-            Assert.Equal({"EB", "KB"}, Cells(f.dgvStrings, 0).OrderBy(Function(c) c).ToArray())
+            Assert.Equal({"DR", "EB", "KB"}, Cells(f.dgvStrings, 0).OrderBy(Function(c) c).ToArray())
             ' A second start while it is open leaves the one window.
             BELVETECStringTheoryLoader.loadStringTheory()
             Assert.Same(f, formManager.frmStringTheory)
@@ -231,9 +233,9 @@ Public Class SurveyStringJobsTests
             Pick(f, 3)
             Assert.Equal({1L, 2L, 3L}, Order("KB"))
             Assert.Equal({3L, 4L, 5L}, Order("KB1"))
-            ' Join: the current string KB, then a pick on KB1 between points 4 and 5.
+            ' Join: the current string KB, then a pick on KB1 between points 4 and 5 (clear of the drain).
             SelectString(f, "KB").ribBtnJoinStrings.PerformClick()
-            Pick(f, 35, 0.5)
+            Pick(f, 38, 0.1)
             Assert.Equal({1L, 2L, 3L, 4L, 5L}, Order("KB"))
             Assert.Null(group.returnSurveyString("KB1"))
         End Using
@@ -292,7 +294,21 @@ Public Class SurveyStringJobsTests
         Using g As New ModalGuard(DialogResult.OK)
             BELVETECStringTheoryLoader.loadCodeEditor()
             Dim ed = Editor()
-            Assert.Equal(Enumerable.Range(1, 9).Select(Function(n) CStr(n)).ToArray(), Cells(ed.dgvPoints, 0).OrderBy(Function(n) CInt(n)).ToArray())
+            Assert.Equal(Enumerable.Range(1, 11).Select(Function(n) CStr(n)).ToArray(), Cells(ed.dgvPoints, 0).OrderBy(Function(n) CInt(n)).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job001_10_CrossingBreaklinesAreReportedAndMarked()
+        Using g As New ModalGuard(DialogResult.OK)
+            Dim f = SelectString(OpenManager(), "KB")
+            f.ribBtnStringIntersect.PerformClick()
+            Dim marks = f.Model1.ActiveViewport.Labels.OfType(Of devDept.Eyeshot.Control.Labels.ImageOnly)().ToList()
+            Assert.Equal(35.0, marks.Single().AnchorPoint.X, 6)
+            f.ribBtnCrossingBreaklinesReport.PerformClick()
+            Dim report = Application.OpenForms.OfType(Of frmCrossingBreaklines)().Single()
+            Assert.Equal({"35.00", "DR", "KB"}, {CStr(report.dgvCrossingBreaklines.Rows(0).Cells(0).Value), CStr(report.dgvCrossingBreaklines.Rows(0).Cells(1).Value), CStr(report.dgvCrossingBreaklines.Rows(0).Cells(2).Value)}.OrderBy(Function(x) x).ToArray())
+            Assert.Equal(1, report.dgvCrossingBreaklines.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
         End Using
     End Sub
 
