@@ -163,9 +163,7 @@ Namespace Host
                 Case "arduv7AJEBCOGOPointGroups"
                     Return ShowForm(NeedType("AJEBfrmCogoPointGroups"), args)
                 Case "arduv7BELVETECEditCOGOPointSelect"
-                    Dim guid = If(args.Length > 0, args(0), ReadLine?.Invoke("GUID of the COGO point: "))
-                    If String.IsNullOrEmpty(guid) Then Return True
-                    Return ShowForm(NeedType("AJEBfrmQuickPointEdit"), {guid})
+                    Return ShowForm(NeedType("AJEBfrmQuickPointEdit"), args)
                 Case "arduv7BELVETECUpdateCOGOPoints"
                     If manager Is Nothing Then NeedType("BELVETECCogoPointManager")
                     Dim points = manager.GetField("pointList").GetValue(Nothing)
@@ -196,6 +194,7 @@ Namespace Host
         Private Function ShowForm(t As Type, args As String()) As Boolean
             Dim ctors = t.GetConstructors().Cast(Of MethodBase)().ToList()
             Dim f = DirectCast(Invoke(ctors, Nothing, args), Form)
+            If f Is Nothing Then Return True
             If t.Name = "AJEBfrmVisualisation" Then
                 t.GetMethod("Init", Type.EmptyTypes).Invoke(f, Nothing)
                 f.Show()
@@ -206,41 +205,69 @@ Namespace Host
             Return True
         End Function
 
-        ''' <summary>Calls the overload whose parameters take the typed arguments (missing optional ones keep their default).</summary>
+        ''' <summary>Calls the overload whose parameters take the typed arguments (missing optional ones keep their
+        ''' default); when none does, the one with fewest parameters asks for its missing ones at the command line.</summary>
         Private Function Invoke(candidates As List(Of MethodBase), target As Object, args As Object()) As Object
             Dim lastError As System.Exception = Nothing
-            For Each m In candidates.OrderBy(Function(c) c.GetParameters().Length)
-                Dim ps = m.GetParameters()
-                If args.Length > ps.Length OrElse ps.Take(args.Length).Count() < ps.Count(Function(p) Not p.IsOptional) Then Continue For
-                Dim values(ps.Length - 1) As Object
-                Try
-                    For i = 0 To ps.Length - 1
-                        values(i) = If(i < args.Length, ConvertArg(args(i), ps(i).ParameterType), Type.Missing)
-                    Next
-                Catch ex As System.Exception
-                    lastError = ex : Continue For
-                End Try
-                If TypeOf m Is ConstructorInfo Then Return DirectCast(m, ConstructorInfo).Invoke(values)
-                Return m.Invoke(target, BindingFlags.OptionalParamBinding Or BindingFlags.InvokeMethod, Nothing, values, CultureInfo.InvariantCulture)
+            Dim ordered = candidates.OrderBy(Function(c) c.GetParameters().Length).ToList()
+            For pass = 0 To 1
+                For Each m In ordered
+                    Dim ps = m.GetParameters(), needed = ps.Count(Function(p) Not p.IsOptional)
+                    If args.Length > ps.Length OrElse (pass = 0 AndAlso args.Length < needed) Then Continue For
+                    Dim values(ps.Length - 1) As Object
+                    Try
+                        For i = 0 To ps.Length - 1
+                            If i < args.Length Then
+                                values(i) = ConvertArg(args(i), ps(i).ParameterType)
+                            ElseIf ps(i).IsOptional Then
+                                values(i) = Type.Missing
+                            Else
+                                Dim typed = ReadLine?.Invoke(ps(i).Name & " (" & Describe(ps(i).ParameterType) & "):")
+                                If String.IsNullOrEmpty(typed) Then Say("*Cancel*") : Return Nothing
+                                values(i) = ConvertArg(typed, ps(i).ParameterType)
+                            End If
+                        Next
+                    Catch ex As System.Exception When Not TypeOf ex Is TargetInvocationException
+                        lastError = ex : Continue For
+                    End Try
+                    If TypeOf m Is ConstructorInfo Then Return DirectCast(m, ConstructorInfo).Invoke(values)
+                    Return m.Invoke(target, BindingFlags.OptionalParamBinding Or BindingFlags.InvokeMethod, Nothing, values, CultureInfo.InvariantCulture)
+                Next
+                If lastError IsNot Nothing Then Exit For
             Next
             Throw If(lastError, New ArgumentException("takes: " & String.Join("; ", candidates.Select(AddressOf Signature))))
         End Function
 
-        ''' <summary>A typed argument as the parameter's type: text, numbers, booleans, enums, a point "x,y[,z]", a COGO point by GUID.</summary>
+        Private Shared Function Describe(t As Type) As String
+            If t.IsByRef Then t = t.GetElementType()
+            Return t.Name & If(t.IsEnum, ": " & String.Join("|", [Enum].GetNames(t)), "")
+        End Function
+
+        ''' <summary>A typed argument as the parameter's type: text, numbers, booleans, enums, points "x,y[,z]",
+        ''' a COGO point by number or GUID, a point group by name.</summary>
         Private Function ConvertArg(a As Object, t As Type) As Object
             If t.IsByRef Then t = t.GetElementType()
             Dim s = TryCast(a, String)
             If s Is Nothing OrElse t Is GetType(Object) OrElse t Is GetType(String) Then Return a
             If s.Equals("nothing", StringComparison.OrdinalIgnoreCase) AndAlso Not t.IsValueType Then Return Nothing
             If t.IsEnum Then Return [Enum].Parse(t, s, True)
-            If t Is GetType(Autodesk.AutoCAD.Geometry.Point3d) Then
-                Dim c = s.Split(","c).Select(Function(x) Double.Parse(x, CultureInfo.InvariantCulture)).ToArray()
-                Return New Autodesk.AutoCAD.Geometry.Point3d(c(0), c(1), If(c.Length > 2, c(2), 0))
-            End If
+            Dim manager = FindType("BELVETECCogoPointManager")
             If t.Name = "BELVETECCogoPoint" Then
-                Dim p = NeedType("BELVETECCogoPointManager").GetMethod("returnPointGUID").Invoke(Nothing, {s})
-                If p Is Nothing Then Throw New ArgumentException("No COGO point with GUID " & s)
+                Dim n As Long, points = DirectCast(manager.GetField("pointList").GetValue(Nothing), IEnumerable).Cast(Of Object)()
+                Dim p = If(Long.TryParse(s, n), points.FirstOrDefault(Function(x) CLng(CallByName(x, "pointNumber", CallType.Get)) = n), manager.GetMethod("returnPointGUID").Invoke(Nothing, {s}))
+                If p Is Nothing Then Throw New ArgumentException("No COGO point " & s)
                 Return p
+            End If
+            If t.Name = "BELVETECCogoPointGroup" Then
+                Dim g = manager.GetMethod("returnPointGroup").Invoke(Nothing, {s})
+                If g Is Nothing Then Throw New ArgumentException("No point group " & s)
+                Return g
+            End If
+            If s.Contains(",") Then
+                ' A point type built from its coordinates (the CAD's Point3d, the maker's library's point, ...).
+                Dim c = s.Split(","c).Select(Function(x) CObj(Double.Parse(x, CultureInfo.InvariantCulture))).ToList()
+                If c.Count = 2 Then c.Add(0.0)
+                Return Activator.CreateInstance(t, c.ToArray())
             End If
             Return Convert.ChangeType(s, t, CultureInfo.InvariantCulture)
         End Function
@@ -277,7 +304,7 @@ Namespace Host
             For Each c In HostCommands : sb.AppendLine("  " & c & If(c.EndsWith("Select"), " <guid>", "")) : Next
             sb.AppendLine("Forms (opened as the host opens them; constructor arguments follow the name):")
             For Each f In Forms : sb.AppendLine("  " & f & mark(f)) : Next
-            sb.AppendLine("Class.Method [arguments] (text, numbers, True/False, enum names, x,y,z points, Nothing):")
+            sb.AppendLine("Class.Method [arguments] (text, numbers, True/False, enum names, x,y,z points, COGO point numbers, point group names, Nothing; missing ones are asked for):")
             For Each m In Methods
                 Dim cls = m.Substring(0, m.IndexOf("."c)), t = FindType(cls)
                 If t Is Nothing Then sb.AppendLine("  " & m & mark(cls)) : Continue For
