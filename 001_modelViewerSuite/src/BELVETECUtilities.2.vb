@@ -442,7 +442,7 @@ Partial Public Class BELVETECUtilities
             For Each grp In pointList
                 ' Convert each point list to a LineString and add it to the merger
                 Dim coordinates As IEnumerable(Of NetTopologySuite.Geometries.Coordinate) =
-                    grp.pointList.Select(Function(p) New NetTopologySuite.Geometries.Coordinate(p.X, p.Y))
+                    grp.pointList.Select(Function(p) New NetTopologySuite.Geometries.CoordinateZ(p.X, p.Y, p.Z))
                 lineMerger.Add(New NetTopologySuite.Geometries.LineString(coordinates.ToArray()))
             Next
 

@@ -6,7 +6,7 @@ Imports System.Windows.Forms
 ' (New AJEBfrmVisualisation, Init, Show -> LoadModelViewer) on a design loaded with LanterixProject.Load.
 Public Class ModelViewerOutputJobsTests
 
-    Private Shared Function OpenViewer(dir As String) As AJEBfrmVisualisation
+    Private Shared Function OpenViewer(dir As String, ParamArray more As String()) As AJEBfrmVisualisation
         ' The ribbon's icons, as an install ships them: a blank image under each name the ribbon reads.
         BELVETECVisRibbon.ImagePath = Path.Combine(dir, "icons") & Path.DirectorySeparatorChar
         Directory.CreateDirectory(BELVETECVisRibbon.ImagePath)
@@ -21,7 +21,7 @@ Public Class ModelViewerOutputJobsTests
         Dim project = Path.Combine(dir, "site.project")
         File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2",
                                      "SURFACE EXIST", "S 990 4990 99", "S 1130 4990 100", "S 1130 5040 101", "S 990 5040 100", "S 1060 5010 99.5",
-                                     "EXISTING EXIST"})
+                                     "EXISTING EXIST"}.Concat(more))
         LANTERIXApi.LanterixProject.Load(project)
         Dim form As New AJEBfrmVisualisation()
         form.Init()
@@ -171,6 +171,41 @@ Public Class ModelViewerOutputJobsTests
                       Finally
                           LANTERIXApi.OpenLANTERIXCommand.Handler = Nothing
                       End Try
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_63_SurfaceIntersectDrawsWhereTwoSurfacesMeet()
+        InTempDir(Sub(dir)
+                      ' A flat surface at 100 and one rising 1 in 100 eastwards through 100 at x = 1060: they meet on x = 1060.
+                      Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
+                      Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
+                      Using form = OpenViewer(dir, "SURFACE FLAT", "S 1000 4995 100", "S 1120 4995 100", "S 1120 5035 100", "S 1000 5035 100",
+                                             "SURFACE TILT", "S 1000 4995 99.4", "S 1120 4995 100.6", "S 1120 5035 100.6", "S 1000 5035 99.4")
+                          Using m As New OnModal(Of AJEBfrmVisOutputMeshIntersect)(Sub(f)
+                                                                                      f.cboSurface1.Text = "FLAT"
+                                                                                      f.cboSurface2.Text = "TILT"
+                                                                                      f.chkCreate2D.Checked = True
+                                                                                      f.cboLayerList2.Text = "MEET2D"
+                                                                                      f.chkCreate3D.Checked = True
+                                                                                      f.cboLayerList1.Text = "MEET3D"
+                                                                                      f.btnAddLabel.PerformClick()
+                                                                                  End Sub)
+                              DirectCast(Item(form, "Outputs", "Surface Intersect"), RibbonButton).PerformClick()
+                              Assert.Empty(m.Captions)
+                          End Using
+                          Dim lines2d = Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline)()
+                          Dim lines3d = Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline3d)()
+                          ' One line along x = 1060 across the surfaces: in plan on MEET2D, at its level 100 on MEET3D.
+                          Dim plan = Assert.Single(lines2d)
+                          Dim level = Assert.Single(lines3d)
+                          Assert.Equal({"MEET2D", "MEET3D"}, {plan.Layer, level.Layer})
+                          For Each p In {plan.StartPoint, plan.EndPoint, level.StartPoint, level.EndPoint}
+                              Assert.Equal(1060, p.X, 6)
+                          Next
+                          Assert.Equal({4995.0, 5035.0}, {plan.StartPoint.Y, plan.EndPoint.Y}.OrderBy(Function(y) y).Select(Function(y) Math.Round(y, 6)))
+                          Assert.Equal({100.0, 100.0}, {level.StartPoint.Z, level.EndPoint.Z}.Select(Function(z) Math.Round(z, 6)))
+                      End Using
                   End Sub)
     End Sub
 
