@@ -192,13 +192,15 @@ Namespace Host
 
         ''' <summary>Opens a form the way the host does: modeless through the CAD stand-in; the model viewer with Init.</summary>
         Private Function ShowForm(t As Type, args As String()) As Boolean
-            Dim ctors = t.GetConstructors().Cast(Of MethodBase)().ToList()
-            Dim f = DirectCast(Invoke(ctors, Nothing, args), Form)
+            Dim session = t.Name = "AJEBfrmSubgradeEditor"
+            Dim f = DirectCast(Invoke(t.GetConstructors().Cast(Of MethodBase)().ToList(), Nothing, If(session, {}, args)), Form)
             If f Is Nothing Then Return True
             If t.Name = "AJEBfrmVisualisation" Then
                 t.GetMethod("Init", Type.EmptyTypes).Invoke(f, Nothing)
                 f.Show()
             Else
+                ' The subgrade editor gets its viewer session first (on the LANTERIX model typed, if any).
+                If session Then Invoke(SharedMethods(NeedType("BELVETECViewerSession")).Where(Function(m) m.Name = "CreateSession").ToList(), Nothing, {CObj(f)}.Concat(args).ToArray())
                 CadApp.ShowModelessDialog(f)
             End If
             Say(t.Name & " opened.")
@@ -303,7 +305,9 @@ Namespace Host
             sb.AppendLine("Host commands:")
             For Each c In HostCommands : sb.AppendLine("  " & c & If(c.EndsWith("Select"), " <guid>", "")) : Next
             sb.AppendLine("Forms (opened as the host opens them; constructor arguments follow the name):")
-            For Each f In Forms : sb.AppendLine("  " & f & mark(f)) : Next
+            For Each f In Forms
+                sb.AppendLine("  " & f & If(f = "AJEBfrmSubgradeEditor", " [LANTERIX model]", "") & mark(f))
+            Next
             sb.AppendLine("Class.Method [arguments] (text, numbers, True/False, enum names, x,y,z points, COGO point numbers, point group names, Nothing; missing ones are asked for):")
             For Each m In Methods
                 Dim cls = m.Substring(0, m.IndexOf("."c)), t = FindType(cls)
