@@ -219,6 +219,56 @@ Public Class ReportAttributeFormatJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_81_StringAttributesGoToPropertySetsAndAnEditBack()
+        Dim dir = TempDir()
+        Dim group As New BELVETECCogoPointGroup("Attribute strings")
+        Try
+            Dim tree = SetUpAttributes()
+            Dim common = ardLibraries.modPublics.zdat.filePaths.commonFolder
+            Dim map As New StringerAttributesObjectMapping()
+            map.ObjectMaps.Add(New StringerAttributeObjectMap("String codes", New Dictionary(Of String, String) From {{"HEDGE*", "Trees"}}))
+            map.SaveToFile(common & "Connect\SurveyStringObjectMapping.json")
+            StringerAttributeManager.ProjectSettings.SurveyStringsTableMapping = "String codes"
+            ' A hedge line drawn through the tree point, as a 2D polyline in the drawing.
+            Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+            Dim line As New Autodesk.AutoCAD.DatabaseServices.Polyline()
+            line.AddVertexAt(0, New Autodesk.AutoCAD.Geometry.Point2d(10, 20), 0, 0, 0)
+            line.AddVertexAt(1, New Autodesk.AutoCAD.Geometry.Point2d(30, 20), 0, 0, 0)
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim ms As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord = tr.GetObject(db.CurrentSpaceId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite)
+                ms.AppendEntity(line)
+                tr.AddNewlyCreatedDBObject(line, True)
+                tr.Commit()
+            End Using
+            Dim hedge As New BELVETECSurveyString("HEDGE", Nothing, Nothing) With {.Poly2dHandle = line.Handle.ToString()}
+            hedge.PointList.Add(tree)
+            group.surveyStringsList.Add(hedge)
+            BELVETECCogoPointManager.pointGroupList.Add(group)
+
+            StringerAttributeManager.SetupAttributesForAllSurveyStrings()
+            StringerAttributeManager.CreateOrUpdatePropertySetsForSurveyStrings()
+            Dim values As New Dictionary(Of String, Autodesk.Aec.PropertyData.DatabaseServices.PropertySetData)
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim ps As Autodesk.Aec.PropertyData.DatabaseServices.PropertySet = tr.GetObject(Autodesk.Aec.PropertyData.DatabaseServices.PropertyDataServices.GetPropertySets(line)(0), Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite)
+                Dim def As Autodesk.Aec.PropertyData.DatabaseServices.PropertySetDefinition = tr.GetObject(ps.PropertySetDefinition, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+                Assert.Equal("Trees", def.Name)
+                For Each d In ps.PropertySetData
+                    values(def.Definitions.Cast(Of Autodesk.Aec.PropertyData.DatabaseServices.PropertyDefinition)().Single(Function(p) p.Id = d.Id).Name) = d
+                Next
+                ' The string's record takes its first point's attributes and the string's own code.
+                Assert.Equal({"gum", "HEDGE"}, {values("Species").GetData(), values("Code").GetData()})
+                values("Species").SetData("lilly pilly")
+                tr.Commit()
+            End Using
+            StringerAttributeManager.SyncFromPropertySets()
+            Assert.Equal("lilly pilly", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= HEDGE").Single()("Species").AsString)
+        Finally
+            BELVETECCogoPointManager.pointGroupList.Remove(group)
+            EndAttributes(dir)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_82_TemplateLabelsAreSavedAndLabelTheRoadWhenTheFormOpensAgain()
         Dim dir = TempDir()
         Try
