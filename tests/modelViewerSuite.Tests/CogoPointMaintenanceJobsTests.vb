@@ -1,0 +1,66 @@
+Imports modelViewerSuite
+Imports System.IO
+Imports System.Windows.Forms
+Imports Autodesk.AutoCAD.DatabaseServices
+Imports Autodesk.AutoCAD.ApplicationServices
+
+' 001-B COGO point maintenance (jobs 001-37 to 001-41): each job run from its form or host call, on a fresh
+' drawing with layers and a data folder of its own.
+Public Class CogoPointMaintenanceJobsTests
+    Implements IDisposable
+
+    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "p001-cogom-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(dir)
+        ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
+        ardLibraries.modPublics.zdat.filePaths.commonFolder = Path.Combine(dir, "common")
+        ' The forms' button icons, as an install ships them (Image.FromFile takes the backslashes literally).
+        Using blank As New System.Drawing.Bitmap(16, 16)
+            Directory.CreateDirectory(Path.Combine(dir, "common", "Visualisation", "Ribbon"))
+            For Each name In {"Open.ico"}
+                blank.Save(Path.Combine(dir, "common", "Visualisation", "Ribbon", name), System.Drawing.Imaging.ImageFormat.Png)
+                blank.Save(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation\Ribbon\" & name, System.Drawing.Imaging.ImageFormat.Png)
+            Next
+        End Using
+        Dim db As New Database(True, True)
+        Core.Application.DocumentManager.MdiActiveDocument = New Document(db)
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim lt As LayerTable = tr.GetObject(db.LayerTableId, OpenMode.ForWrite)
+            Dim layer As New LayerTableRecord With {.Name = "SURVEY"}
+            lt.Add(layer)
+            tr.AddNewlyCreatedDBObject(layer, True)
+            tr.Commit()
+        End Using
+        BELVETECCogoPointStyleManager.cogoPointStyles.Clear()
+        BELVETECCogoPointManager.checkDataFolder()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
+        ardLibraries.modPublics.zdat.filePaths.commonFolder = Nothing
+        Try
+            Directory.Delete(dir, True)
+        Catch
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_40_PointStyleEditorAddsAStyleOnALayerAndSavesIt()
+        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmPointStyle
+            f.Show()
+            f.btnAdd.PerformClick()
+            f.txtName.Text = "Kerb"
+            f.cboLayers.SelectedItem = "SURVEY"
+            f.btnClose.PerformClick()
+        End Using
+        ' The styles file holds the new style: read back from the common folder.
+        BELVETECCogoPointStyleManager.cogoPointStyles.Clear()
+        BELVETECCogoPointStyleManager.read()
+        Dim style = BELVETECCogoPointStyleManager.returnPointStyle("Kerb")
+        Assert.NotNull(style)
+        Assert.Equal("SURVEY", style.layerName)
+        Assert.Equal("Kerb", style.blockName)
+    End Sub
+
+End Class
