@@ -33,6 +33,11 @@ Public Class CogoPointMaintenanceJobsTests
             tr.Commit()
         End Using
         BELVETECCogoPointStyleManager.cogoPointStyles.Clear()
+        BELVETECPointFileFormatManager.fileFormats.Clear()
+        Dim description As New BELVETECPointFileFormat With {.name = "Description", .delimitedByChar = " "}
+        description.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty("Code", "Code"))
+        BELVETECPointFileFormatManager.fileFormats.Add(description)
+        BELVETECPointFileFormatManager.write()
         BELVETECCogoPointManager.checkDataFolder()
     End Sub
 
@@ -61,6 +66,27 @@ Public Class CogoPointMaintenanceJobsTests
         Assert.NotNull(style)
         Assert.Equal("SURVEY", style.layerName)
         Assert.Equal("Kerb", style.blockName)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_39_LinkAllMakesAPointGroupOfTheCivil3DGroupsPoints()
+        BELVETECCogoPointStyleManager.cogoPointStyles.Add(New BELVETECCogoPointStyle With {.styleName = "Default", .layerName = "SURVEY"})
+        BELVETECCogoPointManager.pointList.Clear()
+        BELVETECCogoPointManager.pointGroupList.Clear()
+        ' Two Civil 3D COGO points in the drawing: Civil 3D keeps them in its group "_All Points".
+        ardLibraries.AJEBC3DCogoPointUtils.createCivil3DPoints(New List(Of ardLibraries.BELVETECGeom.point) From {
+            New ardLibraries.BELVETECGeom.point(1, 2, 3, "KERB|g-1"), New ardLibraries.BELVETECGeom.point(4, 5, 6, "TREE|g-2")})
+        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmC3DToCSDPGManager
+            f.Show()
+            f.btnLinkAll.PerformClick()
+            f.btnProcess.PerformClick()
+        End Using
+        Dim linked = BELVETECCogoPointManager.returnPointGroup("_All Points (Civil 3D)")
+        Assert.True(linked.isCivil3D)
+        Assert.Equal({"KERB", "TREE"}, linked.pointList.Select(Function(p) p.pointDetails.code).OrderBy(Function(c) c).ToArray())
+        Assert.Equal(6.0, linked.pointList.First(Function(p) p.GUID = "g-2").pointDetails.Z)
+        ' The group is saved with the data folder's point groups.
+        Assert.Contains("_All Points (Civil 3D)", File.ReadAllText(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPointGroups.dat"))
     End Sub
 
 End Class
