@@ -303,7 +303,7 @@ Namespace Host
             Dim sb As New Text.StringBuilder()
             Dim mark = Function(cls As String) If(FindType(cls) Is Nothing, "   (not in the build)", "")
             sb.AppendLine("Host commands:")
-            For Each c In HostCommands : sb.AppendLine("  " & c & If(c.EndsWith("Select"), " <guid>", "")) : Next
+            For Each c In HostCommands : sb.AppendLine("  " & c & If(c.EndsWith("Select"), " <point number or GUID>", "")) : Next
             sb.AppendLine("Forms (opened as the host opens them; constructor arguments follow the name):")
             For Each f In Forms
                 sb.AppendLine("  " & f & If(f = "AJEBfrmSubgradeEditor", " [LANTERIX model]", "") & mark(f))
