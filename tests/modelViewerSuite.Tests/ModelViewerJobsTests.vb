@@ -29,6 +29,7 @@ Public Class ModelViewerJobsTests
         Public ReadOnly Files As New Queue(Of Tuple(Of String, Integer))
         Public ReadOnly Captions As New List(Of String)
         Public Answer As DialogResult = DialogResult.OK
+        Public Act As Func(Of Form, Boolean)
         Private ReadOnly handled As New HashSet(Of Form)
         Public Sub New(ParamArray files As Tuple(Of String, Integer)())
             For Each f In files : Me.Files.Enqueue(f) : Next
@@ -47,6 +48,9 @@ Public Class ModelViewerJobsTests
                     combos(1).Text = file.Item1
                     ' Clicked after this tick returns, so that a message the click raises is answered too.
                     f.BeginInvoke(New Action(AddressOf f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick))
+                ElseIf Act IsNot Nothing Then
+                    ' The form is filled in by the test after this tick returns; what it does not close gets Answer.
+                    f.BeginInvoke(New Action(Sub() If Not Act(f) Then f.DialogResult = Answer))
                 Else
                     f.DialogResult = Answer
                 End If
@@ -176,6 +180,69 @@ Public Class ModelViewerJobsTests
                 Dim readMvr As New devDept.Eyeshot.Translators.ReadFile(mvr, New MVSFileSerializer())
                 readMvr.DoWork()
                 Assert.Equal(triangles, readMvr.Entities.OfType(Of devDept.Eyeshot.Entities.Mesh)().Sum(Function(m) m.Triangles.Length))
+            End Using
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_58_LabelAddedAtAPickedPointShowsTheSurfaceElevation()
+        Dim dir = NewDir()
+        Try
+            Using form = OpenViewer(dir)
+                DirectCast(Item(form, "Labels", "Labels OFF"), RibbonButton).PerformClick()
+                Assert.True(BELVETECVisLocalMVSettings.ShowLabels)
+                Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) "1060,5010"
+                ' A label style as the Label Styles form saves it.
+                AJEBclsVisLabels.LabelStylePath = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation\Label Styles\"
+                Directory.CreateDirectory(AJEBclsVisLabels.LabelStylePath)
+                Call New BELVETECVisLabelStyle("Plain", "Arial, 10pt", 10, "Regular", 0, 0, 0, False, 255, 255, 255, 0).SaveStyle()
+                Using d As New Dialogs With {.Act = Function(f)
+                                                        Dim add = TryCast(f, AJEBfrmVisAddLabel)
+                                                        If add Is Nothing Then Return False
+                                                        add.cboType.Text = "Elevation"
+                                                        add.cboLabelStyle.Text = "Plain"
+                                                        add.btnPickPoint.PerformClick()
+                                                        add.btnAddLabel.PerformClick()
+                                                        Return True
+                                                    End Function}
+                    DirectCast(Item(form, "Labels", "Add"), RibbonButton).PerformClick()
+                End Using
+                ' Kept beside the road name label, drawn, and saved: loading the list again brings it back.
+                Dim label = AJEBclsVisLabels.LabelList.Single(Function(l) l.Type = "Elevation")
+                Assert.Equal(70, label.X, 6)
+                Assert.Equal(99.5, label.Z, 6)
+                Assert.Single(form.eyeVisualisation.ActiveViewport.Labels)
+                AJEBclsVisLabels.LoadList()
+                Assert.Equal(99.5, AJEBclsVisLabels.LabelList.Single(Function(l) l.Type = "Elevation").Z, 6)
+            End Using
+        Finally
+            Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_52_HecRasExportWritesTheSurfaceAsAGeoTiffGrid()
+        Dim dir = NewDir()
+        Try
+            Using form = OpenViewer(dir)
+                Dim tif = Path.Combine(dir, "exist.tif")
+                Using d As New Dialogs(Tuple.Create(tif, 0)) With {.Act = Function(f)
+                                                                               Dim pick = TryCast(f, AJEBfrmSurfaceSelect)
+                                                                               If pick Is Nothing Then Return False
+                                                                               pick.lstSurfaceList.SelectedIndex = 0
+                                                                               pick.btnSelect.PerformClick()
+                                                                               Return True
+                                                                           End Function}
+                    DirectCast(Item(form, "Analysis", "Export"), RibbonButton).PerformClick()
+                End Using
+                Using t = BitMiracle.LibTiff.Classic.Tiff.Open(tif, "r")
+                    ' 140 × 50 at the offered 5 m spacing.
+                    Assert.Equal(28, t.GetField(BitMiracle.LibTiff.Classic.TiffTag.IMAGEWIDTH)(0).ToInt())
+                    Assert.Equal(10, t.GetField(BitMiracle.LibTiff.Classic.TiffTag.IMAGELENGTH)(0).ToInt())
+                End Using
             End Using
         Finally
             Directory.Delete(dir, True)
