@@ -518,6 +518,14 @@ Namespace devDept.Eyeshot
 
     Public Class TextStyleKeyedCollection
         Inherits NamedCollection(Of TextStyle)
+        ' The "Default" text style is always there, also after Clear.
+        Public Sub New()
+            Add(New TextStyle("Default", "Arial"))
+        End Sub
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            Add(New TextStyle("Default", "Arial"))
+        End Sub
         Public Overloads Sub Add(name As String, fontFamily As String, Optional style As FontStyle = FontStyle.Regular, Optional widthFactor As Double = 1)
             AddOrReplace(New TextStyle(name, fontFamily, style))
         End Sub

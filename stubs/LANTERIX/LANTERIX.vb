@@ -499,14 +499,15 @@ Namespace LANTERIXApi
 
         Public Shared Function returnStringsIncludedInModel(name As String) As List(Of String)
             Dim m As LanterixModel = Nothing
+            ' The host's own total model holds every string of the project.
+            If name = "TotalModel" AndAlso Not LanterixProject.Models.ContainsKey(name) Then Return LanterixProject.Strings.Keys.ToList()
             If Not LanterixProject.Models.TryGetValue(name, m) Then Throw New ArgumentException("No model named '" & name & "' in the LANTERIX project")
             Return m.Strings.ToList()
         End Function
 
         ''' <summary>The model's strings as feature lines of coded 3D points, each tied to its road.</summary>
         Public Shared Function returnModelStringsAsFeatureLines(name As String, Optional meshRefinement As Boolean = False) As List(Of BELVETECGeom.featureLine)
-            returnStringsIncludedInModel(name)
-            Return LanterixProject.FeatureLines(LanterixProject.Models(name))
+            Return LanterixProject.FeatureLines(New LanterixModel With {.Name = name, .Strings = returnStringsIncludedInModel(name)})
         End Function
 
         Public Shared Sub TrimStringsToModelBuilderModel(name As String)

@@ -25,6 +25,21 @@ Public Class SubgradeVolumeSurfaceJobsTests
         Return dir
     End Function
 
+    ' The display styles a user keeps in the common folder's subStyles.dat (the Display Manager's line and text styles).
+    Private Shared Sub writeDisplayStyles()
+        Dim styles As New BELVETECSubStylesManager
+        styles.LinePatternStyles.Add(New BELVETECSubLinePattern("Default", 0, 1, True))
+        Using manager As New AJEBfrmSubStylesManager(styles)
+            manager.cboLinePatternSelect.Text = "Default"
+            For Each name In {"Default", "Default_Omitted", "User Breakline", "Existing Surface", "Design Surface", "Existing Surface - Resolve"}
+                manager.cboLineStyles.Text = name
+                styles.LineStyles.Add(New BELVETECSubLineStyle(manager))
+            Next
+        End Using
+        styles.TextStyles.Add(New BELVETECSubTextStyle("Default", "Arial", Nothing, 1, Drawing.Color.Black))
+        BELVETECSubStylesIO.Write(ardLibraries.modPublics.zdat.filePaths.commonFolder & "subStyles.dat", styles)
+    End Sub
+
     <Fact>
     Public Sub Job001_72_SectionalVolumesOfTheDesignStringMatchTheHandComputation()
         Dim dir = loadDesign(tinyDesign)
@@ -87,6 +102,32 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(20.2, CDbl(form.txtTotalCut.Text), 3)
                 Assert.Equal(220, CDbl(form.txtTotalFill.Text), 3)
                 Assert.Equal(199.8, CDbl(form.txtNetVolume.Text), 3)
+            End Using
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_66_SubgradeManagerCreatesASubModelAndShowsItsRegions()
+        Dim dir = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
+        Try
+            writeDisplayStyles()
+            Using g As New ModalGuard(DialogResult.OK), viewer As New AJEBfrmSubgradeEditor()
+                BELVETECViewerSession.CreateSession(viewer)
+                viewer.Show()
+                viewer.ribBtnAddSubModel.PerformClick()
+                Assert.Equal({"Create Sub Model"}, g.Captions)
+                Dim created = BELVETECSubModelManager.GetSubModel("Sub Model 1")
+                Assert.Same(created, BELVETECViewerSession.curSubModel)
+                ' The sub model's string is drawn: its layer's regions and its sectional breaklines.
+                Assert.Equal(1, created.SubStringList.Count)
+                Assert.NotEmpty(viewer.Model1.Entities.Where(Function(en) en.LayerName = "region"))
+                Assert.NotEmpty(viewer.Model1.Entities.Where(Function(en) en.LayerName = "sectionalBreakline"))
+                ' Model Properties edits the loaded sub model in place.
+                viewer.ribBtnModelProperties.PerformClick()
+                Assert.Equal({"Create Sub Model", "Model Properties"}, g.Captions)
+                Assert.Same(created, BELVETECViewerSession.curSubModel)
             End Using
         Finally
             Directory.Delete(dir, True)
