@@ -134,4 +134,29 @@ Public Class SubgradeVolumeSurfaceJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Job001_70_ExternalUpdateRebuildsTheSubModelsSurfaceAfterADesignChange()
+        Dim dir = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
+        Try
+            writeDisplayStyles()
+            Dim saved As New BELVETECSubModel("Sub Model 1", "TotalModel", "", "Default") With {.IsDynamic = True}
+            BELVETECSubModelsIO.Write(ardLibraries.modPublics.zdat.filePaths.datafolder & "subModels.dat", New List(Of BELVETECSubModel) From {saved})
+            Dim lowestLevel = Function()
+                                  Dim tris As New List(Of ardLibraries.BELVETECGeom.triangle), pts As New List(Of ardLibraries.BELVETECGeom.point)
+                                  LANTERIXApi.Surfaces.returnSurfaceData("SUB-Sub Model 1", tris, pts)
+                                  Return pts.Min(Function(p) p.Z)
+                              End Function
+            ' The host recomputes the dynamic sub models after a design change: the surface lies on the layer's bottom.
+            BELVETECViewerSession.UpdateAllSubModels()
+            Assert.Equal(99.7, lowestLevel(), 3)
+            ' The layer is deepened; the host updates the named sub model.
+            File.WriteAllLines(Path.Combine(dir, "tiny.project"), tinyDesign.Concat({"LAYER MC01 E1 E2 0.5 BASE"}))
+            LANTERIXApi.LanterixProject.Load(Path.Combine(dir, "tiny.project"))
+            BELVETECViewerSession.UpdateSubModel("Sub Model 1")
+            Assert.Equal(99.5, lowestLevel(), 3)
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
 End Class
