@@ -159,4 +159,54 @@ Public Class SubgradeVolumeSurfaceJobsTests
         End Try
     End Sub
 
+    Private Shared Function surfacePoints(name As String) As List(Of ardLibraries.BELVETECGeom.point)
+        Dim tris As New List(Of ardLibraries.BELVETECGeom.triangle), pts As New List(Of ardLibraries.BELVETECGeom.point)
+        LANTERIXApi.Surfaces.returnSurfaceData(name, tris, pts)
+        Return pts
+    End Function
+
+    <Fact>
+    Public Sub Job001_74_TickedCivil3DSurfaceIsCopiedAsAHostSurface()
+        Dim dir = loadDesign(tinyDesign.Concat({"SURFACE TOPO CIVIL3D", "S 990 4990 98", "S 1030 4990 99", "S 1030 5010 101", "S 990 5010 100", "S 1010 5000 102"}).ToArray())
+        Try
+            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmConvertC3DToCSDSurface()
+                form.Show()
+                ' Only the Civil 3D surface is offered, ticked.
+                Assert.Equal(1, form.dgvSurfaceList.Rows.Count)
+                Assert.Equal("TOPO", form.dgvSurfaceList.Rows(0).Cells(1).Value)
+                form.btnConvert.PerformClick()
+            End Using
+            Dim copy = ardLibraries.modPublics.zdat.mysurface.findSurface("CSD-TOPO")
+            Assert.True(copy > 0)
+            Assert.False(ardLibraries.modPublics.zdat.mysurface.isCivil3D(copy))
+            Dim key = Function(p As ardLibraries.BELVETECGeom.point) String.Format("{0:F3} {1:F3} {2:F3}", p.X, p.Y, p.Z)
+            Assert.Equal(surfacePoints("TOPO").Select(key).Distinct().OrderBy(Function(k) k), surfacePoints("CSD-TOPO").Select(key).Distinct().OrderBy(Function(k) k))
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_75_SimplifiedSurfaceKeepsFewerPointsOnTheSamePlane()
+        ' An 11 × 11 grid of 1 m on the plane z = 100 + 0.1 (x - 1000); voxel centroids of a plane lie on it.
+        Dim grid = From i In Enumerable.Range(0, 11) From j In Enumerable.Range(0, 11) Select String.Format("S {0} {1} {2}", 1000 + i, 5000 + j, 100 + 0.1 * i)
+        Dim dir = loadDesign({"SURFACE GRID"}.Concat(grid).ToArray())
+        Try
+            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmSimplifySurface()
+                form.Show()
+                form.lstSurfaces.SelectedItem = "GRID"
+                form.chkSimplify.Checked = True
+                form.txtVoxelSize.Text = "5"
+                form.btnBuild.PerformClick()
+                Assert.Contains("MOD-GRID created.", form.lblInfo.Text)
+            End Using
+            Dim simplified = surfacePoints("MOD-GRID")
+            Assert.InRange(simplified.Count, 4, 60)
+            Assert.All(simplified, Sub(p) Assert.Equal(100 + 0.1 * (p.X - 1000), p.Z, 3))
+            Assert.Equal(121, surfacePoints("GRID").Count)
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
 End Class
