@@ -209,4 +209,51 @@ Public Class SubgradeVolumeSurfaceJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Job001_76_WaterDropRunsDownhillAsA3DPolylineInTheDrawing()
+        ' A plane falling 1 in 10 towards +x: a drop runs downhill along +x.
+        Dim plane = From i In Enumerable.Range(0, 5) From j In Enumerable.Range(0, 5) Select String.Format("S {0} {1} {2}", 1000 + 10 * i, 5000 + 10 * j, 100 - i)
+        Dim dir = loadDesign({"SURFACE FALL"}.Concat(plane).ToArray())
+        Dim answers As New Queue(Of String)({"1012,5021", ""})
+        Dim saved = Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer
+        Try
+            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmWaterDrop()
+                form.Show()
+                form.cboSurfaceList.Text = "FALL"
+                form.rdo3DPolyline.Checked = True
+                form.btnAddWaterDrops.PerformClick()
+            End Using
+            Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(prompt) If(answers.Count > 0, answers.Dequeue(), "")
+            waterDropManager.createNewWaterDropCAD("FALL", "0", jalvotecEnums.waterDropStyle.poly3d)
+            Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+            Dim drop As Autodesk.AutoCAD.DatabaseServices.Polyline3d = Nothing
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim bt As Autodesk.AutoCAD.DatabaseServices.BlockTable = tr.GetObject(db.BlockTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+                Dim ms As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord = tr.GetObject(bt(Autodesk.AutoCAD.DatabaseServices.BlockTableRecord.ModelSpace), Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+                For Each id In ms
+                    Dim ent = TryCast(tr.GetObject(id, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead), Autodesk.AutoCAD.DatabaseServices.Polyline3d)
+                    If ent IsNot Nothing Then drop = ent
+                Next
+            End Using
+            ' From the picked point on the plane straight down the fall line to the surface's edge at x = 1040.
+            Assert.Equal(1012, drop.StartPoint.X, 3)
+            Assert.Equal(98.8, drop.StartPoint.Z, 3)
+            Assert.Equal(1040, drop.EndPoint.X, 3)
+            Assert.Equal(5021, drop.EndPoint.Y, 3)
+            Assert.Equal(96, drop.EndPoint.Z, 3)
+            ' Each vertex lies on the surface where the drop crosses a triangle's edge.
+            Using tr = db.TransactionManager.StartTransaction()
+                For Each vid As Autodesk.AutoCAD.DatabaseServices.ObjectId In drop
+                    Dim v As Autodesk.AutoCAD.DatabaseServices.PolylineVertex3d = tr.GetObject(vid, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+                    Assert.Equal(100 - (v.Position.X - 1000) / 10, v.Position.Z, 3)
+                Next
+            End Using
+            ' The choices of the form are kept for the next drop.
+            Assert.Equal({"v2", "FALL", "0", "False", "True"}, File.ReadAllLines(ardLibraries.modPublics.zdat.filePaths.commonFolder + "waterDropDefaults.dat").Take(5))
+        Finally
+            Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = saved
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
 End Class
