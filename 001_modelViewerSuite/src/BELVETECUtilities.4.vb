@@ -493,7 +493,7 @@ Partial Public Class BELVETECUtilities
             ' -9998 from returnElevationStacked marks "no level". In that case the cell takes the
             ' Civil 3D grid value at the same row and column.
             If elev = -9998 Then elev = curPointListArray(0, 0)
-            pointList.Add(New ardLibraries.BELVETECGeom.point(ptX, ptY, elev))
+            pointList.Add(New ardLibraries.BELVETECGeom.point(ptX + BELVETECVisLocalMVSettings.XTransform, ptY + BELVETECVisLocalMVSettings.YTransform, elev))
             returnA(0, 0) = elev
         Catch ex2 As Exception
 

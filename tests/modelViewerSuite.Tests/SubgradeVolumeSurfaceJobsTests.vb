@@ -256,4 +256,33 @@ Public Class SubgradeVolumeSurfaceJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Job001_77_HecRasOutputWritesTheSurfaceGridAsAGeoTiff()
+        ' A plane rising 1 in 10 along x (z = 100 at x = 1000) sampled every 10 m from the viewer's origin (1000, 5000).
+        Dim plane = From i In Enumerable.Range(0, 7) From j In Enumerable.Range(0, 7) Select String.Format("S {0} {1} {2}", 990 + 10 * i, 4990 + 10 * j, 99 + i)
+        Dim dir = loadDesign({"SURFACE DTM"}.Concat(plane).ToArray())
+        Dim savedX = BELVETECVisLocalMVSettings.XTransform, savedY = BELVETECVisLocalMVSettings.YTransform
+        Try
+            BELVETECVisLocalMVSettings.XTransform = 1000 : BELVETECVisLocalMVSettings.YTransform = 5000
+            Dim tif = Path.Combine(dir, "dtm.tif"), points As New List(Of ardLibraries.BELVETECGeom.point)
+            BELVETECUtilities.HecRasOutput("DTM", "", New List(Of String), New ardLibraries.BELVETECGeom.point(0, 0, 0), New ardLibraries.BELVETECGeom.point(40, 40, 0), 10, points, tif)
+            ' The world file places the top-left cell at (1000, 5040) with 10 m cells.
+            Assert.Equal({"10", "0.0000000000", "0.0000000000", "-10", "1000", "5040"}, File.ReadAllLines(Path.ChangeExtension(tif, "tfw")))
+            Using image = BitMiracle.LibTiff.Classic.Tiff.Open(tif, "r")
+                Assert.Equal(4, image.GetField(BitMiracle.LibTiff.Classic.TiffTag.IMAGEWIDTH)(0).ToInt())
+                Dim row(15) As Byte, level = Function(r As Integer, c As Integer)
+                                                  image.ReadScanline(row, r)
+                                                  Return BitConverter.ToSingle(row, 4 * c)
+                                              End Function
+                Assert.Equal(100, level(0, 0), 3)
+                Assert.Equal(101, level(1, 1), 3)
+                Assert.Equal(103, level(2, 3), 3)
+            End Using
+            Assert.All(points, Sub(p) Assert.Equal(100 + (p.X - 1000) / 10, p.Z, 3))
+        Finally
+            BELVETECVisLocalMVSettings.XTransform = savedX : BELVETECVisLocalMVSettings.YTransform = savedY
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
 End Class
