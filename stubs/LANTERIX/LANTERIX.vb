@@ -578,6 +578,8 @@ Namespace LANTERIXApi
             For Each i In items
                 control.Items.Add(i)
             Next
+            ' The host's lists come up with their first entry chosen.
+            If items.Count > 0 AndAlso TypeOf control Is ComboBox Then control.SelectedIndex = 0
         End Sub
 
         Public Shared Sub PopulateSurfaceListCombo(combo As Object, Optional lanterixOnly As Boolean = False)
@@ -682,7 +684,18 @@ Namespace LANTERIXApi
             LanterixProject.ModelsRequireRebuild = False
         End Sub
 
+        ''' <summary>Builds the total model's design surface "TotalModel": every road's design section at each of its chainages.</summary>
         Public Shared Sub computeDesignModels()
+            Dim pts As New List(Of P)
+            For Each road In LanterixProject.Strings.Values.Where(Function(s) s.Template <> "")
+                For Each ch In Strings.returnChainageListAll(road.Name)
+                    For Each t In DesignSection(road, ch)
+                        Dim x, y, z As Double
+                        If road.PointAt(ch, t.Item2, x, y, z) Then pts.Add(New P(x, y, t.Item3))
+                    Next
+                Next
+            Next
+            If pts.Count > 2 Then modPublics.zdat.mysurface.addSurface("TotalModel", pts)
             LanterixProject.ModelsRequireRebuild = False
         End Sub
 

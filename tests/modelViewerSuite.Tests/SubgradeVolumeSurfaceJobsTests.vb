@@ -108,15 +108,21 @@ Public Class SubgradeVolumeSurfaceJobsTests
         End Try
     End Sub
 
+    ' The host opens the subgrade manager on a new session; the user creates a sub model (the dialog's defaults, OK).
+    Private Shared Function openSubgradeManager() As AJEBfrmSubgradeEditor
+        writeDisplayStyles()
+        Dim viewer As New AJEBfrmSubgradeEditor()
+        BELVETECViewerSession.CreateSession(viewer)
+        viewer.Show()
+        viewer.ribBtnAddSubModel.PerformClick()
+        Return viewer
+    End Function
+
     <Fact>
     Public Sub Job001_66_SubgradeManagerCreatesASubModelAndShowsItsRegions()
         Dim dir = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
         Try
-            writeDisplayStyles()
-            Using g As New ModalGuard(DialogResult.OK), viewer As New AJEBfrmSubgradeEditor()
-                BELVETECViewerSession.CreateSession(viewer)
-                viewer.Show()
-                viewer.ribBtnAddSubModel.PerformClick()
+            Using g As New ModalGuard(DialogResult.OK), viewer = openSubgradeManager()
                 Assert.Equal({"Create Sub Model"}, g.Captions)
                 Dim created = BELVETECSubModelManager.GetSubModel("Sub Model 1")
                 Assert.Same(created, BELVETECViewerSession.curSubModel)
@@ -281,6 +287,31 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Assert.All(points, Sub(p) Assert.Equal(100 + (p.X - 1000) / 10, p.Z, 3))
         Finally
             BELVETECVisLocalMVSettings.XTransform = savedX : BELVETECVisLocalMVSettings.YTransform = savedY
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_67_DisplayTogglesHideLayersAndNextStepsAlongTheString()
+        Dim dir = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
+        Try
+            Using g As New ModalGuard(DialogResult.OK), viewer = openSubgradeManager()
+                viewer.ribChkShowSectionalBreaklines.PerformClick()
+                Assert.False(viewer.Model1.Layers("sectionalBreakline").Visible)
+                Assert.True(viewer.Model1.Layers("region").Visible)
+                Assert.False(BELVETECSubViewerManagerIO.Read(ardLibraries.modPublics.zdat.filePaths.datafolder & "subViewerManager.dat").ShowSectionalBreaklines)
+                ' "Next" looks along MC01 at the chainage shown and steps the chainage list on.
+                Assert.Equal("MC01", viewer.ribCboStringList.TextBoxText)
+                Dim before = viewer.ribCboChainage.SelectedIndex
+                viewer.ribBtnNext.PerformClick()
+                Assert.Equal(before + 1, viewer.ribCboChainage.SelectedIndex)
+                Dim target = viewer.Model1.ActiveViewport.Camera.Target
+                ' The camera looks at the road at chainage 0 (just ahead of it), on the design surface.
+                Assert.Equal(1000.1, target.X + BELVETECViewerSession.curViewerManager.XTransform, 3)
+                Assert.Equal(5000, target.Y + BELVETECViewerSession.curViewerManager.YTransform, 3)
+                Assert.Equal(100, target.Z, 3)
+            End Using
+        Finally
             Directory.Delete(dir, True)
         End Try
     End Sub
