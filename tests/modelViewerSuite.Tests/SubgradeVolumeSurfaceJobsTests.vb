@@ -12,7 +12,10 @@ Public Class SubgradeVolumeSurfaceJobsTests
         "TEMPLATE T1", "C B1 -7 -0.2857142857142857", "C E1 -5 0", "C C.L. 0 0", "C E2 5 0", "C B2 7 -0.2857142857142857", "USETEMPLATE MC01 T1",
         "SURFACE EG", "S 980 4980 99", "S 1040 4980 99", "S 1040 5020 99", "S 980 5020 99", "EXISTING EG"}
 
+    Private Shared surfacesBefore As New List(Of String)
+
     Private Shared Function loadDesign(lines As String()) As String
+        surfacesBefore = ardLibraries.modPublics.zdat.mysurface.surfaces.Select(Function(e) e.name).ToList()
         Dim dir = Path.Combine(Path.GetTempPath(), "p001-jobsD-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
         ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
@@ -40,6 +43,12 @@ Public Class SubgradeVolumeSurfaceJobsTests
         BELVETECSubStylesIO.Write(ardLibraries.modPublics.zdat.filePaths.commonFolder & "subStyles.dat", styles)
     End Sub
 
+    ' The surfaces a job made in the host (SUB-, CSD-, MOD-, TotalModel) go with its folder.
+    Private Shared Sub cleanUp(dir As String)
+        ardLibraries.modPublics.zdat.mysurface.surfaces.RemoveAll(Function(e) Not surfacesBefore.Contains(e.name) AndAlso Not LANTERIXApi.LanterixProject.Surfaces.Contains(e.name))
+        Directory.Delete(dir, True)
+    End Sub
+
     <Fact>
     Public Sub Job001_72_SectionalVolumesOfTheDesignStringMatchTheHandComputation()
         Dim dir = loadDesign(tinyDesign)
@@ -55,7 +64,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(11, CDbl(form.txtSectionFillArea.Text), 3)
             End Using
         Finally
-            Directory.Delete(dir, True)
+            cleanUp(dir)
         End Try
     End Sub
 
@@ -81,7 +90,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(50.1, CDbl(form.txtTotalFill.Text), 3)
             End Using
         Finally
-            Directory.Delete(dir, True)
+            cleanUp(dir)
         End Try
     End Sub
 
@@ -104,7 +113,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(199.8, CDbl(form.txtNetVolume.Text), 3)
             End Using
         Finally
-            Directory.Delete(dir, True)
+            cleanUp(dir)
         End Try
     End Sub
 
@@ -136,7 +145,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Same(created, BELVETECViewerSession.curSubModel)
             End Using
         Finally
-            Directory.Delete(dir, True)
+            cleanUp(dir)
         End Try
     End Sub
 
@@ -161,7 +170,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             BELVETECViewerSession.UpdateSubModel("Sub Model 1")
             Assert.Equal(99.5, lowestLevel(), 3)
         Finally
-            Directory.Delete(dir, True)
+            cleanUp(dir)
         End Try
     End Sub
 
@@ -188,7 +197,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Dim key = Function(p As ardLibraries.BELVETECGeom.point) String.Format("{0:F3} {1:F3} {2:F3}", p.X, p.Y, p.Z)
             Assert.Equal(surfacePoints("TOPO").Select(key).Distinct().OrderBy(Function(k) k), surfacePoints("CSD-TOPO").Select(key).Distinct().OrderBy(Function(k) k))
         Finally
-            Directory.Delete(dir, True)
+            cleanUp(dir)
         End Try
     End Sub
 
@@ -211,7 +220,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Assert.All(simplified, Sub(p) Assert.Equal(100 + 0.1 * (p.X - 1000), p.Z, 3))
             Assert.Equal(121, surfacePoints("GRID").Count)
         Finally
-            Directory.Delete(dir, True)
+            cleanUp(dir)
         End Try
     End Sub
 
@@ -258,7 +267,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Assert.Equal({"v2", "FALL", "0", "False", "True"}, File.ReadAllLines(ardLibraries.modPublics.zdat.filePaths.commonFolder + "waterDropDefaults.dat").Take(5))
         Finally
             Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = saved
-            Directory.Delete(dir, True)
+            cleanUp(dir)
         End Try
     End Sub
 
@@ -287,7 +296,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Assert.All(points, Sub(p) Assert.Equal(100 + (p.X - 1000) / 10, p.Z, 3))
         Finally
             BELVETECVisLocalMVSettings.XTransform = savedX : BELVETECVisLocalMVSettings.YTransform = savedY
-            Directory.Delete(dir, True)
+            cleanUp(dir)
         End Try
     End Sub
 
@@ -312,7 +321,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(100, target.Z, 3)
             End Using
         Finally
-            Directory.Delete(dir, True)
+            cleanUp(dir)
         End Try
     End Sub
 
