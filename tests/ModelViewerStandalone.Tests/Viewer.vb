@@ -46,7 +46,14 @@ Friend Module Viewer
         Settings.LoadFromIni(Nothing)
         Dim f = If(path Is Nothing, New Form1(), New Form1(path))
         f.Show()
-        Application.DoEvents()
+        ' The window manager may size the window after Show: wait until the view's size settles, so that
+        ' the screen points a test computes stay where the view draws them.
+        Dim size = Drawing.Size.Empty, settled = Diagnostics.Stopwatch.StartNew(), limit = Diagnostics.Stopwatch.StartNew()
+        Do While settled.ElapsedMilliseconds < 300 AndAlso limit.ElapsedMilliseconds < 5000
+            Application.DoEvents()
+            If f.MainDesign.ClientSize <> size Then size = f.MainDesign.ClientSize : settled.Restart()
+            Threading.Thread.Sleep(10)
+        Loop
         Return f
     End Function
 
