@@ -17,16 +17,21 @@ Public Class ReportAttributeFormatJobsTests
         Return dir
     End Function
 
+    ''' <summary>Loads a design (the host platform's project file, written from the lines given).</summary>
+    Private Shared Sub LoadDesign(dir As String, lines As String())
+        Dim project = Path.Combine(dir, "design.project")
+        File.WriteAllLines(project, lines)
+        LANTERIXApi.LanterixProject.Load(project)
+    End Sub
+
     <Fact>
     Public Sub Job001_78_PointToSurfaceReportComputesLevelsAgainstTheDesign()
         Dim dir = TempDir()
         Dim group As New BELVETECCogoPointGroup("Kerb survey") With {.includeAllPoints = True}
         Dim points As New List(Of BELVETECCogoPoint)
         Try
-            Dim project = Path.Combine(dir, "design.project")
-            File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 0 50 100", "V 100 50 101",
-                                         "SURFACE DESIGN", "S 0 0 100", "S 100 0 101", "S 100 100 101", "S 0 100 100"})
-            LANTERIXApi.LanterixProject.Load(project)
+            LoadDesign(dir, {"ALIGNMENT MC01 1 0", "V 0 50 100", "V 100 50 101",
+                            "SURFACE DESIGN", "S 0 0 100", "S 100 0 101", "S 100 100 101", "S 0 100 100"})
             For Each p In {({10.0, 40.0, 100.15}), ({60.0, 55.0, 100.5})}
                 points.Add(New BELVETECCogoPoint(p(0), p(1), p(2), Nothing) With {.pointNumber = 101 + points.Count})
             Next
@@ -272,11 +277,9 @@ Public Class ReportAttributeFormatJobsTests
     Public Sub Job001_82_TemplateLabelsAreSavedAndLabelTheRoadWhenTheFormOpensAgain()
         Dim dir = TempDir()
         Try
-            Dim project = Path.Combine(dir, "ml.project")
-            File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "ALIGNMENT KB01 2 0", "V 0 5 10", "V 100 5 11",
-                                         "ALIGNMENT GR-100 1 0", "V 0 9 10", "V 100 9 11", "TEMPLATE URB", "C C.L. 0 0", "C EB 3.5 -0.03",
-                                         "TEMPLATE RUR", "C C.L. 0 0", "USETEMPLATE MC01 URB"})
-            LANTERIXApi.LanterixProject.Load(project)
+            LoadDesign(dir, {"ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "ALIGNMENT KB01 2 0", "V 0 5 10", "V 100 5 11",
+                            "ALIGNMENT GR-100 1 0", "V 0 9 10", "V 100 9 11", "TEMPLATE URB", "C C.L. 0 0", "C EB 3.5 -0.03",
+                            "TEMPLATE RUR", "C C.L. 0 0", "USETEMPLATE MC01 URB"})
             Using form As New frmMLCollectData()
                 form.Show()
                 Assert.Equal({"URB", "RUR"}, form.dgvTemplates.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)))
@@ -300,9 +303,7 @@ Public Class ReportAttributeFormatJobsTests
     Public Sub Job001_83_DesignDataEditorListsTheRoadsSettingsAndBuildsTheTemplateEditor()
         Dim dir = TempDir()
         Try
-            Dim project = Path.Combine(dir, "dsn.project")
-            File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "SETTING MC01 Dat01 0 60 T1", "SETTING MC01 Var068 40 100 2.5 KERB"})
-            LANTERIXApi.LanterixProject.Load(project)
+            LoadDesign(dir, {"ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "SETTING MC01 Dat01 0 60 T1", "SETTING MC01 Var068 40 100 2.5 KERB"})
             Using form As New MIROVANBfrmVisDesignDataEdit()
                 form.Show()
                 form.LoadDesignData("MC01")
