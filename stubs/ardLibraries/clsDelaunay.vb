@@ -47,7 +47,7 @@ Namespace ardLibraries
             Else
                 Dim b As New ConformingDelaunayTriangulationBuilder()
                 b.SetSites(gf.CreateMultiPointFromCoords(sites))
-                b.Constraints = gf.CreateMultiLineString(lines.Select(Function(l) gf.CreateLineString({New Coordinate(points(l.V1).X, points(l.V1).Y), New Coordinate(points(l.V2).X, points(l.V2).Y)})).ToArray())
+                b.Constraints = gf.CreateMultiLineString(lines.Select(Function(l) gf.CreateLineString({New Coordinate(points(l.V1).X, points(l.V1).Y), New Coordinate(points(l.V2).X, points(l.V2).Y)})).ToArray()).Union() ' noded: crossing breaklines meet at a vertex
                 result = b.GetTriangles(gf)
             End If
             For g = 0 To result.NumGeometries - 1

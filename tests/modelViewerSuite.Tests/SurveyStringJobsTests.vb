@@ -312,4 +312,22 @@ Public Class SurveyStringJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Job001_11_SurfaceBuiltFromPointsAndStringsIsShownAsTriangles()
+        Using g As New ModalGuard(DialogResult.OK)
+            Dim f = OpenManager()
+            group.surfaceName = "SURVEY-TIN"
+            f.ribChkUpdateSurface.PerformClick()
+            f.ribBtnBuildSurface.PerformClick()
+            Dim tList As New List(Of ardLibraries.BELVETECGeom.triangle), pList As New List(Of ardLibraries.BELVETECGeom.point)
+            LANTERIXApi.Surfaces.returnSurfaceData("SURVEY-TIN", tList, pList)
+            ' Every survey point is a vertex; crossing strings meet at added vertices.
+            Assert.True(group.pointList.All(Function(p) pList.Any(Function(q) q.X = p.pointDetails.X AndAlso q.Y = p.pointDetails.Y)))
+            Assert.True(tList.Count >= 9)
+            f.ribChkShowTriangles.PerformClick()
+            Dim tin = f.Model1.Entities.Single(Function(e) Equals(e.EntityData, "SURFACE"))
+            Assert.Equal(6 * tList.Count, tin.Vertices.Length)
+        End Using
+    End Sub
+
 End Class
