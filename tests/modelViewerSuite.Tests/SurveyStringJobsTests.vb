@@ -327,6 +327,7 @@ Public Class SurveyStringJobsTests
             f.ribChkShowTriangles.PerformClick()
             Dim tin = f.Model1.Entities.Single(Function(e) Equals(e.EntityData, "SURFACE"))
             Assert.Equal(6 * tList.Count, tin.Vertices.Length)
+            ardLibraries.modPublics.zdat.mysurface.surfaces.RemoveAll(Function(x) x.name = "SURVEY-TIN")
         End Using
     End Sub
 
