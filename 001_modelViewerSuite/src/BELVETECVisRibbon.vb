@@ -1418,6 +1418,7 @@ Public Class BELVETECVisRibbon
 
             OutputTabPanel3.Items.Add(outputToCAD)
             OutputTabPanel3.Items.Add(surfaceIntersect)
+            OutputTabPanel3.Items.Add(pasteSurface)
             OutputTab.Panels.Add(OutputTabPanel1)
             OutputTab.Panels.Add(OutputTabPanel3)
             OutputTab.Panels.Add(OutputTabPanel4)

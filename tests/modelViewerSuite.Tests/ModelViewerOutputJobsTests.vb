@@ -209,4 +209,43 @@ Public Class ModelViewerOutputJobsTests
                   End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Job001_63_SurfacePasteCombinesSurfacesIntoANewOne()
+        InTempDir(Sub(dir)
+                      Try
+                          Using form = OpenViewer(dir, "SURFACE FLAT", "S 1000 4995 100", "S 1120 4995 100", "S 1120 5035 100", "S 1000 5035 100",
+                                                 "SURFACE PATCH", "S 1040 5005 101", "S 1080 5005 101", "S 1080 5025 101", "S 1040 5025 101")
+                              ' Outputs "Surface Paste", a new paste group, FLAT then PATCH added through the surface picker, Build.
+                              DirectCast(Item(form, "Outputs", "Surface Paste"), RibbonButton).PerformClick()
+                              Using f = Application.OpenForms.OfType(Of AJEBfrmPasteSurfaces)().Single()
+                                  f.btnAdd.PerformClick()
+                                  Using m As New OnModal(Of AJEBfrmSurfaceSelect)(Sub(sel)
+                                                                                     sel.lstSurfaceList.SelectedItems.Add("FLAT")
+                                                                                     sel.lstSurfaceList.SelectedItems.Add("PATCH")
+                                                                                     sel.btnSelect.PerformClick()
+                                                                                 End Sub)
+                                      f.btnAddSurface.PerformClick()
+                                  End Using
+                                  f.btnBuild.PerformClick()
+                              End Using
+                              ' The new host surface holds the outer surface's corners at 100 and the pasted patch at 101 on top.
+                              Dim surfaces = ardLibraries.modPublics.zdat.mysurface
+                              Dim pasted = surfaces.findSurface("PST-Unnamed Pasted Surface")
+                              Assert.NotEqual(0, pasted)
+                              Dim pts = surfaces.getSurfaceByNo(pasted).points
+                              Dim onPatch = Function(q As ardLibraries.BELVETECGeom.point) q.X >= 1040 - 0.001 AndAlso q.X <= 1080.001 AndAlso q.Y >= 5005 - 0.001 AndAlso q.Y <= 5025.001
+                              For Each c In {Tuple.Create(1040, 5005), Tuple.Create(1080, 5005), Tuple.Create(1080, 5025), Tuple.Create(1040, 5025)}
+                                  Assert.Contains(pts, Function(q) Math.Abs(q.X - c.Item1) < 0.001 AndAlso Math.Abs(q.Y - c.Item2) < 0.001 AndAlso Math.Abs(q.Z - 101) < 0.001)
+                              Next
+                              Assert.Equal({100.0}, pts.Where(Function(q) Not onPatch(q)).Select(Function(q) Math.Round(q.Z, 6)).Distinct())
+                              Assert.Contains(pts, Function(q) Math.Abs(q.X - 1000) < 0.001 AndAlso Math.Abs(q.Y - 4995) < 0.001)
+                              Assert.Equal(101, surfaces.getHeight(pasted, 1060, 5015), 6)
+                          End Using
+                      Finally
+                          ' The host keeps a surface the plug-in made beyond a project load: it goes with this test.
+                          ardLibraries.modPublics.zdat.mysurface.surfaces.RemoveAll(Function(e) e.name.StartsWith("PST-"))
+                      End Try
+                  End Sub)
+    End Sub
+
 End Class
