@@ -21,11 +21,31 @@ Public Class CogoPointJobsTests
             Dim symbol As New BlockTableRecord With {.Name = "SURVEYPT"}
             bt.Add(symbol)
             tr.AddNewlyCreatedDBObject(symbol, True)
+            For Each tag In {"PN", "ELEV", "DESC"}
+                Dim def As New AttributeDefinition(New Autodesk.AutoCAD.Geometry.Point3d(1, 0, 0), "", tag, tag, ObjectId.Null)
+                symbol.AppendEntity(def)
+                tr.AddNewlyCreatedDBObject(def, True)
+            Next
             tr.Commit()
         End Using
         BELVETECCogoPointStyleManager.cogoPointStyles.Clear()
-        BELVETECCogoPointStyleManager.cogoPointStyles.Add(New BELVETECCogoPointStyle With {.styleName = "Default", .blockName = "SURVEYPT", .layerName = "SURVEY"})
+        Dim style As New BELVETECCogoPointStyle With {.styleName = "Default", .blockName = "SURVEYPT", .layerName = "SURVEY"}
+        For Each pair In {({"PN", "Point Number"}), ({"ELEV", "Elevation"}), ({"DESC", "Code"})}
+            style.propertyList.Add(New BELVETECCogoPointTypes.pointProperty(pair(1), "", ".001", False, 1, "None", "None", "None", "", "", "", "", pair(1)))
+            style.blockAttributesMatch.Add(New BELVETECCogoPointTypes.blockAttributeProperty(pair(0), pair(1)))
+        Next
+        BELVETECCogoPointStyleManager.cogoPointStyles.Add(style)
         BELVETECCogoPointStyleManager.write()
+        ' Two point file formats: the description format (the code alone) and P,N,E,Z,D.
+        BELVETECPointFileFormatManager.fileFormats.Clear()
+        Dim description As New BELVETECPointFileFormat With {.name = "Description", .delimitedByChar = " "}
+        description.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty("Code", "Code"))
+        Dim pnezd As New BELVETECPointFileFormat With {.name = "PNEZD", .pointDescriptionType = False, .fileExtension = "csv"}
+        For Each column In {"Point Number", "Y", "X", "Elevation", "Code"}
+            pnezd.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty(column, column))
+        Next
+        BELVETECPointFileFormatManager.fileFormats.AddRange({description, pnezd})
+        BELVETECPointFileFormatManager.write()
         BELVETECCogoPointManager.checkDataFolder()
     End Sub
 
@@ -111,6 +131,80 @@ Public Class CogoPointJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Job001_33_QuickEditChangesElevationAndCodeOfThePointAndItsLabel()
+        Dim pt = AddPoints(10, 20, 5, "TREE")(0)
+        Using f As New AJEBfrmQuickPointEdit(pt)
+            f.Show()
+            Assert.Equal("TREE", f.txtFullDescription.Text)
+            f.txtElevation.Text = "7.25" : f.txtFullDescription.Text = "POLE"
+            f.btnApply.PerformClick()
+        End Using
+        Assert.Equal(7.25, CDbl(pt.pointDetails.Z), 6)
+        Assert.Equal("POLE", pt.pointDetails.code)
+        Assert.Equal("7.250", Attribute(pt, "ELEV").TextString)
+        Assert.Equal("POLE", Attribute(pt, "DESC").TextString)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_34_PropertyDisplayHidesTheUntickedLabelOnEveryPoint()
+        Dim pts = AddPoints(0, 0, 5, "A", 10, 0, 6, "B")
+        Using f As New AJEBfrmPointPropertyDisplay
+            f.Show()
+            Dim row = f.dgvPropertyList.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(1).Value) = "Elevation")
+            row.Cells(0).Value = False
+            f.btnUpdate.PerformClick()
+        End Using
+        Assert.All(pts, Sub(p) Assert.False(Attribute(p, "ELEV").Visible))
+        Assert.All(pts, Sub(p) Assert.True(Attribute(p, "DESC").Visible))
+    End Sub
+
+    <Fact>
+    Public Sub Job001_35_VerticalReferenceTakesTheNearestReferencePointsElevation()
+        Dim pts = AddPoints(0, 0, 0, "LOT", 100, 0, 0, "LOT", 2, 1, 50.5, "REF", 99, 1, 60.25, "REF")
+        Group("Lots", "LOT") : Group("Refs", "REF")
+        Using f As New AJEBfrmPolyPointsVerticalReference
+            f.Show()
+            f.cboPointGroup1.Text = "Lots" : f.cboReferencePointGroup.Text = "Refs"
+            f.btnApply.PerformClick()
+        End Using
+        Assert.Equal(50.5, CDbl(pts(0).pointDetails.Z), 6)
+        Assert.Equal(60.25, CDbl(pts(1).pointDetails.Z), 6)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_36_RecoverBringsADeletedPointBackIntoTheDrawing()
+        Dim pts = AddPoints(0, 0, 5, "A", 10, 0, 6, "B")
+        BELVETECCogoPointManager.deletePoints(New List(Of BELVETECCogoPoint) From {pts(1)})
+        Assert.Equal(1, DrawingPoints().Count)
+        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmRecoverPoints
+            f.Show()
+            Assert.Equal(1, f.dgvPoints.Rows.Count)
+            f.btnRecoverSelected.PerformClick()
+            Assert.Contains("Point Recover", g.Captions)
+        End Using
+        Assert.Contains(BELVETECCogoPointManager.pointList, Function(p) p.GUID = pts(1).GUID)
+        Assert.Equal(2, DrawingPoints().Count)
+        BELVETECCogoPointManager.readPointCemetery()
+        Assert.Empty(BELVETECCogoPointManager.pointCemetery)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_41_UpdateCogoPointsRedrawsEveryPointWithItsStyleNow()
+        Dim pts = AddPoints(0, 0, 5, "A", 10, 0, 6, "B")
+        BELVETECCogoPointStyleManager.returnPointStyle("Default").layerName = "PTS2"
+        BELVETECCogoPointStyleManager.write()
+        ' The host command arduv7BELVETECUpdateCOGOPoints redraws a copy of the point list.
+        BELVETECCogoPointUtilities.redrawPoints(New List(Of BELVETECCogoPoint)(BELVETECCogoPointManager.pointList))
+        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim blocks = BELVETECCogoPointManager.pointList.Select(Function(p) DirectCast(tr.GetObject(p.objectIDBlock, OpenMode.ForRead), BlockReference)).ToList()
+            Assert.Equal(2, blocks.Count)
+            Assert.All(blocks, Sub(b) Assert.Equal("PTS2", b.Layer))
+        End Using
+        Assert.Equal(2, DrawingPoints().Count)
+    End Sub
+
     ''' <summary>Points made the way the creating forms make them (createStaticCOGOPoint, then drawn and saved).</summary>
     Private Shared Function AddPoints(ParamArray xyzCode As Object()) As List(Of BELVETECCogoPoint)
         Dim made As New List(Of BELVETECCogoPoint)
@@ -123,6 +217,29 @@ Public Class CogoPointJobsTests
         BELVETECCogoPointManager.drawCOGOPoints()
         BELVETECCogoPointManager.writePoints(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False)
         Return made
+    End Function
+
+    ''' <summary>A point group of the points with the given code, as the group manager saves it.</summary>
+    Private Shared Function Group(name As String, code As String) As BELVETECCogoPointGroup
+        Dim g As New BELVETECCogoPointGroup(name)
+        g.includeFilters.entries.Add(New BELVETECPointFilterEntry("Code", "Equals", code, Nothing))
+        BELVETECCogoPointManager.pointGroupList.Add(g)
+        g.update(Nothing, True)
+        BELVETECCogoPointManager.writePointGroups(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPointGroups.dat", False)
+        Return g
+    End Function
+
+    ''' <summary>The attribute with the tag on the point's symbol.</summary>
+    Private Shared Function Attribute(pt As BELVETECCogoPoint, tag As String) As AttributeReference
+        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim block As BlockReference = tr.GetObject(pt.objectIDBlock, OpenMode.ForRead)
+            For Each id As ObjectId In block.AttributeCollection
+                Dim a As AttributeReference = tr.GetObject(id, OpenMode.ForRead)
+                If a.Tag = tag Then Return a
+            Next
+        End Using
+        Return Nothing
     End Function
 
     ''' <summary>Loads a design (the host platform's project file) with the given lines.</summary>
