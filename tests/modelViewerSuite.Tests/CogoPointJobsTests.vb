@@ -13,6 +13,7 @@ Public Class CogoPointJobsTests
     Public Sub New()
         Directory.CreateDirectory(dir)
         ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
+        ardLibraries.modPublics.zdat.filePaths.commonFolder = Path.Combine(dir, "common")
         ' A drawing with the point symbol block SURVEYPT, and one point style that inserts it on layer SURVEY.
         Dim db As New Database(True, True)
         Core.Application.DocumentManager.MdiActiveDocument = New Document(db)
@@ -30,8 +31,8 @@ Public Class CogoPointJobsTests
         End Using
         BELVETECCogoPointStyleManager.cogoPointStyles.Clear()
         Dim style As New BELVETECCogoPointStyle With {.styleName = "Default", .blockName = "SURVEYPT", .layerName = "SURVEY"}
-        For Each pair In {({"PN", "Point Number"}), ({"ELEV", "Elevation"}), ({"DESC", "Code"})}
-            style.propertyList.Add(New BELVETECCogoPointTypes.pointProperty(pair(1), "", ".001", False, 1, "None", "None", "None", "", "", "", "", pair(1)))
+        For Each pair In {({"PN", "Point Number"}), ({"ELEV", "Elevation"}), ({"DESC", "Code"}), ({"", "X"}), ({"", "Y"})}
+            style.propertyList.Add(New BELVETECCogoPointTypes.pointProperty(pair(1), "", If(pair(1) = "Point Number", "1", ".001"), False, 1, "None", "None", "None", "", "", "", "", pair(1)))
             style.blockAttributesMatch.Add(New BELVETECCogoPointTypes.blockAttributeProperty(pair(0), pair(1)))
         Next
         BELVETECCogoPointStyleManager.cogoPointStyles.Add(style)
@@ -40,7 +41,7 @@ Public Class CogoPointJobsTests
         BELVETECPointFileFormatManager.fileFormats.Clear()
         Dim description As New BELVETECPointFileFormat With {.name = "Description", .delimitedByChar = " "}
         description.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty("Code", "Code"))
-        Dim pnezd As New BELVETECPointFileFormat With {.name = "PNEZD", .pointDescriptionType = False, .fileExtension = "csv"}
+        Dim pnezd As New BELVETECPointFileFormat With {.name = "PNEZD", .pointDescriptionType = False, .fileExtension = "csv", .readNoMoreThan = 10000000}
         For Each column In {"Point Number", "Y", "X", "Elevation", "Code"}
             pnezd.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty(column, column))
         Next
@@ -51,6 +52,7 @@ Public Class CogoPointJobsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
+        ardLibraries.modPublics.zdat.filePaths.commonFolder = Nothing
         Try
             Directory.Delete(dir, True)
         Catch
@@ -205,6 +207,55 @@ Public Class CogoPointJobsTests
         Assert.Equal(2, DrawingPoints().Count)
     End Sub
 
+    <Fact>
+    Public Sub Job001_17_RenumberGivesTheGroupsPointsNumbersFromTheStart()
+        AddPoints(0, 0, 10, "TREE", 5, 0, 11, "TREE", 10, 0, 12, "FENCE")
+        Group("Trees", "TREE")
+        Using d As New Dialogs("100"), f As New AJEBfrmCogoPointGroups
+            f.Show()
+            f.SetToolStripMenuItem1.PerformClick()
+            Assert.Contains("Renumber COGO Points", d.Captions)
+        End Using
+        Assert.Equal({100L, 101L}, BELVETECCogoPointManager.pointList.Where(Function(p) p.pointDetails.code = "TREE").Select(Function(p) p.pointNumber).OrderBy(Function(n) n))
+        BELVETECCogoPointManager.readPoints(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False)
+        Assert.Contains(BELVETECCogoPointManager.pointList, Function(p) p.pointNumber = 101 AndAlso CDbl(p.pointDetails.Z) = 11)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_19_OutputTableWritesTheGroupsPointsIntoACadTable()
+        AddPoints(100, 200, 10.5, "TREE", 5, 0, 11, "FENCE")
+        Group("Trees", "TREE")
+        Using f As New AJEBfrmCogoPointGroups
+            f.Show()
+            Answer("500,600")
+            f.btnOutputTable1.PerformClick()
+        End Using
+        Dim file = Path.Combine(dir, "table.dwg")
+        Core.Application.SaveDrawing(file)
+        Dim table = System.IO.File.ReadAllLines(file).Single(Function(l) l.Contains("DatabaseServices.Table" & vbTab))
+        Assert.Contains("[500,600,0]", table)
+        Assert.Contains("[Trees", table)
+        Assert.Contains("TREE", table)
+        Assert.DoesNotContain("FENCE", table)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_20_ImportReadsAPointFileIntoPointsInTheDrawing()
+        Dim file = Path.Combine(dir, "survey.csv")
+        System.IO.File.WriteAllLines(file, {"P,N,E,Z,D", "1,200,100,10.5,TREE", "2,210,110,11.5,FENCE"})
+        Using d As New Dialogs(file), f As New AJEBfrmPointFileImport
+            f.Show()
+            f.cboFileFormat.Text = "PNEZD"
+            f.chkIgnoreHeading.Checked = True
+            f.btnOpen.PerformClick()
+            f.btnImport.PerformClick()
+        End Using
+        Dim pts = DrawingPoints()
+        Assert.Equal(2, pts.Count)
+        Assert.Contains(pts, Function(p) p.X = 110 AndAlso p.Y = 210 AndAlso p.Z = 11.5)
+        Assert.Contains(BELVETECCogoPointManager.pointList, Function(p) p.pointDetails.code = "FENCE")
+    End Sub
+
     ''' <summary>Points made the way the creating forms make them (createStaticCOGOPoint, then drawn and saved).</summary>
     Private Shared Function AddPoints(ParamArray xyzCode As Object()) As List(Of BELVETECCogoPoint)
         Dim made As New List(Of BELVETECCogoPoint)
@@ -269,5 +320,44 @@ Public Class CogoPointJobsTests
         Dim queue As New Queue(Of String)(answers)
         Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) If(queue.Count > 0, queue.Dequeue(), Nothing)
     End Sub
+
+    ''' <summary>Answers the modal windows that a job opens: a file dialog with the file, an input box with the next
+    ''' text, a message box with Yes (recording its caption).</summary>
+    Private Class Dialogs
+        Implements IDisposable
+        Private WithEvents ticker As New Timer With {.Interval = 50}
+        Private ReadOnly texts As Queue(Of String)
+        Private ReadOnly seen As New HashSet(Of Form)
+        Public ReadOnly Property Captions As New List(Of String)
+        Public Sub New(ParamArray texts As String())
+            Me.texts = New Queue(Of String)(texts)
+            ticker.Start()
+        End Sub
+        Private Shared Function All(c As Control) As IEnumerable(Of Control)
+            Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
+        End Function
+        Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
+            For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
+                ' A window is answered on the tick after it shows, once it has settled.
+                If seen.Add(f) Then Continue For
+                Captions.Add(f.Text)
+                Dim controls = All(f).ToList()
+                Dim go = controls.OfType(Of Button).FirstOrDefault(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", "")))
+                Dim box = controls.OfType(Of TextBox).FirstOrDefault(Function(t) t.Visible AndAlso Not t.ReadOnly)
+                If go IsNot Nothing Then
+                    controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = texts.Dequeue()
+                    go.PerformClick()
+                ElseIf box IsNot Nothing AndAlso texts.Count > 0 Then
+                    box.Text = texts.Dequeue()
+                    f.DialogResult = DialogResult.OK
+                Else
+                    f.DialogResult = DialogResult.Yes
+                End If
+            Next
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
 
 End Class
