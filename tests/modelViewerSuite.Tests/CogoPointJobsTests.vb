@@ -9,6 +9,7 @@ Public Class CogoPointJobsTests
     Implements IDisposable
 
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "p001-cogo-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly previousDocument As Document = Core.Application.DocumentManager.MdiActiveDocument
 
     Public Sub New()
         Directory.CreateDirectory(dir)
@@ -53,6 +54,10 @@ Public Class CogoPointJobsTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
         ardLibraries.modPublics.zdat.filePaths.commonFolder = Nothing
+        If previousDocument IsNot Nothing Then Core.Application.DocumentManager.MdiActiveDocument = previousDocument
+        BELVETECCogoPointManager.pointList.Clear()
+        BELVETECCogoPointManager.pointGroupList.Clear()
+        BELVETECCogoPointManager.pointsToBeCreated.Clear()
         Try
             Directory.Delete(dir, True)
         Catch
@@ -254,6 +259,84 @@ Public Class CogoPointJobsTests
         Assert.Equal(2, pts.Count)
         Assert.Contains(pts, Function(p) p.X = 110 AndAlso p.Y = 210 AndAlso p.Z = 11.5)
         Assert.Contains(BELVETECCogoPointManager.pointList, Function(p) p.pointDetails.code = "FENCE")
+    End Sub
+
+    <Fact>
+    Public Sub Job001_23_CreatePointsByPickingUntilTheUserStops()
+        Using f As New AJEBfrmCogoPointCreate
+            f.Show()
+            f.cboDefaultPointStyle.Text = "Default" : f.txtPointCode.Text = "SIGN" : f.txtZ.Text = "7"
+            f.chkUseDynamicPosition.Checked = False : f.chkFromSurface.Checked = False
+            Answer("10,20", "30,40")
+            f.btnCreatePoint.PerformClick()
+        End Using
+        Dim pts = DrawingPoints()
+        Assert.Equal(2, pts.Count)
+        Assert.Contains(pts, Function(p) p.X = 30 AndAlso p.Y = 40 AndAlso p.Z = 7)
+        Assert.All(BELVETECCogoPointManager.pointList, Sub(p) Assert.Equal("SIGN", p.pointDetails.code))
+    End Sub
+
+    <Fact>
+    Public Sub Job001_29_CadPointsOnALayerBecomeCogoPoints()
+        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim ms As BlockTableRecord = tr.GetObject(db.CurrentSpaceId, OpenMode.ForWrite)
+            For Each at In {New Autodesk.AutoCAD.Geometry.Point3d(1, 2, 3), New Autodesk.AutoCAD.Geometry.Point3d(4, 5, 6)}
+                Dim p As New DBPoint(at)
+                ms.AppendEntity(p)
+                tr.AddNewlyCreatedDBObject(p, True)
+            Next
+            tr.Commit()
+        End Using
+        Using f As New AJEBfrmCADToCogoPoint
+            f.Show()
+            f.cboLayers.Text = "0" : f.cboObjectType.SelectedIndex = 3 : f.cboElevation.SelectedIndex = 0
+            f.cboDescription.SelectedIndex = 2 : f.txtDefaultDescription.Text = "SPOT" : f.cboDefaultPointStyle.Text = "Default"
+            f.btnCreatePoints.PerformClick()
+        End Using
+        Dim pts = DrawingPoints()
+        Assert.Equal(2, pts.Count)
+        Assert.Contains(pts, Function(p) p.X = 4 AndAlso p.Y = 5 AndAlso p.Z = 6)
+        Assert.All(BELVETECCogoPointManager.pointList, Sub(p) Assert.Equal("SPOT", p.pointDetails.code))
+    End Sub
+
+    <Fact>
+    Public Sub Job001_31_HelmertFromTwoControlPairsMovesTheGroup()
+        Dim pts = AddPoints(0, 0, 1, "CP", 10, 0, 1, "CP", 5, 5, 1, "CP")
+        Group("Control", "CP")
+        Using d As New Dialogs(), f As New AJEBfrmTransformations
+            f.Show()
+            f.cboPointGroup.Text = "Control"
+            ' Shift by (100, 200): the first two points are the control pairs.
+            For r = 0 To 1
+                Dim row = f.dgvTransformation.Rows.Cast(Of DataGridViewRow).Single(Function(x) CLng(x.Cells(1).Value) = pts(r).pointNumber)
+                row.Cells(0).Value = True
+                row.Cells(5).Value = CDbl(pts(r).pointDetails.X) + 100
+                row.Cells(6).Value = CDbl(pts(r).pointDetails.Y) + 200
+            Next
+            f.rdoHelmert.Checked = True
+            f.btnApplyTransformation.PerformClick()
+            f.btnApply.PerformClick()
+            Assert.Contains("Transformation", d.Captions)
+        End Using
+        Assert.Equal(105, CDbl(pts(2).pointDetails.X), 6)
+        Assert.Equal(205, CDbl(pts(2).pointDetails.Y), 6)
+        Assert.Contains(DrawingPoints(), Function(p) Math.Abs(p.X - 105) < 0.000001 AndAlso Math.Abs(p.Y - 205) < 0.000001)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_30_TraverseOfPickedPointsCreatesItsAdjustedPoints()
+        ' A closed square traverse with a 0.04 misclosure in X on its last leg: Bowditch spreads it over the legs.
+        Dim corners = {New ardLibraries.BELVETECGeom.point(0, 0, 0), New ardLibraries.BELVETECGeom.point(100, 0, 0), New ardLibraries.BELVETECGeom.point(100, 100, 0),
+                       New ardLibraries.BELVETECGeom.point(0, 100, 0), New ardLibraries.BELVETECGeom.point(0.04, 0, 0)}
+        Using d As New Dialogs("TRAV"), f As New AJEBfrmTraverseEditor(corners.ToList())
+            f.Show()
+            f.btnCreatePoints.PerformClick()
+        End Using
+        Dim pts = DrawingPoints()
+        Assert.True(pts.Count >= 4)
+        Assert.Contains(pts, Function(p) Math.Abs(p.X - 99.98) < 0.000001 AndAlso Math.Abs(p.Y - 100) < 0.000001)
+        Assert.All(BELVETECCogoPointManager.pointList, Sub(p) Assert.Equal("TRAV", p.pointDetails.code))
     End Sub
 
     ''' <summary>Points made the way the creating forms make them (createStaticCOGOPoint, then drawn and saved).</summary>
