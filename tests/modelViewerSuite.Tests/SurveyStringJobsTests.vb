@@ -331,4 +331,22 @@ Public Class SurveyStringJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Job001_15_HostCommandsOnAPickedPointReorderTagAndRewriteThePointFile()
+        Using g As New ModalGuard(DialogResult.OK)
+            CreateStrings()
+            Dim p4 = BELVETECCogoPointManager.returnPoint(4)
+            BELVETECStringTheoryCommands.OrderDistanceToNext(BELVETECCogoPointManager.returnPoint(1))
+            Assert.Equal({1L, 3L, 2L, 4L, 5L}, Order("KB"))
+            BELVETECStringTheoryCommands.SetClose(p4)
+            ' The point file in the data folder is rewritten with the tagged code (the points have no CAD
+            ' blocks here, so the file is checked as text: reading drops points without a block).
+            Dim pointFile = Path.Combine(dir, "cogoPoints.dat")
+            Assert.Contains("KB.C", File.ReadAllLines(pointFile))
+            BELVETECStringTheoryCommands.RemoveParameter(p4)
+            Assert.Equal("KB", p4.firstCode)
+            Assert.DoesNotContain("KB.C", File.ReadAllLines(pointFile))
+        End Using
+    End Sub
+
 End Class
