@@ -89,4 +89,54 @@ Public Class CogoPointMaintenanceJobsTests
         Assert.Contains("_All Points (Civil 3D)", File.ReadAllText(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPointGroups.dat"))
     End Sub
 
+    <Fact>
+    Public Sub Job001_38_TableManagerDrawsTheGroupsCodesWithTheirCountsInTheDrawing()
+        BELVETECCogoPointManager.pointList.Clear()
+        BELVETECCogoPointManager.pointGroupList.Clear()
+        BELVETECCogoPointManager.codeSetTableList.Clear()
+        Dim codes As New BELVETECCodeSetTable With {.name = "Survey"}
+        codes.codeList.AddRange({New BELVETECPointCodeSetEntry With {.code = "KERB"}, New BELVETECPointCodeSetEntry With {.code = "TREE"}})
+        BELVETECCogoPointManager.codeSetTableList.Add(codes)
+        BELVETECSurveyStringSetTableManager.surveyStringSetTableList.Clear()
+        BELVETECSurveyStringSetTableManager.surveyStringSetTableList.Add(New BELVETECSurveyStringSetTable With {.Name = "Strings"})
+        For Each c In {"KERB", "KERB", "TREE"}
+            Dim pt As New BELVETECCogoPoint With {.pointDetails = New ardLibraries.BELVETECGeom.point(1, 2, 3, c)}
+            BELVETECCogoPointManager.pointList.Add(pt)
+        Next
+        Dim kerbs As New BELVETECCogoPointGroup("Kerbs")
+        kerbs.includeFilters.entries.Add(New BELVETECPointFilterEntry("Code", "Equals", "KERB", Nothing))
+        BELVETECCogoPointManager.pointGroupList.Add(kerbs)
+        Dim style As New BELVETECPointGroupTableStyle("Legend", 1, 1, New BELVETECPointGroupHeadingStyle(10, "Standard", 2.5, "TABLE", "TABLE", BELVETECTextAlign.center, 0.05),
+            New BELVETECPointGroupColumnStyle(40, 5, "Standard", 2, "TABLE", "TABLE", 1, 1, BELVETECTextAlign.left, 1),
+            New List(Of BELVETECTableColType) From {BELVETECTableColType.codeName, BELVETECTableColType.pointCount}, New List(Of String) From {"Code", "Count"}, New List(Of String) From {"", ""}, False, False)
+        style.ColumnWidths = New List(Of Double) From {40, 20}
+        Directory.CreateDirectory(Path.Combine(dir, "common", "Connect"))
+        BELVETECPointGroupTablesIO.writeTableStyles(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Connect\tableStyles.dat", New List(Of BELVETECPointGroupTableStyle) From {style})
+        Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) "100,200"
+        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmPGTableManager
+            f.Show()
+            f.btnAddNew.PerformClick()
+            f.cboCodeSet.Text = "Survey"
+            f.cboStringSet.Text = "Strings"
+            f.cboPointGroup.Text = "Kerbs"
+            f.btnUpdate.PerformClick()
+            f.btnClose.PerformClick()
+        End Using
+        Dim texts = DrawingTexts()
+        Assert.Contains("Legend Table", texts)
+        Assert.Contains("KERB", texts)
+        Assert.Contains("2", texts)
+        Assert.DoesNotContain("TREE", texts)
+        Assert.Equal("Kerbs", BELVETECCogoPointManager.returnPointGroupGUID(BELVETECPointGroupTablesIO.readTables(ardLibraries.modPublics.zdat.filePaths.datafolder & "pointGroupTables.dat").Single().PointGroupGUID).name)
+    End Sub
+
+    ''' <summary>The texts in the drawing's model space.</summary>
+    Private Shared Function DrawingTexts() As List(Of String)
+        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim ms As BlockTableRecord = tr.GetObject(db.CurrentSpaceId, OpenMode.ForRead)
+            Return ms.Cast(Of ObjectId).Select(Function(id) tr.GetObject(id, OpenMode.ForRead)).OfType(Of DBText).Select(Function(t) t.TextString).ToList()
+        End Using
+    End Function
+
 End Class
