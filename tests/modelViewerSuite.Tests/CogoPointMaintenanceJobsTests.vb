@@ -33,6 +33,7 @@ Public Class CogoPointMaintenanceJobsTests
             tr.Commit()
         End Using
         BELVETECCogoPointStyleManager.cogoPointStyles.Clear()
+        BELVETECCogoPointStyleManager.useWorkingFolder = False
         BELVETECPointFileFormatManager.fileFormats.Clear()
         Dim description As New BELVETECPointFileFormat With {.name = "Description", .delimitedByChar = " "}
         description.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty("Code", "Code"))
@@ -138,5 +139,75 @@ Public Class CogoPointMaintenanceJobsTests
             Return ms.Cast(Of ObjectId).Select(Function(id) tr.GetObject(id, OpenMode.ForRead)).OfType(Of DBText).Select(Function(t) t.TextString).ToList()
         End Using
     End Function
+
+    <Fact>
+    Public Sub Job001_37_MultiSymbolDrawsTheBlockOnEachPointScaledByItsCodeParameter()
+        ' A tree symbol drawing in the point styles folder, and a description format "code diameter".
+        Dim symbolDb As New Database(True, True)
+        Using tr = symbolDb.TransactionManager.StartTransaction()
+            Dim ms As BlockTableRecord = tr.GetObject(symbolDb.CurrentSpaceId, OpenMode.ForWrite)
+            Dim c As New Autodesk.AutoCAD.DatabaseServices.Circle(New Autodesk.AutoCAD.Geometry.Point3d(0, 0, 0), New Autodesk.AutoCAD.Geometry.Vector3d(0, 0, 1), 0.5)
+            ms.AppendEntity(c)
+            tr.AddNewlyCreatedDBObject(c, True)
+            tr.Commit()
+        End Using
+        Directory.CreateDirectory(Path.Combine(dir, "common", "Point Styles"))
+        symbolDb.SaveAs(Path.Combine(dir, "common", "Point Styles", "TREE.dwg"))
+        Dim treeFormat As New BELVETECPointFileFormat With {.name = "Tree", .delimitedByChar = " "}
+        treeFormat.ColumnList.AddRange({New BELVETECCogoPointTypes.fileColumnProperty("Code", "Code"), New BELVETECCogoPointTypes.fileColumnProperty("Diameter", "Diameter")})
+        treeFormat.propertyList.Add(New BELVETECCogoPointTypes.pointProperty("Diameter", "", ".001", False, 1, "None", "None", "None", "", "", "", "", "Diameter"))
+        BELVETECPointFileFormatManager.fileFormats.Insert(0, treeFormat)
+        BELVETECCogoPointManager.pointList.Clear()
+        BELVETECCogoPointManager.pointGroupList.Clear()
+        For Each xCode In {({"10", "TREE 3"}), ({"20", "TREE 2"}), ({"30", "KERB"})}
+            Dim pt As New BELVETECCogoPoint With {.pointDetails = New ardLibraries.BELVETECGeom.point(CDbl(xCode(0)), 5, 1, xCode(1)), .style = New BELVETECCogoPointStyle With {.styleName = "Default"}, .codeFormat = treeFormat}
+            BELVETECCogoPointManager.pointList.Add(pt)
+        Next
+        BELVETECCogoPointManager.pointGroupList.Add(New BELVETECCogoPointGroup("Trees") With {.includeAllPoints = True})
+        ' The user adds a symbol "Trees", picks the group, adds a block row (one parameter, XY scale from the diameter) and creates.
+        Using t As New Typist("Trees"), f As New AJEBfrmMultiPointSymbol
+            f.Show()
+            f.btnAddNew.PerformClick()
+            f.cboPointGroups.Text = "Trees"
+            f.btnAddBlock.PerformClick()
+            Dim row = f.dgvMultiSymbols.Rows(0)
+            row.Cells(1).Value = "TREE"
+            row.Cells(3).Value = "Tree"
+            row.Cells(4).Value = "Diameter"
+            f.btnCreateUpdate.PerformClick()
+            f.btnClose.PerformClick()
+        End Using
+        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim ms As BlockTableRecord = tr.GetObject(db.CurrentSpaceId, OpenMode.ForRead)
+            Dim refs = ms.Cast(Of ObjectId).Select(Function(id) tr.GetObject(id, OpenMode.ForRead)).OfType(Of BlockReference).Where(Function(b) b.Name = "TREE").OrderBy(Function(b) b.Position.X).ToList()
+            Assert.Equal({10.0, 20.0}, refs.Select(Function(b) b.Position.X).ToArray())
+            Assert.Equal({3.0, 2.0}, refs.Select(Function(b) b.ScaleFactors.X).ToArray())
+        End Using
+        ' The symbol is kept in the data folder's multiSymbols.dat.
+        AJEBMultiPointSymbolManager.mutliSymbols.Clear()
+        AJEBMultiPointSymbolManager.read(ardLibraries.modPublics.zdat.filePaths.datafolder & "multiSymbols.dat")
+        Assert.Equal("TREE", AJEBMultiPointSymbolManager.getMultiSymbol("Trees").SymbolList.Single().BlockName)
+    End Sub
+
+    ''' <summary>Answers an InputBox: types Answer into its text box and presses OK.</summary>
+    Private Class Typist
+        Implements IDisposable
+        Private WithEvents ticker As New Timer With {.Interval = 50}
+        Private ReadOnly answer As String
+        Public Sub New(answer As String)
+            Me.answer = answer
+            ticker.Start()
+        End Sub
+        Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
+            For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                For Each box In f.Controls.OfType(Of TextBox)() : box.Text = answer : Next
+                f.DialogResult = DialogResult.OK
+            Next
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
 
 End Class
