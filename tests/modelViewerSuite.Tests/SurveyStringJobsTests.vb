@@ -349,4 +349,26 @@ Public Class SurveyStringJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Job001_13_ManagerSettingsAreSavedToTheDataFolder()
+        Dim f As frmMain
+        Using g As New ModalGuard(DialogResult.OK)
+            f = OpenManager()
+        End Using
+        Using d As New OnDialog(Of frmSettings)(Sub(x)
+                                                    x.txtArcToChordRate.Text = "0.25"
+                                                    x.chkShowPointCode.Checked = False
+                                                    x.btnOK.PerformClick()
+                                                End Sub)
+            f.ribBtnSettings.PerformClick()
+        End Using
+        Assert.True(File.Exists(Path.Combine(dir, "StringerSettings.dat")))
+        Dim saved = SettingsIO.Read()
+        Assert.Equal(0.25, saved.ArcToChordRate)
+        Assert.False(saved.ShowPointCode)
+        ' The manager opened again starts from the saved settings.
+        Call New Launcher().initSettings()
+        Assert.Equal(0.25, SurveyStringManager.Settings.ArcToChordRate)
+    End Sub
+
 End Class
