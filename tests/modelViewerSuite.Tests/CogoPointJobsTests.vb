@@ -339,6 +339,56 @@ Public Class CogoPointJobsTests
         Assert.All(BELVETECCogoPointManager.pointList, Sub(p) Assert.Equal("TRAV", p.pointDetails.code))
     End Sub
 
+    <Fact>
+    Public Sub Job001_18_OffsetMovesEveryPointOfTheGroupByTheDistance()
+        Dim pts = AddPoints(0, 0, 1, "KB", 10, 0, 1, "KB", 50, 50, 1, "TREE")
+        Group("Kerb", "KB")
+        Using d As New Dialogs("5", "90"), f As New AJEBfrmCogoPointGroups
+            f.Show()
+            f.OffsetToolStripMenuItem.PerformClick()
+            Assert.Contains("Offset COGO Points", d.Captions)
+        End Using
+        Dim dx = CDbl(pts(0).pointDetails.X) - 0, dy = CDbl(pts(0).pointDetails.Y) - 0
+        Assert.Equal(5, Math.Sqrt(dx * dx + dy * dy), 6)
+        Assert.Equal(10 + dx, CDbl(pts(1).pointDetails.X), 6)
+        Assert.Equal(50, CDbl(pts(2).pointDetails.X), 6)
+        Assert.Contains(DrawingPoints(), Function(p) Math.Abs(p.X - (10 + dx)) < 0.000001 AndAlso Math.Abs(p.Y - dy) < 0.000001)
+    End Sub
+
+    <Fact>
+    Public Sub Job001_40_CodeSetEditorAddsATableWithACodeAndSavesIt()
+        Using d As New Dialogs("TREE"), f As New AJEBfrmCodeSetTable
+            f.Show()
+            f.btnAdd.PerformClick()
+            f.txtName.Text = "Survey"
+            f.btnAddCodeEntry.PerformClick()
+            f.btnClose.PerformClick()
+        End Using
+        BELVETECCogoPointManager.codeSetTableList.Clear()
+        BELVETECCogoPointManager.readCodeList(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoCodeSets.dat")
+        Assert.NotNull(BELVETECCogoPointManager.returnCodeSet("Survey"))
+        Assert.NotNull(BELVETECCogoPointUtilities.returnCodeSetEntry("TREE", "Survey"))
+    End Sub
+
+    <Fact>
+    Public Sub Job001_25_PointsAtTheAlignmentsSectionsAtAnOffset()
+        Project("ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6")
+        Using d As New Dialogs(), f As New AJEBfrmCogoPointsInterval
+            f.Show()
+            ' What the position dialog sets: 3 m off MC01, the level of the road.
+            f.curPosition.horizontal = New BELVETECHorizontalReference With {.positionType = BELVETECEnums.positionReferenceType.fromAlignment, .referenceAlignment = "MC01", .offset = 3}
+            f.curPosition.vertical = New BELVETECVerticalReference(BELVETECEnums.elevationReferenceType.fromString, 0, "MC01", "", 0)
+            f.grpChainages.Enabled = True
+            f.cboAddBy.Text = "by sections"
+            f.btnAdd.PerformClick()
+            f.cboDefaultPointStyle.Text = "Default" : f.txtPointCode.Text = "EDGE" : f.chkDynamic.Checked = False
+            f.btnCreatePoint.PerformClick()
+        End Using
+        Dim pts = DrawingPoints()
+        Assert.Equal(LANTERIXApi.Strings.returnChainageList("MC01").Count, pts.Count)
+        Assert.Contains(pts, Function(p) Math.Abs(p.X - 1060) < 0.001 AndAlso Math.Abs(Math.Abs(p.Y - 5000) - 3) < 0.001 AndAlso Math.Abs(p.Z - 100.6) < 0.001)
+    End Sub
+
     ''' <summary>Points made the way the creating forms make them (createStaticCOGOPoint, then drawn and saved).</summary>
     Private Shared Function AddPoints(ParamArray xyzCode As Object()) As List(Of BELVETECCogoPoint)
         Dim made As New List(Of BELVETECCogoPoint)
