@@ -224,17 +224,28 @@ Namespace LANTERIXApi
             Return Double.NaN
         End Function
 
-        ''' <summary>Design cross-section points (X = offset, Y = level, with their codes).</summary>
-        Public Shared Function returnDesignSurfacePoints(road As String, chainage As Double, Optional withCodes As Boolean = True, Optional subgrade As Boolean = False) As List(Of P)
-            Return DesignSection(LanterixProject.GetString(road), chainage).Select(Function(t) New P(t.Item2, t.Item3, 0) With {.code = If(withCodes, t.Item1, "")}).ToList()
+        ''' <summary>Design cross-section points (X = offset, Y = level, with their codes); inSection False gives
+        ''' the same points in the world (x, y, level).</summary>
+        Public Shared Function returnDesignSurfacePoints(road As String, chainage As Double, Optional inSection As Boolean = True, Optional subgrade As Boolean = False) As List(Of P)
+            Return InWorld(road, chainage, DesignSection(LanterixProject.GetString(road), chainage).Select(Function(t) New P(t.Item2, t.Item3, 0) With {.code = t.Item1}).ToList(), inSection)
+        End Function
+
+        Private Shared Function InWorld(road As String, chainage As Double, section As List(Of P), inSection As Boolean) As List(Of P)
+            If inSection Then Return section
+            Dim s = LanterixProject.GetString(road), r As New List(Of P)
+            For Each q In section
+                Dim x, y, z As Double
+                If s.PointAt(chainage, q.X, x, y, z) Then r.Add(New P(x, y, q.Y) With {.code = q.code})
+            Next
+            Return r
         End Function
 
         Public Shared Function returnSurfaceSectionPoints(surface As String, road As String, chainage As Double) As List(Of P)
             Return SurfaceSection(LanterixProject.GetSurface(surface), LanterixProject.GetString(road), chainage)
         End Function
 
-        Public Shared Function returnExistingSurfacePoints(road As String, chainage As Double, Optional extend As Boolean = True) As List(Of P)
-            Return returnSurfaceSectionPoints(LanterixProject.ExistingSurface, road, chainage)
+        Public Shared Function returnExistingSurfacePoints(road As String, chainage As Double, Optional inSection As Boolean = True) As List(Of P)
+            Return InWorld(road, chainage, returnSurfaceSectionPoints(LanterixProject.ExistingSurface, road, chainage), inSection)
         End Function
 
         ''' <summary>Section points on the existing surface (True) or the design (False).</summary>

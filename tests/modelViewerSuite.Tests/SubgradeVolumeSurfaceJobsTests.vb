@@ -325,4 +325,85 @@ Public Class SubgradeVolumeSurfaceJobsTests
         End Try
     End Sub
 
+    ' Drives the dialogs of a job: a modal dialog of type T gets the action (its fields filled, its button clicked);
+    ' any other modal window (a message box) is closed with OK. Captions are recorded.
+    Private Class DialogDriver(Of T As Form)
+        Implements IDisposable
+        Private WithEvents ticker As New Timer With {.Interval = 100}
+        Private ReadOnly act As Action(Of T)
+        Public ReadOnly Property Captions As New List(Of String)
+        Public Sub New(act As Action(Of T))
+            Me.act = act
+            ticker.Start()
+        End Sub
+        Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
+            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                Captions.Add(f.Text)
+                If TypeOf f Is T Then act(DirectCast(f, T)) Else f.DialogResult = DialogResult.OK
+            Next
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
+
+    Private Shared Function modelSpace(Of T As Autodesk.AutoCAD.DatabaseServices.Entity)() As List(Of T)
+        Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+        Dim found As New List(Of T)
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim bt As Autodesk.AutoCAD.DatabaseServices.BlockTable = tr.GetObject(db.BlockTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+            Dim ms As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord = tr.GetObject(bt(Autodesk.AutoCAD.DatabaseServices.BlockTableRecord.ModelSpace), Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+            For Each id In ms
+                Dim ent = TryCast(tr.GetObject(id, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead), T)
+                If ent IsNot Nothing Then found.Add(ent)
+            Next
+        End Using
+        Return found
+    End Function
+
+    <Fact>
+    Public Sub Job001_68_ResetToBottomDatumKeepsOnlyTheLayersBottomInTheSubgradeSurface()
+        Dim dir = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
+        Try
+            Using g As New ModalGuard(DialogResult.OK), viewer = openSubgradeManager()
+                Dim subString = BELVETECViewerSession.curSubModel.SubStringList.Single()
+                g.Answer = DialogResult.Yes
+                viewer.ribBtnResetAllStringsBottomDatum.PerformClick()
+                Assert.Equal({"Create Sub Model", "Reset To Datum"}, g.Captions)
+                Dim included = subString.SubBreaklinesList.Where(Function(b) Not b.IsOmitted).ToList()
+                Assert.NotEmpty(included)
+                Assert.All(included, Sub(b) Assert.True(b.IsBottomBreakline))
+                ' The sub model's surface now lies on the bottom of the 0.3 m layer under the road at level 100.
+                Assert.All(surfacePoints("SUB-Sub Model 1"), Sub(p) Assert.Equal(99.7, p.Z, 3))
+            End Using
+        Finally
+            cleanUp(dir)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_69_OutputPolylinesDrawsEachIncludedBreaklineOnTheStylesLayer()
+        Dim dir = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
+        Try
+            Using d As New DialogDriver(Of AJEBfrmSubgradePolylineLayerExport)(
+                    Sub(f)
+                        f.txtPrefix.Text = "SUB" : f.txtSeperator.Text = "-" : f.txtSuffix.Text = ""
+                        f.cboItem1.Text = "" : f.cboItem2.Text = "" : f.cboItem3.Text = "" : f.cboItem4.Text = ""
+                        f.btnExportPolylines.PerformClick()
+                    End Sub), viewer = openSubgradeManager()
+                Dim included = BELVETECViewerSession.curSubModel.SubStringList.Single().SubBreaklinesList.Where(Function(b) Not b.IsOmitted).ToList()
+                viewer.ribBtnOutputPolylines.PerformClick()
+                Assert.Contains("Output Polylines", d.Captions)
+                Dim lines = modelSpace(Of Autodesk.AutoCAD.DatabaseServices.Polyline3d)().Where(Function(p) p.Layer = "SUB-").ToList()
+                Assert.Equal(included.Count, lines.Count)
+                ' The layer's bottom corners run along the road from chainage 0 to 20, 0.3 under the design.
+                Assert.All(lines, Sub(p) Assert.Equal(20, p.EndPoint.X - p.StartPoint.X, 3))
+                Assert.All(lines, Sub(p) Assert.Equal(99.7, p.StartPoint.Z, 3))
+                Assert.All(lines, Sub(p) Assert.Equal(99.7, p.EndPoint.Z, 3))
+            End Using
+        Finally
+            cleanUp(dir)
+        End Try
+    End Sub
+
 End Class
