@@ -389,6 +389,30 @@ Public Class CogoPointJobsTests
         Assert.Contains(pts, Function(p) Math.Abs(p.X - 1060) < 0.001 AndAlso Math.Abs(Math.Abs(p.Y - 5000) - 3) < 0.001 AndAlso Math.Abs(p.Z - 100.6) < 0.001)
     End Sub
 
+    <Fact>
+    Public Sub Job001_27_LineCalculatorTabulatesThePickedPolylinesLines()
+        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
+        Dim line As New Polyline()
+        For Each v In {New Autodesk.AutoCAD.Geometry.Point2d(0, 0), New Autodesk.AutoCAD.Geometry.Point2d(30, 40), New Autodesk.AutoCAD.Geometry.Point2d(30, 100)}
+            line.AddVertexAt(line.NumberOfVertices, v, 0, 0, 0)
+        Next
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim ms As BlockTableRecord = tr.GetObject(db.CurrentSpaceId, OpenMode.ForWrite)
+            ms.AppendEntity(line)
+            tr.AddNewlyCreatedDBObject(line, True)
+            tr.Commit()
+        End Using
+        Using d As New Dialogs(), f As New AJEBfrmLineArcCalculator
+            f.Show()
+            Answer(line.Handle.ToString())
+            f.btnSelectPolyline.PerformClick()
+            Assert.Equal(2, f.dgvLineSegments.Rows.Count)
+            Assert.Equal(50, CDbl(f.dgvLineSegments.Rows(0).Cells(3).Value), 6)
+            Assert.Equal(60, CDbl(f.dgvLineSegments.Rows(1).Cells(3).Value), 6)
+            Assert.Equal(30, CDbl(f.dgvLineSegments.Rows(1).Cells(5).Value), 6)
+        End Using
+    End Sub
+
     ''' <summary>Points made the way the creating forms make them (createStaticCOGOPoint, then drawn and saved).</summary>
     Private Shared Function AddPoints(ParamArray xyzCode As Object()) As List(Of BELVETECCogoPoint)
         Dim made As New List(Of BELVETECCogoPoint)
