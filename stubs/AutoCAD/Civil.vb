@@ -123,7 +123,8 @@ Namespace Autodesk.Aec.PropertyData.DatabaseServices
             If values.TryGetValue(id, v) Then Return v
             Dim p = Def()?.defs.FirstOrDefault(Function(x) x.Id = id)
             If p Is Nothing Then Throw New AutoCAD.Runtime.Exception(AutoCAD.Runtime.ErrorStatus.InvalidIndex)
-            Return p.DefaultData
+            ' A text property never set reads as empty text.
+            Return If(p.DefaultData, If(p.DataType = DataType.Text, "", Nothing))
         End Function
         Public Sub SetAt(id As Integer, value As Object)
             If Def()?.defs.Any(Function(x) x.Id = id) <> True Then Throw New AutoCAD.Runtime.Exception(AutoCAD.Runtime.ErrorStatus.InvalidIndex)

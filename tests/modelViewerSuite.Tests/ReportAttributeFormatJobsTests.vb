@@ -223,8 +223,17 @@ Public Class ReportAttributeFormatJobsTests
         End Try
     End Sub
 
+    ''' <summary>The values of the entity's (only) property set by property name, and the set's definition name.</summary>
+    Private Shared Function PropertyValues(tr As Autodesk.AutoCAD.DatabaseServices.Transaction, ent As Autodesk.AutoCAD.DatabaseServices.Entity, ByRef setName As String) As Dictionary(Of String, Autodesk.Aec.PropertyData.DatabaseServices.PropertySetData)
+        Dim ps As Autodesk.Aec.PropertyData.DatabaseServices.PropertySet = tr.GetObject(Autodesk.Aec.PropertyData.DatabaseServices.PropertyDataServices.GetPropertySets(ent).Cast(Of Autodesk.AutoCAD.DatabaseServices.ObjectId)().Single(), Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite)
+        Dim def As Autodesk.Aec.PropertyData.DatabaseServices.PropertySetDefinition = tr.GetObject(ps.PropertySetDefinition, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+        setName = def.Name
+        Dim names = def.Definitions.Cast(Of Autodesk.Aec.PropertyData.DatabaseServices.PropertyDefinition)().ToDictionary(Function(d) d.Id, Function(d) d.Name)
+        Return ps.PropertySetData.ToDictionary(Function(d) names(d.Id))
+    End Function
+
     <Fact>
-    Public Sub Job001_81_StringAttributesGoToPropertySetsAndAnEditBack()
+    Public Sub Job001_81_StringAndCivil3DPointAttributesGoToPropertySetsAndEditsBack()
         Dim dir = TempDir()
         Dim group As New BELVETECCogoPointGroup("Attribute strings")
         Try
@@ -234,7 +243,7 @@ Public Class ReportAttributeFormatJobsTests
             map.ObjectMaps.Add(New StringerAttributeObjectMap("String codes", New Dictionary(Of String, String) From {{"HEDGE*", "Trees"}}))
             map.SaveToFile(common & "Connect\SurveyStringObjectMapping.json")
             StringerAttributeManager.ProjectSettings.SurveyStringsTableMapping = "String codes"
-            ' A hedge line drawn through the tree point, as a 2D polyline in the drawing.
+            ' A hedge line drawn through the tree as a 2D polyline; the tree itself as a Civil 3D point.
             Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
             Dim line As New Autodesk.AutoCAD.DatabaseServices.Polyline()
             line.AddVertexAt(0, New Autodesk.AutoCAD.Geometry.Point2d(10, 20), 0, 0, 0)
@@ -245,6 +254,9 @@ Public Class ReportAttributeFormatJobsTests
                 tr.AddNewlyCreatedDBObject(line, True)
                 tr.Commit()
             End Using
+            ardLibraries.AJEBC3DCogoPointUtils.createCivil3DPoints(New List(Of ardLibraries.BELVETECGeom.point) From {New ardLibraries.BELVETECGeom.point(10, 20, 5) With {.pointNumber = 7}})
+            Dim c3dTreeId = ardLibraries.AJEBC3DCogoPointUtils.GetC3DPointObjectIdByValue(7)
+            tree.isCivil3D = True
             Dim hedge As New BELVETECSurveyString("HEDGE", Nothing, Nothing) With {.Poly2dHandle = line.Handle.ToString()}
             hedge.PointList.Add(tree)
             group.surveyStringsList.Add(hedge)
@@ -252,21 +264,21 @@ Public Class ReportAttributeFormatJobsTests
 
             StringerAttributeManager.SetupAttributesForAllSurveyStrings()
             StringerAttributeManager.CreateOrUpdatePropertySetsForSurveyStrings()
-            Dim values As New Dictionary(Of String, Autodesk.Aec.PropertyData.DatabaseServices.PropertySetData)
+            StringerAttributeManager.CreateOrUpdatePropertySetsForCivil3DPoints()
             Using tr = db.TransactionManager.StartTransaction()
-                Dim ps As Autodesk.Aec.PropertyData.DatabaseServices.PropertySet = tr.GetObject(Autodesk.Aec.PropertyData.DatabaseServices.PropertyDataServices.GetPropertySets(line)(0), Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite)
-                Dim def As Autodesk.Aec.PropertyData.DatabaseServices.PropertySetDefinition = tr.GetObject(ps.PropertySetDefinition, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
-                Assert.Equal("Trees", def.Name)
-                For Each d In ps.PropertySetData
-                    values(def.Definitions.Cast(Of Autodesk.Aec.PropertyData.DatabaseServices.PropertyDefinition)().Single(Function(p) p.Id = d.Id).Name) = d
-                Next
+                Dim setName As String = Nothing
                 ' The string's record takes its first point's attributes and the string's own code.
-                Assert.Equal({"gum", "HEDGE"}, {values("Species").GetData(), values("Code").GetData()})
-                values("Species").SetData("lilly pilly")
+                Dim hedgeValues = PropertyValues(tr, line, setName)
+                Assert.Equal({"Trees", "gum", "HEDGE"}, {setName, hedgeValues("Species").GetData(), hedgeValues("Code").GetData()})
+                hedgeValues("Species").SetData("lilly pilly")
+                Dim treeValues = PropertyValues(tr, tr.GetObject(c3dTreeId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead), setName)
+                Assert.Equal({"Trees", "7", "TREE1"}, {setName, treeValues("PointNumber").GetData(), treeValues("Code").GetData()})
+                treeValues("Height").SetData("9")
                 tr.Commit()
             End Using
             StringerAttributeManager.SyncFromPropertySets()
             Assert.Equal("lilly pilly", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= HEDGE").Single()("Species").AsString)
+            Assert.Equal("9", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()("Height").AsString)
         Finally
             BELVETECCogoPointManager.pointGroupList.Remove(group)
             EndAttributes(dir)
