@@ -94,11 +94,10 @@ Namespace Host
             If manager IsNot Nothing Then Run("arduv7AJEBInitOverrules")
         End Sub
 
-        ''' <summary>Saves the drawing and (where the platform can write it: a Shared Save(path)) the project back to their files.</summary>
+        ''' <summary>Saves the drawing and the project back to their files.</summary>
         Public Sub Save()
             CadApp.SaveDrawing(_DrawingPath)
-            Dim save = GetType(LANTERIXApi.LanterixProject).GetMethod("Save", {GetType(String)})
-            If save IsNot Nothing AndAlso _ProjectPath IsNot Nothing Then save.Invoke(Nothing, {_ProjectPath})
+            If _ProjectPath IsNot Nothing Then LANTERIXApi.LanterixProject.Save(_ProjectPath)
         End Sub
 
         ''' <summary>A command string that the plug-in sends (SendStringToExecute) runs after the command that sent it.</summary>

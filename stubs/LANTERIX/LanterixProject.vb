@@ -1,7 +1,7 @@
 ' Plain stand-in of the host road-design platform (LANTERIX = CSD): its design model in memory (strings with coded
 ' points, alignments with chainage/offset, triangulated surfaces, models, templates) and the loader of the stand-in's
 ' own plain project file (format below). Call LANTERIXApi.LanterixProject.Load(path) (or Load() for project.lxp in the
-' data folder) to give the plug-in a design.
+' data folder) to give the plug-in a design; Save(path) writes the open design back in that format.
 '
 ' Project file (text; one record a line; fields split by tabs or blanks; "#" starts a comment; names without blanks):
 '   ALIGNMENT name type startChainage [code]  then V x y z lines: a road centre line (type 1 = road)
@@ -246,6 +246,39 @@ Namespace LANTERIXApi
             For Each m In Models.Values
                 ardLibraries.modPublics.modelStrings(m.Name) = FeatureLines(m)
             Next
+        End Sub
+
+        ''' <summary>Writes the open project (strings, templates, the surfaces of zdat.mysurface, models, values, settings
+        ''' and layers) to a project file in the format Load reads.</summary>
+        Public Shared Sub Save(path As String)
+            Dim r As New List(Of String), n As Func(Of Double, String) = Function(v) v.ToString("R", CultureInfo.InvariantCulture)
+            For Each s In Strings.Values
+                r.Add(String.Join(" ", {If(s.IsAlignment, "ALIGNMENT", "STRING"), s.Name, CStr(s.Type), If(s.IsAlignment, n(s.StartChainage), If(s.Alignment = "", "-", s.Alignment)), s.Code}).TrimEnd())
+                For i = 0 To s.X.Count - 1
+                    r.Add(String.Join(" ", {If(s.IsAlignment, "V", "P"), n(s.X(i)), n(s.Y(i)), n(s.Z(i)), s.Codes(i)}).TrimEnd())
+                Next
+            Next
+            For Each t In Templates.Values
+                r.Add("TEMPLATE " & t.Name)
+                r.AddRange(Enumerable.Range(0, t.Codes.Count).Select(Function(i) String.Join(" ", "C", t.Codes(i), n(t.Offsets(i)), n(t.Grades(i)))))
+            Next
+            For Each s In Strings.Values
+                If s.Sections.Count > 0 Then r.Add("SECTIONS " & s.Name & " " & String.Join(" ", s.Sections.Select(n)))
+                If s.Template <> "" Then r.Add("USETEMPLATE " & s.Name & " " & s.Template)
+                For Each st In s.Settings.OfType(Of ardLibraries.clsDesignSetting)()
+                    r.Add(String.Join(" ", {"SETTING", s.Name, st.fID, n(st.startChainage), n(st.endChainage)}.Concat(st.values)))
+                Next
+                r.AddRange(s.Layers.Select(Function(l) String.Join(" ", "LAYER", s.Name, l.Code1, l.Code2, n(l.Depth), l.Material).TrimEnd()))
+                r.AddRange(s.Values.Select(Function(v) String.Join(" ", "SET", s.Name, v.Key, n(v.Value))))
+            Next
+            For Each e In ardLibraries.modPublics.zdat.mysurface.surfaces
+                r.Add("SURFACE " & e.name & If(e.isCivil3D, " CIVIL3D", ""))
+                r.AddRange(e.surface.points.Select(Function(q) String.Join(" ", "S", n(q.X), n(q.Y), n(q.Z))))
+                r.AddRange(e.surface.triangles.Select(Function(t) String.Join(" ", "T", t.V1, t.V2, t.V3)))
+            Next
+            r.AddRange(Models.Values.Select(Function(m) ("MODEL " & m.Name & If(m.IsAuto, " AUTO", "") & " " & String.Join(" ", m.Strings)).TrimEnd()))
+            If ExistingSurface <> "" Then r.Add("EXISTING " & ExistingSurface)
+            File.WriteAllLines(path, r)
         End Sub
 
         ''' <summary>A model's strings as feature lines: name = the string, stringName = the road it belongs to

@@ -54,6 +54,23 @@ Public Class LANTERIXTests
     End Sub
 
     <Fact>
+    Public Sub SavedProjectLoadsBackWithItsRunTimeSurface()
+        Dim path = LoadSample(), cancelled As Boolean
+        Dim pts = {0, 20, 0, 20}.Zip({0, 0, 20, 20}, Function(x, y) New ardLibraries.BELVETECGeom.point(x, y, 2 * x - y + 1)).ToList()
+        Utilities.CreateLANTERIXSurface("SAT-", "GRID", pts, True, False, cancelled, "Standard", Nothing, Nothing, Nothing)
+        Dim mysurface = ardLibraries.modPublics.zdat.mysurface, tris = mysurface.getSurfaceByNo(mysurface.findSurface("SAT-GRID")).triangles.Count
+        LanterixProject.Save(path)
+        mysurface.surfaces.RemoveAll(Function(e) e.name = "SAT-GRID")
+        LanterixProject.Load(path)
+        IO.File.Delete(path)
+        Assert.Equal(tris, mysurface.getSurfaceByNo(mysurface.findSurface("SAT-GRID")).triangles.Count)
+        Assert.Equal(4, Surfaces.returnElevation("SAT-GRID", 5, 7), 6)
+        Assert.Equal(150, Alignments.returnChainage("MC01", 50, 7), 6) : Assert.Equal(-7, Alignments.returnOffset("MC01", 50, 7), 6)
+        Assert.Equal(2, Strings.returnSubgradeData("MC01", 150).Count)
+        mysurface.surfaces.RemoveAll(Function(e) e.name = "SAT-GRID")
+    End Sub
+
+    <Fact>
     Public Sub BadRecordNamesItsLine()
         Dim path = IO.Path.GetTempFileName()
         IO.File.WriteAllLines(path, {"ALIGNMENT A 1 0", "V 0 zero 0"})
