@@ -371,4 +371,37 @@ Public Class SurveyStringJobsTests
         Assert.Equal(0.25, SurveyStringManager.Settings.ArcToChordRate)
     End Sub
 
+    <Fact>
+    Public Sub Job001_12_AerialImagePickedInTheDrawingLiesUnderTheStrings()
+        Dim png = Path.Combine(dir, "aerial.png")
+        Using bmp As New Drawing.Bitmap(40, 20)
+            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        ' The photo placed in the drawing 40 × 20 units from (0, -5), as the program places images.
+        AJEBCADUtilities.insertImage(New devDept.Geometry.Point2D(0, -5), 40, 20, png)
+        Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+        Dim handle As String
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim ms As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord = tr.GetObject(db.CurrentSpaceId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+            handle = ms.Cast(Of Autodesk.AutoCAD.DatabaseServices.ObjectId)().Select(Function(id) tr.GetObject(id, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)).OfType(Of Autodesk.AutoCAD.DatabaseServices.RasterImage)().Last().Handle.ToString()
+        End Using
+        Dim answer0 = Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer
+        Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) handle
+        Try
+            Using g As New ModalGuard(DialogResult.OK)
+                Dim f = OpenManager()
+                f.ribAddImage.PerformClick()
+                Assert.True(f.Visible)
+                Dim photo = f.Model1.Entities.OfType(Of devDept.Eyeshot.Entities.Picture)().Single(Function(e) Equals(e.EntityData, "aerialImage"))
+                Assert.False(photo.Selectable)
+                Dim box = photo.Vertices
+                ' The raster's size in drawing units.
+                Assert.Equal(40.0, box.Max(Function(v) v.X) - box.Min(Function(v) v.X), 6)
+                Assert.Equal(20.0, box.Max(Function(v) v.Y) - box.Min(Function(v) v.Y), 6)
+            End Using
+        Finally
+            Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = answer0
+        End Try
+    End Sub
+
 End Class
