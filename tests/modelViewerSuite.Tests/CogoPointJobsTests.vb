@@ -413,6 +413,32 @@ Public Class CogoPointJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Job001_26_LotPointsAtThePickedPolylinesVertices()
+        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
+        Dim lot As New Polyline() With {.Closed = True}
+        For Each v In {New Autodesk.AutoCAD.Geometry.Point2d(0, 0), New Autodesk.AutoCAD.Geometry.Point2d(20, 0), New Autodesk.AutoCAD.Geometry.Point2d(20, 30), New Autodesk.AutoCAD.Geometry.Point2d(0, 30)}
+            lot.AddVertexAt(lot.NumberOfVertices, v, 0, 0, 0)
+        Next
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim ms As BlockTableRecord = tr.GetObject(db.CurrentSpaceId, OpenMode.ForWrite)
+            ms.AppendEntity(lot)
+            tr.AddNewlyCreatedDBObject(lot, True)
+            tr.Commit()
+        End Using
+        Using d As New Dialogs(), f As New AJEBfrmCogoPointsFromPoly
+            f.Show()
+            Answer(lot.Handle.ToString())
+            f.btnSelectPolylines.PerformClick()
+            f.cboDefaultPointStyle.Text = "Default" : f.txtCode.Text = "LOT" : f.txtElevation.Text = "100"
+            f.chkAutoFrontage.Checked = False : f.chkCalcRearage.Checked = False
+            f.btnCreateCogoPoints.PerformClick()
+        End Using
+        Dim pts = DrawingPoints()
+        Assert.Equal(4, pts.Count)
+        Assert.Contains(pts, Function(p) p.X = 20 AndAlso p.Y = 30)
+    End Sub
+
     ''' <summary>Points made the way the creating forms make them (createStaticCOGOPoint, then drawn and saved).</summary>
     Private Shared Function AddPoints(ParamArray xyzCode As Object()) As List(Of BELVETECCogoPoint)
         Dim made As New List(Of BELVETECCogoPoint)
