@@ -52,6 +52,52 @@ Public Class CogoPointMaintenanceJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_41_DraggingAPointSymbolMovesTheCogoPointAndItsGripOffersTheEditCommand()
+        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim bt As BlockTable = tr.GetObject(db.BlockTableId, OpenMode.ForWrite)
+            Dim symbol As New BlockTableRecord With {.Name = "SURVEYPT"}
+            bt.Add(symbol)
+            tr.AddNewlyCreatedDBObject(symbol, True)
+            Dim c As New Autodesk.AutoCAD.DatabaseServices.Circle(New Autodesk.AutoCAD.Geometry.Point3d(0, 0, 0), New Autodesk.AutoCAD.Geometry.Vector3d(0, 0, 1), 0.5)
+            symbol.AppendEntity(c)
+            tr.AddNewlyCreatedDBObject(c, True)
+            tr.Commit()
+        End Using
+        Dim style As New BELVETECCogoPointStyle With {.styleName = "Default", .blockName = "SURVEYPT", .layerName = "SURVEY"}
+        BELVETECCogoPointStyleManager.cogoPointStyles.Add(style)
+        BELVETECCogoPointManager.pointList.Clear()
+        Dim pt As New BELVETECCogoPoint With {.pointDetails = New ardLibraries.BELVETECGeom.point(10, 20, 5, "KERB")}
+        BELVETECCogoPointUtilities.createStaticCOGOPoint(pt, style, Nothing, "", Nothing)
+        BELVETECCogoPointManager.drawCOGOPoints()
+        ' The host's start: the points' blocks are watched, and arduv7AJEBInitOverrules registers the grip overrule
+        ' for blocks carrying the points' XData.
+        BELVETECCogoPointManager.initialiseCOGOPoints()
+        Dim gripOverrule = DirectCast(Activator.CreateInstance(GetType(BELVETECCogoPointGripOverrule), True), Autodesk.AutoCAD.Runtime.Overrule)
+        gripOverrule.SetXDataFilter("AJEBCSDCOGOPOINT")
+        Autodesk.AutoCAD.Runtime.Overrule.AddOverrule(Autodesk.AutoCAD.Runtime.RXObject.GetClass(GetType(BlockReference)), gripOverrule, False)
+        Dim sent As New List(Of String)
+        Dim listen As EventHandler(Of CommandEventArgs) = Sub(s, e) sent.Add(e.GlobalCommandName)
+        AddHandler Core.Application.CommandSent, listen
+        Autodesk.AutoCAD.Runtime.Overrule.Overruling = True
+        Try
+            Dim ed = Core.Application.DocumentManager.MdiActiveDocument.Editor
+            ed.SetImpliedSelection({pt.objectIDBlock})
+            ' The point's own grip comes last: its first mode runs the edit command on this point.
+            Dim own = ed.Grips(pt.objectIDBlock).Count - 1
+            ed.RunGripMode(pt.objectIDBlock, own, 0)
+            Assert.Equal("arduv7BELVETECEditCOGOPointSelect " & pt.GUID, sent.Single().Trim())
+            ' Dragging a corner grip of the symbol moves the block: the point takes the new position.
+            ed.MoveGrip(pt.objectIDBlock, 0, New Autodesk.AutoCAD.Geometry.Vector3d(5, -2, 0))
+            Assert.Equal(15.0, pt.pointDetails.X, 6)
+            Assert.Equal(18.0, pt.pointDetails.Y, 6)
+        Finally
+            Autodesk.AutoCAD.Runtime.Overrule.Overruling = False
+            RemoveHandler Core.Application.CommandSent, listen
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_40_PointStyleEditorAddsAStyleOnALayerAndSavesIt()
         Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmPointStyle
             f.Show()
