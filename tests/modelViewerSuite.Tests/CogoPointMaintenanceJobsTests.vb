@@ -10,6 +10,7 @@ Public Class CogoPointMaintenanceJobsTests
     Implements IDisposable
 
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "p001-cogom-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly previousDocument As Document = Core.Application.DocumentManager.MdiActiveDocument
 
     Public Sub New()
         Directory.CreateDirectory(dir)
@@ -45,6 +46,11 @@ Public Class CogoPointMaintenanceJobsTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
         ardLibraries.modPublics.zdat.filePaths.commonFolder = Nothing
+        ' The other tests keep their own drawing and point lists.
+        If previousDocument IsNot Nothing Then Core.Application.DocumentManager.MdiActiveDocument = previousDocument
+        BELVETECCogoPointManager.pointList.Clear()
+        BELVETECCogoPointManager.pointGroupList.Clear()
+        BELVETECCogoPointManager.codeSetTableList.Clear()
         Try
             Directory.Delete(dir, True)
         Catch
