@@ -255,9 +255,9 @@ Public Class frmXMLCogoPointImporter
     Private Sub ImportJXL()
 
 
-        ' The label holds a prompt until a file is picked, and a chosen path always contains a
-        ' backslash, so without a selection Import does nothing and the dialog stays open.
-        If Me.lblFileName.Text.Contains("\") Then
+        ' The label holds a prompt until a file is picked, and the prompt names no existing file,
+        ' so without a selection Import does nothing and the dialog stays open.
+        If IO.File.Exists(Me.lblFileName.Text) Then
 
             Dim cogoPoints As New List(Of BELVETECCogoPoint)
             Dim pointList = JOBXMLReader.LoadPoints(Me.lblFileName.Text)
@@ -377,7 +377,7 @@ Public Class frmXMLCogoPointImporter
 
     Private Sub ImportLeica()
 
-        If Me.lblFileName.Text.Contains("\") Then
+        If IO.File.Exists(Me.lblFileName.Text) Then
 
             Dim cogoPoints As New List(Of BELVETECCogoPoint)
 

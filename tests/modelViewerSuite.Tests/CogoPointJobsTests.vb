@@ -439,6 +439,27 @@ Public Class CogoPointJobsTests
         Assert.Contains(pts, Function(p) p.X = 20 AndAlso p.Y = 30)
     End Sub
 
+    <Fact>
+    Public Sub Job001_21_JobXmlPointsBecomeCogoPoints()
+        Dim file = Path.Combine(dir, "survey.jxl")
+        System.IO.File.WriteAllText(file, "<JOBFile><Reductions>" &
+            "<Point><ID>1</ID><Name>10</Name><Code>TREE</Code><Grid><North>200</North><East>100</East><Elevation>10.5</Elevation></Grid></Point>" &
+            "<Point><ID>2</ID><Name>11</Name><Code>FENCE</Code><Grid><North>210</North><East>110</East><Elevation>11.5</Elevation></Grid></Point>" &
+            "</Reductions></JOBFile>")
+        Using d As New Dialogs(file), f As New frmXMLCogoPointImporter(frmXMLCogoPointImporter.XMLFileType.JOB)
+            f.Show()
+            f.btnOpen.PerformClick()
+            f.cboCogoPointType.Text = "ZENRATOR Cogo Point" : f.cboDefaultPointStyle.Text = "Default"
+            f.chkSyncOnly.Checked = False : f.chkAddAttributes.Checked = False
+            f.btnImport.PerformClick()
+        End Using
+        Dim pts = DrawingPoints()
+        Assert.Equal(2, pts.Count)
+        ' Both XML readers put a point's North first (as X) and its East second, for Civil 3D and own points alike.
+        Assert.Contains(pts, Function(p) p.X = 210 AndAlso p.Y = 110 AndAlso p.Z = 11.5)
+        Assert.Contains(BELVETECCogoPointManager.pointList, Function(p) p.pointDetails.code = "TREE")
+    End Sub
+
     ''' <summary>Points made the way the creating forms make them (createStaticCOGOPoint, then drawn and saved).</summary>
     Private Shared Function AddPoints(ParamArray xyzCode As Object()) As List(Of BELVETECCogoPoint)
         Dim made As New List(Of BELVETECCogoPoint)
