@@ -352,8 +352,9 @@ Public Class ReportAttributeFormatJobsTests
         Try
             Dim doc As New Document()
             doc.Layers.Add(New Layer("Design", Drawing.Color.Red))
+            doc.Materials.Add(New Material() With {.Name = "Asphalt", .Diffuse = Drawing.Color.DarkGray, .Transparency = 0.25F})
             Dim mesh As New Mesh({New Point3D(0, 0, 1), New Point3D(10, 0, 2), New Point3D(0, 10, 3)}, {New IndexTriangle(0, 1, 2)})
-            mesh.LayerName = "Design"
+            mesh.LayerName = "Design" : mesh.MaterialName = "Asphalt"
             mesh.EntityData = New MVSBase("DESIGN", "Design surface", MVSType.DesignSurface, "Design", "", "cut=2")
             Dim line As New LinearPath({New Point3D(0, 0, 0), New Point3D(5, 5, 0)})
             line.EntityData = New MVSBase("MC01", "Road centre", MVSType.Alignment, "Design", "id-7")
@@ -374,6 +375,8 @@ Public Class ReportAttributeFormatJobsTests
             Dim lineData = Assert.IsType(Of MVSBase)(reader.Entities(1).EntityData)
             Assert.Equal({"MC01", "id-7", ""}, {lineData.Name, lineData.ID, lineData.UserData})
             Assert.Equal(MVSType.Alignment, lineData.Type)
+            Assert.Equal(Drawing.Color.Red.ToArgb(), reader.Layers("Design").Color.ToArgb())
+            Assert.Equal(0.25F, reader.Materials("Asphalt").Transparency)
         Finally
             IO.File.Delete(file)
         End Try
