@@ -71,27 +71,18 @@ Namespace Host
             LoadPointData()
         End Sub
 
-        ''' <summary>With the drawing, the host loads the plug-in's COGO data from the data folder (in the order the
-        ''' plug-in's own forms read it: formats, styles, parameters, string sets, codes, points, groups) and its overrules.</summary>
+        ''' <summary>With the drawing, the host has the plug-in load its COGO data from the data folder (its own
+        ''' checkDataFolder: formats, styles, parameters, string sets, codes, points, groups, then the points bound to their
+        ''' blocks and the groups and their survey strings brought up to date) and sets its overrules.</summary>
         Private Sub LoadPointData()
-            Dim df = ardLibraries.modPublics.zdat.filePaths.datafolder, missing As New List(Of String)
             Dim manager = FindType("BELVETECCogoPointManager")
-            For Each s In {("BELVETECPointFileFormatManager", "read", New Object() {}), ("BELVETECCogoPointStyleManager", "read", New Object() {False}),
-                           ("pointParamIO", "read", New Object() {}), ("BELVETECSurveyStringSetTableManager", "read", New Object() {df & "surveyStringsSets.dat"}),
-                           ("BELVETECCogoPointManager", "readCodeList", New Object() {df & "cogoCodeSets.dat"}),
-                           ("BELVETECCogoPointManager", "readPoints", New Object() {df & "cogoPoints.dat"}),
-                           ("BELVETECCogoPointManager", "readPointGroups", New Object() {df & "cogoPointGroups.dat", True})}
-                Dim t = FindType(s.Item1)
-                If t Is Nothing OrElse (s.Item1 = "pointParamIO" AndAlso manager Is Nothing) Then missing.Add(s.Item1 & "." & s.Item2) : Continue For
-                Try
-                    Dim r = Invoke(SharedMethods(t).Where(Function(m) m.Name = s.Item2).ToList(), Nothing, s.Item3)
-                    If s.Item1 = "pointParamIO" Then manager.GetField("pointParameters").SetValue(Nothing, r)
-                Catch ex As System.Exception
-                    Say(s.Item1 & "." & s.Item2 & " failed: " & If(ex.InnerException, ex).Message)
-                End Try
-            Next
-            If missing.Count > 0 Then Say("COGO data not loaded (not in the build): " & String.Join(", ", missing.Distinct()))
-            If manager IsNot Nothing Then Run("arduv7AJEBInitOverrules")
+            If manager Is Nothing Then Say("COGO data not loaded (not in the build): BELVETECCogoPointManager") : Return
+            Try
+                manager.GetMethod("checkDataFolder").Invoke(Nothing, {True})
+            Catch ex As System.Exception
+                Say("BELVETECCogoPointManager.checkDataFolder failed: " & If(ex.InnerException, ex).Message)
+            End Try
+            Run("arduv7AJEBInitOverrules")
         End Sub
 
         ''' <summary>Saves the drawing and the project back to their files.</summary>

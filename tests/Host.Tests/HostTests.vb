@@ -39,6 +39,7 @@ Public Class HostTests
             Dim manager = modelViewerSuite.formManager.frmStringTheory
             Assert.True(manager.Visible, out.ToString())
             Assert.Equal("Survey", manager.Controls.Find("cboPointGroups", True)(0).Text)
+            Assert.Equal("KB", DirectCast(manager.Controls.Find("dgvStrings", True)(0), DataGridView).Rows.Cast(Of DataGridViewRow)().Single().Cells(0).Value)
             manager.Close()
 
             ' 001-23: with style Default picked (the form keeps code KB and elevation 100), a point typed at the command
