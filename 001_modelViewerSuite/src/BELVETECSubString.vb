@@ -159,9 +159,11 @@ Public Class BELVETECSubString
                 If bottom Is Nothing OrElse bottom.Count = 0 Then Continue For
                 For Each side In {New With {.Code = curRegion.Code1, .Raw = bottom.First, .IsOuter = False},
                                   New With {.Code = curRegion.Code2, .Raw = bottom.Last, .IsOuter = True}}
-                    ' Section form holds the offset in x and the level in y; computeXY places it in plan.
-                    Dim worldPoint As New BELVETECGeom.point
+                    ' Section form holds the offset in x and the level in y; computeXY places it in plan, kept (as the
+                    ' regions' points) less the viewer transform: the outputs add it back.
+                    Dim worldPoint As New BELVETECGeom.point, vm = BELVETECViewerSession.curViewerManager
                     curRegion.SectionSubGradeData.layerData.section.computeXY(side.Raw.x, worldPoint.X, worldPoint.Y)
+                    vm.SetTransform(worldPoint.X, worldPoint.Y, side.Raw.y) : worldPoint.X -= vm.XTransform : worldPoint.Y -= vm.YTransform
                     worldPoint.Z = side.Raw.y
                     worldPoint.chainage = curSection.Chainage
                     Dim id As String = side.Code & "|" & curRegion.ID & "|" & True & "|" & side.IsOuter
@@ -241,7 +243,7 @@ Public Class BELVETECSubString
         For Each curBreakline In _subBreaklinesList.Concat(_userSubBreaklinesList)
             If curBreakline.IsOmitted Or Not curBreakline.IncludeInSurface Then Continue For
             Dim firstIndex As Integer = vertexList.Count
-            vertexList.AddRange(curBreakline.PointsList)
+            vertexList.AddRange(curBreakline.PointsList.Select(Function(p) New BELVETECGeom.point(p.X + BELVETECViewerSession.curViewerManager.XTransform, p.Y + BELVETECViewerSession.curViewerManager.YTransform, p.Z)))
             For i As Integer = firstIndex To vertexList.Count - 2
                 bkList.Add(New BELVETECGeom.breakline(i, i + 1))
             Next
@@ -253,7 +255,7 @@ Public Class BELVETECSubString
     End Function
 
     Private Function breaklineEntity(curBreakline As BELVETECSubBreakline, type As BELVETECSubEnums.entityType) As Entity
-        Dim path As New LinearPath(BELVETECSubUtils.ConvertAJEBGEOMPointsToPoint3D(curBreakline.PointsList))
+        Dim path As New LinearPath(BELVETECSubUtils.ConvertAJEBGEOMPointsToPoint3D(curBreakline.PointsList, False))
         path.ColorMethod = colorMethodType.byEntity
         path.Color = If(curBreakline.IsOmitted, System.Drawing.Color.Gray, If(curBreakline.IsResovesToSurface, System.Drawing.Color.Orange, System.Drawing.Color.Yellow))
         path.EntityData = New BELVETECEntityCertificate(curBreakline.GUID, type, StringName)
@@ -280,13 +282,14 @@ Public Class BELVETECSubString
             If parentBreakline.UserBreaklineDefinitions Is Nothing Then Continue For
             For Each definition In parentBreakline.UserBreaklineDefinitions
                 Dim points As New List(Of BELVETECGeom.point)
-                Dim sideSign As Double = If(parentBreakline.IsSubBreaklineOuterCode, 1, -1)
+                Dim sideSign As Double = If(parentBreakline.IsSubBreaklineOuterCode, 1, -1), vm = BELVETECViewerSession.curViewerManager
                 For Each p In parentBreakline.PointsList
                     If p.chainage < definition.StartChainage Or p.chainage > definition.EndChainage Then Continue For
-                    Dim offset As Double = LANTERIXApi.Alignments.returnOffset(StringName, p.X, p.Y) + sideSign * definition.OffsetValue
+                    Dim offset As Double = LANTERIXApi.Alignments.returnOffset(StringName, p.X + vm.XTransform, p.Y + vm.YTransform) + sideSign * definition.OffsetValue
                     Dim moved As BELVETECGeom.point = Nothing
                     LANTERIXApi.Alignments.returnPoint(StringName, p.chainage, offset, moved)
                     If moved Is Nothing Then Continue For
+                    moved.X -= vm.XTransform : moved.Y -= vm.YTransform
                     moved.Z = p.Z - Math.Abs(definition.OffsetValue) * definition.SlopeValue / 100
                     moved.chainage = p.chainage
                     points.Add(moved)

@@ -57,6 +57,7 @@ Public Class Part001LoftTests
             File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2",
                                          "TEMPLATE T1", "C C.L. 0 0", "C E1 3.5 -0.03", "USETEMPLATE MC01 T1", "LAYER MC01 C.L. E1 0.3 BASE"})
             LANTERIXApi.LanterixProject.Load(project)
+            BELVETECViewerSession.curViewerManager = New BELVETECSubgradeViewerManager()
             Dim subModel As New BELVETECSubModel("Sub Model 1", "TotalModel", "", "")
             Dim subString As New BELVETECSubString("MC01", subModel)
             subString.Update(True, "")
@@ -65,10 +66,10 @@ Public Class Part001LoftTests
             Assert.NotNull(subString.GetSubSection(60))
             Assert.NotEmpty(subString.SubBreaklinesList)
             Assert.All(subString.SubBreaklinesList, Sub(b) Assert.Equal(subString.SubSectionList.Count, b.PointsList.Count))
-            ' The centre-line corner of the layer lies 0.3 under the design at the start of the road.
+            ' The centre-line corner of the layer lies 0.3 under the design at the start of the road (kept less the viewer transform).
             Dim centre = subString.SubBreaklinesList.First(Function(b) b.Code = "C.L.").PointsList(0)
-            Assert.Equal(1000, centre.X, 3)
-            Assert.Equal(5000, centre.Y, 3)
+            Assert.Equal(1000, centre.X + BELVETECViewerSession.curViewerManager.XTransform, 3)
+            Assert.Equal(5000, centre.Y + BELVETECViewerSession.curViewerManager.YTransform, 3)
             Assert.Equal(99.7, centre.Z, 3)
             Dim vertices As New List(Of ardLibraries.BELVETECGeom.point), breaklines As New List(Of ardLibraries.BELVETECGeom.breakline)
             subString.GetSurfaceBreaklines(vertices, breaklines)

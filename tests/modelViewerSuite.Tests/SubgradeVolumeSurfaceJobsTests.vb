@@ -396,7 +396,8 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Contains("Output Polylines", d.Captions)
                 Dim lines = modelSpace(Of Autodesk.AutoCAD.DatabaseServices.Polyline3d)().Where(Function(p) p.Layer = "SUB-").ToList()
                 Assert.Equal(included.Count, lines.Count)
-                ' The layer's bottom corners run along the road from chainage 0 to 20, 0.3 under the design.
+                ' The layer's bottom corners run along the road from chainage 0 (X 1000) to 20, 0.3 under the design.
+                Assert.All(lines, Sub(p) Assert.Equal(1000, p.StartPoint.X, 3))
                 Assert.All(lines, Sub(p) Assert.Equal(20, p.EndPoint.X - p.StartPoint.X, 3))
                 Assert.All(lines, Sub(p) Assert.Equal(99.7, p.StartPoint.Z, 3))
                 Assert.All(lines, Sub(p) Assert.Equal(99.7, p.EndPoint.Z, 3))
