@@ -1901,7 +1901,7 @@ Public Class BELVETECVisualisation
     Public Shared Sub addWally()
         Try
             Dim myObjectpoint As New AJEBGeom.point
-            Dim myStyleFull As String = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation\Cut-outs\Misc\wally.png"
+            Dim myStyleFull As String = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation/Cut-outs/Misc/wally.png"
             Dim myAlignments As New List(Of String)
             LANTERIXApi.Lists.returnAlignmentList(myAlignments)
             Dim rndGen As Random = New Random()
@@ -3081,7 +3081,7 @@ Public Class BELVETECVisualisation
 
             AJEBclsModelStyle.MaterialGroupsPath = ardLibraries.modPublics.zdat.filePaths.datafolder & "Visualisation\MaterialGroups.xml"
             AJEBclsModelStyle.StylesPath = ardLibraries.modPublics.zdat.filePaths.datafolder & "Visualisation\Styles\"
-            AJEBclsModelStyle.TexturesPath = ardLibraries.modPublics.zdat.filePaths.datafolder & "Visualisation\Textures\"
+            AJEBclsModelStyle.TexturesPath = ardLibraries.modPublics.zdat.filePaths.datafolder & "Visualisation/Textures/"
             AJEBclsModelStyle.DefaultsPath = ardLibraries.modPublics.zdat.filePaths.datafolder & "Visualisation\"
 
             AJEBclsVisLabels.LabelStylePath = ardLibraries.modPublics.zdat.filePaths.datafolder & "Visualisation\Label Styles\"

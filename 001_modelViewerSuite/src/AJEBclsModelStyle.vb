@@ -24,7 +24,7 @@ Public Class AJEBclsModelStyle
     ''' first used. MaterialGroupsPath names the same file the methods rebuild from DefaultsPath.
     ''' </summary>
     Public Shared DefaultsPath As String = zdat.filePaths.commonFolder + "Visualisation\"
-    Public Shared TexturesPath As String = zdat.filePaths.commonFolder + "Visualisation\Textures\"
+    Public Shared TexturesPath As String = zdat.filePaths.commonFolder + "Visualisation/Textures/"
     Public Shared StylesPath As String = zdat.filePaths.commonFolder + "Visualisation\Styles\"
     Public Shared MaterialGroupsPath As String = zdat.filePaths.commonFolder + "Visualisation\MaterialGroups.xml"
 

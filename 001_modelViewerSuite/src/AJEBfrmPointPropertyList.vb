@@ -13,7 +13,7 @@ Public Class AJEBfrmPointPropertyList
     ''' </summary>
     Public curPointProperty As BELVETECCogoPointTypes.pointProperty
     Public curPointStyle As BELVETECCogoPointStyle
-    Dim ImagePath As String = zdat.filePaths.commonFolder & "Visualisation\Ribbon\"
+    Dim ImagePath As String = zdat.filePaths.commonFolder & "Visualisation/Ribbon/"
 
     Sub New(curPointStyle As BELVETECCogoPointStyle)
 

@@ -3,7 +3,7 @@ Imports ardLibraries
 Public Class AJEBfrmPointStyle
     Public curPointStyle As BELVETECCogoPointStyle
     Dim loading As Boolean = True
-    Dim ImagePath As String = zdat.filePaths.commonFolder & "Visualisation\Ribbon\"
+    Dim ImagePath As String = zdat.filePaths.commonFolder & "Visualisation/Ribbon/"
     Private Sub AJEBfrmPointStyle_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' 347 matches the designer height, scaled here for the current DPI.
         lstPointStyles.Height = ScaleValue(347)

@@ -2,7 +2,7 @@ Option Strict On
 Imports ardLibraries
 
 Public Class AJEBfrmVisBarrierLengthRules
-    Dim ImagePath As String = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation\Ribbon\"
+    Dim ImagePath As String = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation/Ribbon/"
     Private Sub AJEBfrmVisBarrierLengthRules_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         rescaleDataGridViewColumsInForm(Me)
         belvetecTrans.evaluateForm(Me)

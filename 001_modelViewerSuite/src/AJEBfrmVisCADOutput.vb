@@ -7,7 +7,7 @@ Imports ardLibraries.modStandardRoutines
 
 Public Class AJEBfrmVisCADOutput
 
-    Dim ImagePath As String = zdat.filePaths.commonFolder & "Visualisation\Ribbon\"
+    Dim ImagePath As String = zdat.filePaths.commonFolder & "Visualisation/Ribbon/"
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         ' The grids are read into the settings before they are written, so the file reflects the

@@ -12,7 +12,7 @@ Public Class AJEBfrmVisIntersectionCheck
     ''' <summary>
     ''' Help image file names used below must exist in this folder exactly as written.
     ''' </summary>
-    Dim ImagePath As String = zdat.filePaths.commonFolder & "Visualisation\Images\"
+    Dim ImagePath As String = zdat.filePaths.commonFolder & "Visualisation/Images/"
 
     Public StartPointX As Double
     Public StartPointY As Double

@@ -4,7 +4,7 @@ Imports System.ComponentModel
 
 
 Public Class AJEBfrmVisLineMarkingSetup
-    Dim ImagePath As String = zdat.filePaths.commonFolder & "Visualisation\Ribbon\"
+    Dim ImagePath As String = zdat.filePaths.commonFolder & "Visualisation/Ribbon/"
     ''' <summary>
     ''' While True, the control-change handlers skip setFromForm, so values written into controls by
     ''' code are not copied back into curLaneLine. It starts True so the combo population in Init is

@@ -470,7 +470,7 @@ Public Class AJEBfrmVisSightDistanceReport
         ardLibraries.AJEBDPIScaling.RescaleButtonImages(Me)
         SplitContainer1.SplitterDistance = ardLibraries.AJEBDPIScaling.ScaleValue(SplitContainer1.SplitterDistance)
         ardLibraries.AJEBDPIScaling.rescaleDataGridViewColumsInForm(Me)
-        Dim commonFolder As String = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation\Ribbon\"
+        Dim commonFolder As String = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation/Ribbon/"
 
         Dim b As New Bitmap(commonFolder & "Record32x32.png")
         Dim p As Bitmap = SizeImage(b, 20, 20)

@@ -59,7 +59,7 @@ Partial Public Class AJEBfrmVisToggleDisplay
             Try
                 ' A missing icon file leaves the button without an image rather than stopping
                 ' Init.
-                Me.btnSatelliteImage.Image = System.Drawing.Image.FromFile(zdat.filePaths.commonFolder & "Visualisation\Ribbon\SatelliteToSurface-16x16.png")
+                Me.btnSatelliteImage.Image = System.Drawing.Image.FromFile(zdat.filePaths.commonFolder & "Visualisation/Ribbon/SatelliteToSurface-16x16.png")
             Catch ex As Exception
 
             End Try

@@ -403,7 +403,7 @@ Partial Public Class AJEBfrmVisToggleDisplay
             ' the common Visualisation folder.
             AJEBclsModelStyle.MaterialGroupsPath = zdat.filePaths.commonFolder & "Visualisation\MaterialGroups.xml"
             AJEBclsModelStyle.StylesPath = zdat.filePaths.commonFolder & "Visualisation\Styles\"
-            AJEBclsModelStyle.TexturesPath = zdat.filePaths.commonFolder & "Visualisation\Textures\"
+            AJEBclsModelStyle.TexturesPath = zdat.filePaths.commonFolder & "Visualisation/Textures/"
             AJEBclsModelStyle.DefaultsPath = zdat.filePaths.commonFolder & "Visualisation\"
             AJEBclsVisLabels.LabelStylePath = zdat.filePaths.commonFolder & "Visualisation\Label Styles\"
             btnRunLocal.Text = "Run Local"

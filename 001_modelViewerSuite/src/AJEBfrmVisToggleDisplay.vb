@@ -138,10 +138,7 @@ Partial Public Class AJEBfrmVisToggleDisplay
     ''' This field is Nothing until assigned. Code reading it before assignment must allow for that.
     ''' </summary>
     Public baseSurfaceType As String
-    ''' <summary>
-    ''' This field stays Nothing until a value is assigned.
-    ''' </summary>
-    Private ImagePath As String
+    Private ImagePath As String = zdat.filePaths.commonFolder & "Visualisation/Ribbon/"
     ''' <summary>
     ''' This field defaults to False, and as a plain field it gives no signal when it changes.
     ''' </summary>

@@ -166,7 +166,7 @@ Partial Public Class AJEBfrmVisualisation
                 Me.ToolStripStatusLabel1.Text = "All data loaded locally."
                 AJEBclsModelStyle.MaterialGroupsPath = zdat.filePaths.datafolder & "Visualisation\MaterialGroups.xml"
                 AJEBclsModelStyle.StylesPath = zdat.filePaths.datafolder & "Visualisation\Styles\"
-                AJEBclsModelStyle.TexturesPath = zdat.filePaths.datafolder & "Visualisation\Textures\"
+                AJEBclsModelStyle.TexturesPath = zdat.filePaths.datafolder & "Visualisation/Textures/"
                 AJEBclsModelStyle.DefaultsPath = zdat.filePaths.datafolder & "Visualisation\"
                 AJEBclsVisLabels.LabelStylePath = zdat.filePaths.datafolder & "Visualisation\Label Styles\"
 

@@ -8,7 +8,7 @@ Public Class BELVETECVisRibbon
     ''' A shared field initialiser, evaluated once when the class is first used. Later changes to
     ''' commonFolder do not reach ImagePath. Every icon below is this folder plus a file name.
     ''' </summary>
-    Public Shared ImagePath As String = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation\Ribbon\"
+    Public Shared ImagePath As String = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation/Ribbon/"
     ''' <summary>
     ''' Adds a "Sight Distance" tab to myForm.Ribbon1 and makes it active. The table list and all
     ''' four check boxes report to myForm.RefreshSightDistance, so any of them triggers the same

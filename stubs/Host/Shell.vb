@@ -58,6 +58,12 @@ Namespace Host
             _DrawingPath = Path.GetFullPath(drawing)
             _ProjectPath = If(String.IsNullOrEmpty(project), Nothing, Path.GetFullPath(project))
             ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(Path.GetDirectoryName(_DrawingPath), "data")
+            ' As an install does, the plug-in's shipped common folder fills in what the data folder's Common lacks.
+            Dim shipped = Path.Combine(Path.GetDirectoryName(plugin.Location), "Common")
+            For Each f In Directory.GetFiles(shipped, "*", SearchOption.AllDirectories)
+                Dim target = ardLibraries.modPublics.zdat.filePaths.commonFolder & f.Substring(shipped.Length + 1)
+                If Not File.Exists(target) Then Directory.CreateDirectory(Path.GetDirectoryName(target)) : File.Copy(f, target)
+            Next
             Console.SetOut(New PaneWriter(Me))
             Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) ReadLine?.Invoke(m)
             AddHandler CadApp.CommandSent, AddressOf OnCommandSent

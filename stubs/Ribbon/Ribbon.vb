@@ -713,6 +713,23 @@ Namespace System.Windows.Forms
             Return RibbonTabFont.Height + 8
         End Function
 
+        ''' <summary>The height of the tab strip over a panel of three rows of items and its caption.</summary>
+        Private Function ContentHeight() As Integer
+            Return TabStripHeight() + 3 * (ItemFont.Height + 10) + ItemFont.Height + 14
+        End Function
+
+        ''' <summary>Takes the height that its content needs: from the splitter above which it lies, else as its own.</summary>
+        Private Sub TakeContentHeight()
+            Dim more = ContentHeight() - Height
+            If Not Visible OrElse _minimized OrElse more <= 0 Then Return
+            Dim split = TryCast(Parent?.Parent, SplitContainer)
+            If split IsNot Nothing AndAlso Parent Is split.Panel1 AndAlso split.Orientation = Orientation.Horizontal Then
+                split.SplitterDistance += more
+            ElseIf Dock <> DockStyle.Fill Then
+                Height += more
+            End If
+        End Sub
+
         ''' <summary>Lays the ribbon out once the current changes are over (at once when its window is made).</summary>
         Friend Sub LayoutRibbon()
             If Not IsHandleCreated OrElse pending Then Return
@@ -728,6 +745,7 @@ Namespace System.Windows.Forms
         ''' <summary>Measures the tab captions and puts the active tab's panels in a row below them.</summary>
         Private Sub LayoutNow()
             pending = False
+            TakeContentHeight()
             Dim active = ActiveTab
             tabRects.Clear()
             Dim x = 4, h = TabStripHeight()

@@ -16,14 +16,7 @@ Public Class CogoPointMaintenanceJobsTests
         Directory.CreateDirectory(dir)
         ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
         ardLibraries.modPublics.zdat.filePaths.commonFolder = Path.Combine(dir, "common")
-        ' The forms' button icons, as an install ships them (Image.FromFile takes the backslashes literally).
-        Using blank As New System.Drawing.Bitmap(16, 16)
-            Directory.CreateDirectory(Path.Combine(dir, "common", "Visualisation", "Ribbon"))
-            For Each name In {"Open.ico"}
-                blank.Save(Path.Combine(dir, "common", "Visualisation", "Ribbon", name), System.Drawing.Imaging.ImageFormat.Png)
-                blank.Save(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation\Ribbon\" & name, System.Drawing.Imaging.ImageFormat.Png)
-            Next
-        End Using
+        ShippedCommon.Fill()
         Dim db As New Database(True, True)
         Core.Application.DocumentManager.MdiActiveDocument = New Document(db)
         Using tr = db.TransactionManager.StartTransaction()

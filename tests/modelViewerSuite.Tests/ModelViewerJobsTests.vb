@@ -5,22 +5,6 @@ Imports System.Windows.Forms
 ' 001-C Model Viewer: each job run from the window as the host opens it (New, Init, Show -> LoadModelViewer).
 Public Class ModelViewerJobsTests
 
-    ' The ribbon's icons, as an install ships them: one blank image under each name that BELVETECVisRibbon reads.
-    Private Shared ReadOnly Icons As String = MakeIcons()
-    Private Shared Function MakeIcons() As String
-        Dim folder = Path.Combine(Path.GetTempPath(), "mvjobs-icons") & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(folder)
-        Dim root = AppDomain.CurrentDomain.BaseDirectory
-        While Not File.Exists(Path.Combine(root, "ModelViewer.slnx")) : root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar)) : End While
-        Dim source = String.Concat(Directory.GetFiles(Path.Combine(root, "001_modelViewerSuite", "src"), "*.vb").Select(AddressOf File.ReadAllText))
-        Using blank As New System.Drawing.Bitmap(16, 16)
-            For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(source, "ImagePath & ""([^""]+\.(png|ico))""")
-                blank.Save(folder & m.Groups(1).Value, System.Drawing.Imaging.ImageFormat.Png)
-            Next
-        End Using
-        Return folder
-    End Function
-
     ' Answers the modal windows a job shows: a file dialog gets the next queued file (and filter index), every
     ' other window (message box, input box, dialog form) is recorded by its caption and closed with Answer.
     Private Class Dialogs
@@ -62,8 +46,8 @@ Public Class ModelViewerJobsTests
     End Class
 
     Private Shared Function OpenViewer(dir As String) As AJEBfrmVisualisation
-        BELVETECVisRibbon.ImagePath = Icons
         ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
+        ShippedCommon.Fill()
         Dim project = Path.Combine(dir, "site.project")
         File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2",
                                      "SURFACE EXIST", "S 990 4990 99", "S 1130 4990 100", "S 1130 5040 101", "S 990 5040 100", "S 1060 5010 99.5",

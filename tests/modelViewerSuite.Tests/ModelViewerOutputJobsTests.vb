@@ -7,17 +7,8 @@ Imports System.Windows.Forms
 Public Class ModelViewerOutputJobsTests
 
     Private Shared Function OpenViewer(dir As String, ParamArray more As String()) As AJEBfrmVisualisation
-        ' The ribbon's icons, as an install ships them: a blank image under each name the ribbon reads.
-        BELVETECVisRibbon.ImagePath = Path.Combine(dir, "icons") & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(BELVETECVisRibbon.ImagePath)
-        Dim root = AppDomain.CurrentDomain.BaseDirectory
-        While Not File.Exists(Path.Combine(root, "ModelViewer.slnx")) : root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar)) : End While
-        Using blank As New System.Drawing.Bitmap(16, 16)
-            For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(File.ReadAllText(Path.Combine(root, "001_modelViewerSuite", "src", "BELVETECVisRibbon.vb")), "ImagePath & ""([^""]+\.(png|ico))""")
-                blank.Save(BELVETECVisRibbon.ImagePath & m.Groups(1).Value, System.Drawing.Imaging.ImageFormat.Png)
-            Next
-        End Using
         ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data") & Path.DirectorySeparatorChar
+        ShippedCommon.Fill()
         Dim project = Path.Combine(dir, "site.project")
         File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2",
                                      "SURFACE EXIST", "S 990 4990 99", "S 1130 4990 100", "S 1130 5040 101", "S 990 5040 100", "S 1060 5010 99.5",
@@ -98,18 +89,10 @@ Public Class ModelViewerOutputJobsTests
         InTempDir(Sub(dir)
                       Dim common = Path.Combine(dir, "common") & Path.DirectorySeparatorChar
                       ardLibraries.modPublics.zdat.filePaths.commonFolder = common
-                      ' The install's CAD block for the object (a drawing file of the CAD stand-in) and the dialog's icons
-                      ' (Mono checks the mapped path, then GDI+ opens the path as written: both are there).
+                      ' The user's CAD block for the object (a drawing file of the CAD stand-in) in the install's block folder.
                       Directory.CreateDirectory(common & "Visualisation\Blocks")
                       Dim blockDb As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
                       blockDb.SaveAs(common & "Visualisation\Blocks\tree.dwg")
-                      Using blank As New System.Drawing.Bitmap(16, 16)
-                          Directory.CreateDirectory(common & "Visualisation\Ribbon")
-                          For Each icon In {"Save.ico", "Open.ico"}
-                              blank.Save(common & "Visualisation\Ribbon\" & icon, System.Drawing.Imaging.ImageFormat.Png)
-                              blank.Save(Path.Combine(common, "Visualisation", "Ribbon", icon), System.Drawing.Imaging.ImageFormat.Png)
-                          Next
-                      End Using
                       Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
                       Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
                       AJEBCADUtilities.createLayers(New List(Of String) From {"TREES"})
