@@ -201,14 +201,14 @@ Public Class BELVETECStringTheoryCommands
     End Function
     ''' <summary>
     ''' With no edited list, every point in the manager's pointList goes to updateSurveyStrings
-    ''' without the True flag. With a list, only those points go, with True. Both branches push the
+    ''' with False, so the strings are audited from the points' codes. With a list, only those points go, with True. Both branches push the
     ''' whole group's point list to Civil 3D and rewrite the same cogoPoints.dat.
     ''' </summary>
     Public Shared Sub UpdateSurveyC3DPlatform(curPointGroup As BELVETECCogoPointGroup, Optional editedPoints As List(Of BELVETECCogoPoint) = Nothing)
         If editedPoints Is Nothing Then
             editedPoints = BELVETECCogoPointManager.pointList
             BELVETECCogoPointUtilities.updatePointsToCivil3D(curPointGroup.pointList)
-            BELVETECCogoPointManager.updateSurveyStrings(editedPoints)
+            BELVETECCogoPointManager.updateSurveyStrings(editedPoints, False)
             BELVETECCogoPointManager.writePoints(zdat.filePaths.datafolder & "cogoPoints.dat")
         Else
             BELVETECCogoPointUtilities.updatePointsToCivil3D(curPointGroup.pointList)
@@ -228,7 +228,7 @@ Public Class BELVETECStringTheoryCommands
         If editedPoints Is Nothing Then
             editedPoints = BELVETECCogoPointManager.pointList
             BELVETECCogoPointManager.updatePointAttributes(editedPoints)
-            BELVETECCogoPointManager.updateSurveyStrings(editedPoints)
+            BELVETECCogoPointManager.updateSurveyStrings(editedPoints, False)
             BELVETECCogoPointManager.writePoints(zdat.filePaths.datafolder & "cogoPoints.dat")
         Else
             BELVETECCogoPointManager.updatePointAttributes(editedPoints)

@@ -456,7 +456,7 @@ Public Class StringCalc
             ' This is a plain substring Replace, so existingCode also matches inside any longer
             ' code that contains it.
             .pointDetails.code = .pointDetails.code.Replace(existingCode, newCode)
-            .codeString = .pointDetails.code.Replace(existingCode, newCode)
+            .codeString = .pointDetails.code
         End With
     End Function
 

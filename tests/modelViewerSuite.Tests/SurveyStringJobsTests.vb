@@ -346,6 +346,17 @@ Public Class SurveyStringJobsTests
             BELVETECStringTheoryCommands.RemoveParameter(p4)
             Assert.Equal("KB", p4.firstCode)
             Assert.DoesNotContain("KB.C", File.ReadAllLines(pointFile))
+            ' Delete segment 4 -> 5, picked between them: point 5 goes to KB1, the string and its drawn polyline end at 4.
+            BELVETECStringTheoryCommands.DeleteSegment(p4, New ardLibraries.BELVETECGeom.point(35, 0.1))
+            Assert.Contains("KB1", File.ReadAllLines(pointFile))
+            Assert.DoesNotContain("KB11", File.ReadAllLines(pointFile))
+            Assert.Equal({1L, 3L, 2L, 4L}, Order("KB"))
+            Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+            Dim found As Boolean
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim pl As Autodesk.AutoCAD.DatabaseServices.Polyline = tr.GetObject(AJEBCADUtilities.returnObjectID(group.returnSurveyString("KB").Poly2dHandle, found), Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+                Assert.Equal(4, pl.NumberOfVertices)
+            End Using
         End Using
     End Sub
 
