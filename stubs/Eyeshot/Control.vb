@@ -497,8 +497,16 @@ Namespace devDept.Eyeshot.Control
                 If v IsNot Nothing Then v.Viewport = Me
             End Set
         End Property
-        ''' <summary>Pixels per world unit of the plan view.</summary>
-        Public Property PixelScale As Double = 1
+        Private scale As Double = 1
+        ''' <summary>Pixels per world unit of the plan view; each zoom reports it as the camera's zoom factor.</summary>
+        Public Property PixelScale As Double
+            Get
+                Return scale
+            End Get
+            Set(value As Double)
+                scale = value : Camera.ZoomFactor = value
+            End Set
+        End Property
         Public Sub New()
             SavedViews = New SavedViewsManager()
             Grids.Add(New Grid())
@@ -980,10 +988,20 @@ Namespace devDept.Eyeshot.Control
                     Case actionType.SelectByBox, actionType.SelectVisibleByBox, actionType.SelectByBoxSingle, actionType.RubberBandZoom
                         dragStart = e.Location : dragNow = e.Location
                     Case actionType.SelectByPick, actionType.SelectVisibleByPick, actionType.Selection
-                        Dim i = GetEntityUnderMouseCursor(e.Location)
-                        SelectEntities(If(i >= 0, {i}, New Integer() {}), ModifierKeys = Keys.Control)
+                        PickAt(e.Location)
                 End Select
             End If
+        End Sub
+        ''' <summary>A click's pick: a selectable label under the cursor is picked before the entities, so the selection
+        ''' changes with no entity added (the caller asks GetLabelUnderMouseCursor for the label); else the entity under it.</summary>
+        Private Sub PickAt(pt As Point)
+            Dim i = If(GetLabelUnderMouseCursor(pt, True) >= 0, -1, GetEntityUnderMouseCursor(pt))
+            SelectEntities(If(i >= 0, {i}, New Integer() {}), ModifierKeys = Keys.Control)
+        End Sub
+        ''' <summary>The wheel goes to the focused control: the view takes the focus when the mouse enters it, so the wheel over it zooms.</summary>
+        Protected Overrides Sub OnMouseEnter(e As EventArgs)
+            MyBase.OnMouseEnter(e)
+            If CanFocus Then Focus()
         End Sub
         ''' <summary>Runs a toolbar button: Home and Zoom Fit fit the scene, Pan toggles drag-panning; every button raises its Click.</summary>
         Private Sub ToolBarClick(btn As ToolBarButton)
@@ -1022,8 +1040,7 @@ Namespace devDept.Eyeshot.Control
                 dragStart = Nothing
                 If ActionMode = actionType.RubberBandZoom AndAlso r.Width < 3 AndAlso r.Height < 3 Then
                     ' A click without a drag spans no area to zoom to: it picks what is under the cursor.
-                    Dim i = GetEntityUnderMouseCursor(e.Location)
-                    SelectEntities(If(i >= 0, {i}, New Integer() {}), ModifierKeys = Keys.Control)
+                    PickAt(e.Location)
                 ElseIf ActionMode = actionType.RubberBandZoom Then
                     Dim a = ActiveViewport.ScreenToPlan(r.Location), b = ActiveViewport.ScreenToPlan(New Point(r.Right, r.Bottom))
                     ActiveViewport.ZoomFit(New List(Of Entity) From {New Line(a, b)})

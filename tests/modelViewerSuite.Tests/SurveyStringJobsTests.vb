@@ -120,7 +120,29 @@ Public Class SurveyStringJobsTests
             Assert.DoesNotContain(group.returnSurveyString("EB").GUID, shown)
             f.ribChkShowStrings.PerformClick()
             Assert.False(viewerSettings.showStrings)
+            ' Point labels: hidden until the view is zoomed in past LabelZoomRate with the mouse wheel.
+            Assert.Equal(0, LabelPixels(f, 3))
+            Dim centre = New Drawing.Point(f.Model1.ClientSize.Width \ 2, f.Model1.ClientSize.Height \ 2)
+            Raise(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, centre.X, centre.Y, 120))
+            Assert.True(f.curZoomLevel > SurveyStringManager.Settings.LabelZoomRate)
+            Assert.True(LabelPixels(f, 3) > 0)
         End Using
+    End Sub
+
+    ' Light (label text) pixels drawn just above and right of a point in the manager's view (blue, black linework).
+    Private Function LabelPixels(f As frmMain, pointNumber As Long) As Integer
+        Dim p = BELVETECCogoPointManager.returnPoint(pointNumber).pointDetails
+        Dim s = f.Model1.WorldToScreen(New devDept.Geometry.Point3D(p.X - viewerSettings.xTransform, p.Y - viewerSettings.yTransform, 0))
+        Using bmp As New Drawing.Bitmap(f.Model1.Width, f.Model1.Height)
+            f.Model1.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, bmp.Width, bmp.Height))
+            Dim x0 = CInt(s.X), y0 = f.Model1.ClientSize.Height - CInt(s.Y)
+            Return (From x In Enumerable.Range(x0, 40) From y In Enumerable.Range(y0 - 40, 40)
+                    Where x >= 0 AndAlso y >= 0 AndAlso x < bmp.Width AndAlso y < bmp.Height AndAlso bmp.GetPixel(x, y).R > 128).Count()
+        End Using
+    End Function
+
+    Private Sub Raise(f As frmMain, handler As String, args As EventArgs)
+        GetType(Control).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.Model1, {args})
     End Sub
 
     ' A user's left click on the label of a point in the manager's 3D view.
@@ -148,7 +170,7 @@ Public Class SurveyStringJobsTests
     End Function
 
     <Fact>
-    Public Sub Job001_04_OrderByDistanceFromAPickedPointThenReset()
+    Public Sub Job001_04_OrderByDistanceFromAPickedPointResetThenByManualSelect()
         Using g As New ModalGuard(DialogResult.OK)
             Dim f = SelectString(OpenManager(), "KB")
             Assert.Equal({1L, 2L, 3L, 4L, 5L}, Order("KB"))
@@ -158,6 +180,12 @@ Public Class SurveyStringJobsTests
             Assert.Equal({"1", "3", "2", "4", "5"}, Cells(f.dgvPoints, 0))
             f.ribBtnReset.PerformClick()
             Assert.Equal({1L, 2L, 3L, 4L, 5L}, Order("KB"))
+            ' Manual select: points 4 and 3 clicked one after the other lead the string; ESC ends it.
+            f.ribBtnOrderByManualSelect.PerformClick()
+            Pick(f, 4)
+            Pick(f, 3)
+            Raise(f, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+            Assert.Equal({4L, 3L, 1L, 2L, 5L}, Order("KB"))
         End Using
     End Sub
 
@@ -197,8 +225,9 @@ Public Class SurveyStringJobsTests
         Using g As New ModalGuard(DialogResult.OK)
             Dim f = SelectString(OpenManager(), "EB")
             Dim before = DrawnVertices(f, "EB")
-            f.dgvPoints.ClearSelection()
-            f.dgvPoints.Rows(1).Selected = True
+            ' A click on point 7 in the view selects it and brings up the Point Edit tab.
+            Pick(f, 7)
+            Assert.Same(f.ribPnlPointEdit, f.Ribbon1.ActiveTab)
             f.ribBtnArc.PerformClick()
             Assert.Equal("EB.F", BELVETECCogoPointManager.returnPoint(7).firstCode)
             Assert.True(DrawnVertices(f, "EB") > before)
