@@ -35,7 +35,7 @@ Namespace Host
             ElseIf line.Trim().Equals("exit", StringComparison.OrdinalIgnoreCase) Then
                 Close()
             Else
-                Shell.Run(line)
+                BeginInvoke(New Action(Sub() Shell.Run(line)))   ' after this key event, so a box it opens gets no stray key
             End If
         End Sub
 
@@ -44,11 +44,17 @@ Namespace Host
             Shell.Write(message)
             If Not message.EndsWith(" ") Then Shell.Write(" ")
             waiting = True : answer = Nothing
+            ' Behind a modal dialog of the plug-in the window is disabled (under Mono its native window too): it is
+            ' enabled while the prompt waits, so that its command line takes the answer.
+            Dim behindDialog = Not Enabled
+            Dim native = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")?.GetMethod("EnableWindow", BindingFlags.NonPublic Or BindingFlags.Static)
+            If behindDialog Then Enabled = True : native?.Invoke(Nothing, {Handle, True}) : commandLine.Focus()
             While waiting AndAlso Not IsDisposed AndAlso Visible
                 Application.DoEvents()
                 Threading.Thread.Sleep(15)
             End While
             waiting = False
+            If behindDialog AndAlso Not IsDisposed Then native?.Invoke(Nothing, {Handle, False}) : Enabled = False
             Return answer
         End Function
 
@@ -72,6 +78,8 @@ Namespace Host
             End If
             Application.EnableVisualStyles()
             Dim w As New HostWindow()
+            ' An exception from a plug-in form's event is reported in the output pane; the host goes on.
+            AddHandler Application.ThreadException, Sub(s, e) w.Shell.Report("A form's event", e.Exception)
             w.Shell.Open(args(0), If(args.Length > 1, args(1), Nothing))
             w.Shell.Say("Type a command (help lists them).")
             Application.Run(w)

@@ -124,8 +124,7 @@ Namespace Host
                 Say(CommandList())
                 Return False
             Catch ex As TargetInvocationException
-                Dim inner = ex.InnerException
-                Say(name & " failed: " & inner.GetType().Name & ": " & inner.Message & vbLf & String.Join(vbLf, If(inner.StackTrace, "").Split({vbLf(0)}).Take(6)))
+                Report(name, ex.InnerException)
                 Return True
             Catch ex As System.Exception
                 Say(name & " failed: " & ex.Message)
@@ -135,6 +134,11 @@ Namespace Host
                 Drain()
             End Try
         End Function
+
+        ''' <summary>Writes a failure to the output pane: its type, message and the first lines of its stack.</summary>
+        Public Sub Report(what As String, ex As System.Exception)
+            Say(what & " failed: " & ex.GetType().Name & ": " & ex.Message & vbLf & String.Join(vbLf, If(ex.StackTrace, "").Split({vbLf(0)}).Take(6)))
+        End Sub
 
         Private Function Dispatch(name As String, args As String()) As Boolean
             Dim cmd = HostCommands.FirstOrDefault(Function(c) c.Equals(name, StringComparison.OrdinalIgnoreCase))
