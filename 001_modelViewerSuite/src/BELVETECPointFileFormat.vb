@@ -228,10 +228,9 @@ Public Class BELVETECPointFileFormat
             Dim streamReader As StreamReader = New StreamReader(filePath)
             Do While streamReader.Peek <> -1
                 Try
-                    ' The limit counts lines that passed the skip filter, blank ones included. So
-                    ' readNoMoreThan 0 stops before the first read, and a negative value never
-                    ' matches and reads the whole file.
-                    If a = readNoMoreThan Then
+                    ' The limit counts lines that passed the skip filter, blank ones included. A
+                    ' readNoMoreThan of 0 or less never matches and reads the whole file.
+                    If a = readNoMoreThan And readNoMoreThan > 0 Then
                         Exit Do
                     End If
                     doLine = True
@@ -251,10 +250,11 @@ Public Class BELVETECPointFileFormat
                             Dim scale As Double = 1.0
                             Dim rotation As Double = 0.0
                             ' VB keeps a local declared without an initializer inside a loop
-                            ' across iterations. So X, Y, elev, pNum and curCode keep the previous
+                            ' across iterations. So Y, elev, pNum and curCode keep the previous
                             ' line's value when a line lacks that column or fails to convert it,
-                            ' while scale and rotation are reset to 1.0 and 0.0 on every line.
-                            Dim X, Y, elev As Double
+                            ' while X starts as NaN (no X read drops the line's point), and scale
+                            ' and rotation are reset to 1.0 and 0.0 on every line.
+                            Dim X As Double = Double.NaN, Y, elev As Double
                             Dim pNum As Integer
                             Dim oldPoint As point
                             Dim usePoint As Boolean
@@ -308,8 +308,7 @@ Public Class BELVETECPointFileFormat
 
                             oldPoint = New point(X, Y, elev)
                             usePoint = True
-                            ' Only a NaN X drops the point. A missing X is never NaN here, because
-                            ' it keeps its earlier value.
+                            ' Only a NaN X drops the point: a line whose X is missing or unreadable.
                             If Double.IsNaN(oldPoint.X) Then usePoint = False
                             If usePoint = True Then
                                 Dim newPoint As New point(pNum, oldPoint.X, oldPoint.Y, curCode)
@@ -363,7 +362,7 @@ Public Class BELVETECPointFileFormat
             Dim streamReader As StreamReader = New StreamReader(filePath)
             Do While streamReader.Peek <> -1
                 Try
-                    If a = readNoMoreThan Then Exit Do
+                    If a = readNoMoreThan And readNoMoreThan > 0 Then Exit Do
                     doLine = True
                     curLine = streamReader.ReadLine()
                     If skipEvery = c Then
@@ -462,7 +461,7 @@ Public Class BELVETECPointFileFormat
             Dim streamReader As StreamReader = New StreamReader(filePath)
             Do While streamReader.Peek <> -1
                 Try
-                    If a = readNoMoreThan Then Exit Do
+                    If a = readNoMoreThan And readNoMoreThan > 0 Then Exit Do
                     doLine = True
                     curLine = streamReader.ReadLine()
                     If skipEvery = c Then
@@ -488,9 +487,10 @@ Public Class BELVETECPointFileFormat
                             Dim items As String() = curLine.Split(chars)
                             Dim scale As Double = 1.0
                             Dim rotation As Double = 0.0
-                            ' As in importPoints above, X, Y, elev, pNum and curCode carry over
-                            ' from the previous line when a field is missing or fails to convert.
-                            Dim X, Y, elev As Double
+                            ' As in importPoints above, Y, elev, pNum and curCode carry over from
+                            ' the previous line when a field is missing or fails to convert, and
+                            ' a line without a readable X gives no point.
+                            Dim X As Double = Double.NaN, Y, elev As Double
                             Dim pNum As Integer
                             Dim oldPoint As point
                             Dim usePoint As Boolean

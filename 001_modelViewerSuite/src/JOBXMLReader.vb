@@ -230,7 +230,7 @@ Public Class JOBXMLReader
                 ' Skip if the North coordinate is invalid
                 If Double.IsNaN(northingVal) Then Continue For
 
-                Dim cogoPoint As New BELVETECGeom.point(northingVal, eastingVal, elevationVal, pointcodestring)
+                Dim cogoPoint As New BELVETECGeom.point(eastingVal, northingVal, elevationVal, pointcodestring)
                 cogoPoint.pointNumber = pointNum
                 cogoPoint.data = pt.Name
                 cogoPoints.Add(cogoPoint)
@@ -313,7 +313,7 @@ Public Class JOBXMLReader
                 ' Skip if the North coordinate is invalid
                 If Double.IsNaN(northingVal) Then Continue For
 
-                Dim cogoPoint As New BELVETECCogoPoint(pointNum, northingVal, eastingVal, elevationVal, pointcodestring, defaultScaleFactor, defaultRotation, pointStyle)
+                Dim cogoPoint As New BELVETECCogoPoint(pointNum, eastingVal, northingVal, elevationVal, pointcodestring, defaultScaleFactor, defaultRotation, pointStyle)
                 cogoPoint.codeString = pointcodestring
 
                 ' Format properties and the layer override apply only when the entry's code format

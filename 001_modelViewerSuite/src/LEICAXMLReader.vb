@@ -194,7 +194,7 @@ Public Class LEICAXMLReader
 
                 ' Create a new COGO point.
                 If Double.IsNaN(north) = True Then Continue For
-                Dim newPoint As ardLibraries.BELVETECGeom.point = New ardLibraries.BELVETECGeom.point(north, east, elevation, code)
+                Dim newPoint As ardLibraries.BELVETECGeom.point = New ardLibraries.BELVETECGeom.point(east, north, elevation, code)
                 newPoint.pointNumber = tryPointNumber
                 newPoint.data = xmlPoint.Name
                 workingpoints.Add(newPoint)
@@ -272,7 +272,7 @@ Public Class LEICAXMLReader
 
                 ' Create a new COGO point.
                 If Double.IsNaN(north) = True Then Continue For
-                Dim newPoint As BELVETECCogoPoint = New BELVETECCogoPoint(tryPointNumber, north, east, elevation, code, scale, rotation, newStyle)
+                Dim newPoint As BELVETECCogoPoint = New BELVETECCogoPoint(tryPointNumber, east, north, elevation, code, scale, rotation, newStyle)
                 newPoint.codeString = code
 
                 ' Code point if a code set entry is provided.

@@ -38,11 +38,12 @@ Public Class CogoPointJobsTests
         Next
         BELVETECCogoPointStyleManager.cogoPointStyles.Add(style)
         BELVETECCogoPointStyleManager.write()
-        ' Two point file formats: the description format (the code alone) and P,N,E,Z,D.
+        ' Two point file formats: the description format (the code alone) and P,N,E,Z,D, which reads no more than 0
+        ' points, as a new format in the format editor does (no limit).
         BELVETECPointFileFormatManager.fileFormats.Clear()
         Dim description As New BELVETECPointFileFormat With {.name = "Description", .delimitedByChar = " "}
         description.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty("Code", "Code"))
-        Dim pnezd As New BELVETECPointFileFormat With {.name = "PNEZD", .pointDescriptionType = False, .fileExtension = "csv", .readNoMoreThan = 10000000}
+        Dim pnezd As New BELVETECPointFileFormat With {.name = "PNEZD", .pointDescriptionType = False, .fileExtension = "csv"}
         For Each column In {"Point Number", "Y", "X", "Elevation", "Code"}
             pnezd.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty(column, column))
         Next
@@ -247,7 +248,7 @@ Public Class CogoPointJobsTests
     <Fact>
     Public Sub Job001_20_ImportReadsAPointFileIntoPointsInTheDrawing()
         Dim file = Path.Combine(dir, "survey.csv")
-        System.IO.File.WriteAllLines(file, {"P,N,E,Z,D", "1,200,100,10.5,TREE", "2,210,110,11.5,FENCE"})
+        System.IO.File.WriteAllLines(file, {"P,N,E,Z,D", "1,200,100,10.5,TREE", "2,210,110,11.5,FENCE", "bad,line"})
         Using d As New Dialogs(file), f As New AJEBfrmPointFileImport
             f.Show()
             f.cboFileFormat.Text = "PNEZD"
@@ -439,25 +440,21 @@ Public Class CogoPointJobsTests
         Assert.Contains(pts, Function(p) p.X = 20 AndAlso p.Y = 30)
     End Sub
 
-    <Fact>
-    Public Sub Job001_21_JobXmlPointsBecomeCogoPoints()
-        Dim file = Path.Combine(dir, "survey.jxl")
-        System.IO.File.WriteAllText(file, "<JOBFile><Reductions>" &
-            "<Point><ID>1</ID><Name>10</Name><Code>TREE</Code><Grid><North>200</North><East>100</East><Elevation>10.5</Elevation></Grid></Point>" &
-            "<Point><ID>2</ID><Name>11</Name><Code>FENCE</Code><Grid><North>210</North><East>110</East><Elevation>11.5</Elevation></Grid></Point>" &
-            "</Reductions></JOBFile>")
-        Using d As New Dialogs(file), f As New frmXMLCogoPointImporter(frmXMLCogoPointImporter.XMLFileType.JOB)
+    <Theory>
+    <InlineData(frmXMLCogoPointImporter.XMLFileType.JOB, "<JOBFile><Reductions><Point><ID>1</ID><Name>101</Name><Code>TREE</Code><Grid><North>6100.5</North><East>2100.25</East><Elevation>10.5</Elevation></Grid></Point></Reductions></JOBFile>")>
+    <InlineData(frmXMLCogoPointImporter.XMLFileType.Leica, "<LandXML xmlns=""http://www.landxml.org/schema/LandXML-1.2""><CgPoints><CgPoint name=""101"" code=""TREE"">6100.5 2100.25 10.5</CgPoint></CgPoints></LandXML>")>
+    Public Sub Job001_21_ControllerXmlPointsBecomeCogoPointsWithEastAsX(type As frmXMLCogoPointImporter.XMLFileType, xml As String)
+        Dim file = Path.Combine(dir, "survey.xml")
+        System.IO.File.WriteAllText(file, xml)
+        Using d As New Dialogs(file), f As New frmXMLCogoPointImporter(type)
             f.Show()
             f.btnOpen.PerformClick()
-            f.cboCogoPointType.Text = "ZENRATOR Cogo Point" : f.cboDefaultPointStyle.Text = "Default"
-            f.chkSyncOnly.Checked = False : f.chkAddAttributes.Checked = False
+            f.cboCogoPointType.Text = "ZENRATOR Cogo Point"
             f.btnImport.PerformClick()
         End Using
-        Dim pts = DrawingPoints()
-        Assert.Equal(2, pts.Count)
-        ' Both XML readers put a point's North first (as X) and its East second, for Civil 3D and own points alike.
-        Assert.Contains(pts, Function(p) p.X = 210 AndAlso p.Y = 110 AndAlso p.Z = 11.5)
-        Assert.Contains(BELVETECCogoPointManager.pointList, Function(p) p.pointDetails.code = "TREE")
+        Dim pt = DrawingPoints().Single()
+        Assert.Equal({2100.25, 6100.5, 10.5}, {pt.X, pt.Y, pt.Z})
+        Assert.Equal("TREE", BELVETECCogoPointManager.pointList.Single().pointDetails.code)
     End Sub
 
     ''' <summary>Points made the way the creating forms make them (createStaticCOGOPoint, then drawn and saved).</summary>
