@@ -8,13 +8,10 @@ Imports Autodesk.AutoCAD.ApplicationServices
 Public Class CogoPointJobsTests
     Implements IDisposable
 
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "p001-cogo-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly data As New TempData()
     Private ReadOnly previousDocument As Document = Core.Application.DocumentManager.MdiActiveDocument
 
     Public Sub New()
-        Directory.CreateDirectory(dir)
-        ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
-        ardLibraries.modPublics.zdat.filePaths.commonFolder = Path.Combine(dir, "common")
         ' A drawing with the point symbol block SURVEYPT, and one point style that inserts it on layer SURVEY.
         Dim db As New Database(True, True)
         Core.Application.DocumentManager.MdiActiveDocument = New Document(db)
@@ -54,21 +51,17 @@ Public Class CogoPointJobsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
-        ardLibraries.modPublics.zdat.filePaths.commonFolder = Nothing
         If previousDocument IsNot Nothing Then Core.Application.DocumentManager.MdiActiveDocument = previousDocument
         BELVETECCogoPointManager.pointList.Clear()
         BELVETECCogoPointManager.pointGroupList.Clear()
         BELVETECCogoPointManager.pointsToBeCreated.Clear()
-        Try
-            Directory.Delete(dir, True)
-        Catch
-        End Try
+        data.Dispose()
     End Sub
 
     <Fact>
     Public Sub Job001_16_PointGroupManagerAddsGroupByCodeRuleAndSavesIt()
         AddPoints(0, 0, 10, "TREE", 5, 0, 11, "FENCE", 10, 0, 12, "TREE")
-        Using g As New ModalGuard(DialogResult.Yes), f As New AJEBfrmCogoPointGroups
+        Using g As New Dialogs(DialogResult.Yes), f As New AJEBfrmCogoPointGroups
             f.Show()
             f.btnAdd.PerformClick()
             f.txtName.Text = "Trees"
@@ -90,8 +83,8 @@ Public Class CogoPointJobsTests
 
     <Fact>
     Public Sub Job001_24_GridPointsFillThePickedExtents()
-        Project("SURFACE GROUND", "S 0 0 100", "S 1000 0 200", "S 0 1000 100", "S 1000 1000 200")
-        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmCogoGridPoints
+        data.LoadDesign("SURFACE GROUND", "S 0 0 100", "S 1000 0 200", "S 0 1000 100", "S 1000 1000 200")
+        Using g As New Dialogs(), f As New AJEBfrmCogoGridPoints
             f.Show()
             f.cboSurfaceList.Text = "GROUND"
             Answer("100,200", "120,210")
@@ -111,7 +104,7 @@ Public Class CogoPointJobsTests
 
     <Fact>
     Public Sub Job001_28_QuadrantBearingCreatesPointAndChainsOn()
-        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmQuadrantBearing
+        Using g As New Dialogs(), f As New AJEBfrmQuadrantBearing
             f.Show()
             f.txtEasting.Text = "1000" : f.txtNorthing.Text = "5000" : f.txtElevation.Text = "12.5"
             f.cboDefaultPointStyle.Text = "Default" : f.cboQuadrant.Text = "South East" : f.txtBearing.Text = "30" : f.txtDistance.Text = "100" : f.txtCode.Text = "TREE"
@@ -185,7 +178,7 @@ Public Class CogoPointJobsTests
         Dim pts = AddPoints(0, 0, 5, "A", 10, 0, 6, "B")
         BELVETECCogoPointManager.deletePoints(New List(Of BELVETECCogoPoint) From {pts(1)})
         Assert.Equal(1, DrawingPoints().Count)
-        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmRecoverPoints
+        Using g As New Dialogs(), f As New AJEBfrmRecoverPoints
             f.Show()
             Assert.Equal(1, f.dgvPoints.Rows.Count)
             f.btnRecoverSelected.PerformClick()
@@ -217,7 +210,7 @@ Public Class CogoPointJobsTests
     Public Sub Job001_17_RenumberGivesTheGroupsPointsNumbersFromTheStart()
         AddPoints(0, 0, 10, "TREE", 5, 0, 11, "TREE", 10, 0, 12, "FENCE")
         Group("Trees", "TREE")
-        Using d As New Dialogs("100"), f As New AJEBfrmCogoPointGroups
+        Using d As New Dialogs(DialogResult.Yes, "100"), f As New AJEBfrmCogoPointGroups
             f.Show()
             f.SetToolStripMenuItem1.PerformClick()
             Assert.Contains("Renumber COGO Points", d.Captions)
@@ -236,7 +229,7 @@ Public Class CogoPointJobsTests
             Answer("500,600")
             f.btnOutputTable1.PerformClick()
         End Using
-        Dim file = Path.Combine(dir, "table.dwg")
+        Dim file = Path.Combine(data.Folder, "table.dwg")
         Core.Application.SaveDrawing(file)
         Dim table = System.IO.File.ReadAllLines(file).Single(Function(l) l.Contains("DatabaseServices.Table" & vbTab))
         Assert.Contains("[500,600,0]", table)
@@ -247,9 +240,9 @@ Public Class CogoPointJobsTests
 
     <Fact>
     Public Sub Job001_20_ImportReadsAPointFileIntoPointsInTheDrawing()
-        Dim file = Path.Combine(dir, "survey.csv")
+        Dim file = Path.Combine(data.Folder, "survey.csv")
         System.IO.File.WriteAllLines(file, {"P,N,E,Z,D", "1,200,100,10.5,TREE", "2,210,110,11.5,FENCE", "bad,line"})
-        Using d As New Dialogs(file), f As New AJEBfrmPointFileImport
+        Using d As New Dialogs(DialogResult.Yes, file), f As New AJEBfrmPointFileImport
             f.Show()
             f.cboFileFormat.Text = "PNEZD"
             f.chkIgnoreHeading.Checked = True
@@ -305,7 +298,7 @@ Public Class CogoPointJobsTests
     Public Sub Job001_31_HelmertFromTwoControlPairsMovesTheGroup()
         Dim pts = AddPoints(0, 0, 1, "CP", 10, 0, 1, "CP", 5, 5, 1, "CP")
         Group("Control", "CP")
-        Using d As New Dialogs(), f As New AJEBfrmTransformations
+        Using d As New Dialogs(DialogResult.Yes), f As New AJEBfrmTransformations
             f.Show()
             f.cboPointGroup.Text = "Control"
             ' Shift by (100, 200): the first two points are the control pairs.
@@ -330,7 +323,7 @@ Public Class CogoPointJobsTests
         ' A closed square traverse with a 0.04 misclosure in X on its last leg: Bowditch spreads it over the legs.
         Dim corners = {New ardLibraries.BELVETECGeom.point(0, 0, 0), New ardLibraries.BELVETECGeom.point(100, 0, 0), New ardLibraries.BELVETECGeom.point(100, 100, 0),
                        New ardLibraries.BELVETECGeom.point(0, 100, 0), New ardLibraries.BELVETECGeom.point(0.04, 0, 0)}
-        Using d As New Dialogs("TRAV"), f As New AJEBfrmTraverseEditor(corners.ToList())
+        Using d As New Dialogs(DialogResult.Yes, "TRAV"), f As New AJEBfrmTraverseEditor(corners.ToList())
             f.Show()
             f.btnCreatePoints.PerformClick()
         End Using
@@ -344,7 +337,7 @@ Public Class CogoPointJobsTests
     Public Sub Job001_18_OffsetMovesEveryPointOfTheGroupByTheDistance()
         Dim pts = AddPoints(0, 0, 1, "KB", 10, 0, 1, "KB", 50, 50, 1, "TREE")
         Group("Kerb", "KB")
-        Using d As New Dialogs("5", "90"), f As New AJEBfrmCogoPointGroups
+        Using d As New Dialogs(DialogResult.Yes, "5", "90"), f As New AJEBfrmCogoPointGroups
             f.Show()
             f.OffsetToolStripMenuItem.PerformClick()
             Assert.Contains("Offset COGO Points", d.Captions)
@@ -358,7 +351,7 @@ Public Class CogoPointJobsTests
 
     <Fact>
     Public Sub Job001_40_CodeSetEditorAddsATableWithACodeAndSavesIt()
-        Using d As New Dialogs("TREE"), f As New AJEBfrmCodeSetTable
+        Using d As New Dialogs(DialogResult.Yes, "TREE"), f As New AJEBfrmCodeSetTable
             f.Show()
             f.btnAdd.PerformClick()
             f.txtName.Text = "Survey"
@@ -373,8 +366,8 @@ Public Class CogoPointJobsTests
 
     <Fact>
     Public Sub Job001_25_PointsAtTheAlignmentsSectionsAtAnOffset()
-        Project("ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6")
-        Using d As New Dialogs(), f As New AJEBfrmCogoPointsInterval
+        data.LoadDesign("ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6")
+        Using d As New Dialogs(DialogResult.Yes), f As New AJEBfrmCogoPointsInterval
             f.Show()
             ' What the position dialog sets: 3 m off MC01, the level of the road.
             f.curPosition.horizontal = New BELVETECHorizontalReference With {.positionType = BELVETECEnums.positionReferenceType.fromAlignment, .referenceAlignment = "MC01", .offset = 3}
@@ -403,7 +396,7 @@ Public Class CogoPointJobsTests
             tr.AddNewlyCreatedDBObject(line, True)
             tr.Commit()
         End Using
-        Using d As New Dialogs(), f As New AJEBfrmLineArcCalculator
+        Using d As New Dialogs(DialogResult.Yes), f As New AJEBfrmLineArcCalculator
             f.Show()
             Answer(line.Handle.ToString())
             f.btnSelectPolyline.PerformClick()
@@ -427,7 +420,7 @@ Public Class CogoPointJobsTests
             tr.AddNewlyCreatedDBObject(lot, True)
             tr.Commit()
         End Using
-        Using d As New Dialogs(), f As New AJEBfrmCogoPointsFromPoly
+        Using d As New Dialogs(DialogResult.Yes), f As New AJEBfrmCogoPointsFromPoly
             f.Show()
             Answer(lot.Handle.ToString())
             f.btnSelectPolylines.PerformClick()
@@ -444,9 +437,9 @@ Public Class CogoPointJobsTests
     <InlineData(frmXMLCogoPointImporter.XMLFileType.JOB, "<JOBFile><Reductions><Point><ID>1</ID><Name>101</Name><Code>TREE</Code><Grid><North>6100.5</North><East>2100.25</East><Elevation>10.5</Elevation></Grid></Point></Reductions></JOBFile>")>
     <InlineData(frmXMLCogoPointImporter.XMLFileType.Leica, "<LandXML xmlns=""http://www.landxml.org/schema/LandXML-1.2""><CgPoints><CgPoint name=""101"" code=""TREE"">6100.5 2100.25 10.5</CgPoint></CgPoints></LandXML>")>
     Public Sub Job001_21_ControllerXmlPointsBecomeCogoPointsWithEastAsX(type As frmXMLCogoPointImporter.XMLFileType, xml As String)
-        Dim file = Path.Combine(dir, "survey.xml")
+        Dim file = Path.Combine(data.Folder, "survey.xml")
         System.IO.File.WriteAllText(file, xml)
-        Using d As New Dialogs(file), f As New frmXMLCogoPointImporter(type)
+        Using d As New Dialogs(DialogResult.Yes, file), f As New frmXMLCogoPointImporter(type)
             f.Show()
             f.btnOpen.PerformClick()
             f.cboCogoPointType.Text = "ZENRATOR Cogo Point"
@@ -494,13 +487,6 @@ Public Class CogoPointJobsTests
         Return Nothing
     End Function
 
-    ''' <summary>Loads a design (the host platform's project file) with the given lines.</summary>
-    Private Sub Project(ParamArray lines As String())
-        Dim file = Path.Combine(dir, "design.project")
-        System.IO.File.WriteAllLines(file, lines)
-        LANTERIXApi.LanterixProject.Load(file)
-    End Sub
-
     ''' <summary>Where the point symbols stand in the drawing's model space.</summary>
     Private Shared Function DrawingPoints() As List(Of Autodesk.AutoCAD.Geometry.Point3d)
         Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
@@ -521,44 +507,5 @@ Public Class CogoPointJobsTests
         Dim queue As New Queue(Of String)(answers)
         Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) If(queue.Count > 0, queue.Dequeue(), Nothing)
     End Sub
-
-    ''' <summary>Answers the modal windows that a job opens: a file dialog with the file, an input box with the next
-    ''' text, a message box with Yes (recording its caption).</summary>
-    Private Class Dialogs
-        Implements IDisposable
-        Private WithEvents ticker As New Timer With {.Interval = 50}
-        Private ReadOnly texts As Queue(Of String)
-        Private ReadOnly seen As New HashSet(Of Form)
-        Public ReadOnly Property Captions As New List(Of String)
-        Public Sub New(ParamArray texts As String())
-            Me.texts = New Queue(Of String)(texts)
-            ticker.Start()
-        End Sub
-        Private Shared Function All(c As Control) As IEnumerable(Of Control)
-            Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
-        End Function
-        Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
-            For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
-                ' A window is answered on the tick after it shows, once it has settled.
-                If seen.Add(f) Then Continue For
-                Captions.Add(f.Text)
-                Dim controls = All(f).ToList()
-                Dim go = controls.OfType(Of Button).FirstOrDefault(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", "")))
-                Dim box = controls.OfType(Of TextBox).FirstOrDefault(Function(t) t.Visible AndAlso Not t.ReadOnly)
-                If go IsNot Nothing Then
-                    controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = texts.Dequeue()
-                    go.PerformClick()
-                ElseIf box IsNot Nothing AndAlso texts.Count > 0 Then
-                    box.Text = texts.Dequeue()
-                    f.DialogResult = DialogResult.OK
-                Else
-                    f.DialogResult = DialogResult.Yes
-                End If
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            ticker.Dispose()
-        End Sub
-    End Class
 
 End Class

@@ -9,13 +9,10 @@ Imports Autodesk.AutoCAD.ApplicationServices
 Public Class CogoPointMaintenanceJobsTests
     Implements IDisposable
 
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "p001-cogom-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly data As New TempData()
     Private ReadOnly previousDocument As Document = Core.Application.DocumentManager.MdiActiveDocument
 
     Public Sub New()
-        Directory.CreateDirectory(dir)
-        ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
-        ardLibraries.modPublics.zdat.filePaths.commonFolder = Path.Combine(dir, "common")
         ShippedCommon.Fill()
         Dim db As New Database(True, True)
         Core.Application.DocumentManager.MdiActiveDocument = New Document(db)
@@ -38,16 +35,12 @@ Public Class CogoPointMaintenanceJobsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
-        ardLibraries.modPublics.zdat.filePaths.commonFolder = Nothing
         ' The other tests keep their own drawing and point lists.
         If previousDocument IsNot Nothing Then Core.Application.DocumentManager.MdiActiveDocument = previousDocument
         BELVETECCogoPointManager.pointList.Clear()
         BELVETECCogoPointManager.pointGroupList.Clear()
         BELVETECCogoPointManager.codeSetTableList.Clear()
-        Try
-            Directory.Delete(dir, True)
-        Catch
-        End Try
+        data.Dispose()
     End Sub
 
     <Fact>
@@ -98,7 +91,7 @@ Public Class CogoPointMaintenanceJobsTests
 
     <Fact>
     Public Sub Job001_40_PointStyleEditorAddsAStyleOnALayerAndSavesIt()
-        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmPointStyle
+        Using g As New Dialogs(), f As New AJEBfrmPointStyle
             f.Show()
             f.btnAdd.PerformClick()
             f.txtName.Text = "Kerb"
@@ -122,7 +115,7 @@ Public Class CogoPointMaintenanceJobsTests
         ' Two Civil 3D COGO points in the drawing: Civil 3D keeps them in its group "_All Points".
         ardLibraries.AJEBC3DCogoPointUtils.createCivil3DPoints(New List(Of ardLibraries.BELVETECGeom.point) From {
             New ardLibraries.BELVETECGeom.point(1, 2, 3, "KERB|g-1"), New ardLibraries.BELVETECGeom.point(4, 5, 6, "TREE|g-2")})
-        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmC3DToCSDPGManager
+        Using g As New Dialogs(), f As New AJEBfrmC3DToCSDPGManager
             f.Show()
             f.btnLinkAll.PerformClick()
             f.btnProcess.PerformClick()
@@ -156,10 +149,10 @@ Public Class CogoPointMaintenanceJobsTests
             New BELVETECPointGroupColumnStyle(40, 5, "Standard", 2, "TABLE", "TABLE", 1, 1, BELVETECTextAlign.left, 1),
             New List(Of BELVETECTableColType) From {BELVETECTableColType.codeName, BELVETECTableColType.pointCount}, New List(Of String) From {"Code", "Count"}, New List(Of String) From {"", ""}, False, False)
         style.ColumnWidths = New List(Of Double) From {40, 20}
-        Directory.CreateDirectory(Path.Combine(dir, "common", "Connect"))
+        Directory.CreateDirectory(Path.Combine(data.Folder, "common", "Connect"))
         BELVETECPointGroupTablesIO.writeTableStyles(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Connect\tableStyles.dat", New List(Of BELVETECPointGroupTableStyle) From {style})
         Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) "100,200"
-        Using g As New ModalGuard(DialogResult.OK), f As New AJEBfrmPGTableManager
+        Using g As New Dialogs(), f As New AJEBfrmPGTableManager
             f.Show()
             f.btnAddNew.PerformClick()
             f.cboCodeSet.Text = "Survey"
@@ -196,8 +189,8 @@ Public Class CogoPointMaintenanceJobsTests
             tr.AddNewlyCreatedDBObject(c, True)
             tr.Commit()
         End Using
-        Directory.CreateDirectory(Path.Combine(dir, "common", "Point Styles"))
-        symbolDb.SaveAs(Path.Combine(dir, "common", "Point Styles", "TREE.dwg"))
+        Directory.CreateDirectory(Path.Combine(data.Folder, "common", "Point Styles"))
+        symbolDb.SaveAs(Path.Combine(data.Folder, "common", "Point Styles", "TREE.dwg"))
         Dim treeFormat As New BELVETECPointFileFormat With {.name = "Tree", .delimitedByChar = " "}
         treeFormat.ColumnList.AddRange({New BELVETECCogoPointTypes.fileColumnProperty("Code", "Code"), New BELVETECCogoPointTypes.fileColumnProperty("Diameter", "Diameter")})
         treeFormat.propertyList.Add(New BELVETECCogoPointTypes.pointProperty("Diameter", "", ".001", False, 1, "None", "None", "None", "", "", "", "", "Diameter"))
@@ -210,7 +203,7 @@ Public Class CogoPointMaintenanceJobsTests
         Next
         BELVETECCogoPointManager.pointGroupList.Add(New BELVETECCogoPointGroup("Trees") With {.includeAllPoints = True})
         ' The user adds a symbol "Trees", picks the group, adds a block row (one parameter, XY scale from the diameter) and creates.
-        Using t As New Typist("Trees"), f As New AJEBfrmMultiPointSymbol
+        Using t As New Dialogs("Trees"), f As New AJEBfrmMultiPointSymbol
             f.Show()
             f.btnAddNew.PerformClick()
             f.cboPointGroups.Text = "Trees"
@@ -234,25 +227,5 @@ Public Class CogoPointMaintenanceJobsTests
         AJEBMultiPointSymbolManager.read(ardLibraries.modPublics.zdat.filePaths.datafolder & "multiSymbols.dat")
         Assert.Equal("TREE", AJEBMultiPointSymbolManager.getMultiSymbol("Trees").SymbolList.Single().BlockName)
     End Sub
-
-    ''' <summary>Answers an InputBox: types Answer into its text box and presses OK.</summary>
-    Private Class Typist
-        Implements IDisposable
-        Private WithEvents ticker As New Timer With {.Interval = 50}
-        Private ReadOnly answer As String
-        Public Sub New(answer As String)
-            Me.answer = answer
-            ticker.Start()
-        End Sub
-        Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
-            For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                For Each box In f.Controls.OfType(Of TextBox)() : box.Text = answer : Next
-                f.DialogResult = DialogResult.OK
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            ticker.Dispose()
-        End Sub
-    End Class
 
 End Class

@@ -5,69 +5,6 @@ Imports System.Windows.Forms
 ' 001-C Model Viewer: each job run from the window as the host opens it (New, Init, Show -> LoadModelViewer).
 Public Class ModelViewerJobsTests
 
-    ' Answers the modal windows a job shows: a file dialog gets the next queued file (and filter index), every
-    ' other window (message box, input box, dialog form) is recorded by its caption and closed with Answer.
-    Private Class Dialogs
-        Implements IDisposable
-        Private WithEvents ticker As New Timer With {.Interval = 50}
-        Public ReadOnly Files As New Queue(Of Tuple(Of String, Integer))
-        Public ReadOnly Captions As New List(Of String)
-        Public Answer As DialogResult = DialogResult.OK
-        Public Act As Func(Of Form, Boolean)
-        Private ReadOnly handled As New HashSet(Of Form)
-        Public Sub New(ParamArray files As Tuple(Of String, Integer)())
-            For Each f In files : Me.Files.Enqueue(f) : Next
-            ' Mono's file dialog starts in the desktop folder and refuses to save while it is missing.
-            Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
-            ticker.Start()
-        End Sub
-        Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
-            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                If Not handled.Add(f) Then Continue For
-                Captions.Add(f.Text)
-                Dim combos = f.Controls.OfType(Of ComboBox)().ToList()
-                If f.GetType().Name = "DialogForm" AndAlso Files.Count > 0 AndAlso combos.Count >= 2 Then
-                    Dim file = Files.Dequeue()
-                    If file.Item2 > 0 Then combos(0).SelectedIndex = file.Item2 - 1
-                    combos(1).Text = file.Item1
-                    ' Clicked after this tick returns, so that a message the click raises is answered too.
-                    f.BeginInvoke(New Action(AddressOf f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick))
-                ElseIf Act IsNot Nothing Then
-                    ' The form is filled in by the test after this tick returns; what it does not close gets Answer.
-                    f.BeginInvoke(New Action(Sub() If Not Act(f) Then f.DialogResult = Answer))
-                Else
-                    f.DialogResult = Answer
-                End If
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            ticker.Dispose()
-        End Sub
-    End Class
-
-    Private Shared Function OpenViewer(dir As String) As AJEBfrmVisualisation
-        ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
-        ShippedCommon.Fill()
-        Dim project = Path.Combine(dir, "site.project")
-        File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2",
-                                     "SURFACE EXIST", "S 990 4990 99", "S 1130 4990 100", "S 1130 5040 101", "S 990 5040 100", "S 1060 5010 99.5",
-                                     "EXISTING EXIST"})
-        LANTERIXApi.LanterixProject.Load(project)
-        Dim form As New AJEBfrmVisualisation()
-        form.Init()
-        Using g As New ModalGuard(DialogResult.OK)
-            form.Show()
-            Application.DoEvents()
-        End Using
-        Return form
-    End Function
-
-    Private Shared Function NewDir() As String
-        Dim dir = Path.Combine(Path.GetTempPath(), "mvjobs-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Return dir
-    End Function
-
     Private Shared Function Item(form As AJEBfrmVisualisation, tab As String, text As String) As RibbonItem
         Return form.Ribbon1.Tabs.First(Function(t) t.Text = tab).Panels.SelectMany(Function(p) p.Items).First(Function(x) x.Text = text)
     End Function
@@ -84,14 +21,14 @@ Public Class ModelViewerJobsTests
 
     <Fact>
     Public Sub Job001_42_ViewerLoadsTheDesignsSurfaceAndRefreshRebuildsIt()
-        Dim dir = NewDir()
+        Dim data As New TempData()
         Try
-            Using form = OpenViewer(dir)
+            Using form = data.OpenViewer()
                 ' Shown -> LoadModelViewer: the ribbon is built and the existing surface is meshed into the scene.
                 Assert.Equal("Home", form.Ribbon1.Tabs(0).Text)
                 Assert.NotEmpty(Meshes(form))
                 Assert.Equal({99.0, 101.0}, ZRange(form))
-                Dim dat = Path.Combine(dir, "data", "modelViewer.dat")
+                Dim dat = ardLibraries.modPublics.zdat.filePaths.datafolder & "modelViewer.dat"
                 Assert.True(File.Exists(dat))
                 ' "Refresh Model" rebuilds the scene from the same design and marks the run complete.
                 form.eyeVisualisation.Entities.Clear()
@@ -102,15 +39,15 @@ Public Class ModelViewerJobsTests
                 form.Close()
             End Using
         Finally
-            Directory.Delete(dir, True)
+            data.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_44_ExaggerationScalesTheSurfaceHeights()
-        Dim dir = NewDir()
+        Dim data As New TempData()
         Try
-            Using form = OpenViewer(dir)
+            Using form = data.OpenViewer()
                 Assert.Equal({99.0, 101.0}, ZRange(form))
                 DirectCast(Item(form, "Home", "Exaggeration"), RibbonComboBox).TextBoxText = "3"
                 Assert.Equal(3, BELVETECVisLocalMVSettings.Exaggeration)
@@ -119,18 +56,18 @@ Public Class ModelViewerJobsTests
             End Using
         Finally
             BELVETECVisLocalMVSettings.Exaggeration = 1
-            Directory.Delete(dir, True)
+            data.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_61_ScreenshotIsSavedAsAnImage()
-        Dim dir = NewDir()
+        Dim data As New TempData()
         Try
-            Using form = OpenViewer(dir)
-                Dim shot = Path.Combine(dir, "shot.bmp")
+            Using form = data.OpenViewer()
+                Dim shot = Path.Combine(data.Folder, "shot.bmp")
                 form.SaveFileDialog1.FileName = shot
-                Using d As New Dialogs(Tuple.Create(shot, 0))
+                Using d As New Dialogs(Dialogs.Keep, shot)
                     DirectCast(Item(form, "Outputs", "Screenshot"), RibbonButton).PerformClick()
                 End Using
                 Using img = System.Drawing.Image.FromFile(shot)
@@ -138,18 +75,18 @@ Public Class ModelViewerJobsTests
                 End Using
             End Using
         Finally
-            Directory.Delete(dir, True)
+            data.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_62_SceneExportsToObjStlAndModelReviewAndReadsBack()
-        Dim dir = NewDir()
+        Dim data As New TempData()
         Try
-            Using form = OpenViewer(dir)
+            Using form = data.OpenViewer()
                 Dim triangles = Meshes(form).Sum(Function(m) m.Triangles.Length)
-                Dim obj = Path.Combine(dir, "scene.obj"), stl = Path.Combine(dir, "scene.stl"), mvr = Path.Combine(dir, "scene.mvr")
-                Using d As New Dialogs(Tuple.Create(obj, 1), Tuple.Create(stl, 2), Tuple.Create(mvr, 8))
+                Dim obj = Path.Combine(data.Folder, "scene.obj"), stl = Path.Combine(data.Folder, "scene.stl"), mvr = Path.Combine(data.Folder, "scene.mvr")
+                Using d As New Dialogs(obj, stl, mvr)
                     For i = 1 To 3
                         DirectCast(Item(form, "Outputs", "Export"), RibbonButton).PerformClick()
                         Application.DoEvents()
@@ -166,15 +103,15 @@ Public Class ModelViewerJobsTests
                 Assert.Equal(triangles, readMvr.Entities.OfType(Of devDept.Eyeshot.Entities.Mesh)().Sum(Function(m) m.Triangles.Length))
             End Using
         Finally
-            Directory.Delete(dir, True)
+            data.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_58_LabelAddedAtAPickedPointShowsTheSurfaceElevation()
-        Dim dir = NewDir()
+        Dim data As New TempData()
         Try
-            Using form = OpenViewer(dir)
+            Using form = data.OpenViewer()
                 DirectCast(Item(form, "Labels", "Labels OFF"), RibbonButton).PerformClick()
                 Assert.True(BELVETECVisLocalMVSettings.ShowLabels)
                 Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) "1060,5010"
@@ -182,15 +119,12 @@ Public Class ModelViewerJobsTests
                 AJEBclsVisLabels.LabelStylePath = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation\Label Styles\"
                 Directory.CreateDirectory(AJEBclsVisLabels.LabelStylePath)
                 Call New BELVETECVisLabelStyle("Plain", "Arial, 10pt", 10, "Regular", 0, 0, 0, False, 255, 255, 255, 0).SaveStyle()
-                Using d As New Dialogs With {.Act = Function(f)
-                                                        Dim add = TryCast(f, AJEBfrmVisAddLabel)
-                                                        If add Is Nothing Then Return False
-                                                        add.cboType.Text = "Elevation"
-                                                        add.cboLabelStyle.Text = "Plain"
-                                                        add.btnPickPoint.PerformClick()
-                                                        add.btnAddLabel.PerformClick()
-                                                        Return True
-                                                    End Function}
+                Using d = Dialogs.Working(Of AJEBfrmVisAddLabel)(Sub(add)
+                                                                     add.cboType.Text = "Elevation"
+                                                                     add.cboLabelStyle.Text = "Plain"
+                                                                     add.btnPickPoint.PerformClick()
+                                                                     add.btnAddLabel.PerformClick()
+                                                                 End Sub)
                     DirectCast(Item(form, "Labels", "Add"), RibbonButton).PerformClick()
                 End Using
                 ' Kept beside the road name label, drawn, and saved: loading the list again brings it back.
@@ -203,23 +137,20 @@ Public Class ModelViewerJobsTests
             End Using
         Finally
             Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
-            Directory.Delete(dir, True)
+            data.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_52_HecRasExportWritesTheSurfaceAsAGeoTiffGrid()
-        Dim dir = NewDir()
+        Dim data As New TempData()
         Try
-            Using form = OpenViewer(dir)
-                Dim tif = Path.Combine(dir, "exist.tif")
-                Using d As New Dialogs(Tuple.Create(tif, 0)) With {.Act = Function(f)
-                                                                               Dim pick = TryCast(f, AJEBfrmSurfaceSelect)
-                                                                               If pick Is Nothing Then Return False
-                                                                               pick.lstSurfaceList.SelectedIndex = 0
-                                                                               pick.btnSelect.PerformClick()
-                                                                               Return True
-                                                                           End Function}
+            Using form = data.OpenViewer()
+                Dim tif = Path.Combine(data.Folder, "exist.tif")
+                Using d = Dialogs.Working(Of AJEBfrmSurfaceSelect)(Sub(pick)
+                                                                       pick.lstSurfaceList.SelectedIndex = 0
+                                                                       pick.btnSelect.PerformClick()
+                                                                   End Sub, tif)
                     DirectCast(Item(form, "Analysis", "Export"), RibbonButton).PerformClick()
                 End Using
                 Using t = BitMiracle.LibTiff.Classic.Tiff.Open(tif, "r")
@@ -229,7 +160,7 @@ Public Class ModelViewerJobsTests
                 End Using
             End Using
         Finally
-            Directory.Delete(dir, True)
+            data.Dispose()
         End Try
     End Sub
 

@@ -6,33 +6,6 @@ Imports System.Windows.Forms
 ' (New AJEBfrmVisualisation, Init, Show -> LoadModelViewer) on a design loaded with LanterixProject.Load.
 Public Class ModelViewerOutputJobsTests
 
-    Private Shared Function OpenViewer(dir As String, ParamArray more As String()) As AJEBfrmVisualisation
-        ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data") & Path.DirectorySeparatorChar
-        ShippedCommon.Fill()
-        Dim project = Path.Combine(dir, "site.project")
-        File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2",
-                                     "SURFACE EXIST", "S 990 4990 99", "S 1130 4990 100", "S 1130 5040 101", "S 990 5040 100", "S 1060 5010 99.5",
-                                     "EXISTING EXIST"}.Concat(more))
-        LANTERIXApi.LanterixProject.Load(project)
-        Dim form As New AJEBfrmVisualisation()
-        form.Init()
-        Using g As New ModalGuard(DialogResult.OK)
-            form.Show()
-            Application.DoEvents()
-        End Using
-        Return form
-    End Function
-
-    Private Shared Sub InTempDir(body As Action(Of String))
-        Dim dir = Path.Combine(Path.GetTempPath(), "mvout-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Try
-            body(dir)
-        Finally
-            Directory.Delete(dir, True)
-        End Try
-    End Sub
-
     ' A right click in the viewport over the plan point (x, y) of the design, as the user picks a road, after
     ' zooming to the design surface (the base surface reaches far beyond the site).
     Private Shared Sub RightClick(form As AJEBfrmVisualisation, x As Double, y As Double)
@@ -42,33 +15,6 @@ Public Class ModelViewerOutputJobsTests
         Dim args As New MouseEventArgs(MouseButtons.Right, 1, CInt(s.X), CInt(v.ClientSize.Height - s.Y), 0)
         GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {args})
     End Sub
-
-    ' Works a modal window of type T that a job opens (the action gets it) and answers every other modal
-    ' window (message boxes) with OK, recording its caption.
-    Private Class OnModal(Of T As Form)
-        Implements IDisposable
-        Private WithEvents ticker As New Timer With {.Interval = 50}
-        Private ReadOnly work As Action(Of T)
-        Private ReadOnly seen As New HashSet(Of Form)
-        Public ReadOnly Captions As New List(Of String)
-        Public Sub New(work As Action(Of T))
-            Me.work = work
-            ticker.Start()
-        End Sub
-        Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
-            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso seen.Add(x)).ToList()
-                If TypeOf f Is T Then
-                    f.BeginInvoke(New Action(Sub() work(DirectCast(f, T))))
-                Else
-                    Captions.Add(f.Text)
-                    f.DialogResult = DialogResult.OK
-                End If
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            ticker.Dispose()
-        End Sub
-    End Class
 
     Private Shared Function Item(form As AJEBfrmVisualisation, tab As String, text As String) As RibbonItem
         Return form.Ribbon1.Tabs.First(Function(t) t.Text = tab).Panels.SelectMany(Function(p) p.Items).First(Function(x) x.Text = text)
@@ -86,149 +32,139 @@ Public Class ModelViewerOutputJobsTests
 
     <Fact>
     Public Sub Job001_64_ViewerObjectIsWrittenToTheDrawingAsItsBlock()
-        InTempDir(Sub(dir)
-                      Dim common = Path.Combine(dir, "common") & Path.DirectorySeparatorChar
-                      ardLibraries.modPublics.zdat.filePaths.commonFolder = common
-                      ' The user's CAD block for the object (a drawing file of the CAD stand-in) in the install's block folder.
-                      Directory.CreateDirectory(common & "Visualisation\Blocks")
-                      Dim blockDb As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
-                      blockDb.SaveAs(common & "Visualisation\Blocks\tree.dwg")
-                      Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
-                      Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
-                      AJEBCADUtilities.createLayers(New List(Of String) From {"TREES"})
-                      Try
-                          Using form = OpenViewer(dir)
-                              ' A tree placed in the scene at (1050, 5020) from its STL file, as the object import does (the only object).
-                              AJEBclsVisObjects.ObjectList.Clear()
-                              Dim stl = Path.Combine(dir, "tree.stl")
-                              File.WriteAllLines(stl, {"solid t", "facet normal 0 0 1", "outer loop", "vertex 0 0 0", "vertex 1 0 0", "vertex 0 1 2", "endloop", "endfacet", "endsolid t"})
-                              Dim tree3d As New SolmeFenObject With {.BlockName = "tree", .Filename = stl, .StartX = 1050, .StartY = 5020, .StartZ = 100, .ScaleX = 1, .ScaleY = 1, .ScaleZ = 1}
-                              tree3d.position.horizontal.pointLocation.X = 1050
-                              tree3d.position.horizontal.pointLocation.Y = 5020
-                              tree3d.position.vertical.elevation = 100
-                              AJEBclsVisObjects.CreateBlockReference(tree3d, form.eyeVisualisation, False, False, False, False)
-                              ' Outputs "CAD Output": objects ticked, the tree row on layer TREES with block "tree", Output.
-                              Using m As New OnModal(Of AJEBfrmVisCADOutput)(Sub(f)
-                                                                                  f.chkObjects.Checked = True
-                                                                                  Dim row = f.dgvObjTable.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(1).Value) = "tree.stl")
-                                                                                  row.Cells(2).Value = "TREES"
-                                                                                  row.Cells(3).Value = "tree"
-                                                                                  f.btnOutput.PerformClick()
-                                                                              End Sub)
-                                  DirectCast(Item(form, "Outputs", "CAD Output"), RibbonButton).PerformClick()
-                                  Assert.Empty(m.Captions)
-                              End Using
-                              Dim tree = Assert.Single(Drawn(Of Autodesk.AutoCAD.DatabaseServices.BlockReference)())
-                              Assert.Equal("tree", tree.Name)
-                              Assert.Equal("TREES", tree.Layer)
-                              Assert.Equal(1050, tree.Position.X, 6)
-                              Assert.Equal(5020, tree.Position.Y, 6)
-                          End Using
-                      Finally
-                          ardLibraries.modPublics.zdat.filePaths.commonFolder = Nothing
-                      End Try
-                  End Sub)
+        Using data As New TempData()
+            Dim common = ardLibraries.modPublics.zdat.filePaths.commonFolder
+            ' The user's CAD block for the object (a drawing file of the CAD stand-in) in the install's block folder.
+            Directory.CreateDirectory(common & "Visualisation\Blocks")
+            Dim blockDb As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
+            blockDb.SaveAs(common & "Visualisation\Blocks\tree.dwg")
+            Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
+            Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
+            AJEBCADUtilities.createLayers(New List(Of String) From {"TREES"})
+            Using form = data.OpenViewer()
+                ' A tree placed in the scene at (1050, 5020) from its STL file, as the object import does (the only object).
+                AJEBclsVisObjects.ObjectList.Clear()
+                Dim stl = Path.Combine(data.Folder, "tree.stl")
+                File.WriteAllLines(stl, {"solid t", "facet normal 0 0 1", "outer loop", "vertex 0 0 0", "vertex 1 0 0", "vertex 0 1 2", "endloop", "endfacet", "endsolid t"})
+                Dim tree3d As New SolmeFenObject With {.BlockName = "tree", .Filename = stl, .StartX = 1050, .StartY = 5020, .StartZ = 100, .ScaleX = 1, .ScaleY = 1, .ScaleZ = 1}
+                tree3d.position.horizontal.pointLocation.X = 1050
+                tree3d.position.horizontal.pointLocation.Y = 5020
+                tree3d.position.vertical.elevation = 100
+                AJEBclsVisObjects.CreateBlockReference(tree3d, form.eyeVisualisation, False, False, False, False)
+                ' Outputs "CAD Output": objects ticked, the tree row on layer TREES with block "tree", Output.
+                Using m = Dialogs.Working(Of AJEBfrmVisCADOutput)(Sub(f)
+                                                                      f.chkObjects.Checked = True
+                                                                      Dim row = f.dgvObjTable.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(1).Value) = "tree.stl")
+                                                                      row.Cells(2).Value = "TREES"
+                                                                      row.Cells(3).Value = "tree"
+                                                                      f.btnOutput.PerformClick()
+                                                                  End Sub)
+                    DirectCast(Item(form, "Outputs", "CAD Output"), RibbonButton).PerformClick()
+                    Assert.Equal({"CAD Output"}, m.Captions)
+                End Using
+                Dim tree = Assert.Single(Drawn(Of Autodesk.AutoCAD.DatabaseServices.BlockReference)())
+                Assert.Equal("tree", tree.Name)
+                Assert.Equal("TREES", tree.Layer)
+                Assert.Equal(1050, tree.Position.X, 6)
+                Assert.Equal(5020, tree.Position.Y, 6)
+            End Using
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_65_PickedRoadGoesToTheHostAndSectionDesignStaysBehindTheLicence()
-        InTempDir(Sub(dir)
-                      Dim calls As New List(Of String)
-                      LANTERIXApi.OpenLANTERIXCommand.Handler = Sub(c, a) calls.Add(c & " " & String.Join(" ", a))
-                      Try
-                          Using form = OpenViewer(dir)
-                              RightClick(form, 1030, 5002)
-                              Assert.Equal("MC01", form.SelAlignmentName)
-                              Assert.InRange(form.SelChainage, 29.5, 30.5)
-                              form.ContextMenuStrip1.Close()
-                              For Each menuItem In {form.ToolStripMenuItem1, form.ToolStripMenuItem5, form.ToolStripMenuItem6, form.ModelBuilderToolStripMenuItem}
-                                  menuItem.PerformClick()
-                              Next
-                              Assert.Equal({"openVGE MC01", "openLongSectionPlot MC01", "openCrossSectionPlot MC01", "openModelBuilder "}, calls)
-                              ' Section design and design data edits are refused without a licence: no form opens.
-                              form.ToolStripMenuItem8.PerformClick()
-                              form.InsertSectionToolStripMenuItem1.PerformClick()
-                              Assert.Null(BELVETECVisDesignData.xSectDesignForm)
-                              Assert.Empty(Application.OpenForms.OfType(Of AJEBfrmCrossSectionDesign)())
-                          End Using
-                      Finally
-                          LANTERIXApi.OpenLANTERIXCommand.Handler = Nothing
-                      End Try
-                  End Sub)
+        Using data As New TempData()
+            Dim calls As New List(Of String)
+            LANTERIXApi.OpenLANTERIXCommand.Handler = Sub(c, a) calls.Add(c & " " & String.Join(" ", a))
+            Try
+                Using form = data.OpenViewer()
+                    RightClick(form, 1030, 5002)
+                    Assert.Equal("MC01", form.SelAlignmentName)
+                    Assert.InRange(form.SelChainage, 29.5, 30.5)
+                    form.ContextMenuStrip1.Close()
+                    For Each menuItem In {form.ToolStripMenuItem1, form.ToolStripMenuItem5, form.ToolStripMenuItem6, form.ModelBuilderToolStripMenuItem}
+                        menuItem.PerformClick()
+                    Next
+                    Assert.Equal({"openVGE MC01", "openLongSectionPlot MC01", "openCrossSectionPlot MC01", "openModelBuilder "}, calls)
+                    ' Section design and design data edits are refused without a licence: no form opens.
+                    form.ToolStripMenuItem8.PerformClick()
+                    form.InsertSectionToolStripMenuItem1.PerformClick()
+                    Assert.Null(BELVETECVisDesignData.xSectDesignForm)
+                    Assert.Empty(Application.OpenForms.OfType(Of AJEBfrmCrossSectionDesign)())
+                End Using
+            Finally
+                LANTERIXApi.OpenLANTERIXCommand.Handler = Nothing
+            End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_63_SurfaceIntersectDrawsWhereTwoSurfacesMeet()
-        InTempDir(Sub(dir)
-                      ' A flat surface at 100 and one rising 1 in 100 eastwards through 100 at x = 1060: they meet on x = 1060.
-                      Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
-                      Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
-                      Using form = OpenViewer(dir, "SURFACE FLAT", "S 1000 4995 100", "S 1120 4995 100", "S 1120 5035 100", "S 1000 5035 100",
-                                             "SURFACE TILT", "S 1000 4995 99.4", "S 1120 4995 100.6", "S 1120 5035 100.6", "S 1000 5035 99.4")
-                          Using m As New OnModal(Of AJEBfrmVisOutputMeshIntersect)(Sub(f)
-                                                                                      f.cboSurface1.Text = "FLAT"
-                                                                                      f.cboSurface2.Text = "TILT"
-                                                                                      f.chkCreate2D.Checked = True
-                                                                                      f.cboLayerList2.Text = "MEET2D"
-                                                                                      f.chkCreate3D.Checked = True
-                                                                                      f.cboLayerList1.Text = "MEET3D"
-                                                                                      f.btnAddLabel.PerformClick()
-                                                                                  End Sub)
-                              DirectCast(Item(form, "Outputs", "Surface Intersect"), RibbonButton).PerformClick()
-                              Assert.Empty(m.Captions)
-                          End Using
-                          Dim lines2d = Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline)()
-                          Dim lines3d = Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline3d)()
-                          ' One line along x = 1060 across the surfaces: in plan on MEET2D, at its level 100 on MEET3D.
-                          Dim plan = Assert.Single(lines2d)
-                          Dim level = Assert.Single(lines3d)
-                          Assert.Equal({"MEET2D", "MEET3D"}, {plan.Layer, level.Layer})
-                          For Each p In {plan.StartPoint, plan.EndPoint, level.StartPoint, level.EndPoint}
-                              Assert.Equal(1060, p.X, 6)
-                          Next
-                          Assert.Equal({4995.0, 5035.0}, {plan.StartPoint.Y, plan.EndPoint.Y}.OrderBy(Function(y) y).Select(Function(y) Math.Round(y, 6)))
-                          Assert.Equal({100.0, 100.0}, {level.StartPoint.Z, level.EndPoint.Z}.Select(Function(z) Math.Round(z, 6)))
-                      End Using
-                  End Sub)
+        Using data As New TempData()
+            ' A flat surface at 100 and one rising 1 in 100 eastwards through 100 at x = 1060: they meet on x = 1060.
+            Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
+            Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
+            Using form = data.OpenViewer("SURFACE FLAT", "S 1000 4995 100", "S 1120 4995 100", "S 1120 5035 100", "S 1000 5035 100",
+                                   "SURFACE TILT", "S 1000 4995 99.4", "S 1120 4995 100.6", "S 1120 5035 100.6", "S 1000 5035 99.4")
+                Using m = Dialogs.Working(Of AJEBfrmVisOutputMeshIntersect)(Sub(f)
+                                                                                f.cboSurface1.Text = "FLAT"
+                                                                                f.cboSurface2.Text = "TILT"
+                                                                                f.chkCreate2D.Checked = True
+                                                                                f.cboLayerList2.Text = "MEET2D"
+                                                                                f.chkCreate3D.Checked = True
+                                                                                f.cboLayerList1.Text = "MEET3D"
+                                                                                f.btnAddLabel.PerformClick()
+                                                                            End Sub)
+                    DirectCast(Item(form, "Outputs", "Surface Intersect"), RibbonButton).PerformClick()
+                    Assert.Equal({"Surface Intersect"}, m.Captions)
+                End Using
+                Dim lines2d = Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline)()
+                Dim lines3d = Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline3d)()
+                ' One line along x = 1060 across the surfaces: in plan on MEET2D, at its level 100 on MEET3D.
+                Dim plan = Assert.Single(lines2d)
+                Dim level = Assert.Single(lines3d)
+                Assert.Equal({"MEET2D", "MEET3D"}, {plan.Layer, level.Layer})
+                For Each p In {plan.StartPoint, plan.EndPoint, level.StartPoint, level.EndPoint}
+                    Assert.Equal(1060, p.X, 6)
+                Next
+                Assert.Equal({4995.0, 5035.0}, {plan.StartPoint.Y, plan.EndPoint.Y}.OrderBy(Function(y) y).Select(Function(y) Math.Round(y, 6)))
+                Assert.Equal({100.0, 100.0}, {level.StartPoint.Z, level.EndPoint.Z}.Select(Function(z) Math.Round(z, 6)))
+            End Using
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_63_SurfacePasteCombinesSurfacesIntoANewOne()
-        InTempDir(Sub(dir)
-                      Try
-                          Using form = OpenViewer(dir, "SURFACE FLAT", "S 1000 4995 100", "S 1120 4995 100", "S 1120 5035 100", "S 1000 5035 100",
-                                                 "SURFACE PATCH", "S 1040 5005 101", "S 1080 5005 101", "S 1080 5025 101", "S 1040 5025 101")
-                              ' Outputs "Surface Paste", a new paste group, FLAT then PATCH added through the surface picker, Build.
-                              DirectCast(Item(form, "Outputs", "Surface Paste"), RibbonButton).PerformClick()
-                              Using f = Application.OpenForms.OfType(Of AJEBfrmPasteSurfaces)().Single()
-                                  f.btnAdd.PerformClick()
-                                  Using m As New OnModal(Of AJEBfrmSurfaceSelect)(Sub(sel)
-                                                                                     sel.lstSurfaceList.SelectedItems.Add("FLAT")
-                                                                                     sel.lstSurfaceList.SelectedItems.Add("PATCH")
-                                                                                     sel.btnSelect.PerformClick()
-                                                                                 End Sub)
-                                      f.btnAddSurface.PerformClick()
-                                  End Using
-                                  f.btnBuild.PerformClick()
-                              End Using
-                              ' The new host surface holds the outer surface's corners at 100 and the pasted patch at 101 on top.
-                              Dim surfaces = ardLibraries.modPublics.zdat.mysurface
-                              Dim pasted = surfaces.findSurface("PST-Unnamed Pasted Surface")
-                              Assert.NotEqual(0, pasted)
-                              Dim pts = surfaces.getSurfaceByNo(pasted).points
-                              Dim onPatch = Function(q As ardLibraries.BELVETECGeom.point) q.X >= 1040 - 0.001 AndAlso q.X <= 1080.001 AndAlso q.Y >= 5005 - 0.001 AndAlso q.Y <= 5025.001
-                              For Each c In {Tuple.Create(1040, 5005), Tuple.Create(1080, 5005), Tuple.Create(1080, 5025), Tuple.Create(1040, 5025)}
-                                  Assert.Contains(pts, Function(q) Math.Abs(q.X - c.Item1) < 0.001 AndAlso Math.Abs(q.Y - c.Item2) < 0.001 AndAlso Math.Abs(q.Z - 101) < 0.001)
-                              Next
-                              Assert.Equal({100.0}, pts.Where(Function(q) Not onPatch(q)).Select(Function(q) Math.Round(q.Z, 6)).Distinct())
-                              Assert.Contains(pts, Function(q) Math.Abs(q.X - 1000) < 0.001 AndAlso Math.Abs(q.Y - 4995) < 0.001)
-                              Assert.Equal(101, surfaces.getHeight(pasted, 1060, 5015), 6)
-                          End Using
-                      Finally
-                          ' The host keeps a surface the plug-in made beyond a project load: it goes with this test.
-                          ardLibraries.modPublics.zdat.mysurface.surfaces.RemoveAll(Function(e) e.name.StartsWith("PST-"))
-                      End Try
-                  End Sub)
+        Using data As New TempData()
+            Using form = data.OpenViewer("SURFACE FLAT", "S 1000 4995 100", "S 1120 4995 100", "S 1120 5035 100", "S 1000 5035 100",
+                                   "SURFACE PATCH", "S 1040 5005 101", "S 1080 5005 101", "S 1080 5025 101", "S 1040 5025 101")
+                ' Outputs "Surface Paste", a new paste group, FLAT then PATCH added through the surface picker, Build.
+                DirectCast(Item(form, "Outputs", "Surface Paste"), RibbonButton).PerformClick()
+                Using f = Application.OpenForms.OfType(Of AJEBfrmPasteSurfaces)().Single()
+                    f.btnAdd.PerformClick()
+                    Using m = Dialogs.Working(Of AJEBfrmSurfaceSelect)(Sub(sel)
+                                                                           sel.lstSurfaceList.SelectedItems.Add("FLAT")
+                                                                           sel.lstSurfaceList.SelectedItems.Add("PATCH")
+                                                                           sel.btnSelect.PerformClick()
+                                                                       End Sub)
+                        f.btnAddSurface.PerformClick()
+                    End Using
+                    f.btnBuild.PerformClick()
+                End Using
+                ' The new host surface holds the outer surface's corners at 100 and the pasted patch at 101 on top.
+                Dim surfaces = ardLibraries.modPublics.zdat.mysurface
+                Dim pasted = surfaces.findSurface("PST-Unnamed Pasted Surface")
+                Assert.NotEqual(0, pasted)
+                Dim pts = surfaces.getSurfaceByNo(pasted).points
+                Dim onPatch = Function(q As ardLibraries.BELVETECGeom.point) q.X >= 1040 - 0.001 AndAlso q.X <= 1080.001 AndAlso q.Y >= 5005 - 0.001 AndAlso q.Y <= 5025.001
+                For Each c In {Tuple.Create(1040, 5005), Tuple.Create(1080, 5005), Tuple.Create(1080, 5025), Tuple.Create(1040, 5025)}
+                    Assert.Contains(pts, Function(q) Math.Abs(q.X - c.Item1) < 0.001 AndAlso Math.Abs(q.Y - c.Item2) < 0.001 AndAlso Math.Abs(q.Z - 101) < 0.001)
+                Next
+                Assert.Equal({100.0}, pts.Where(Function(q) Not onPatch(q)).Select(Function(q) Math.Round(q.Z, 6)).Distinct())
+                Assert.Contains(pts, Function(q) Math.Abs(q.X - 1000) < 0.001 AndAlso Math.Abs(q.Y - 4995) < 0.001)
+                Assert.Equal(101, surfaces.getHeight(pasted, 1060, 5015), 6)
+            End Using
+        End Using
     End Sub
 
 End Class

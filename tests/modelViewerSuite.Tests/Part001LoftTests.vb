@@ -7,14 +7,7 @@ Public Class Part001LoftTests
 
     <Fact>
     Public Sub Job001_55_LoftSweepsTheSectionAlongTheStringsSections()
-        Dim dir = Path.Combine(Path.GetTempPath(), "p001-loft-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Try
-            ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
-            Dim project = Path.Combine(dir, "loft.project")
-            File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2"})
-            LANTERIXApi.LanterixProject.Load(project)
-
+        Using data As New TempData("ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2")
             ' The section: a 2 × 1 box drawn with its base point at (10, 10).
             Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
             Dim handle As String
@@ -42,21 +35,13 @@ Public Class Part001LoftTests
             Assert.Equal(0, mesh.Vertices(0).X, 6)
             Assert.Equal(100, mesh.Vertices(0).Z, 6)
             Assert.Equal(101.6, mesh.Vertices(6).Z, 6)
-        Finally
-            Directory.Delete(dir, True)
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_66_SubStringBuildsASectionPerChainageAndJoinsLayerCorners()
-        Dim dir = Path.Combine(Path.GetTempPath(), "p001-sub-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Try
-            ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
-            Dim project = Path.Combine(dir, "sub.project")
-            File.WriteAllLines(project, {"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2",
-                                         "TEMPLATE T1", "C C.L. 0 0", "C E1 3.5 -0.03", "USETEMPLATE MC01 T1", "LAYER MC01 C.L. E1 0.3 BASE"})
-            LANTERIXApi.LanterixProject.Load(project)
+        Using data As New TempData("ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2",
+                                   "TEMPLATE T1", "C C.L. 0 0", "C E1 3.5 -0.03", "USETEMPLATE MC01 T1", "LAYER MC01 C.L. E1 0.3 BASE")
             BELVETECViewerSession.curViewerManager = New BELVETECSubgradeViewerManager()
             Dim subModel As New BELVETECSubModel("Sub Model 1", "TotalModel", "", "")
             Dim subString As New BELVETECSubString("MC01", subModel)
@@ -77,9 +62,7 @@ Public Class Part001LoftTests
             Dim included = subString.SubBreaklinesList.Where(Function(b) Not b.IsOmitted And b.IncludeInSurface).ToList()
             Assert.Equal(included.Sum(Function(b) b.PointsList.Count), vertices.Count)
             Assert.Equal(vertices.Count - included.Count, breaklines.Count)
-        Finally
-            Directory.Delete(dir, True)
-        End Try
+        End Using
     End Sub
 
 End Class

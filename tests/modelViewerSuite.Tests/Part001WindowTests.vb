@@ -5,16 +5,9 @@ Imports System.Windows.Forms
 ' The windows part 001 lacked: the Model Viewer's layout (001-42) and the conformance report panels (001-78).
 Public Class Part001WindowTests
 
-    Private Shared Function tempDataFolder() As String
-        Dim dir = Path.Combine(Path.GetTempPath(), "p001-test-" & Guid.NewGuid().ToString("N"))
-        ardLibraries.modPublics.zdat.filePaths.datafolder = dir
-        Return dir
-    End Function
-
     <Fact>
     Public Sub Job001_42_ModelViewerWindowLaysOutRibbonViewMenuAndStatusBar()
-        Dim dir = tempDataFolder()
-        Try
+        Using data As New TempData()
             Using form As New AJEBfrmVisualisation()
                 Assert.Same(form.SplitContainer1.Panel1, form.Ribbon1.Parent)
                 Assert.Same(form.SplitContainer1.Panel2, form.eyeVisualisation.Parent)
@@ -22,15 +15,12 @@ Public Class Part001WindowTests
                 Assert.Contains(form.InsertSectionToolStripMenuItem1, form.InsertSectionToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)())
                 Assert.Contains(form.ToolStripMenuItem9, form.ContextMenuStrip1.Items.Cast(Of ToolStripItem)())
             End Using
-        Finally
-            Directory.Delete(dir, True)
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_78_EachPointReportShowsItsOwnInputPanel()
-        Dim dir = tempDataFolder()
-        Try
+        Using data As New TempData()
             Dim grid As New DataGridView
             Dim toSurface As New BELVETECPointToSurfaceCompare("Point to Surface", grid)
             Dim toString As New BELVETECPointToStringCompare("Point to String", grid)
@@ -39,9 +29,7 @@ Public Class Part001WindowTests
             Assert.Equal(3, inputs.Count)
             toString.heading = "String check"
             Assert.Equal("String check", toString.heading)
-        Finally
-            Directory.Delete(dir, True)
-        End Try
+        End Using
     End Sub
 
 End Class

@@ -10,35 +10,21 @@ Imports devDept.Eyeshot.Translators
 ' 001-78 .. 001-85: conformance report, attribute database, other features and the Model Review file format.
 Public Class ReportAttributeFormatJobsTests
 
-    Private Shared Function TempDir() As String
-        Dim dir = Path.Combine(Path.GetTempPath(), "p001-jobsE-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data") & Path.DirectorySeparatorChar
-        Return dir
-    End Function
-
-    ''' <summary>Loads a design (the host platform's project file, written from the lines given).</summary>
-    Private Shared Sub LoadDesign(dir As String, lines As String())
-        Dim project = Path.Combine(dir, "design.project")
-        File.WriteAllLines(project, lines)
-        LANTERIXApi.LanterixProject.Load(project)
-    End Sub
-
     <Fact>
     Public Sub Job001_78_PointToSurfaceReportComputesLevelsAgainstTheDesign()
-        Dim dir = TempDir()
+        Dim data As New TempData()
         Dim group As New BELVETECCogoPointGroup("Kerb survey") With {.includeAllPoints = True}
         Dim points As New List(Of BELVETECCogoPoint)
         Try
-            LoadDesign(dir, {"ALIGNMENT MC01 1 0", "V 0 50 100", "V 100 50 101",
-                            "SURFACE DESIGN", "S 0 0 100", "S 100 0 101", "S 100 100 101", "S 0 100 100"})
+            data.LoadDesign("ALIGNMENT MC01 1 0", "V 0 50 100", "V 100 50 101",
+                            "SURFACE DESIGN", "S 0 0 100", "S 100 0 101", "S 100 100 101", "S 0 100 100")
             For Each p In {({10.0, 40.0, 100.15}), ({60.0, 55.0, 100.5})}
                 points.Add(New BELVETECCogoPoint(p(0), p(1), p(2), Nothing) With {.pointNumber = 101 + points.Count})
             Next
             group.pointList.AddRange(points)
             BELVETECCogoPointManager.pointGroupList.Add(group)
 
-            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmConformanceReport()
+            Using g As New Dialogs(), form As New AJEBfrmConformanceReport()
                 form.Show()
                 form.lstReports.SelectedItem = "Point to Surface"
                 ' The panel's inputs: point group, surface and alignment.
@@ -55,29 +41,9 @@ Public Class ReportAttributeFormatJobsTests
         Finally
             BELVETECCogoPointManager.pointGroupList.Remove(group)
             For Each p In points : BELVETECCogoPointManager.pointList.Remove(p) : Next
-            Directory.Delete(dir, True)
+            data.Dispose()
         End Try
     End Sub
-
-    ''' <summary>Answers a modal window: types Answer into its text box (an InputBox) and presses OK.</summary>
-    Private Class Typist
-        Implements IDisposable
-        Private WithEvents ticker As New Timer With {.Interval = 50}
-        Public Answer As String
-        Public Sub New(answer As String)
-            Me.Answer = answer
-            ticker.Start()
-        End Sub
-        Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
-            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                For Each box In f.Controls.OfType(Of TextBox)() : box.Text = Answer : Next
-                f.DialogResult = DialogResult.OK
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            ticker.Dispose()
-        End Sub
-    End Class
 
     ''' <summary>The attribute database as a user sets it up (001-80): a table "Trees" made in the schema editor,
     ''' codes TR* mapped to it, then the project settings' OK, which copies the schema into the data folder and
@@ -85,12 +51,11 @@ Public Class ReportAttributeFormatJobsTests
     Private Shared Function SetUpAttributes() As BELVETECCogoPoint
         otherPoints = BELVETECCogoPointManager.pointList.ToList()
         BELVETECCogoPointManager.pointList.Clear()
-        ardLibraries.modPublics.zdat.filePaths.commonFolder = Nothing
         StringerAttributeManager.ProjectSettings = Nothing
         Dim tree As New BELVETECCogoPoint(10, 20, 5, New BELVETECCogoPointStyle()) With {.pointNumber = 7}
         tree.pointDetails.code = "TREE1"
         ' Typed answers for the InputBoxes (table name, map name); a message box is answered OK.
-        Using typist As New Typist("Trees")
+        Using typist As New Dialogs("Trees", "Survey codes")
             Using editor As New frmStringerSchemaEditor()
                 editor.Show()
                 editor.btnAddTable.PerformClick()
@@ -98,7 +63,6 @@ Public Class ReportAttributeFormatJobsTests
                 editor.dgvColumns.Rows.Add("Height", "REAL", "", "0", "None")
                 editor.btnSaveTable.PerformClick()
             End Using
-            typist.Answer = "Survey codes"
             Using codeMap As New frmStringerAttributesObjectCodeMap(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Connect\CogoPointObjectMapping.json")
                 codeMap.Show()
                 codeMap.btnAddTable.PerformClick()
@@ -116,16 +80,16 @@ Public Class ReportAttributeFormatJobsTests
     Private Shared otherPoints As New List(Of BELVETECCogoPoint)
 
     ''' <summary>Gives back the points of the other tests and forgets the attribute project.</summary>
-    Private Shared Sub EndAttributes(dir As String)
+    Private Shared Sub EndAttributes(data As TempData)
         BELVETECCogoPointManager.pointList.Clear()
         BELVETECCogoPointManager.pointList.AddRange(otherPoints)
         StringerAttributeManager.ProjectSettings = Nothing
-        Directory.Delete(dir, True)
+        data.Dispose()
     End Sub
 
     <Fact>
     Public Sub Job001_80_DatabaseSetupGivesEachMappedPointARecordWithTheDefaults()
-        Dim dir = TempDir()
+        Dim data As New TempData()
         Try
             Dim tree = SetUpAttributes()
             Assert.True(File.Exists(ardLibraries.modPublics.zdat.filePaths.datafolder & "DefaultSchema.db"))
@@ -136,7 +100,7 @@ Public Class ReportAttributeFormatJobsTests
             Dim record = StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()
             Assert.Equal({"gum", "0", "7"}, {record("Species").AsString, record("Height").AsString, record("PointNumber").AsString})
             ' One object's attributes, edited from its point (the point editor's attributes button).
-            Using typist As New Typist(""), edit As New frmStringerAttributesObjectEdit(tree.GUID)
+            Using typist As New Dialogs(""), edit As New frmStringerAttributesObjectEdit(tree.GUID)
                 edit.Show()
                 Assert.Equal("gum", CStr(edit.dgvTable.Rows(0).Cells("Species").Value))
                 edit.dgvTable.Rows(0).Cells("Height").Value = "12.5"
@@ -144,13 +108,13 @@ Public Class ReportAttributeFormatJobsTests
             End Using
             Assert.Equal("gum", StringerAttributeManager.GetRecordsWhere("Trees", "Height", "= 12.5").Single()("Species").AsString)
         Finally
-            EndAttributes(dir)
+            EndAttributes(data)
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_79_TableViewerShowsThePointsRecordAndSavesAnEdit()
-        Dim dir = TempDir()
+        Dim data As New TempData()
         Try
             SetUpAttributes()
             Using viewer As New frmStringerAttributesTableViewer()
@@ -162,16 +126,16 @@ Public Class ReportAttributeFormatJobsTests
             End Using
             Assert.Equal("7", StringerAttributeManager.GetRecordsWhere("Trees", "Species", "= red gum").Single()("PointNumber").AsString)
         Finally
-            EndAttributes(dir)
+            EndAttributes(data)
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_81_BackupExportAndRestoreTheAttributeDatabase()
-        Dim dir = TempDir()
+        Dim data As New TempData()
         Try
             Dim tree = SetUpAttributes()
-            Dim backup = Path.Combine(dir, "backup.db"), csv = Path.Combine(dir, "trees.csv")
+            Dim backup = Path.Combine(data.Folder, "backup.db"), csv = Path.Combine(data.Folder, "trees.csv")
             StringerAttributeManager.BackupDatabase(backup)
             StringerAttributeManager.UpdateAttributeField(tree.GUID, "Trees", "Species", "box")
             StringerAttributeManager.ExportAttributesToCSV("Trees", csv)
@@ -179,11 +143,11 @@ Public Class ReportAttributeFormatJobsTests
             Dim header = lines(0).Split(","c).ToList()
             Assert.Equal("box", lines(1).Split(","c)(header.IndexOf("Species")))
             Assert.Equal("7", lines(1).Split(","c)(header.IndexOf("PointNumber")))
-            Using g As New ModalGuard(DialogResult.OK)
-                StringerAttributeManager.ExportSHPByTable(Path.Combine(dir, "export.shp"))
+            Using g As New Dialogs()
+                StringerAttributeManager.ExportSHPByTable(Path.Combine(data.Folder, "export.shp"))
                 Assert.Single(g.Captions)
             End Using
-            Dim feature = NetTopologySuite.IO.Esri.Shapefile.ReadAllFeatures(Path.Combine(dir, "export_Trees_Points.shp")).Single()
+            Dim feature = NetTopologySuite.IO.Esri.Shapefile.ReadAllFeatures(Path.Combine(data.Folder, "export_Trees_Points.shp")).Single()
             Assert.Equal({10.0, 20.0}, {feature.Geometry.Coordinate.X, feature.Geometry.Coordinate.Y})
             Assert.Equal({"box", "Trees"}, {CStr(feature.Attributes("Species")), CStr(feature.Attributes("DBTable"))})
             StringerAttributeManager.RestoreDatabase(backup)
@@ -192,13 +156,13 @@ Public Class ReportAttributeFormatJobsTests
             StringerAttributeManager.UpdateAllCogoPointProperties()
             Assert.Equal("gum", tree.style.returnPropertyValue("Species"))
         Finally
-            EndAttributes(dir)
+            EndAttributes(data)
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_81_XDataCarriesTheRecordToTheDrawingAndAnEditBack()
-        Dim dir = TempDir()
+        Dim data As New TempData()
         Try
             Dim tree = SetUpAttributes()
             Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
@@ -219,7 +183,7 @@ Public Class ReportAttributeFormatJobsTests
             StringerAttributeManager.SyncFromXData()
             Assert.Equal("ironbark", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()("Species").AsString)
         Finally
-            EndAttributes(dir)
+            EndAttributes(data)
         End Try
     End Sub
 
@@ -234,7 +198,7 @@ Public Class ReportAttributeFormatJobsTests
 
     <Fact>
     Public Sub Job001_81_StringAndCivil3DPointAttributesGoToPropertySetsAndEditsBack()
-        Dim dir = TempDir()
+        Dim data As New TempData()
         Dim group As New BELVETECCogoPointGroup("Attribute strings")
         Try
             Dim tree = SetUpAttributes()
@@ -281,17 +245,17 @@ Public Class ReportAttributeFormatJobsTests
             Assert.Equal("9", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()("Height").AsString)
         Finally
             BELVETECCogoPointManager.pointGroupList.Remove(group)
-            EndAttributes(dir)
+            EndAttributes(data)
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_82_TemplateLabelsAreSavedAndLabelTheRoadWhenTheFormOpensAgain()
-        Dim dir = TempDir()
+        Dim data As New TempData()
         Try
-            LoadDesign(dir, {"ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "ALIGNMENT KB01 2 0", "V 0 5 10", "V 100 5 11",
+            data.LoadDesign("ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "ALIGNMENT KB01 2 0", "V 0 5 10", "V 100 5 11",
                             "ALIGNMENT GR-100 1 0", "V 0 9 10", "V 100 9 11", "TEMPLATE URB", "C C.L. 0 0", "C EB 3.5 -0.03",
-                            "TEMPLATE RUR", "C C.L. 0 0", "USETEMPLATE MC01 URB"})
+                            "TEMPLATE RUR", "C C.L. 0 0", "USETEMPLATE MC01 URB")
             Using form As New frmMLCollectData()
                 form.Show()
                 Assert.Equal({"URB", "RUR"}, form.dgvTemplates.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)))
@@ -307,15 +271,15 @@ Public Class ReportAttributeFormatJobsTests
                 Assert.Equal("Urban road string", form.dgvAlignments.Rows(0).Cells(1).Value)
             End Using
         Finally
-            Directory.Delete(dir, True)
+            data.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_83_DesignDataEditorListsTheRoadsSettingsAndBuildsTheTemplateEditor()
-        Dim dir = TempDir()
+        Dim data As New TempData()
         Try
-            LoadDesign(dir, {"ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "SETTING MC01 Dat01 0 60 T1", "SETTING MC01 Var068 40 100 2.5 KERB"})
+            data.LoadDesign("ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "SETTING MC01 Dat01 0 60 T1", "SETTING MC01 Var068 40 100 2.5 KERB")
             Using form As New MIROVANBfrmVisDesignDataEdit()
                 form.Show()
                 form.LoadDesignData("MC01")
@@ -325,7 +289,7 @@ Public Class ReportAttributeFormatJobsTests
                 Assert.Equal("Templates", form.GroupBox3.Text)
             End Using
         Finally
-            Directory.Delete(dir, True)
+            data.Dispose()
         End Try
     End Sub
 

@@ -12,20 +12,12 @@ Public Class SubgradeVolumeSurfaceJobsTests
         "TEMPLATE T1", "C B1 -7 -0.2857142857142857", "C E1 -5 0", "C C.L. 0 0", "C E2 5 0", "C B2 7 -0.2857142857142857", "USETEMPLATE MC01 T1",
         "SURFACE EG", "S 980 4980 99", "S 1040 4980 99", "S 1040 5020 99", "S 980 5020 99", "EXISTING EG"}
 
-    Private Shared surfacesBefore As New List(Of String)
-
-    Private Shared Function loadDesign(lines As String()) As String
-        surfacesBefore = ardLibraries.modPublics.zdat.mysurface.surfaces.Select(Function(e) e.name).ToList()
-        Dim dir = Path.Combine(Path.GetTempPath(), "p001-jobsD-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        ardLibraries.modPublics.zdat.filePaths.datafolder = Path.Combine(dir, "data")
-        Dim project = Path.Combine(dir, "tiny.project")
-        File.WriteAllLines(project, lines)
-        LANTERIXApi.LanterixProject.Load(project)
+    Private Shared Function loadDesign(lines As String()) As TempData
+        Dim data As New TempData(lines)
         ' The section style the user keeps in the common folder (001-68 makes it).
         BELVETECSubgradeSectionStylesManager.SectionStyles = New List(Of BELVETECSubgradeSectionStyle) From {New BELVETECSubgradeSectionStyle("Default")}
         BELVETECSubgradeSectionStylesManager.Write()
-        Return dir
+        Return data
     End Function
 
     ' The display styles a user keeps in the common folder's subStyles.dat (the Display Manager's line and text styles).
@@ -43,17 +35,11 @@ Public Class SubgradeVolumeSurfaceJobsTests
         BELVETECSubStylesIO.Write(ardLibraries.modPublics.zdat.filePaths.commonFolder & "subStyles.dat", styles)
     End Sub
 
-    ' The surfaces a job made in the host (SUB-, CSD-, MOD-, TotalModel) go with its folder.
-    Private Shared Sub cleanUp(dir As String)
-        ardLibraries.modPublics.zdat.mysurface.surfaces.RemoveAll(Function(e) Not surfacesBefore.Contains(e.name) AndAlso Not LANTERIXApi.LanterixProject.Surfaces.Contains(e.name))
-        Directory.Delete(dir, True)
-    End Sub
-
     <Fact>
     Public Sub Job001_72_SectionalVolumesOfTheDesignStringMatchTheHandComputation()
-        Dim dir = loadDesign(tinyDesign)
+        Dim data = loadDesign(tinyDesign)
         Try
-            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmSectionalVolumes()
+            Using g As New Dialogs(), form As New AJEBfrmSectionalVolumes()
                 form.Show()
                 form.cboStringName.Text = "MC01"
                 form.cboBaseSurface.Text = "EG"
@@ -64,7 +50,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(11, CDbl(form.txtSectionFillArea.Text), 3)
             End Using
         Finally
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
 
@@ -74,9 +60,9 @@ Public Class SubgradeVolumeSurfaceJobsTests
         ' by hand each section cuts a triangle 5 m × 1 m / 2 = 2.5 m² and fills the same, plus at each edge the
         ' sliver of the default 10000 % resolve slope to the ground (1 m × 0.01 m / 2 = 0.005 m²): 2.505 m² each,
         ' and 20 m of road cut 50.1 m³ and fill 50.1 m³.
-        Dim dir = loadDesign(tinyDesign.Concat({"SURFACE DES", "S 995 4995 98", "S 1025 4995 98", "S 1025 5005 100", "S 995 5005 100"}).ToArray())
+        Dim data = loadDesign(tinyDesign.Concat({"SURFACE DES", "S 995 4995 98", "S 1025 4995 98", "S 1025 5005 100", "S 995 5005 100"}).ToArray())
         Try
-            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmSurfaceSectionalVolumes()
+            Using g As New Dialogs(), form As New AJEBfrmSurfaceSectionalVolumes()
                 form.Show()
                 form.cboStringName.Text = "MC01"
                 form.cboDesign.Text = "DES"
@@ -90,7 +76,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(50.1, CDbl(form.txtTotalFill.Text), 3)
             End Using
         Finally
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
 
@@ -99,9 +85,9 @@ Public Class SubgradeVolumeSurfaceJobsTests
         ' The road of 001-72, where the string calculation also resolves the batters' ends (1 m below the ground
         ' at offsets ±7) back up to the ground at 10000 %: each side cuts 1 m × 1 m / 2 + 1 m × 0.01 m / 2 =
         ' 0.505 m², so a section cuts 1.01 m² and fills 11 m²; over 20 m, 20.2 m³ cut and 220 m³ fill.
-        Dim dir = loadDesign(tinyDesign)
+        Dim data = loadDesign(tinyDesign)
         Try
-            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmSectionalStringVolumes()
+            Using g As New Dialogs(), form As New AJEBfrmSectionalStringVolumes()
                 form.Show()
                 form.btnRecalculate.PerformClick()
                 Assert.Equal("", String.Join("|", g.Captions))
@@ -113,7 +99,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(199.8, CDbl(form.txtNetVolume.Text), 3)
             End Using
         Finally
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
 
@@ -129,9 +115,9 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_66_SubgradeManagerCreatesASubModelAndShowsItsRegions()
-        Dim dir = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
+        Dim data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
         Try
-            Using g As New ModalGuard(DialogResult.OK), viewer = openSubgradeManager()
+            Using g As New Dialogs(), viewer = openSubgradeManager()
                 Assert.Equal({"Create Sub Model"}, g.Captions)
                 Dim created = BELVETECSubModelManager.GetSubModel("Sub Model 1")
                 Assert.Same(created, BELVETECViewerSession.curSubModel)
@@ -145,13 +131,13 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Same(created, BELVETECViewerSession.curSubModel)
             End Using
         Finally
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_70_ExternalUpdateRebuildsTheSubModelsSurfaceAfterADesignChange()
-        Dim dir = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
+        Dim data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
         Try
             writeDisplayStyles()
             Dim saved As New BELVETECSubModel("Sub Model 1", "TotalModel", "", "Default") With {.IsDynamic = True}
@@ -165,12 +151,11 @@ Public Class SubgradeVolumeSurfaceJobsTests
             BELVETECViewerSession.UpdateAllSubModels()
             Assert.Equal(99.7, lowestLevel(), 3)
             ' The layer is deepened; the host updates the named sub model.
-            File.WriteAllLines(Path.Combine(dir, "tiny.project"), tinyDesign.Concat({"LAYER MC01 E1 E2 0.5 BASE"}))
-            LANTERIXApi.LanterixProject.Load(Path.Combine(dir, "tiny.project"))
+            data.LoadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.5 BASE"}).ToArray())
             BELVETECViewerSession.UpdateSubModel("Sub Model 1")
             Assert.Equal(99.5, lowestLevel(), 3)
         Finally
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
 
@@ -182,9 +167,9 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_74_TickedCivil3DSurfaceIsCopiedAsAHostSurface()
-        Dim dir = loadDesign(tinyDesign.Concat({"SURFACE TOPO CIVIL3D", "S 990 4990 98", "S 1030 4990 99", "S 1030 5010 101", "S 990 5010 100", "S 1010 5000 102"}).ToArray())
+        Dim data = loadDesign(tinyDesign.Concat({"SURFACE TOPO CIVIL3D", "S 990 4990 98", "S 1030 4990 99", "S 1030 5010 101", "S 990 5010 100", "S 1010 5000 102"}).ToArray())
         Try
-            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmConvertC3DToCSDSurface()
+            Using g As New Dialogs(), form As New AJEBfrmConvertC3DToCSDSurface()
                 form.Show()
                 ' Only the Civil 3D surface is offered, ticked.
                 Assert.Equal(1, form.dgvSurfaceList.Rows.Count)
@@ -197,7 +182,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Dim key = Function(p As ardLibraries.BELVETECGeom.point) String.Format("{0:F3} {1:F3} {2:F3}", p.X, p.Y, p.Z)
             Assert.Equal(surfacePoints("TOPO").Select(key).Distinct().OrderBy(Function(k) k), surfacePoints("CSD-TOPO").Select(key).Distinct().OrderBy(Function(k) k))
         Finally
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
 
@@ -205,9 +190,9 @@ Public Class SubgradeVolumeSurfaceJobsTests
     Public Sub Job001_75_SimplifiedSurfaceKeepsFewerPointsOnTheSamePlane()
         ' An 11 × 11 grid of 1 m on the plane z = 100 + 0.1 (x - 1000); voxel centroids of a plane lie on it.
         Dim grid = From i In Enumerable.Range(0, 11) From j In Enumerable.Range(0, 11) Select String.Format("S {0} {1} {2}", 1000 + i, 5000 + j, 100 + 0.1 * i)
-        Dim dir = loadDesign({"SURFACE GRID"}.Concat(grid).ToArray())
+        Dim data = loadDesign({"SURFACE GRID"}.Concat(grid).ToArray())
         Try
-            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmSimplifySurface()
+            Using g As New Dialogs(), form As New AJEBfrmSimplifySurface()
                 form.Show()
                 form.lstSurfaces.SelectedItem = "GRID"
                 form.chkSimplify.Checked = True
@@ -220,7 +205,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Assert.All(simplified, Sub(p) Assert.Equal(100 + 0.1 * (p.X - 1000), p.Z, 3))
             Assert.Equal(121, surfacePoints("GRID").Count)
         Finally
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
 
@@ -228,11 +213,11 @@ Public Class SubgradeVolumeSurfaceJobsTests
     Public Sub Job001_76_WaterDropRunsDownhillAsA3DPolylineInTheDrawing()
         ' A plane falling 1 in 10 towards +x: a drop runs downhill along +x.
         Dim plane = From i In Enumerable.Range(0, 5) From j In Enumerable.Range(0, 5) Select String.Format("S {0} {1} {2}", 1000 + 10 * i, 5000 + 10 * j, 100 - i)
-        Dim dir = loadDesign({"SURFACE FALL"}.Concat(plane).ToArray())
+        Dim data = loadDesign({"SURFACE FALL"}.Concat(plane).ToArray())
         Dim answers As New Queue(Of String)({"1012,5021", ""})
         Dim saved = Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer
         Try
-            Using g As New ModalGuard(DialogResult.OK), form As New AJEBfrmWaterDrop()
+            Using g As New Dialogs(), form As New AJEBfrmWaterDrop()
                 form.Show()
                 form.cboSurfaceList.Text = "FALL"
                 form.rdo3DPolyline.Checked = True
@@ -267,7 +252,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Assert.Equal({"v2", "FALL", "0", "False", "True"}, File.ReadAllLines(ardLibraries.modPublics.zdat.filePaths.commonFolder + "waterDropDefaults.dat").Take(5))
         Finally
             Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = saved
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
 
@@ -275,11 +260,11 @@ Public Class SubgradeVolumeSurfaceJobsTests
     Public Sub Job001_77_HecRasOutputWritesTheSurfaceGridAsAGeoTiff()
         ' A plane rising 1 in 10 along x (z = 100 at x = 1000) sampled every 10 m from the viewer's origin (1000, 5000).
         Dim plane = From i In Enumerable.Range(0, 7) From j In Enumerable.Range(0, 7) Select String.Format("S {0} {1} {2}", 990 + 10 * i, 4990 + 10 * j, 99 + i)
-        Dim dir = loadDesign({"SURFACE DTM"}.Concat(plane).ToArray())
+        Dim data = loadDesign({"SURFACE DTM"}.Concat(plane).ToArray())
         Dim savedX = BELVETECVisLocalMVSettings.XTransform, savedY = BELVETECVisLocalMVSettings.YTransform
         Try
             BELVETECVisLocalMVSettings.XTransform = 1000 : BELVETECVisLocalMVSettings.YTransform = 5000
-            Dim tif = Path.Combine(dir, "dtm.tif"), points As New List(Of ardLibraries.BELVETECGeom.point)
+            Dim tif = Path.Combine(data.Folder, "dtm.tif"), points As New List(Of ardLibraries.BELVETECGeom.point)
             BELVETECUtilities.HecRasOutput("DTM", "", New List(Of String), New ardLibraries.BELVETECGeom.point(0, 0, 0), New ardLibraries.BELVETECGeom.point(40, 40, 0), 10, points, tif)
             ' The world file places the top-left cell at (1000, 5040) with 10 m cells.
             Assert.Equal({"10", "0.0000000000", "0.0000000000", "-10", "1000", "5040"}, File.ReadAllLines(Path.ChangeExtension(tif, "tfw")))
@@ -296,15 +281,15 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Assert.All(points, Sub(p) Assert.Equal(100 + (p.X - 1000) / 10, p.Z, 3))
         Finally
             BELVETECVisLocalMVSettings.XTransform = savedX : BELVETECVisLocalMVSettings.YTransform = savedY
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_67_DisplayTogglesHideLayersAndNextStepsAlongTheString()
-        Dim dir = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
+        Dim data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
         Try
-            Using g As New ModalGuard(DialogResult.OK), viewer = openSubgradeManager()
+            Using g As New Dialogs(), viewer = openSubgradeManager()
                 viewer.ribChkShowSectionalBreaklines.PerformClick()
                 Assert.False(viewer.Model1.Layers("sectionalBreakline").Visible)
                 Assert.True(viewer.Model1.Layers("region").Visible)
@@ -321,31 +306,9 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(100, target.Z, 3)
             End Using
         Finally
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
-
-    ' Drives the dialogs of a job: a modal dialog of type T gets the action (its fields filled, its button clicked);
-    ' any other modal window (a message box) is closed with OK. Captions are recorded.
-    Private Class DialogDriver(Of T As Form)
-        Implements IDisposable
-        Private WithEvents ticker As New Timer With {.Interval = 100}
-        Private ReadOnly act As Action(Of T)
-        Public ReadOnly Property Captions As New List(Of String)
-        Public Sub New(act As Action(Of T))
-            Me.act = act
-            ticker.Start()
-        End Sub
-        Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
-            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                Captions.Add(f.Text)
-                If TypeOf f Is T Then act(DirectCast(f, T)) Else f.DialogResult = DialogResult.OK
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            ticker.Dispose()
-        End Sub
-    End Class
 
     Private Shared Function modelSpace(Of T As Autodesk.AutoCAD.DatabaseServices.Entity)() As List(Of T)
         Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
@@ -363,9 +326,9 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_68_ResetToBottomDatumKeepsOnlyTheLayersBottomInTheSubgradeSurface()
-        Dim dir = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
+        Dim data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
         Try
-            Using g As New ModalGuard(DialogResult.OK), viewer = openSubgradeManager()
+            Using g As New Dialogs(), viewer = openSubgradeManager()
                 Dim subString = BELVETECViewerSession.curSubModel.SubStringList.Single()
                 g.Answer = DialogResult.Yes
                 viewer.ribBtnResetAllStringsBottomDatum.PerformClick()
@@ -377,15 +340,15 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.All(surfacePoints("SUB-Sub Model 1"), Sub(p) Assert.Equal(99.7, p.Z, 3))
             End Using
         Finally
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub Job001_69_OutputPolylinesDrawsEachIncludedBreaklineOnTheStylesLayer()
-        Dim dir = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
+        Dim data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
         Try
-            Using d As New DialogDriver(Of AJEBfrmSubgradePolylineLayerExport)(
+            Using d = Dialogs.Working(Of AJEBfrmSubgradePolylineLayerExport)(
                     Sub(f)
                         f.txtPrefix.Text = "SUB" : f.txtSeperator.Text = "-" : f.txtSuffix.Text = ""
                         f.cboItem1.Text = "" : f.cboItem2.Text = "" : f.cboItem3.Text = "" : f.cboItem4.Text = ""
@@ -403,7 +366,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.All(lines, Sub(p) Assert.Equal(99.7, p.EndPoint.Z, 3))
             End Using
         Finally
-            cleanUp(dir)
+            data.Dispose()
         End Try
     End Sub
 

@@ -6,12 +6,10 @@ Imports System.Windows.Forms
 Public Class SurveyStringJobsTests
     Implements IDisposable
 
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "p001-str-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly data As New TempData()
     Private group As BELVETECCogoPointGroup
 
     Public Sub New()
-        Directory.CreateDirectory(dir)
-        ardLibraries.modPublics.zdat.filePaths.datafolder = dir & Path.DirectorySeparatorChar
         BELVETECCogoPointManager.pointList.Clear()
         BELVETECCogoPointManager.pointGroupList.Clear()
         viewerSettings.showStrings = True
@@ -41,21 +39,18 @@ Public Class SurveyStringJobsTests
         Next
         BELVETECSurveyStringSetTableManager.surveyStringSetTableList.Clear()
         BELVETECSurveyStringSetTableManager.surveyStringSetTableList.Add(table)
-        BELVETECSurveyStringSetTableManager.write(dir & Path.DirectorySeparatorChar & "surveyStringsSets.dat")
+        BELVETECSurveyStringSetTableManager.write(ardLibraries.modPublics.zdat.filePaths.datafolder & "surveyStringsSets.dat")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
             f.Dispose()
         Next
-        Try
-            Directory.Delete(dir, True)
-        Catch
-        End Try
+        data.Dispose()
     End Sub
 
     Private Sub CreateStrings()
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             Using f As New AJEBfrmCreateSurveyStrings()
                 f.Show()
                 f.cboPointGroups.Text = "Survey"
@@ -85,7 +80,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_01_LoaderOpensOneManagerOnTheGroupWithStrings()
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             Dim f = OpenManager()
             Assert.True(f.Visible)
             Assert.Equal("Survey", f.cboPointGroups.Text)
@@ -99,7 +94,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_01_WithoutStringsTheLoaderOffersToCreateThem()
-        Using g As New ModalGuard(DialogResult.No)
+        Using g As New Dialogs(DialogResult.No)
             BELVETECStringTheoryLoader.loadStringTheory()
             Assert.Equal({"Create Survey Lines"}, g.Captions.ToArray())
             Assert.False(BELVETECStringTheoryLoader.IsStringTheoryLoaded())
@@ -108,7 +103,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_03_PickingAStringListsItsPointsAndShowsItAlone()
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             Dim f = OpenManager()
             Dim kb = f.dgvStrings.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "KB")
             f.dgvStrings.ClearSelection()
@@ -171,7 +166,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_04_OrderByDistanceFromAPickedPointResetThenByManualSelect()
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             Dim f = SelectString(OpenManager(), "KB")
             Assert.Equal({1L, 2L, 3L, 4L, 5L}, Order("KB"))
             f.ribBtnOrderByDistanceToNext.PerformClick()
@@ -189,32 +184,6 @@ Public Class SurveyStringJobsTests
         End Using
     End Sub
 
-    ' Runs act on the first modal dialog of type T that opens (its buttons clicked as a user does);
-    ' any other modal window (a message box) is answered OK.
-    Private Class OnDialog(Of T As Form)
-        Implements IDisposable
-        Private WithEvents ticker As New Timer With {.Interval = 50}
-        Private act As Action(Of T)
-        Public Sub New(act As Action(Of T))
-            Me.act = act
-            ticker.Start()
-        End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles ticker.Tick
-            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                If act IsNot Nothing AndAlso TypeOf f Is T Then
-                    Dim a = act
-                    act = Nothing
-                    a(DirectCast(f, T))
-                ElseIf Not TypeOf f Is T Then
-                    f.DialogResult = DialogResult.OK
-                End If
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            ticker.Dispose()
-        End Sub
-    End Class
-
     Private Function DrawnVertices(f As frmMain, code As String) As Integer
         Dim guid = group.returnSurveyString(code).GUID
         Return f.Model1.Entities.Where(Function(e) Equals(e.EntityData, guid)).Sum(Function(e) e.Vertices.Length)
@@ -222,7 +191,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_05_ArcTagOnAPickedPointCurvesTheString()
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             Dim f = SelectString(OpenManager(), "EB")
             Dim before = DrawnVertices(f, "EB")
             ' A click on point 7 in the view selects it and brings up the Point Edit tab.
@@ -239,14 +208,14 @@ Public Class SurveyStringJobsTests
     <Fact>
     Public Sub Job001_06_AISolverUntanglesACrossingString()
         Dim f As frmMain
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             f = OpenManager()
         End Using
         Dim listed As String() = Nothing
-        Using d As New OnDialog(Of frmAISolver)(Sub(s)
-                                                     listed = Cells(s.dgvAISolver, 1)
-                                                     s.btnSolve.PerformClick()
-                                                 End Sub)
+        Using d = Dialogs.Working(Of frmAISolver)(Sub(s)
+                                                      listed = Cells(s.dgvAISolver, 1)
+                                                      s.btnSolve.PerformClick()
+                                                  End Sub)
             f.ribBtnAISolve.PerformClick()
         End Using
         Assert.Equal({"KB"}, listed)
@@ -256,7 +225,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_07_SplitAtAPickedPointThenJoinBack()
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             Dim f = SelectString(OpenManager(), "KB")
             f.ribBtnSplitString.PerformClick()
             Pick(f, 3)
@@ -279,13 +248,13 @@ Public Class SurveyStringJobsTests
     <Fact>
     Public Sub Job001_08_EditedCodeMovesThePointToThatString()
         Dim f As frmMain
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             f = SelectPoint(SelectString(OpenManager(), "EB"), 9)
         End Using
-        Using d As New OnDialog(Of frmEditCode)(Sub(x)
-                                                    x.txtCode1.Text = "KB"
-                                                    x.Button1.PerformClick()
-                                                End Sub)
+        Using d = Dialogs.Working(Of frmEditCode)(Sub(x)
+                                                      x.txtCode1.Text = "KB"
+                                                      x.Button1.PerformClick()
+                                                  End Sub)
             f.ribBtnEditCode.PerformClick()
         End Using
         Assert.Equal("KB", BELVETECCogoPointManager.returnPoint(9).pointDetails.code)
@@ -299,7 +268,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_09_CodeEditorGivesPointsANewStringNumber()
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             Dim f = OpenManager()
             f.ribCodeEditor.PerformClick()
             Dim ed = Editor()
@@ -320,7 +289,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_14_HostCodeEditorListsThePickedGroupsPoints()
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             BELVETECStringTheoryLoader.loadCodeEditor()
             Dim ed = Editor()
             Assert.Equal(Enumerable.Range(1, 11).Select(Function(n) CStr(n)).ToArray(), Cells(ed.dgvPoints, 0).OrderBy(Function(n) CInt(n)).ToArray())
@@ -329,7 +298,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_10_CrossingBreaklinesAreReportedAndMarked()
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             Dim f = SelectString(OpenManager(), "KB")
             f.ribBtnStringIntersect.PerformClick()
             Dim marks = f.Model1.ActiveViewport.Labels.OfType(Of devDept.Eyeshot.Control.Labels.ImageOnly)().ToList()
@@ -343,7 +312,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_11_SurfaceBuiltFromPointsAndStringsIsShownAsTriangles()
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             Dim f = OpenManager()
             group.surfaceName = "SURVEY-TIN"
             f.ribChkUpdateSurface.PerformClick()
@@ -362,7 +331,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_15_HostCommandsOnAPickedPointReorderTagAndRewriteThePointFile()
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             CreateStrings()
             Dim p4 = BELVETECCogoPointManager.returnPoint(4)
             BELVETECStringTheoryCommands.OrderDistanceToNext(BELVETECCogoPointManager.returnPoint(1))
@@ -370,7 +339,7 @@ Public Class SurveyStringJobsTests
             BELVETECStringTheoryCommands.SetClose(p4)
             ' The point file in the data folder is rewritten with the tagged code (the points have no CAD
             ' blocks here, so the file is checked as text: reading drops points without a block).
-            Dim pointFile = Path.Combine(dir, "cogoPoints.dat")
+            Dim pointFile = ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat"
             Assert.Contains("KB.C", File.ReadAllLines(pointFile))
             BELVETECStringTheoryCommands.RemoveParameter(p4)
             Assert.Equal("KB", p4.firstCode)
@@ -392,17 +361,17 @@ Public Class SurveyStringJobsTests
     <Fact>
     Public Sub Job001_13_ManagerSettingsAreSavedToTheDataFolder()
         Dim f As frmMain
-        Using g As New ModalGuard(DialogResult.OK)
+        Using g As New Dialogs()
             f = OpenManager()
         End Using
-        Using d As New OnDialog(Of frmSettings)(Sub(x)
-                                                    x.txtArcToChordRate.Text = "0.25"
-                                                    x.chkShowPointCode.Checked = False
-                                                    x.btnOK.PerformClick()
-                                                End Sub)
+        Using d = Dialogs.Working(Of frmSettings)(Sub(x)
+                                                      x.txtArcToChordRate.Text = "0.25"
+                                                      x.chkShowPointCode.Checked = False
+                                                      x.btnOK.PerformClick()
+                                                  End Sub)
             f.ribBtnSettings.PerformClick()
         End Using
-        Assert.True(File.Exists(Path.Combine(dir, "StringerSettings.dat")))
+        Assert.True(File.Exists(ardLibraries.modPublics.zdat.filePaths.datafolder & "StringerSettings.dat"))
         Dim saved = SettingsIO.Read()
         Assert.Equal(0.25, saved.ArcToChordRate)
         Assert.False(saved.ShowPointCode)
@@ -413,7 +382,7 @@ Public Class SurveyStringJobsTests
 
     <Fact>
     Public Sub Job001_12_AerialImagePickedInTheDrawingLiesUnderTheStrings()
-        Dim png = Path.Combine(dir, "aerial.png")
+        Dim png = Path.Combine(data.Folder, "aerial.png")
         Using bmp As New Drawing.Bitmap(40, 20)
             bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
         End Using
@@ -428,7 +397,7 @@ Public Class SurveyStringJobsTests
         Dim answer0 = Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer
         Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) handle
         Try
-            Using g As New ModalGuard(DialogResult.OK)
+            Using g As New Dialogs()
                 Dim f = OpenManager()
                 f.ribAddImage.PerformClick()
                 Assert.True(f.Visible)
