@@ -1171,7 +1171,7 @@ Public Class katoSurface
 
                         If sEdge IsNot Nothing Then
                             If setByType <> "SetByPoint" Then
-                                sEdge.Z = jalvotecSurfaceUtilities.returnElevation(Me, firstTriIndex, sEdge.X, sEdge.Y, False, False)
+                                sEdge.Z = jalvotecSurfaceUtilities.returnElevation(Me, firstTriIndex, sEdge.X, sEdge.Y, False, True)
                             End If
                             'check sEdge is viable
                             If sEdge.Z <= firstPoint.Z + 0.001 And firstPoint.Z <> -9999 Then

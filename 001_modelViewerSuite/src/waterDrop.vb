@@ -264,9 +264,9 @@ Public Class waterDrop
                     ' offsets and its Z exaggerated.
                     ptLst.Add(New Point3D(curSeg.P0.X - BELVETECVisLocalMVSettings.XTransform, curSeg.P0.Y - BELVETECVisLocalMVSettings.YTransform, BELVETECVisualisation.returnExaggeratedZ(curSeg.P0.Z)))
                 Next
-                ' The closing point repeats the last segment's start raised by 0.01 before
-                ' exaggeration, not its end point P1 as in the CAD branches.
-                ptLst.Add(New Point3D(SegmentList.Last.P0.X - BELVETECVisLocalMVSettings.XTransform, SegmentList.Last.P0.Y - BELVETECVisLocalMVSettings.YTransform, BELVETECVisualisation.returnExaggeratedZ(SegmentList.Last.P0.Z + 0.01)))
+                ' The closing point is the last segment's end point P1, as in the CAD branches,
+                ' raised by 0.01 before exaggeration.
+                ptLst.Add(New Point3D(SegmentList.Last.P1.X - BELVETECVisLocalMVSettings.XTransform, SegmentList.Last.P1.Y - BELVETECVisLocalMVSettings.YTransform, BELVETECVisualisation.returnExaggeratedZ(SegmentList.Last.P1.Z + 0.01)))
                 Dim curLP As New LinearPath(ptLst)
                 curLP.ColorMethod = colorMethodType.byEntity
                 curLP.Color = System.Drawing.Color.Cyan

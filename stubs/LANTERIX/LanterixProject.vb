@@ -19,6 +19,10 @@
 '   SETTING road key start end [values...]    a design setting of a road over a chainage range
 '   LAYER road code1 code2 depth [material]   a subgrade layer under the design between two codes (layers
 '                                             of one code pair stack in the order given)
+'   PIT network id x y rim sump [type] [chainage]   a pit (structure) of a drainage network
+'   PIPE network id usPit dsPit usInvert dsInvert height [class] [flow] [velocity]   a pipe from pit to pit of its
+'                                             network; its length (plan, pit to pit) and grade (%) are worked out.
+'                                             "-" = no type / class. Both go to ardLibraries' pipeCollectionRoads.
 Imports System
 Imports System.Collections.Generic
 Imports System.Globalization
@@ -161,6 +165,8 @@ Namespace LANTERIXApi
             Dim mysurface = ardLibraries.modPublics.zdat.mysurface
             mysurface.surfaces.RemoveAll(Function(e) Surfaces.Contains(e.name, StringComparer.OrdinalIgnoreCase))
             Strings.Clear() : Surfaces.Clear() : Models.Clear() : Templates.Clear() : ExistingSurface = ""
+            Dim drains = ardLibraries.modPublics.pipeCollectionRoads
+            drains.pipes.Clear() : drains.pits.Clear()
             Dim curString As LanterixString = Nothing, curSurface As ardLibraries.surfaceEntry = Nothing, curTemplate As LanterixTemplate = Nothing
             Dim n = 0
             For Each raw In File.ReadAllLines(path)
@@ -219,12 +225,25 @@ Namespace LANTERIXApi
                             Strings(f(1)).Values(f(2)) = Num(f(3))
                         Case "EXISTING"
                             ExistingSurface = f(1)
+                        Case "PIT"
+                            drains.addPit(f(1), CInt(f(2)), New RoadsDrainsCommunicator.clsCommonPit With {.pitx = Num(f(3)), .pity = Num(f(4)), .rimLevel = Num(f(5)), .sumplevel = Num(f(6)),
+                                          .pitType = If(f.Length > 7 AndAlso f(7) <> "-", f(7), ""), .roadChainage = If(f.Length > 8, Num(f(8)), 0)})
+                        Case "PIPE"
+                            drains.pipes.Add(New RoadsDrainsCommunicator.clsCommonPipe With {.networkGUID = f(1), .pipeID = f(2), .pitUS1 = CInt(f(3)), .pitDS2 = CInt(f(4)),
+                                             .usInvert1 = Num(f(5)), .dsInvert2 = Num(f(6)), .externalHeight = Num(f(7)), .pipeClass = If(f.Length > 8 AndAlso f(8) <> "-", f(8), ""),
+                                             .plFlow3 = If(f.Length > 9, Num(f(9)), 0), .plVelocity6 = If(f.Length > 10, Num(f(10)), 0)})
                         Case Else
                             Throw New FormatException("unknown record " & f(0))
                     End Select
                 Catch ex As Exception When Not TypeOf ex Is InvalidDataException
                     Throw New InvalidDataException(path & " line " & n & ": " & ex.Message, ex)
                 End Try
+            Next
+            For Each p In drains.pipes
+                Dim a As RoadsDrainsCommunicator.clsCommonPit = Nothing, b As RoadsDrainsCommunicator.clsCommonPit = Nothing
+                If Not drains.pits.TryGetValue(p.networkGUID & "|" & p.pitUS1, a) OrElse Not drains.pits.TryGetValue(p.networkGUID & "|" & p.pitDS2, b) Then Continue For
+                p.pipeLength = Math.Sqrt((b.pitx - a.pitx) ^ 2 + (b.pity - a.pity) ^ 2)
+                p.plSlope4 = If(p.pipeLength = 0, 0, (p.usInvert1 - p.dsInvert2) / p.pipeLength * 100)
             Next
             For Each name In Surfaces
                 Dim d = GetSurface(name)
@@ -278,6 +297,12 @@ Namespace LANTERIXApi
             Next
             r.AddRange(Models.Values.Select(Function(m) ("MODEL " & m.Name & If(m.IsAuto, " AUTO", "") & " " & String.Join(" ", m.Strings)).TrimEnd()))
             If ExistingSurface <> "" Then r.Add("EXISTING " & ExistingSurface)
+            For Each kv In ardLibraries.modPublics.pipeCollectionRoads.pits
+                Dim k = kv.Key.Split("|"c), q = kv.Value
+                r.Add(String.Join(" ", "PIT", k(0), k(1), n(q.pitx), n(q.pity), n(q.rimLevel), n(q.sumplevel), If(q.pitType = "", "-", q.pitType), n(q.roadChainage)))
+            Next
+            r.AddRange(ardLibraries.modPublics.pipeCollectionRoads.pipes.Select(Function(q) String.Join(" ", "PIPE", q.networkGUID, q.pipeID, q.pitUS1, q.pitDS2, n(q.usInvert1), n(q.dsInvert2),
+                                                                                                         n(q.externalHeight), If(q.pipeClass = "", "-", q.pipeClass), n(q.plFlow3), n(q.plVelocity6))))
             File.WriteAllLines(path, r)
         End Sub
 

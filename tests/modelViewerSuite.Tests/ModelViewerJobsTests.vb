@@ -5,6 +5,15 @@ Imports System.Windows.Forms
 ' 001-C Model Viewer: each job run from the window as the host opens it (New, Init, Show -> LoadModelViewer).
 Public Class ModelViewerJobsTests
 
+    ' What a user adds to the project for the road jobs: road MC02 over a crest with its lanes and design surface, and a
+    ' pipe network draining to a pit at (1030, 5034).
+    Private Shared ReadOnly RoadOverCrest As String() = {"ALIGNMENT MC02 1 0", "V 1000 5020 100", "V 1060 5020 102.3", "V 1125 5020 100.5",
+        "TEMPLATE T2", "C L2 -3.5 -0.03", "C C.L. 0 0", "C R2 3.5 -0.03", "USETEMPLATE MC02 T2",
+        "SURFACE DESIGN", "S 1000 5013 99.8", "S 1000 5027 99.8", "S 1060 5013 102.1", "S 1060 5027 102.1", "S 1125 5013 100.3", "S 1125 5027 100.3",
+        "S 1000 5020 100", "S 1060 5020 102.3", "S 1125 5020 100.5"}
+    Private Shared ReadOnly Drains As String() = {"PIT SW1 1 1100 5028 101.2 99.5 GULLY 100", "PIT SW1 2 1060 5028 100.6 99.1 GULLY 60",
+        "PIT SW1 3 1030 5034 99.1 98.4 HEADWALL", "PIPE SW1 1 1 2 99.6 99.3 0.45 RCP", "PIPE SW1 2 2 3 99.2 98.6 0.6 RCP"}
+
     Private Shared Function Item(form As AJEBfrmVisualisation, tab As String, text As String) As RibbonItem
         Return form.Ribbon1.Tabs.First(Function(t) t.Text = tab).Panels.SelectMany(Function(p) p.Items).First(Function(x) x.Text = text)
     End Function
@@ -137,6 +146,67 @@ Public Class ModelViewerJobsTests
             End Using
         Finally
             Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_51_CatchmentAnalysisFindsTheLowPointAndAWaterDropRunsDownToIt()
+        Dim data As New TempData()
+        Try
+            Using form = data.OpenViewer()
+                DirectCast(Item(form, "Analysis", "Catchment Analysis"), RibbonButton).PerformClick()
+                Dim catchment = Application.OpenForms.OfType(Of AJEBfrmCatchmentAnalysis)().Single()
+                catchment.cboSurfaces.Text = "EXIST"
+                catchment.txtCellSpacing.Text = "5"
+                catchment.btnProcessSurface.PerformClick()
+                catchment.rdoLowPoints.Checked = True
+                catchment.btnProcessPondingAreas.PerformClick()
+                catchment.Close()
+                ' The surface's one low point is its south-west corner (990, 4990) at 99.
+                Assert.Equal("Detected Low Points: 1", catchment.lblResults.Text)
+                Dim low = Meshes(form).Single(Function(m) TypeOf m.EntityData Is MVSBase AndAlso DirectCast(m.EntityData, MVSBase).Type = MVSType.CatchmentAnalysis)
+                Assert.Equal(990, low.Vertices.Average(Function(v) v.X) + BELVETECVisLocalMVSettings.XTransform, 3)
+                Assert.Equal(4990, low.Vertices.Average(Function(v) v.Y) + BELVETECVisLocalMVSettings.YTransform, 3)
+                ' A drop from (1120, 5030) crosses three triangles and runs down the valley edge to that corner.
+                form.SelX = 1120 : form.SelY = 5030
+                form.WaterDropToolStripMenuItem.PerformClick()
+                Dim path = form.eyeVisualisation.Entities.OfType(Of devDept.Eyeshot.Entities.LinearPath)().Single()
+                Assert.True(path.Vertices.Length > 3)
+                Assert.Equal(990, path.Vertices.Last().X + BELVETECVisLocalMVSettings.XTransform, 3)
+                Assert.Equal(4990, path.Vertices.Last().Y + BELVETECVisLocalMVSettings.YTransform, 3)
+                Assert.Equal(99.01, path.Vertices.Last().Z, 6)
+            End Using
+        Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_56_PipeNetworksShowTheProjectsPipesAndPitsAtTheirLevels()
+        Dim data As New TempData()
+        Try
+            Using form = data.OpenViewer(Drains)
+                Using d = Dialogs.Working(Of AJEBfrmVisPipePitDisplay)(Sub(display)
+                                                                           Assert.Equal({"Network1"}, display.lstNetworks.Items.Cast(Of String)())
+                                                                           display.rdoGlobalDisplayOn.Checked = True
+                                                                           display.btnClose.PerformClick()
+                                                                       End Sub)
+                    DirectCast(Item(form, "Objects", "Pipe Networks"), RibbonButton).PerformClick()
+                End Using
+                Dim ofType = Function(t As MVSType) Meshes(form).Where(Function(m) TypeOf m.EntityData Is MVSBase AndAlso DirectCast(m.EntityData, MVSBase).Type = t).ToList()
+                Assert.Equal(2, ofType(MVSType.Pipe).Count)
+                ' Two upstream pits and the outlet pit, each a box from its sump to its rim.
+                Dim pits = ofType(MVSType.Pit)
+                Assert.Equal(3, pits.Count)
+                Dim outlet = pits.Single(Function(m) Math.Abs(m.Vertices.Average(Function(v) v.X) + BELVETECVisLocalMVSettings.XTransform - 1030) < 0.01)
+                Assert.Equal(5034, outlet.Vertices.Average(Function(v) v.Y) + BELVETECVisLocalMVSettings.YTransform, 2)
+                Assert.Equal(98.4, outlet.Vertices.Min(Function(v) v.Z), 6)
+                Assert.Equal(99.1, outlet.Vertices.Max(Function(v) v.Z), 6)
+                ' The 0.6 m pipe into the outlet sits on its invert of 98.6.
+                Assert.Equal(98.6, ofType(MVSType.Pipe).Min(Function(m) m.Vertices.Min(Function(v) v.Z)), 2)
+            End Using
+        Finally
             data.Dispose()
         End Try
     End Sub
