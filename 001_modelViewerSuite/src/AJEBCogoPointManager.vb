@@ -68,6 +68,7 @@ Partial Public Class BELVETECCogoPointManager
                                     If Not (blockRef Is Nothing) Then
                                         Try
                                             RemoveHandler blockRef.Modified, AddressOf blockModified
+                                            RemoveHandler blockRef.Erased, AddressOf blockErased
                                         Catch ex As Autodesk.AutoCAD.Runtime.Exception
                                         End Try
                                     End If
@@ -144,9 +145,11 @@ Partial Public Class BELVETECCogoPointManager
                                                 ' Removing first keeps the handler from being
                                                 ' attached twice when initialisation runs again.
                                                 RemoveHandler blockRef.Modified, AddressOf blockModified
+                                                RemoveHandler blockRef.Erased, AddressOf blockErased
                                             Catch ex As Autodesk.AutoCAD.Runtime.Exception
                                             End Try
                                             AddHandler blockRef.Modified, AddressOf blockModified
+                                            AddHandler blockRef.Erased, AddressOf blockErased
                                         End If
                                     Else
                                         If pnt.isCivil3D = False Then

@@ -573,6 +573,7 @@ Partial Public Class BELVETECCogoPointManager
                                     ' The handler is attached only to references created in this
                                     ' call.
                                     AddHandler blkRef.Modified, AddressOf blockModified
+                                    AddHandler blkRef.Erased, AddressOf blockErased
 
                                     'Assign the objectID to the point structure
                                     pt.objectIDBlock = blkRef.ObjectId

@@ -503,6 +503,7 @@ Partial Public Class BELVETECUtilities
 
             Dim Z As Integer, c As Integer
             For Z = 1 To numRows - 1
+                ptY = ptY - Spacing
                 For c = 1 To numColumns - 1
                     ptX = ptX + Spacing
                     Dim Elev As Double = returnElevationStacked(PrimarySurface, BaseSurface, adiSurface, ptX, ptY, c3dExists)
@@ -510,7 +511,6 @@ Partial Public Class BELVETECUtilities
                     pointList.Add(New ardLibraries.BELVETECGeom.point(ptX + BELVETECVisLocalMVSettings.XTransform, ptY + BELVETECVisLocalMVSettings.YTransform, Elev))
                     returnA(Z, c) = Elev
                 Next c
-                ptY = ptY - Spacing
                 ptX = minPoint.X
             Next Z
         Catch ex As Exception

@@ -403,7 +403,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Dim changed = snaps.Keys.Concat(added).Where(Function(o) o.db IsNot Nothing).ToList()
             For Each o In changed
                 o.writeEnabled = False
-                If Not addedSet.Contains(o) Then o.FireModified()
+                ' An erase (or unerase) is told as Erased, any other change as Modified.
+                If addedSet.Contains(o) Then Continue For
+                If o.erasedFlag <> Drawing.WasErased(o, snaps(o)) Then o.FireErased() Else o.FireModified()
             Next
             If changed.Count > 0 Then Drawing.RaiseChanged(db, changed)
         End Sub
@@ -501,7 +503,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend ownerH As Long
         <NonSerialized> Friend openedBy As Transaction
         <NonSerialized> Friend writeEnabled As Boolean = True
-        Friend erased As Boolean
+        Friend erasedFlag As Boolean
         Friend xd As New List(Of TypedValue)
         Friend extDictH As Long
         Friend dictKey As String
@@ -509,6 +511,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Event Modified As EventHandler
         Friend Sub FireModified()
             RaiseEvent Modified(Me, EventArgs.Empty)
+        End Sub
+        Public Event Erased As EventHandler
+        Friend Sub FireErased()
+            RaiseEvent Erased(Me, EventArgs.Empty)
         End Sub
         ''' <summary>Called when the object joins a drawing (vertices and the like join with it).</summary>
         Friend Overridable Sub OnAdded()
@@ -547,7 +553,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Property
         Public ReadOnly Property IsErased As Boolean
             Get
-                Return erased
+                Return erasedFlag
             End Get
         End Property
         Public Sub UpgradeOpen()
@@ -560,7 +566,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Overridable Sub [Erase](doErase As Boolean)
             If db Is Nothing Then Throw New Runtime.Exception(Runtime.ErrorStatus.NotInDatabase)
             openedBy?.Snap(Me)
-            erased = doErase
+            erasedFlag = doErase
         End Sub
         ''' <summary>Setting XData replaces the data of the applications it names and keeps the others.</summary>
         Public Property XData As ResultBuffer

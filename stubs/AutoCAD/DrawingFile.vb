@@ -218,6 +218,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Function Snapshot(o As DBObject) As Object()
             Return Fields(o.GetType()).Select(Function(f) CopyOf(f.GetValue(o))).ToArray()
         End Function
+        ''' <summary>Whether the object was erased in a snapshot of it.</summary>
+        Friend Function WasErased(o As DBObject, values As Object()) As Boolean
+            Return CBool(values(Array.FindIndex(Fields(o.GetType()), Function(f) f.Name = "erasedFlag")))
+        End Function
         Friend Sub Restore(o As DBObject, values As Object())
             Dim fs = Fields(o.GetType())
             For k = 0 To fs.Length - 1

@@ -940,7 +940,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Dim o = New ObjectId(db, a).Obj
                 If o IsNot Nothing Then
                     openedBy?.Snap(o)
-                    o.erased = doErase
+                    o.erasedFlag = doErase
                 End If
             Next
         End Sub

@@ -176,8 +176,14 @@ Public Class CogoPointJobsTests
     <Fact>
     Public Sub Job001_36_RecoverBringsADeletedPointBackIntoTheDrawing()
         Dim pts = AddPoints(0, 0, 5, "A", 10, 0, 6, "B")
-        BELVETECCogoPointManager.deletePoints(New List(Of BELVETECCogoPoint) From {pts(1)})
+        ' The user erases the second point's symbol in the drawing: the point goes to the deleted points.
+        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
+        Using tr = db.TransactionManager.StartTransaction()
+            tr.GetObject(pts(1).objectIDBlock, OpenMode.ForWrite).Erase()
+            tr.Commit()
+        End Using
         Assert.Equal(1, DrawingPoints().Count)
+        Assert.DoesNotContain(pts(1), BELVETECCogoPointManager.pointList)
         Using g As New Dialogs(), f As New AJEBfrmRecoverPoints
             f.Show()
             Assert.Equal(1, f.dgvPoints.Rows.Count)

@@ -258,8 +258,9 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_77_HecRasOutputWritesTheSurfaceGridAsAGeoTiff()
-        ' A plane rising 1 in 10 along x (z = 100 at x = 1000) sampled every 10 m from the viewer's origin (1000, 5000).
-        Dim plane = From i In Enumerable.Range(0, 7) From j In Enumerable.Range(0, 7) Select String.Format("S {0} {1} {2}", 990 + 10 * i, 4990 + 10 * j, 99 + i)
+        ' A plane rising 1 in 10 along x and 1 in 5 along y (z = 100 at (1000, 4990)) sampled every 10 m from the viewer's
+        ' origin (1000, 5000): each row of the grid holds the levels at its own y.
+        Dim plane = From i In Enumerable.Range(0, 7) From j In Enumerable.Range(0, 7) Select String.Format("S {0} {1} {2}", 990 + 10 * i, 4990 + 10 * j, 99 + i + 2 * j)
         Dim data = loadDesign({"SURFACE DTM"}.Concat(plane).ToArray())
         Dim savedX = BELVETECVisLocalMVSettings.XTransform, savedY = BELVETECVisLocalMVSettings.YTransform
         Try
@@ -274,11 +275,11 @@ Public Class SubgradeVolumeSurfaceJobsTests
                                                   image.ReadScanline(row, r)
                                                   Return BitConverter.ToSingle(row, 4 * c)
                                               End Function
-                Assert.Equal(100, level(0, 0), 3)
-                Assert.Equal(101, level(1, 1), 3)
-                Assert.Equal(103, level(2, 3), 3)
+                Assert.Equal(110, level(0, 0), 3)
+                Assert.Equal(109, level(1, 1), 3)
+                Assert.Equal(109, level(2, 3), 3)
             End Using
-            Assert.All(points, Sub(p) Assert.Equal(100 + (p.X - 1000) / 10, p.Z, 3))
+            Assert.All(points, Sub(p) Assert.Equal(100 + (p.X - 1000) / 10 + (p.Y - 4990) / 5, p.Z, 3))
         Finally
             BELVETECVisLocalMVSettings.XTransform = savedX : BELVETECVisLocalMVSettings.YTransform = savedY
             data.Dispose()
