@@ -250,9 +250,9 @@ Public Class BELVETECCogoPointStyle
 
             ' A colon in blockFileName marks an external block file. For example,
             ' "C:\Blocks\Tree.dwg" with name "Tree" gives block "Tree_cogoPoint", the name the
-            ' manager's readers insert. Otherwise the block is named after the style.
+            ' manager's readers insert. Otherwise the label holds the block picked in the drawing.
             If Not blockFileName.Contains(":") Then
-                blockName = curForm.txtName.Text
+                blockName = blockFileName
             Else
                 blockName = curForm.txtName.Text & "_cogoPoint"
             End If

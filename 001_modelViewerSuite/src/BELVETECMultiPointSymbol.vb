@@ -372,7 +372,7 @@ Public Class BELVETECMultiPointSymbol
     ''' </summary>
     Private Sub ensureBlocksAddedToDrawing()
         Dim folderPath As String
-        If BELVETECCogoPointStyleManager.useWorkingFolder = True Then
+        If BELVETECCogoPointStyleManager.useWorkingFolder = True AndAlso Directory.Exists(BELVETECCogoPointStyleManager.workingFolderPath) Then
             folderPath = BELVETECCogoPointStyleManager.workingFolderPath
         Else
             ' commonFolder is joined without a separator, so it must already end with one.
@@ -587,7 +587,7 @@ Public Class BELVETECMultiPointSymbol
     ''' </summary>
     Public Sub setupBlockandFormatCombos(ByRef curRow As DataGridViewRow)
         Dim blockFolder As String
-        If BELVETECCogoPointStyleManager.useWorkingFolder = True Then
+        If BELVETECCogoPointStyleManager.useWorkingFolder = True AndAlso Directory.Exists(BELVETECCogoPointStyleManager.workingFolderPath) Then
             blockFolder = BELVETECCogoPointStyleManager.workingFolderPath
         Else
             blockFolder = zdat.filePaths.commonFolder & "Point Styles"

@@ -189,14 +189,13 @@ Public Class BELVETECPointGroupTable
 
         '-------------------------------Get Table Style-----------------------------------------------
         Try
-            ' An unknown style name falls back to the first style in the manager's list. Only
-            ' AutoCAD runtime exceptions are caught, and after one Style keeps whatever it
-            ' had.
+            ' An unknown style name falls back to the first style in the manager's list. With
+            ' no styles at all, Style stays Nothing until one is chosen.
             Me.Style = BELVETECPointGroupTableManager.getTableStyle(curForm.cboTableStyle.Text)
             If Me.Style Is Nothing Then
                 Me.Style = BELVETECPointGroupTableManager.tableStyles(0)
             End If
-        Catch ex As Autodesk.AutoCAD.Runtime.Exception
+        Catch ex As Exception
         End Try
 
         '-------------------------Code Set-------------------------------

@@ -23,7 +23,7 @@ Namespace Host
             "AJEBfrmExportPointGroup AJEBfrmPointFileImport frmXMLCogoPointImporter AJEBfrmSignsFromFile AJEBfrmSectionalStringVolumes " &
             "AJEBfrmSectionalVolumes AJEBfrmSurfaceSectionalVolumes AJEBfrmConvertC3DToCSDSurface AJEBfrmSimplifySurface AJEBfrmWaterDrop " &
             "AJEBfrmConformanceReport frmStringerAttributesTableViewer frmMLCollectData MIROVANBfrmVisDesignDataEdit frmStandardsCheck " &
-            "AJEBfrmAppendNewCodes AJEBfrmSelectSections AJEBfrmSectionalVolumesGridSettings AJEBfrmSubSelectSubModel " &
+            "AJEBfrmCodeStringDefaults AJEBfrmSelectSections AJEBfrmSectionalVolumesGridSettings AJEBfrmSubSelectSubModel " &
             "AJEBfrmVisFrameIntervalCalculate AJEBfrmVIsLMSightDist AJEBfrmVisSurfaceSimplify").Split(" "c)
         ''' <summary>Host-called Public Shared methods: "Class.*" = every one of the class, else one method.</summary>
         Public Shared ReadOnly Methods As String() = ("BELVETECStringTheoryLoader.* BELVETECStringTheoryCommands.* BELVETECViewerSession.* " &

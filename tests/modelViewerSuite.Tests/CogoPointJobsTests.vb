@@ -12,6 +12,7 @@ Public Class CogoPointJobsTests
     Private ReadOnly previousDocument As Document = Core.Application.DocumentManager.MdiActiveDocument
 
     Public Sub New()
+        ShippedCommon.Fill()
         ' A drawing with the point symbol block SURVEYPT, and one point style that inserts it on layer SURVEY.
         Dim db As New Database(True, True)
         Core.Application.DocumentManager.MdiActiveDocument = New Document(db)
@@ -47,6 +48,12 @@ Public Class CogoPointJobsTests
         BELVETECPointFileFormatManager.fileFormats.AddRange({description, pnezd})
         BELVETECPointFileFormatManager.write()
         BELVETECCogoPointManager.checkDataFolder()
+        ' The project's defaults, set once as a user sets them: the point style the COGO forms start with.
+        Using f As New AJEBfrmCodeStringDefaults
+            f.Show()
+            f.cboAlphaDefaultStyle.Text = "Default"
+            DirectCast(f.AcceptButton, Button).PerformClick()
+        End Using
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -90,7 +97,7 @@ Public Class CogoPointJobsTests
             Answer("100,200", "120,210")
             f.btnSelectBottomLeft.PerformClick()
             f.btnSelectTopRight.PerformClick()
-            f.cboDefaultPointStyle.Text = "Default" : f.txtPointCode.Text = "GRID" : f.txtXSpacing.Text = "10" : f.txtYSpacing.Text = "5" : f.chkDynamic.Checked = False
+            f.txtPointCode.Text = "GRID" : f.txtXSpacing.Text = "10" : f.txtYSpacing.Text = "5" : f.chkDynamic.Checked = False
             f.btnCreatePoint.PerformClick()
         End Using
         ' Columns at 100 and 110, rows at 200 and 205 (the far edges start no column or row); heights from the surface.
@@ -107,7 +114,7 @@ Public Class CogoPointJobsTests
         Using g As New Dialogs(), f As New AJEBfrmQuadrantBearing
             f.Show()
             f.txtEasting.Text = "1000" : f.txtNorthing.Text = "5000" : f.txtElevation.Text = "12.5"
-            f.cboDefaultPointStyle.Text = "Default" : f.cboQuadrant.Text = "South East" : f.txtBearing.Text = "30" : f.txtDistance.Text = "100" : f.txtCode.Text = "TREE"
+            f.cboQuadrant.Text = "South East" : f.txtBearing.Text = "30" : f.txtDistance.Text = "100" : f.txtCode.Text = "TREE"
             f.btnCreatePoint.PerformClick()
             Dim pt = BELVETECCogoPointManager.pointList.Last()
             Assert.Equal(1000 + 100 * Math.Sin(Math.PI / 6), pt.pointDetails.X, 6)
@@ -265,7 +272,7 @@ Public Class CogoPointJobsTests
     Public Sub Job001_23_CreatePointsByPickingUntilTheUserStops()
         Using f As New AJEBfrmCogoPointCreate
             f.Show()
-            f.cboDefaultPointStyle.Text = "Default" : f.txtPointCode.Text = "SIGN" : f.txtZ.Text = "7"
+            f.txtPointCode.Text = "SIGN" : f.txtZ.Text = "7"
             f.chkUseDynamicPosition.Checked = False : f.chkFromSurface.Checked = False
             Answer("10,20", "30,40")
             f.btnCreatePoint.PerformClick()
@@ -291,7 +298,7 @@ Public Class CogoPointJobsTests
         Using f As New AJEBfrmCADToCogoPoint
             f.Show()
             f.cboLayers.Text = "0" : f.cboObjectType.SelectedIndex = 3 : f.cboElevation.SelectedIndex = 0
-            f.cboDescription.SelectedIndex = 2 : f.txtDefaultDescription.Text = "SPOT" : f.cboDefaultPointStyle.Text = "Default"
+            f.cboDescription.SelectedIndex = 2 : f.txtDefaultDescription.Text = "SPOT"
             f.btnCreatePoints.PerformClick()
         End Using
         Dim pts = DrawingPoints()
@@ -381,7 +388,7 @@ Public Class CogoPointJobsTests
             f.grpChainages.Enabled = True
             f.cboAddBy.Text = "by sections"
             f.btnAdd.PerformClick()
-            f.cboDefaultPointStyle.Text = "Default" : f.txtPointCode.Text = "EDGE" : f.chkDynamic.Checked = False
+            f.txtPointCode.Text = "EDGE" : f.chkDynamic.Checked = False
             f.btnCreatePoint.PerformClick()
         End Using
         Dim pts = DrawingPoints()
@@ -430,7 +437,7 @@ Public Class CogoPointJobsTests
             f.Show()
             Answer(lot.Handle.ToString())
             f.btnSelectPolylines.PerformClick()
-            f.cboDefaultPointStyle.Text = "Default" : f.txtCode.Text = "LOT" : f.txtElevation.Text = "100"
+            f.txtCode.Text = "LOT" : f.txtElevation.Text = "100"
             f.chkAutoFrontage.Checked = False : f.chkCalcRearage.Checked = False
             f.btnCreateCogoPoints.PerformClick()
         End Using

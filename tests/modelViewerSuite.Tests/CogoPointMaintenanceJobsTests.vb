@@ -24,7 +24,9 @@ Public Class CogoPointMaintenanceJobsTests
             tr.Commit()
         End Using
         BELVETECCogoPointStyleManager.cogoPointStyles.Clear()
-        BELVETECCogoPointStyleManager.useWorkingFolder = False
+        ' As the program starts: use a working folder, none set.
+        BELVETECCogoPointStyleManager.useWorkingFolder = True
+        BELVETECCogoPointStyleManager.workingFolderPath = Nothing
         BELVETECPointFileFormatManager.fileFormats.Clear()
         Dim description As New BELVETECPointFileFormat With {.name = "Description", .delimitedByChar = " "}
         description.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty("Code", "Code"))
@@ -90,12 +92,23 @@ Public Class CogoPointMaintenanceJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job001_40_PointStyleEditorAddsAStyleOnALayerAndSavesIt()
-        Using g As New Dialogs(), f As New AJEBfrmPointStyle
+    Public Sub Job001_40_PointStyleEditorAddsAStyleOnALayerWithAPickedBlockAndSavesIt()
+        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim bt As BlockTable = tr.GetObject(db.BlockTableId, OpenMode.ForWrite)
+            Dim symbol As New BlockTableRecord With {.Name = "SURVEYPT"}
+            bt.Add(symbol)
+            tr.AddNewlyCreatedDBObject(symbol, True)
+            tr.Commit()
+        End Using
+        ' The user adds a style, names it, picks its layer and, from the drawing, the block SURVEYPT.
+        Using d = Dialogs.Working(Of AJEBfrmSelectBlock)(Sub(s) s.btnOK.PerformClick()), f As New AJEBfrmPointStyle
             f.Show()
             f.btnAdd.PerformClick()
             f.txtName.Text = "Kerb"
             f.cboLayers.SelectedItem = "SURVEY"
+            f.rdoBlockFromDWG.Checked = True
+            f.btnOpen.PerformClick()
             f.btnClose.PerformClick()
         End Using
         ' The styles file holds the new style: read back from the common folder.
@@ -104,7 +117,7 @@ Public Class CogoPointMaintenanceJobsTests
         Dim style = BELVETECCogoPointStyleManager.returnPointStyle("Kerb")
         Assert.NotNull(style)
         Assert.Equal("SURVEY", style.layerName)
-        Assert.Equal("Kerb", style.blockName)
+        Assert.Equal("SURVEYPT", style.blockName)
     End Sub
 
     <Fact>
@@ -149,12 +162,15 @@ Public Class CogoPointMaintenanceJobsTests
             New BELVETECPointGroupColumnStyle(40, 5, "Standard", 2, "TABLE", "TABLE", 1, 1, BELVETECTextAlign.left, 1),
             New List(Of BELVETECTableColType) From {BELVETECTableColType.codeName, BELVETECTableColType.pointCount}, New List(Of String) From {"Code", "Count"}, New List(Of String) From {"", ""}, False, False)
         style.ColumnWidths = New List(Of Double) From {40, 20}
-        Directory.CreateDirectory(Path.Combine(data.Folder, "common", "Connect"))
-        BELVETECPointGroupTablesIO.writeTableStyles(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Connect\tableStyles.dat", New List(Of BELVETECPointGroupTableStyle) From {style})
         Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) "100,200"
         Using g As New Dialogs(), f As New AJEBfrmPGTableManager
             f.Show()
+            ' The table is added before any table style exists; then the style editor (which saves the style
+            ' "Legend" to the shipped Connect folder) is opened from the manager and the style picked.
             f.btnAddNew.PerformClick()
+            BELVETECPointGroupTablesIO.writeTableStyles(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Connect\tableStyles.dat", New List(Of BELVETECPointGroupTableStyle) From {style})
+            f.btnEditTableStyles.PerformClick()
+            f.cboTableStyle.Text = "Legend"
             f.cboCodeSet.Text = "Survey"
             f.cboStringSet.Text = "Strings"
             f.cboPointGroup.Text = "Kerbs"
@@ -189,7 +205,6 @@ Public Class CogoPointMaintenanceJobsTests
             tr.AddNewlyCreatedDBObject(c, True)
             tr.Commit()
         End Using
-        Directory.CreateDirectory(Path.Combine(data.Folder, "common", "Point Styles"))
         symbolDb.SaveAs(Path.Combine(data.Folder, "common", "Point Styles", "TREE.dwg"))
         Dim treeFormat As New BELVETECPointFileFormat With {.name = "Tree", .delimitedByChar = " "}
         treeFormat.ColumnList.AddRange({New BELVETECCogoPointTypes.fileColumnProperty("Code", "Code"), New BELVETECCogoPointTypes.fileColumnProperty("Diameter", "Diameter")})
