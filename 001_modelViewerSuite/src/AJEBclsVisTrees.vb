@@ -150,7 +150,7 @@ Public Class AJEBclsVisTrees
                 ' that gives datafolder & "Visualisation\Cut-outs\Trees\oak.png".
                 Dim curFileName = System.IO.Path.GetFileName(NewTree.Filename)
                 Dim ParentFolder = New DirectoryInfo(NewTree.Filename).Parent.Name 'Get Parent folder name
-                filename = zdat.filePaths.datafolder & "Visualisation\Cut-outs\" & ParentFolder & "\" & curFileName
+                filename = zdat.filePaths.datafolder & "Visualisation/Cut-outs/" & ParentFolder & "/" & curFileName
             Else
                 filename = NewTree.Filename
             End If

@@ -117,7 +117,7 @@ Public Class AJEBfrmVisImportObject
             curDir = Path.GetDirectoryName(fName)
             Dim pngFName As String
             pngFName = Path.GetFileNameWithoutExtension(fName)
-            pngFName = curDir & "\" & pngFName & ".png"
+            pngFName = Path.Combine(curDir, pngFName & ".png")
 
             ' A preview appears only when a .png with the same base name sits beside the model.
             If File.Exists(pngFName) Then
@@ -366,7 +366,7 @@ Public Class AJEBfrmVisImportObject
             End If
             Dim pngFName As String
             pngFName = Path.GetFileNameWithoutExtension(objList(curIndex))
-            pngFName = curDir & "\" & pngFName & ".png"
+            pngFName = Path.Combine(curDir, pngFName & ".png")
 
             If File.Exists(pngFName) Then
                 PictureBox1.Image = System.Drawing.Image.FromFile(pngFName)
@@ -392,7 +392,7 @@ Public Class AJEBfrmVisImportObject
             End If
             Dim pngFName As String
             pngFName = Path.GetFileNameWithoutExtension(objList(curIndex))
-            pngFName = curDir & "\" & pngFName & ".png"
+            pngFName = Path.Combine(curDir, pngFName & ".png")
 
             If File.Exists(pngFName) Then
                 PictureBox1.Image = System.Drawing.Image.FromFile(pngFName)

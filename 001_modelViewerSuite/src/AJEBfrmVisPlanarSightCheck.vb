@@ -37,7 +37,7 @@ Public Class AJEBfrmVisPlanarSightCheck
     Private Sub btnPerformCheck_Click(sender As Object, e As EventArgs) Handles btnPerformCheck.Click
         Try
             BELVETECVisualisation.visform.SelectingObject = True
-            Dim outDir As String = zdat.filePaths.datafolder & "Sight Distance Analysis\" & Me.cboSightTables.Text & "\"
+            Dim outDir As String = zdat.filePaths.datafolder & "Sight Distance Analysis/" & Me.cboSightTables.Text & "/"
             Me.Label4.Visible = False
             ' Resets run state so a repeat check starts at the first line with a fresh benchmark.
             checkInProgress = False

@@ -535,9 +535,9 @@ Partial Public Class BELVETECUtilities
 
             ' DWG File Path
             dwgFiler = Directory.GetParent(FullPath)
-            ' The trailing backslash lets callers append a file name directly. Any failure returns
+            ' The trailing separator lets callers append a file name directly. Any failure returns
             ' Nothing.
-            returnCurrentDWGDirectory = dwgFiler.FullName() & "\"
+            returnCurrentDWGDirectory = dwgFiler.FullName() & Path.DirectorySeparatorChar
         Catch ex As Exception
 
         End Try

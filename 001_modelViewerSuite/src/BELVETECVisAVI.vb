@@ -990,7 +990,7 @@ Public Class BELVETECVisAVI
 
             ' File names follow capture order (TmpBMP0, TmpBMP1, …), and CreateAVI writes them in
             ' list order.
-            Dim SnapshotFileName As String = TempImageLocation & "\" & "TmpBMP" & ScreenshotList.Count & ".bmp"
+            Dim SnapshotFileName As String = IO.Path.Combine(TempImageLocation, "TmpBMP" & ScreenshotList.Count & ".bmp")
 
             MyImage.Save(SnapshotFileName)
             ScreenshotList.Add(SnapshotFileName)
@@ -1144,7 +1144,7 @@ Public Class BELVETECVisAVI
 
             Try
                 If Not planarSightCheck Then
-                    Dim SnapshotFileName As String = TempImageLocation & "\" & "TmpBMP" & ScreenshotList.Count & ".bmp"
+                    Dim SnapshotFileName As String = IO.Path.Combine(TempImageLocation, "TmpBMP" & ScreenshotList.Count & ".bmp")
 
                     ' This path creates the temp folder if needed, which TakeScreenshot does not.
                     If Directory.Exists(TempImageLocation) = False Then

@@ -398,7 +398,8 @@ Namespace System.Windows.Forms
         End Sub
 
         Friend Overrides Function Measure(rowHeight As Integer) As Size
-            Return New Size(If(LabelWidth > 0, LabelWidth, TextRenderer.MeasureText(Text, Ribbon.ItemFont).Width + 24), rowHeight)
+            ' The label's width, and the box beside it.
+            Return New Size(If(LabelWidth > 0, LabelWidth, TextRenderer.MeasureText(Text, Ribbon.ItemFont).Width) + 24, rowHeight)
         End Function
     End Class
 
@@ -564,6 +565,13 @@ Namespace System.Windows.Forms
             RaiseEvent DropDownItemClicked(Me, New RibbonItemEventArgs(item))
         End Sub
 
+        ''' <summary>What a click does: the box's Click event, then its list drops down under the text.</summary>
+        Public Overrides Sub PerformClick()
+            If Not Enabled Then Return
+            MyBase.PerformClick()
+            If Host IsNot Nothing Then RibbonTree.ShowDropDown(Host.Controls(1), DropDownItems, AddressOf Pick)
+        End Sub
+
         Protected Overrides Function CreateHost() As Control
             Dim p = MyBase.CreateHost()
             Dim arrow As New Button With {.FlatStyle = FlatStyle.Flat, .Width = 16}
@@ -572,8 +580,8 @@ Namespace System.Windows.Forms
                                         Dim c As New Point(arrow.Width \ 2, arrow.Height \ 2)
                                         e.Graphics.FillPolygon(Brushes.Black, {New Point(c.X - 4, c.Y - 2), New Point(c.X + 4, c.Y - 2), New Point(c.X, c.Y + 3)})
                                     End Sub
-            AddHandler arrow.Click, Sub() RibbonTree.ShowDropDown(p.Controls(1), DropDownItems, AddressOf Pick)
-            AddHandler p.Controls(1).Click, Sub() If Not AllowTextEdit Then arrow.PerformClick()
+            AddHandler arrow.Click, Sub() PerformClick()
+            AddHandler p.Controls(1).Click, Sub() If Not AllowTextEdit Then PerformClick()
             p.Controls.Add(arrow)
             Return p
         End Function
@@ -715,7 +723,7 @@ Namespace System.Windows.Forms
 
         ''' <summary>The height of the tab strip over a panel of three rows of items and its caption.</summary>
         Private Function ContentHeight() As Integer
-            Return TabStripHeight() + 3 * (ItemFont.Height + 10) + ItemFont.Height + 14
+            Return TabStripHeight() + 3 * (ItemFont.Height + 7) + ItemFont.Height + 11
         End Function
 
         ''' <summary>Takes the height that its content needs: from the splitter above which it lies, else as its own.</summary>

@@ -95,7 +95,7 @@ Namespace SharpAvi.Output
                 cc("RIFF") : o.Write(CInt(4 + (8 + hdrlSize) + (8 + moviSize) + If(EmitIndex1, 8 + 16 * frames.Count, 0))) : cc("AVI ")
                 cc("LIST") : o.Write(hdrlSize) : cc("hdrl")
                 cc("avih") : o.Write(56)
-                For Each v In {CInt(1000000 * scale / rate), CInt(maxSize * rate / scale), 0, If(EmitIndex1, &H10, 0), frames.Count, 0, 1, maxSize, w, h, 0, 0, 0, 0}
+                For Each v In {CInt(1000000 * scale / rate), CInt(CLng(maxSize) * rate / scale), 0, If(EmitIndex1, &H10, 0), frames.Count, 0, 1, maxSize, w, h, 0, 0, 0, 0}
                     o.Write(v)
                 Next
                 cc("LIST") : o.Write(4 + (8 + 56) + (8 + 40)) : cc("strl")

@@ -70,6 +70,45 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_49_RecordedDriveIsSavedAsAnAviVideo()
+        Dim data As New TempData()
+        Try
+            Using form = data.OpenViewer()
+                Dim frames = Directory.CreateDirectory(Path.Combine(data.Folder, "frames")).FullName
+                Dim videos = Directory.CreateDirectory(Path.Combine(data.Folder, "videos")).FullName
+                DirectCast(Item(form, "Analysis", "Drive Through"), RibbonButton).PerformClick()
+                ' "Record Video": the folders as the user browses to them, one frame a second, then "Setup Video".
+                Using d = Dialogs.Working(Of AJEBfrmVisRecord)(Sub(record)
+                                                                   record.lblSaveFolder.Text = videos
+                                                                   record.lblTempFolder.Text = frames
+                                                                   record.txtFrameRate.Text = "1"
+                                                                   record.txtCaptureInterval.Text = "0"
+                                                                   record.Button1.PerformClick()
+                                                               End Sub)
+                    DirectCast(Item(form, "Drive", "Record Video"), RibbonButton).PerformClick()
+                End Using
+                ' "Drive": a frame each step until the target reaches the road's end, then the video is written.
+                Using d As New Dialogs()
+                    DirectCast(Item(form, "Drive", "Drive"), RibbonButton).PerformClick()
+                    Dim until = Date.Now.AddSeconds(60)
+                    While Not d.Captions.Contains("Video Saved") AndAlso Date.Now < until
+                        Application.DoEvents()
+                    End While
+                End Using
+                Dim avi = File.ReadAllBytes(Path.Combine(videos, "Unnamed.avi"))
+                Dim avih = Text.Encoding.ASCII.GetString(avi).IndexOf("avih")
+                ' The header counts the frames after the first (which sizes the stream); each is in the file.
+                Dim count = BitConverter.ToInt32(avi, avih + 8 + 16), frameSize = BitConverter.ToInt32(avi, avih + 8 + 28)
+                Assert.True(count > 0)
+                Assert.True(avi.Length > count * frameSize)
+                Assert.Empty(Directory.GetFiles(frames))
+            End Using
+        Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_61_ScreenshotIsSavedAsAnImage()
         Dim data As New TempData()
         Try
