@@ -40,7 +40,7 @@ Public Class AJEBclsSatelliteElevations
                     End If
                 Next
                 str += "&key=" & _apiKey
-                Dim ipreq As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(str)
+                Dim ipreq As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(BELVETECVisSettings.WebAddress(str))
                 Dim ipres As System.Net.HttpWebResponse = ipreq.GetResponse()
 
                 If ipres.StatusCode = System.Net.HttpStatusCode.OK Then
@@ -81,7 +81,7 @@ Public Class AJEBclsSatelliteElevations
 
             response = "http://www.downloads.example/ModelViewer/ElevationKeys.txt"
             Dim path As String = _dataFolderDir + "ElevationKeys.txt"
-            client.DownloadFile(response, path)
+            client.DownloadFile(BELVETECVisSettings.WebAddress(response), path)
             If System.IO.File.Exists(path) Then
                 Dim sr As New System.IO.StreamReader(path)
                 Do While (sr.Peek() >= 0)

@@ -595,7 +595,8 @@ Public Class AJEBclsVisLabels
     Private Shared Sub addLabeltoCollection(ByVal MyLabel As BELVETECVisLabel, ByVal Contents As String, ByVal myVP As Design)
         'This Sub is used to take label details and create a label within the model viewer collection.
 
-        Dim a1 = MyLabel.LabelStyle.Font.Substring(0, MyLabel.LabelStyle.Font.IndexOf(","))
+        ' The family is the text before ", size" ("Arial, 10pt"), or all of it for a bare name ("Segoe UI").
+        Dim a1 = MyLabel.LabelStyle.Font.Split(","c)(0)
         Dim a2 As Single = MyLabel.LabelStyle.FontSize
 
         ' A FontStyle name not listed here leaves a3 at its default value, which is Regular.

@@ -690,7 +690,7 @@ Public Class AJEBfrmVisSatelliteImage
             Using client As New System.Net.Http.HttpClient()
                 client.DefaultRequestHeaders.UserAgent.ParseAdd("DRALETO/1.1 (mailto:user@mail.example)")
                 Dim searchUrl As String = $"https://nominatim.openstreetmap.org/search?q={Uri.EscapeDataString(searchWord)}&format=json&limit=1"
-                Dim response As System.Net.Http.HttpResponseMessage = Await client.GetAsync(searchUrl)
+                Dim response As System.Net.Http.HttpResponseMessage = Await client.GetAsync(BELVETECVisSettings.WebAddress(searchUrl))
 
                 If response.IsSuccessStatusCode Then
                     Dim jsonResult As String = Await response.Content.ReadAsStringAsync()

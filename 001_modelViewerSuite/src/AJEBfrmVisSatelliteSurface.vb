@@ -898,7 +898,7 @@ Public Class AJEBfrmVisSatelliteSurface
                 Dim url As String = $"https://nominatim.openstreetmap.org/search?q={Uri.EscapeDataString(KeyWord)}&format=json&limit=1"
 
                 ' Perform the GET request
-                Dim response = Await client.GetAsync(url)
+                Dim response = Await client.GetAsync(BELVETECVisSettings.WebAddress(url))
 
                 If response.IsSuccessStatusCode Then
                     Dim json = Await response.Content.ReadAsStringAsync()

@@ -52,6 +52,15 @@ Public Class BELVETECVisSettings
     Public Shared GoogleMapsAPI As String
     Public Shared NearMapPassword As String
     Public Shared NearMapUserName As String
+    ''' <summary>Where the web services' fixed addresses go: empty for their own servers, else the scheme and host of
+    ''' services on this machine (Settings.xml "WebServicesAddress", for example http://127.0.0.1:8765).</summary>
+    Public Shared WebServicesAddress As String = ""
+
+    ''' <summary>The address called for a web service's url: its scheme and host replaced by WebServicesAddress when set.</summary>
+    Public Shared Function WebAddress(url As String) As String
+        If String.IsNullOrEmpty(WebServicesAddress) Then Return url
+        Return WebServicesAddress.TrimEnd("/"c) & New Uri(url).PathAndQuery
+    End Function
 
     Public Shared Sub Save(ByVal myData As AJEBfrmVisSettings)
 
@@ -303,6 +312,7 @@ Public Class BELVETECVisSettings
             GoogleMapsAPI = XMLHelper.Read_XML_Value(SettingsPath, "/Settings", "GoogleMapsKey")
             NearMapPassword = XMLHelper.Read_XML_Value(SettingsPath, "/Settings", "NearMapPassWord")
             NearMapUserName = XMLHelper.Read_XML_Value(SettingsPath, "/Settings", "NearMapUserName")
+            WebServicesAddress = XMLHelper.Read_XML_Value(SettingsPath, "/Settings", "WebServicesAddress")
         Catch ex As Exception
 
         End Try

@@ -1,6 +1,6 @@
 ' Stand-in of devDept Eyeshot: devDept.Eyeshot.Translators, readers and writers run as work units. The scene file (WriteFile/ReadFile),
-' OBJ, STL, LAS and DXF writing are real; DWG (WriteAutodesk to .dwg, ReadDWG), DXF reading, IFC, 3D PDF and WebGL are plain
-' stand-ins that fail with NotSupportedException (the control then raises WorkFailed).
+' OBJ, STL, LAS, DXF writing and ASCII DXF reading (ReadDXF, and ReadDWG of a DXF) are real; DWG writing, binary DWG reading, IFC,
+' 3D PDF and WebGL are plain stand-ins that fail with NotSupportedException (the control then raises WorkFailed).
 Imports System.Drawing
 Imports System.IO
 Imports System.Text
@@ -494,7 +494,8 @@ Namespace devDept.Eyeshot.Translators
         End Sub
     End Class
 
-    ''' <summary>Plain stand-in: DWG reading is not available.</summary>
+    ''' <summary>Reads a drawing: an ASCII DXF (whatever its extension) as ReadDXF does; a binary DWG is a plain stand-in
+    ''' (NotSupportedException with a message that says so).</summary>
     Public Class ReadDWG
         Inherits ReadFileAsync
         Public Property SkipExternalReferences As Boolean
@@ -505,20 +506,121 @@ Namespace devDept.Eyeshot.Translators
             MyBase.New(fileName)
         End Sub
         Public Overrides Sub DoWork()
-            Throw NotSupported("DWG reading")
+            DxfReading.Read(Me)
         End Sub
     End Class
 
-    ''' <summary>Plain stand-in: DXF reading is not available.</summary>
+    ''' <summary>Reads an ASCII DXF: its layers (name, colour, on/off) and the entities LINE, LWPOLYLINE, POLYLINE (with its
+    ''' VERTEXes), 3DFACE (one mesh a layer), POINT, CIRCLE and TEXT of the ENTITIES section, in world coordinates.</summary>
     Public Class ReadDXF
         Inherits ReadFileAsync
         Public Sub New(fileName As String, ParamArray rest As Object())
             MyBase.New(fileName)
         End Sub
         Public Overrides Sub DoWork()
-            Throw NotSupported("DXF reading")
+            DxfReading.Read(Me)
         End Sub
     End Class
+
+    Friend Module DxfReading
+        ''' <summary>Fills the reader's Layers and Entities from the ASCII DXF file it names.</summary>
+        Sub Read(r As ReadFileAsync)
+            Dim bytes = File.ReadAllBytes(r.FileName)
+            Dim head = Encoding.ASCII.GetString(bytes, 0, Math.Min(22, bytes.Length))
+            If head.StartsWith("AC10") OrElse head.StartsWith("AutoCAD Binary DXF") Then
+                Throw New NotSupportedException(Path.GetFileName(r.FileName) & " is a binary drawing: the Eyeshot stand-in reads ASCII DXF only. Save the drawing as an ASCII DXF and import that.")
+            End If
+            ' The file as its (group code, value) pairs.
+            Dim lines = Encoding.UTF8.GetString(bytes).Replace(vbCr, "").Split(ControlChars.Lf)
+            Dim pairs As New List(Of KeyValuePair(Of Integer, String))
+            For i = 0 To lines.Length - 2 Step 2
+                Dim code As Integer
+                If Not Integer.TryParse(lines(i).Trim(), code) Then Throw New InvalidDataException(Path.GetFileName(r.FileName) & " is not an ASCII DXF file (line " & (i + 1) & ").")
+                pairs.Add(New KeyValuePair(Of Integer, String)(code, lines(i + 1).Trim()))
+            Next
+            Dim ci = CultureInfo.InvariantCulture, section = "", res As New List(Of Entity), faces As New Dictionary(Of String, List(Of Point3D))
+            Dim k = 0
+            ' The pairs of one object: those after its 0 pair, up to the next 0 pair.
+            Dim group = Function() As List(Of KeyValuePair(Of Integer, String))
+                            Dim g As New List(Of KeyValuePair(Of Integer, String))
+                            k += 1
+                            While k < pairs.Count AndAlso pairs(k).Key <> 0
+                                g.Add(pairs(k)) : k += 1
+                            End While
+                            Return g
+                        End Function
+            While k < pairs.Count
+                Dim kind = pairs(k).Value, g = group()
+                Dim txt = Function(code As Integer, def As String) As String
+                              Dim f = g.FindIndex(Function(p) p.Key = code)
+                              Return If(f < 0, def, g(f).Value)
+                          End Function
+                Dim num = Function(code As Integer) Double.Parse(txt(code, "0"), ci)
+                Dim pt = Function(n As Integer) New Point3D(num(10 + n), num(20 + n), num(30 + n))
+                Select Case kind
+                    Case "SECTION" : section = txt(2, "")
+                    Case "ENDSEC" : section = ""
+                    Case "LAYER"
+                        If section = "TABLES" Then
+                            Dim aci = CInt(num(62))
+                            r.Layers.AddOrReplace(New Layer(txt(2, "0"), ColourOf(g, Math.Abs(aci))) With {.Visible = aci >= 0})
+                        End If
+                    Case Else
+                        If section <> "ENTITIES" Then Continue While
+                        Dim e As Entity = Nothing, closed = (CInt(num(70)) And 1) = 1
+                        Select Case kind
+                            Case "LINE" : e = New Line(pt(0), pt(1))
+                            Case "POINT" : e = New Entities.Point(pt(0))
+                            Case "CIRCLE" : e = New Circle(pt(0), num(40))
+                            Case "TEXT" : e = New Text(pt(0), txt(1, ""), num(40))
+                            Case "LWPOLYLINE"
+                                Dim xs = g.Where(Function(p) p.Key = 10).ToList(), ys = g.Where(Function(p) p.Key = 20).ToList()
+                                Dim v = Enumerable.Range(0, xs.Count).Select(Function(i) New Point3D(Double.Parse(xs(i).Value, ci), Double.Parse(ys(i).Value, ci), num(38))).ToList()
+                                If closed AndAlso v.Count > 0 Then v.Add(CType(v(0).Clone(), Point3D))
+                                e = New LinearPath(v)
+                            Case "POLYLINE"
+                                ' A 2D polyline's vertices stand at its elevation (the 30 of its head); a 3D one's (flag 8) at their own.
+                                Dim v As New List(Of Point3D), elevation = If((CInt(num(70)) And 8) = 0, num(30), 0)
+                                While k < pairs.Count AndAlso pairs(k).Value = "VERTEX"
+                                    Dim vg = group()
+                                    Dim c = Function(code As Integer) Double.Parse(If(vg.Find(Function(p) p.Key = code).Value, "0"), ci)
+                                    v.Add(New Point3D(c(10), c(20), c(30) + elevation))
+                                End While
+                                If k < pairs.Count AndAlso pairs(k).Value = "SEQEND" Then group()
+                                If closed AndAlso v.Count > 0 Then v.Add(CType(v(0).Clone(), Point3D))
+                                e = New LinearPath(v)
+                            Case "3DFACE"
+                                Dim layer = txt(8, "0")
+                                If Not faces.ContainsKey(layer) Then faces(layer) = New List(Of Point3D)
+                                Dim q = {pt(0), pt(1), pt(2), pt(3)}
+                                faces(layer).AddRange({q(0), q(1), q(2)})
+                                If q(3).DistanceTo(q(2)) > 0 Then faces(layer).AddRange({CType(q(0).Clone(), Point3D), CType(q(2).Clone(), Point3D), q(3)})
+                        End Select
+                        If e IsNot Nothing Then
+                            e.LayerName = txt(8, "0")
+                            If (g.Exists(Function(p) p.Key = 62) AndAlso txt(62, "") <> "256") OrElse g.Exists(Function(p) p.Key = 420) Then
+                                e.ColorMethod = colorMethodType.byEntity : e.Color = ColourOf(g, CInt(num(62)))
+                            End If
+                            res.Add(e)
+                        End If
+                End Select
+            End While
+            For Each f In faces
+                res.Add(New Mesh(f.Value, Enumerable.Range(0, f.Value.Count \ 3).Select(Function(i) New IndexTriangle(3 * i, 3 * i + 1, 3 * i + 2))) With {.LayerName = f.Key})
+            Next
+            For Each e In res : e.UpdateBoundingBox() : Next
+            r.Entities = res.ToArray()
+            r.Result = True
+        End Sub
+
+        ''' <summary>The true colour (420) where given, else the basic colour of an AutoCAD colour index (7 draws black here).</summary>
+        Private Function ColourOf(g As List(Of KeyValuePair(Of Integer, String)), aci As Integer) As Color
+            Dim t = g.FindIndex(Function(p) p.Key = 420)
+            If t >= 0 Then Return Color.FromArgb(255, Color.FromArgb(Integer.Parse(g(t).Value, CultureInfo.InvariantCulture)))
+            Dim basic = {Color.Black, Color.Red, Color.Yellow, Color.Lime, Color.Cyan, Color.Blue, Color.Magenta, Color.Black, Color.Gray, Color.Silver}
+            Return If(aci >= 0 AndAlso aci < basic.Length, basic(aci), Color.Gray)
+        End Function
+    End Module
 
     ''' <summary>Plain stand-in: IFC reading is not available.</summary>
     Public Class ReadIFC

@@ -1,4 +1,4 @@
-' Plain stand-in of the GMap.NET map control: no tiles (their servers can't be had). It keeps the provider,
+' Plain stand-in of the GMap.NET map control: its tiles are blank placeholders (their servers can't be had). It keeps the provider,
 ' position, zoom and overlays, maps screen <-> latitude/longitude with the Web Mercator tile projection,
 ' draws its polygons and markers on a plain background, pans by dragging and zooms with the wheel.
 Imports System.Drawing
@@ -106,14 +106,21 @@ Namespace GMap.NET
         End Function
     End Class
 
-    ''' <summary>The tile manager: tiles come from servers that can't be had, so none is ever returned.</summary>
+    ''' <summary>The tile manager: tiles come from servers that can't be had, so each tile is a blank placeholder image
+    ''' of the provider's tile size (a tile outside the zoom's tile matrix is none, with its error).</summary>
     Public Class GMaps
         Public Shared ReadOnly Property Instance As New GMaps
         Public Property Mode As AccessMode = AccessMode.ServerAndCache
 
         Public Function GetImageFrom(provider As MapProviders.GMapProvider, pos As GPoint, zoom As Integer, ByRef result As Exception) As PureImage
-            result = New System.Net.WebException($"No tile server: {provider.Name} tile {pos.X},{pos.Y} at zoom {zoom} can't be had.")
-            Return Nothing
+            Dim max = provider.Projection.GetTileMatrixMaxXY(zoom)
+            If pos.X < 0 OrElse pos.Y < 0 OrElse pos.X > max.Width OrElse pos.Y > max.Height Then
+                result = New ArgumentOutOfRangeException(NameOf(pos), $"{provider.Name} has no tile {pos.X},{pos.Y} at zoom {zoom}.")
+                Return Nothing
+            End If
+            result = Nothing
+            Dim size = provider.Projection.TileSize
+            Return New WindowsForms.GMapImage With {.Img = New Bitmap(CInt(size.Width), CInt(size.Height))}
         End Function
     End Class
 

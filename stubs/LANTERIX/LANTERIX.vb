@@ -632,11 +632,18 @@ Namespace LANTERIXApi
         End Function
 
         ''' <summary>Makes (or replaces) surface prefix+name from the points: with the given triangles (0-based), or
-        ''' Delaunay-triangulated keeping the breaklines as edges.</summary>
-        Public Shared Sub CreateLANTERIXSurface(prefix As String, name As String, points As List(Of P), Optional triangulate As Boolean = True, Optional showDialog As Boolean = False,
+        ''' Delaunay-triangulated keeping the breaklines as edges. With showDialog the user names it first (name
+        ''' comes back as prefix+typed name; no name cancels).</summary>
+        Public Shared Sub CreateLANTERIXSurface(prefix As String, ByRef name As String, points As List(Of P), Optional triangulate As Boolean = True, Optional showDialog As Boolean = False,
                                                 Optional ByRef cancelled As Boolean = False, Optional style As String = "Standard", Optional boundary As Object = Nothing,
                                                 Optional breaklines As List(Of BELVETECGeom.breakline) = Nothing, Optional triangles As List(Of BELVETECGeom.triangle) = Nothing)
             Dim surfaces = modPublics.zdat.mysurface
+            If showDialog Then
+                Dim typed = Microsoft.VisualBasic.Interaction.InputBox("Name of the new surface (" & points.Count & " points):", "Create Surface", name).Trim()
+                cancelled = typed = ""
+                If cancelled Then Return
+                name = prefix & typed : prefix = ""
+            End If
             If triangulate OrElse triangles Is Nothing OrElse triangles.Count = 0 Then
                 surfaces.addSurface(prefix & name, points, breaklines)
             Else
@@ -695,14 +702,14 @@ Namespace LANTERIXApi
             LanterixProject.ModelsRequireRebuild = False
         End Sub
 
-        ''' <summary>Builds the total model's design surface "TotalModel": every road's design section at each of its chainages.</summary>
+        ''' <summary>Builds the total model's design surface "TotalModel": every road's design section (its coded points) at each of its chainages.</summary>
         Public Shared Sub computeDesignModels()
             Dim pts As New List(Of P)
             For Each road In LanterixProject.Strings.Values.Where(Function(s) s.Template <> "")
                 For Each ch In Strings.returnChainageListAll(road.Name)
                     For Each t In DesignSection(road, ch)
                         Dim x, y, z As Double
-                        If road.PointAt(ch, t.Item2, x, y, z) Then pts.Add(New P(x, y, t.Item3))
+                        If road.PointAt(ch, t.Item2, x, y, z) Then pts.Add(New P(x, y, t.Item3, t.Item1))
                     Next
                 Next
             Next

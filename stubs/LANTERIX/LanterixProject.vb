@@ -10,7 +10,7 @@
 '   SECTIONS name ch1 ch2 ...                 cross-section chainages of a string (default: its vertex chainages)
 '   TEMPLATE name  then C code offset grade   template codes (offset < 0 left, > 0 right; grade as a fraction)
 '   USETEMPLATE string template               applies a template to a road
-'   SURFACE name [CIVIL3D]  then S x y z lines (and optional T i j k lines, 0-based; without them the points
+'   SURFACE name [CIVIL3D]  then S x y z [code] lines (and optional T i j k lines, 0-based; without them the points
 '                                             are Delaunay-triangulated). Surfaces are kept in the maker's library's
 '                                             surface list (ardLibraries.modPublics.zdat.mysurface), the one the plug-in reads.
 '   MODEL name [AUTO] string1 string2 ...     a model and the strings it includes
@@ -212,7 +212,7 @@ Namespace LANTERIXApi
                             curSurface.isCivil3D = f.Length > 2 AndAlso f(2).ToUpperInvariant() = "CIVIL3D"
                             Surfaces.Add(f(1)) : curString = Nothing : curTemplate = Nothing
                         Case "S"
-                            curSurface.surface.points.Add(New ardLibraries.BELVETECGeom.point(Num(f(1)), Num(f(2)), Num(f(3))))
+                            curSurface.surface.points.Add(New ardLibraries.BELVETECGeom.point(Num(f(1)), Num(f(2)), Num(f(3)), If(f.Length > 4, f(4), "")))
                         Case "T"
                             curSurface.surface.triangles.Add(New ardLibraries.BELVETECGeom.triangle(CInt(f(1)), CInt(f(2)), CInt(f(3))))
                         Case "MODEL"
@@ -292,7 +292,7 @@ Namespace LANTERIXApi
             Next
             For Each e In ardLibraries.modPublics.zdat.mysurface.surfaces
                 r.Add("SURFACE " & e.name & If(e.isCivil3D, " CIVIL3D", ""))
-                r.AddRange(e.surface.points.Select(Function(q) String.Join(" ", "S", n(q.X), n(q.Y), n(q.Z))))
+                r.AddRange(e.surface.points.Select(Function(q) String.Join(" ", "S", n(q.X), n(q.Y), n(q.Z), q.code).TrimEnd()))
                 r.AddRange(e.surface.triangles.Select(Function(t) String.Join(" ", "T", t.V1, t.V2, t.V3)))
             Next
             r.AddRange(Models.Values.Select(Function(m) ("MODEL " & m.Name & If(m.IsAuto, " AUTO", "") & " " & String.Join(" ", m.Strings)).TrimEnd()))

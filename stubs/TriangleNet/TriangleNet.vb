@@ -1,4 +1,4 @@
-' Replacement of Triangle.NET handing on to NetTopologySuite's conforming Delaunay triangulation: the
+' Replacement of Triangle.NET handing on to NetTopologySuite's (conforming) Delaunay triangulation: the
 ' input polygon's points and segments go in, holes and the unprotected hull are carved as Triangle.NET does.
 Imports NTS = NetTopologySuite.Geometries
 Imports NetTopologySuite.Triangulate
@@ -98,18 +98,24 @@ Namespace TriangleNet.Meshing
 
             Dim gf As New NTS.GeometryFactory()
             Dim sites = gf.CreateMultiPointFromCoords(mesh.Vertices.Select(Function(v) New NTS.Coordinate(v.X, v.Y)).ToArray())
-            Dim tris As NTS.Geometry
-            Try
-                Dim b As New ConformingDelaunayTriangulationBuilder()
-                b.SetSites(sites)
-                ' Crossing constraints are noded first; the conforming builder needs them apart.
-                If segs.Count > 0 Then b.Constraints = gf.CreateMultiLineString(segs.Select(Function(s) gf.CreateLineString({New NTS.Coordinate(s.A.X, s.A.Y), New NTS.Coordinate(s.B.X, s.B.Y)})).ToArray()).Union()
-                tris = b.GetTriangles(gf)
-            Catch ex As Exception
+            Dim tris As NTS.Geometry = Nothing
+            ' Without ConformingDelaunay Triangle.NET adds no points on the segments (a constrained triangulation):
+            ' then the points' Delaunay triangulation is taken and its segments are put back by flipping below.
+            If options IsNot Nothing AndAlso options.ConformingDelaunay Then
+                Try
+                    Dim b As New ConformingDelaunayTriangulationBuilder()
+                    b.SetSites(sites)
+                    ' Crossing constraints are noded first; the conforming builder needs them apart.
+                    If segs.Count > 0 Then b.Constraints = gf.CreateMultiLineString(segs.Select(Function(s) gf.CreateLineString({New NTS.Coordinate(s.A.X, s.A.Y), New NTS.Coordinate(s.B.X, s.B.Y)})).ToArray()).Union()
+                    tris = b.GetTriangles(gf)
+                Catch ex As Exception
+                End Try
+            End If
+            If tris Is Nothing Then
                 Dim d As New DelaunayTriangulationBuilder()
                 d.SetSites(sites)
                 tris = d.GetTriangles(gf)
-            End Try
+            End If
 
             Dim index As New STRtree(Of (A As Geometry.Vertex, B As Geometry.Vertex))()
             For Each s In segs : index.Insert(New NTS.Envelope(s.A.X, s.B.X, s.A.Y, s.B.Y), s) : Next
@@ -133,8 +139,8 @@ Namespace TriangleNet.Meshing
                 mesh.Triangles.Add(If(Orient(a, b, d) > 0, New Topology.Triangle(a, b, d), New Topology.Triangle(a, d, b)))
             Next
             If segs.Count = 0 Then Return mesh
-            ' The builder only keeps constraints apart from encroaching points; pieces it left out (cocircular
-            ' points) are put back by flipping the edges that cross them.
+            ' Segments missing from the triangulation (all of them without a conforming builder, cocircular pieces
+            ' with it) are put back by flipping the edges that cross them.
             Dim vIndex As New STRtree(Of Geometry.Vertex)()
             For Each v In mesh.Vertices : vIndex.Insert(New NTS.Envelope(v.X, v.X, v.Y, v.Y), v) : Next
             Dim edgeSet As New HashSet(Of (Geometry.Vertex, Geometry.Vertex))
