@@ -217,6 +217,7 @@ Public Class AJEBfrmSignsFromFile
             BELVETECCogoPointManager.pointsToBeCreated.Remove(p)
         Next
         BELVETECCogoPointManager.drawCOGOPoints()
+        BELVETECCogoPointManager.writePoints(zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False)
         Me.Close()
     End Sub
 

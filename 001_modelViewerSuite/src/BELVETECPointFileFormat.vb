@@ -489,8 +489,9 @@ Public Class BELVETECPointFileFormat
                             Dim rotation As Double = 0.0
                             ' As in importPoints above, Y, elev, pNum and curCode carry over from
                             ' the previous line when a field is missing or fails to convert, and
-                            ' a line without a readable X gives no point.
-                            Dim X As Double = Double.NaN, Y, elev As Double
+                            ' a line without a readable X gives no point. A format without an X
+                            ' column (points given by chainage and offset) starts each X at 0.
+                            Dim X As Double = If(ColumnList.Exists(Function(col) col.propertyName = "X"), Double.NaN, 0), Y, elev As Double
                             Dim pNum As Integer
                             Dim oldPoint As point
                             Dim usePoint As Boolean

@@ -269,6 +269,43 @@ Public Class CogoPointJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_22_PointsGivenByChainageAndOffsetStandAlongTheRoad()
+        data.LoadDesign("ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "V 1120 5030 101.2")
+        ' A format of chainage, offset, level and code, with the properties Chainage and Offset, as the format editor makes it.
+        Dim format As New BELVETECPointFileFormat With {.name = "ChainageOffset", .delimitedByChar = ",", .pointDescriptionType = False}
+        For Each column In {"Chainage", "Offset", "Elevation", "Code"}
+            format.ColumnList.Add(New BELVETECCogoPointTypes.fileColumnProperty(column, column))
+        Next
+        For Each name In {"Chainage", "Offset"}
+            format.propertyList.Add(New BELVETECCogoPointTypes.pointProperty(name, "", ".001", False, 1, "None", "None", "None", "", "", "", "", name))
+        Next
+        BELVETECPointFileFormatManager.fileFormats.Add(format)
+        BELVETECPointFileFormatManager.write()
+        Dim file = Path.Combine(data.Folder, "signs.csv")
+        System.IO.File.WriteAllLines(file, {"20,-5,100.5,SIGN", "90,4,101,POST"})
+        Using d As New Dialogs(DialogResult.Yes, file), f As New AJEBfrmSignsFromFile
+            f.Show()
+            f.cboFileFormat.Text = "ChainageOffset"
+            f.cboAlignments.Text = "MC01"
+            f.cboChainageProperty.Text = "Chainage" : f.cboOffsetProperty.Text = "Offset"
+            f.btnOpen.PerformClick()
+            f.btnImport.PerformClick()
+        End Using
+        ' By hand: chainage 20 is on the first leg (east), 5 m left of it is north; chainage 90 is 30 m along the second leg,
+        ' whose direction is (2, 1) / √5, and 4 m right of it.
+        Dim pts = DrawingPoints()
+        Assert.Equal(2, pts.Count)
+        Assert.Contains(pts, Function(p) Math.Abs(p.X - 1020) < 0.001 AndAlso Math.Abs(p.Y - 5005) < 0.001 AndAlso p.Z = 100.5)
+        Dim along = 30 / Math.Sqrt(5), across = 4 / Math.Sqrt(5)
+        Assert.Contains(pts, Function(p) Math.Abs(p.X - (1060 + 2 * along + across)) < 0.001 AndAlso Math.Abs(p.Y - (5000 + along - 2 * across)) < 0.001 AndAlso p.Z = 101)
+        ' The points are saved with their codes and style.
+        BELVETECCogoPointManager.pointList.Clear()
+        BELVETECCogoPointManager.readPoints(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False)
+        Assert.Equal({"POST", "SIGN"}, BELVETECCogoPointManager.pointList.Select(Function(p) p.pointDetails.code).OrderBy(Function(c) c))
+        Assert.All(BELVETECCogoPointManager.pointList, Sub(p) Assert.Equal("Default", p.style.styleName))
+    End Sub
+
+    <Fact>
     Public Sub Job001_23_CreatePointsByPickingUntilTheUserStops()
         Using f As New AJEBfrmCogoPointCreate
             f.Show()
