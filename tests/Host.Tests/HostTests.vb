@@ -1,6 +1,9 @@
 ' The check of stubs/Host: its command dispatch on the sample. The sample's drawing and data folder were written by
 ' the plug-in through this host (five points typed into AJEBfrmCogoPointCreate, group "Survey" of all points, a
-' survey string per code from AJEBfrmCreateSurveyStrings); the project is the host platform's plain project file.
+' survey string per code from AJEBfrmCreateSurveyStrings; then the style Default given its block and property list in
+' the point style editor and the points redrawn with it, two REF points typed, group "Refs" of code REF, and two Civil
+' 3D points imported from a JobXML file into Civil 3D's group "_All Points", left unlinked); the project is the host
+' platform's plain project file.
 Imports System.IO
 Imports System.Windows.Forms
 
