@@ -67,7 +67,7 @@ Public Class AJEBfrmSimplifySurface
                 ' PointArray is a flat x,y,z sequence, so counter steps by 3 to the start of each
                 ' point.
                 Dim counter = 0
-                For j = 0 To UBound(fpCloud.PointArray) / 3 - 1
+                For j = 0 To (UBound(fpCloud.PointArray) + 1) / 3 - 1
                     ' Only X and Y are shifted by the local transform; Z is kept as is, matching
                     ' the boundary below.
                     pointList.Add(New ardLibraries.BELVETECGeom.point(fpCloud.PointArray(counter) + BELVETECVisLocalMVSettings.XTransform,

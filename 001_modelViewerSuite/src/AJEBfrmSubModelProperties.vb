@@ -74,5 +74,7 @@ Public Class AJEBfrmSubModelProperties
         CurSubModel.Description = txtDescription.Text
         CurSubModel.IsBuildsSurface = chkBuildsSurface.Checked
         CurSubModel.IsDynamic = chkDynamic.Checked
+        ' The open viewer's "Sub Model" list shows the new or renamed sub model at once.
+        If BELVETECViewerSession.curViewer IsNot Nothing Then BELVETECViewerSession.curViewerManager.LoadSubModelListIntoRibbon()
     End Sub
 End Class

@@ -485,11 +485,11 @@ Partial Public Class BELVETECStringSectionalVolumes
             End If
         Next
 
-        leftCutCentroid = totalLeftCutCentroid / totalLeftCutPolys
-        rightCutCentroid = totalRightCutCentroid / totalRightCutPolys
+        leftCutCentroid = totalLeftCutCentroid / Math.Max(1, totalLeftCutPolys)
+        rightCutCentroid = totalRightCutCentroid / Math.Max(1, totalRightCutPolys)
 
-        leftFillCentroid = totalLeftfillCentroid / totalLeftfillPolys
-        rightFillCentroid = totalRightfillCentroid / totalRightfillPolys
+        leftFillCentroid = totalLeftfillCentroid / Math.Max(1, totalLeftfillPolys)
+        rightFillCentroid = totalRightfillCentroid / Math.Max(1, totalRightfillPolys)
 
 
     End Function

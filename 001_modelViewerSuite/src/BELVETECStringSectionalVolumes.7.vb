@@ -51,9 +51,9 @@ Partial Public Class BELVETECStringSectionalVolumes
                 fillPolygonsSection2Right = section2.FillPolygons.Where(Function(p) p.Centroid.X >= 0).ToList()
             End If
 
-            Dim effectiveDistanceLeft = CalculateEffectiveDistance(section1, section2, leftCutCentroid, leftCutCentroid, useCurveCorrection)
+            Dim effectiveDistanceLeft = CalculateEffectiveDistance(section1, section2, leftFillCentroid, leftFillCentroid, useCurveCorrection)
 
-            Dim effectiveDistanceRight = CalculateEffectiveDistance(section1, section2, rightCutCentroid, rightCutCentroid, useCurveCorrection)
+            Dim effectiveDistanceRight = CalculateEffectiveDistance(section1, section2, rightFillCentroid, rightFillCentroid, useCurveCorrection)
 
             Dim currentVolumeLeft As Double
             Dim currentVolumeRight As Double

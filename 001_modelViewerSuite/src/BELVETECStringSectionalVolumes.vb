@@ -146,18 +146,20 @@ Partial Public Class BELVETECStringSectionalVolumes
             .ExtensionDistance = 0,
             .ExtensionSlope = -3}
 
-        ' Only surface calculations mark their default ranges as design edits.
+        ' Only surface calculations take these default ranges, as design edits. A subgrade
+        ' calculation keeps none, so every datum and design side resolves by default (as the
+        ' string calculator of the other constructor does).
         If isSubgradeCalculation = False Then
             leftResolveRangeCut.EditType = "Design"
             rightResolveRangeCut.EditType = "Design"
             leftResolveRangeFill.EditType = "Design"
             rightResolveRangeFill.EditType = "Design"
-        End If
 
-        SurfaceResolveRanges.Add(leftResolveRangeCut)
-        SurfaceResolveRanges.Add(rightResolveRangeCut)
-        SurfaceResolveRanges.Add(leftResolveRangeFill)
-        SurfaceResolveRanges.Add(rightResolveRangeFill)
+            SurfaceResolveRanges.Add(leftResolveRangeCut)
+            SurfaceResolveRanges.Add(rightResolveRangeCut)
+            SurfaceResolveRanges.Add(leftResolveRangeFill)
+            SurfaceResolveRanges.Add(rightResolveRangeFill)
+        End If
 
         ProcessSections()
         Calculate(False)

@@ -515,6 +515,10 @@ Public Class waterDropManager
     Public Shared Sub createNewWaterDropCAD(ByVal surfaceName As String, ByVal layerName As String, ByVal style As jalvotecEnums.waterDropStyle)
         Dim completed As Boolean = False
         Dim curSurface As katoSurface = Nothing
+        ' The drops of the drawing (and the file they are written back to) come first, and the
+        ' drops' layer is made when the drawing lacks it.
+        read()
+        If Not AJEBCADUtilities.layerExist(layerName) Then AJEBCADUtilities.createLayer(layerName)
         While completed = False
             init()
             Dim startPoint As ardLibraries.BELVETECGeom.point = LANTERIXApi.onScreenPick.pick2dPoint("Select start point for water drop: ")

@@ -327,12 +327,13 @@ Namespace devDept.Eyeshot.Entities
         Public Function IsOrientedClockwise(pl As Plane) As Boolean
             Return Utility.IsOrientedClockwise(Vertices.Select(Function(p) pl.Project(p)).ToList())
         End Function
-        ''' <summary>Offset of the path in the plane by amount (positive to the left), joining segments at their line crossings.</summary>
+        ''' <summary>Offset of the path in the plane by amount (positive to the right, as the callers' left codes and
+        ''' outward surface outlines take it), joining segments at their line crossings.</summary>
         Public Function QuickOffset(amount As Double, pl As Plane) As ICurve()
             Dim pts = Vertices.Select(Function(p) pl.Project(p)).ToList()
             Dim segs As New List(Of Segment2D)
             For i = 0 To pts.Count - 2
-                If pts(i).DistanceTo(pts(i + 1)) > 0 Then segs.Add(New Segment2D(pts(i), pts(i + 1)).Offset(amount))
+                If pts(i).DistanceTo(pts(i + 1)) > 0 Then segs.Add(New Segment2D(pts(i), pts(i + 1)).Offset(-amount))
             Next
             If segs.Count = 0 Then Return New ICurve() {}
             Dim res As New List(Of Point2D) From {segs(0).P0}

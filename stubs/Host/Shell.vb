@@ -193,6 +193,14 @@ Namespace Host
         ''' <summary>Opens a form the way the host does: modeless through the CAD stand-in; the model viewer with Init.</summary>
         Private Function ShowForm(t As Type, args As String()) As Boolean
             Dim session = t.Name = "AJEBfrmSubgradeEditor"
+            If t.Name = "MIROVANBfrmVisDesignDataEdit" Then
+                ' The platform opens the design data editor on a road, through its openDesignDataForm.
+                Dim road = If(args.FirstOrDefault(), ReadLine?.Invoke("road (String):"))
+                If String.IsNullOrEmpty(road) Then Say("*Cancel*") : Return True
+                LANTERIXApi.OpenLANTERIXCommand.openDesignDataForm(road)
+                Say(t.Name & " opened.")
+                Return True
+            End If
             Dim f = DirectCast(Invoke(t.GetConstructors().Cast(Of MethodBase)().ToList(), Nothing, If(session, {}, args)), Form)
             If f Is Nothing Then Return True
             If t.Name = "AJEBfrmVisualisation" Then

@@ -66,6 +66,9 @@ Namespace LANTERIXApi
                 Dim lv, off As Double
                 If CodeAt(road, c, chainage, lv, off) Then r.Add(Tuple.Create(c, off, lv))
             Next
+            ' The road's own centre line lies in its section, coded or not.
+            Dim x, y, z As Double
+            If Not r.Any(Function(t) Math.Abs(t.Item2) < 0.000001) AndAlso road.PointAt(chainage, 0, x, y, z) Then r.Add(Tuple.Create(road.Code, 0.0, z))
             Return r.OrderBy(Function(t) t.Item2).ToList()
         End Function
 
@@ -644,6 +647,9 @@ Namespace LANTERIXApi
                 If cancelled Then Return
                 name = prefix & typed : prefix = ""
             End If
+            ' A boundary given as 3D segments is the surface's outline: its vertices join the points.
+            Dim outline = TryCast(boundary, List(Of BELVETECGeom.segment))
+            If outline IsNot Nothing Then points = points.Concat(outline.Select(Function(sg) sg.P0)).ToList()
             If triangulate OrElse triangles Is Nothing OrElse triangles.Count = 0 Then
                 surfaces.addSurface(prefix & name, points, breaklines)
             Else

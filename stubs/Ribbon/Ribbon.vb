@@ -315,8 +315,15 @@ Namespace System.Windows.Forms
             If Not Enabled Then Return
             If CheckOnClick Then Checked = Not Checked
             MyBase.PerformClick()
-            If DropDownItems.Count > 0 Then RibbonTree.ShowDropDown(Host, DropDownItems, Sub(i) i.PerformClick())
+            If HasDropDown Then RibbonTree.ShowDropDown(Host, DropDownItems, Sub(i) i.PerformClick())
         End Sub
+
+        ''' <summary>Only a drop-down style button opens its items; a normal one is a plain button.</summary>
+        Private ReadOnly Property HasDropDown As Boolean
+            Get
+                Return DropDownItems.Count > 0 AndAlso Style = RibbonButtonStyle.DropDown
+            End Get
+        End Property
 
         Friend Overrides ReadOnly Property IsLarge As Boolean
             Get
@@ -338,7 +345,7 @@ Namespace System.Windows.Forms
         Protected Overrides Sub SyncHost()
             MyBase.SyncHost()
             Dim b = DirectCast(Host, Button)
-            b.Text = Text & If(DropDownItems.Count > 0, " ▾", "")
+            b.Text = Text & If(HasDropDown, " ▾", "")
             b.Image = ShownImage()
             b.TextImageRelation = If(IsLarge, TextImageRelation.ImageAboveText, TextImageRelation.ImageBeforeText)
             b.TextAlign = If(IsLarge, ContentAlignment.BottomCenter, ContentAlignment.MiddleLeft)
@@ -347,7 +354,7 @@ Namespace System.Windows.Forms
         End Sub
 
         Friend Overrides Function Measure(rowHeight As Integer) As Size
-            Dim w = TextRenderer.MeasureText(Text & If(DropDownItems.Count > 0, " ▾", ""), Ribbon.ItemFont).Width + 10
+            Dim w = TextRenderer.MeasureText(Text & If(HasDropDown, " ▾", ""), Ribbon.ItemFont).Width + 10
             Dim img = ShownImage()
             If IsLarge Then
                 w = Math.Max(w, If(img Is Nothing, 0, img.Width) + 10)

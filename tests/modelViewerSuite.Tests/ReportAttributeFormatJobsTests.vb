@@ -280,9 +280,9 @@ Public Class ReportAttributeFormatJobsTests
         Dim data As New TempData()
         Try
             data.LoadDesign("ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "SETTING MC01 Dat01 0 60 T1", "SETTING MC01 Var068 40 100 2.5 KERB")
-            Using form As New MIROVANBfrmVisDesignDataEdit()
-                form.Show()
-                form.LoadDesignData("MC01")
+            ' The platform opens the editor on the road (its openDesignDataForm), as the host example does.
+            LANTERIXApi.OpenLANTERIXCommand.openDesignDataForm("MC01")
+            Using form = Application.OpenForms.OfType(Of MIROVANBfrmVisDesignDataEdit)().Single()
                 Assert.Equal({"Dat01 0 - 60: T1", "Var068 40 - 100: 2.5, KERB"}, form.flexPanel.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)))
                 Assert.Equal(2, form.Panel1.Controls.Count)
                 Assert.Equal(1, form.findTabNum("Dat01"))

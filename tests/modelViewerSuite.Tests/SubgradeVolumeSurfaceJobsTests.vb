@@ -12,32 +12,26 @@ Public Class SubgradeVolumeSurfaceJobsTests
         "TEMPLATE T1", "C B1 -7 -0.2857142857142857", "C E1 -5 0", "C C.L. 0 0", "C E2 5 0", "C B2 7 -0.2857142857142857", "USETEMPLATE MC01 T1",
         "SURFACE EG", "S 980 4980 99", "S 1040 4980 99", "S 1040 5020 99", "S 980 5020 99", "EXISTING EG"}
 
+    ' A road as the host example's sample has it: a centre line without a template and a kerb string tied to it,
+    ' 4 m to the left, both at level 100 over a flat ground at 99. By hand each section fills the 4 m × 1 m under
+    ' them and, at each end, the sliver of the default 10000 % resolve down to the ground (1 m × 0.01 m / 2):
+    ' 4.01 m², and 20 m of road fill 80.2 m³.
+    Private Shared ReadOnly kerbDesign As String() = {
+        "ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1010 5000 100", "V 1020 5000 100",
+        "STRING KERB-L 2 MC01 KB", "P 1000 5004 100", "P 1020 5004 100",
+        "SURFACE EG", "S 980 4980 99", "S 1040 4980 99", "S 1040 5020 99", "S 980 5020 99", "EXISTING EG"}
+
+    ' The design in the host, and the common folder filled as the host example fills it (the shipped display and
+    ' section styles).
     Private Shared Function loadDesign(lines As String()) As TempData
         Dim data As New TempData(lines)
-        ' The section style the user keeps in the common folder (001-68 makes it).
-        BELVETECSubgradeSectionStylesManager.SectionStyles = New List(Of BELVETECSubgradeSectionStyle) From {New BELVETECSubgradeSectionStyle("Default")}
-        BELVETECSubgradeSectionStylesManager.Write()
+        ShippedCommon.Fill()
         Return data
     End Function
 
-    ' The display styles a user keeps in the common folder's subStyles.dat (the Display Manager's line and text styles).
-    Private Shared Sub writeDisplayStyles()
-        Dim styles As New BELVETECSubStylesManager
-        styles.LinePatternStyles.Add(New BELVETECSubLinePattern("Default", 0, 1, True))
-        Using manager As New AJEBfrmSubStylesManager(styles)
-            manager.cboLinePatternSelect.Text = "Default"
-            For Each name In {"Default", "Default_Omitted", "User Breakline", "Existing Surface", "Design Surface", "Existing Surface - Resolve"}
-                manager.cboLineStyles.Text = name
-                styles.LineStyles.Add(New BELVETECSubLineStyle(manager))
-            Next
-        End Using
-        styles.TextStyles.Add(New BELVETECSubTextStyle("Default", "Arial", Nothing, 1, Drawing.Color.Black))
-        BELVETECSubStylesIO.Write(ardLibraries.modPublics.zdat.filePaths.commonFolder & "subStyles.dat", styles)
-    End Sub
-
     <Fact>
     Public Sub Job001_72_SectionalVolumesOfTheDesignStringMatchTheHandComputation()
-        Dim data = loadDesign(tinyDesign)
+        Dim data = loadDesign(kerbDesign)
         Try
             Using g As New Dialogs(), form As New AJEBfrmSectionalVolumes()
                 form.Show()
@@ -46,8 +40,8 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 form.btnRecalculate.PerformClick()
                 Assert.Equal("MC01|EG|String|0", form.cboStringName.Text & "|" & form.cboBaseSurface.Text & "|" & form.cboDesign.Text & "|" & form.cboChainage.Text & String.Join("|", g.Captions))
                 Assert.Equal(0, CDbl(form.txtTotalCut.Text), 3)
-                Assert.Equal(220, CDbl(form.txtTotalFill.Text), 3)
-                Assert.Equal(11, CDbl(form.txtSectionFillArea.Text), 3)
+                Assert.Equal(80.2, CDbl(form.txtTotalFill.Text), 3)
+                Assert.Equal(4.01, CDbl(form.txtSectionFillArea.Text), 3)
             End Using
         Finally
             data.Dispose()
@@ -60,7 +54,8 @@ Public Class SubgradeVolumeSurfaceJobsTests
         ' by hand each section cuts a triangle 5 m × 1 m / 2 = 2.5 m² and fills the same, plus at each edge the
         ' sliver of the default 10000 % resolve slope to the ground (1 m × 0.01 m / 2 = 0.005 m²): 2.505 m² each,
         ' and 20 m of road cut 50.1 m³ and fill 50.1 m³.
-        Dim data = loadDesign(tinyDesign.Concat({"SURFACE DES", "S 995 4995 98", "S 1025 4995 98", "S 1025 5005 100", "S 995 5005 100"}).ToArray())
+        Dim data = loadDesign(tinyDesign.Concat({"SURFACE DES", "S 995 4995 98", "S 1025 4995 98", "S 1025 5005 100", "S 995 5005 100",
+                                                 "ALIGNMENT MC02 1 0", "V 1000 5000 100", "V 1010 5000 100", "V 1020 5005 100"}).ToArray())
         Try
             Using g As New Dialogs(), form As New AJEBfrmSurfaceSectionalVolumes()
                 form.Show()
@@ -75,6 +70,16 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(50.1, CDbl(form.txtTotalCut.Text), 3)
                 Assert.Equal(50.1, CDbl(form.txtTotalFill.Text), 3)
             End Using
+            ' A design on the ground itself has neither cut nor fill: nothing, not NaN (here along a bent road,
+            ' whose curvature correction takes the sides' average offsets).
+            Using g As New Dialogs(), form As New AJEBfrmSurfaceSectionalVolumes()
+                form.Show()
+                form.cboStringName.Text = "MC02"
+                form.cboDesign.Text = "EG"
+                form.cboBaseSurface.Text = "EG"
+                form.btnRecalculate.PerformClick()
+                Assert.Equal({"0.000", "0.000"}, {form.txtTotalCut.Text, form.txtTotalFill.Text})
+            End Using
         Finally
             data.Dispose()
         End Try
@@ -82,21 +87,18 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_71_StringSectionalVolumesOfTheRoadMatchTheHandComputation()
-        ' The road of 001-72, where the string calculation also resolves the batters' ends (1 m below the ground
-        ' at offsets ±7) back up to the ground at 10000 %: each side cuts 1 m × 1 m / 2 + 1 m × 0.01 m / 2 =
-        ' 0.505 m², so a section cuts 1.01 m² and fills 11 m²; over 20 m, 20.2 m³ cut and 220 m³ fill.
-        Dim data = loadDesign(tinyDesign)
+        Dim data = loadDesign(kerbDesign)
         Try
             Using g As New Dialogs(), form As New AJEBfrmSectionalStringVolumes()
                 form.Show()
                 form.btnRecalculate.PerformClick()
                 Assert.Equal("", String.Join("|", g.Captions))
                 ' One row for each section but the last: chainage, cut area, cut volume, fill area, fill volume.
-                Assert.Equal({"0.000", "1.010", "10.100", "11.000", "110.000"}, form.dgvSectionResults.Rows(0).Cells.Cast(Of DataGridViewCell).Take(5).Select(Function(c) CStr(c.Value)).ToArray())
+                Assert.Equal({"0.000", "0.000", "0.000", "4.010", "40.100"}, form.dgvSectionResults.Rows(0).Cells.Cast(Of DataGridViewCell).Take(5).Select(Function(c) CStr(c.Value)).ToArray())
                 Assert.Equal(2, form.dgvSectionResults.Rows.Count)
-                Assert.Equal(20.2, CDbl(form.txtTotalCut.Text), 3)
-                Assert.Equal(220, CDbl(form.txtTotalFill.Text), 3)
-                Assert.Equal(199.8, CDbl(form.txtNetVolume.Text), 3)
+                Assert.Equal(0, CDbl(form.txtTotalCut.Text), 3)
+                Assert.Equal(80.2, CDbl(form.txtTotalFill.Text), 3)
+                Assert.Equal(80.2, CDbl(form.txtNetVolume.Text), 3)
             End Using
         Finally
             data.Dispose()
@@ -105,7 +107,6 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     ' The host opens the subgrade manager on a new session; the user creates a sub model (the dialog's defaults, OK).
     Private Shared Function openSubgradeManager() As AJEBfrmSubgradeEditor
-        writeDisplayStyles()
         Dim viewer As New AJEBfrmSubgradeEditor()
         BELVETECViewerSession.CreateSession(viewer)
         viewer.Show()
@@ -125,6 +126,8 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(1, created.SubStringList.Count)
                 Assert.NotEmpty(viewer.Model1.Entities.Where(Function(en) en.LayerName = "region"))
                 Assert.NotEmpty(viewer.Model1.Entities.Where(Function(en) en.LayerName = "sectionalBreakline"))
+                Assert.NotEmpty(viewer.Model1.Entities.Where(Function(en) en.LayerName = "designSurface"))
+                Assert.Equal({"Sub Model 1"}, viewer.ribCboSubModelList.DropDownItems.Select(Function(i) i.Text))
                 ' Model Properties edits the loaded sub model in place.
                 viewer.ribBtnModelProperties.PerformClick()
                 Assert.Equal({"Create Sub Model", "Model Properties"}, g.Captions)
@@ -139,7 +142,6 @@ Public Class SubgradeVolumeSurfaceJobsTests
     Public Sub Job001_70_ExternalUpdateRebuildsTheSubModelsSurfaceAfterADesignChange()
         Dim data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
         Try
-            writeDisplayStyles()
             Dim saved As New BELVETECSubModel("Sub Model 1", "TotalModel", "", "Default") With {.IsDynamic = True}
             BELVETECSubModelsIO.Write(ardLibraries.modPublics.zdat.filePaths.datafolder & "subModels.dat", New List(Of BELVETECSubModel) From {saved})
             Dim lowestLevel = Function()
@@ -186,24 +188,29 @@ Public Class SubgradeVolumeSurfaceJobsTests
         End Try
     End Sub
 
+    ' The host example's existing surface NATURAL: four corners and one point inside.
+    Private Shared ReadOnly natural As String() = {"SURFACE NATURAL", "S 990 4990 99.5", "S 1130 4990 100.8", "S 1130 5045 101.6", "S 990 5045 100.1", "S 1060 5017 100.4"}
+
     <Fact>
-    Public Sub Job001_75_SimplifiedSurfaceKeepsFewerPointsOnTheSamePlane()
-        ' An 11 × 11 grid of 1 m on the plane z = 100 + 0.1 (x - 1000); voxel centroids of a plane lie on it.
-        Dim grid = From i In Enumerable.Range(0, 11) From j In Enumerable.Range(0, 11) Select String.Format("S {0} {1} {2}", 1000 + i, 5000 + j, 100 + 0.1 * i)
-        Dim data = loadDesign({"SURFACE GRID"}.Concat(grid).ToArray())
+    Public Sub Job001_75_ModifiedSurfaceKeepsItsPointsAndIsExtendedBeyondItsOutline()
+        Dim data = loadDesign(natural)
         Try
             Using g As New Dialogs(), form As New AJEBfrmSimplifySurface()
                 form.Show()
-                form.lstSurfaces.SelectedItem = "GRID"
+                form.lstSurfaces.SelectedItem = "NATURAL"
+                ' 1 m voxels keep every point of this surface (each has its voxel to itself).
                 form.chkSimplify.Checked = True
-                form.txtVoxelSize.Text = "5"
+                form.txtVoxelSize.Text = "1"
+                form.chkExtend.Checked = True
+                form.txtOffset.Text = "10"
                 form.btnBuild.PerformClick()
-                Assert.Contains("MOD-GRID created.", form.lblInfo.Text)
+                Assert.Contains("MOD-NATURAL created.", form.lblInfo.Text)
             End Using
-            Dim simplified = surfacePoints("MOD-GRID")
-            Assert.InRange(simplified.Count, 4, 60)
-            Assert.All(simplified, Sub(p) Assert.Equal(100 + 0.1 * (p.X - 1000), p.Z, 3))
-            Assert.Equal(121, surfacePoints("GRID").Count)
+            ' All five points, and the outline moved 10 m out, each corner at the level of the corner it came from.
+            Dim key = Function(p As ardLibraries.BELVETECGeom.point) String.Format("{0:F3} {1:F3} {2:F3}", p.X, p.Y, p.Z)
+            Assert.Equal({"980.000 4980.000 99.500", "990.000 4990.000 99.500", "980.000 5055.000 100.100", "990.000 5045.000 100.100",
+                          "1060.000 5017.000 100.400", "1130.000 4990.000 100.800", "1130.000 5045.000 101.600", "1140.000 4980.000 100.800",
+                          "1140.000 5055.000 101.600"}, surfacePoints("MOD-NATURAL").Select(key).Distinct().OrderBy(Function(k) k.Length).ThenBy(Function(k) k))
         Finally
             data.Dispose()
         End Try
@@ -211,47 +218,67 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_76_WaterDropRunsDownhillAsA3DPolylineInTheDrawing()
-        ' A plane falling 1 in 10 towards +x: a drop runs downhill along +x.
-        Dim plane = From i In Enumerable.Range(0, 5) From j In Enumerable.Range(0, 5) Select String.Format("S {0} {1} {2}", 1000 + 10 * i, 5000 + 10 * j, 100 - i)
-        Dim data = loadDesign({"SURFACE FALL"}.Concat(plane).ToArray())
-        Dim answers As New Queue(Of String)({"1012,5021", ""})
+        Dim data = loadDesign(natural)
+        Dim answers As New Queue(Of String)({"1120,4995", ""})
         Dim saved = Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer
         Try
+            ' The host's call, without the form first, on a layer the drawing lacks.
+            Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(prompt) If(answers.Count > 0, answers.Dequeue(), "")
+            waterDropManager.createNewWaterDropCAD("NATURAL", "WD", jalvotecEnums.waterDropStyle.poly3d)
+            Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+            Dim drop = modelSpace(Of Autodesk.AutoCAD.DatabaseServices.Polyline3d)().Single(Function(p) p.Layer = "WD")
+            Dim vertices As New List(Of Autodesk.AutoCAD.Geometry.Point3d)
+            Using tr = db.TransactionManager.StartTransaction()
+                Assert.True(DirectCast(tr.GetObject(db.LayerTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead), Autodesk.AutoCAD.DatabaseServices.LayerTable).Has("WD"))
+                For Each vid As Autodesk.AutoCAD.DatabaseServices.ObjectId In drop
+                    vertices.Add(DirectCast(tr.GetObject(vid, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead), Autodesk.AutoCAD.DatabaseServices.PolylineVertex3d).Position)
+                Next
+            End Using
+            ' The ground falls 1.3 m over 140 m to the west and 0.25 m over 27 m to the south, so the drop runs
+            ' south-west: over the triangle's edge from (1060, 5017) to (1130, 4990) and down to the surface's south
+            ' edge, where the level is 99.5 + 1.3 × (x - 990) / 140. Every vertex lies on the ground (none at -9999).
+            Assert.Equal(3, vertices.Count)
+            Assert.Equal({1120.0, 4995.0}, {vertices(0).X, vertices(0).Y})
+            Assert.Equal(5017 - 27 * (vertices(1).X - 1060) / 70, vertices(1).Y, 3)
+            Assert.Equal(4990, vertices(2).Y, 3)
+            Assert.Equal(vertices(1).X - (vertices(1).Y - 4990) * (1.3 / 140) / (0.25 / 27), vertices(2).X, 3)
+            Assert.Equal(99.5 + 1.3 * (vertices(2).X - 990) / 140, vertices(2).Z, 3)
+            Assert.All(vertices, Sub(v) Assert.InRange(v.Z, 99.5, 101.6))
+            ' The drop is kept in the data folder's list for the next update.
+            Assert.Equal({"V1", "1", "True"}, File.ReadAllLines(ardLibraries.modPublics.zdat.filePaths.datafolder & "waterDrops.dat").Take(3))
+            ' The form keeps its choices for the next drop.
             Using g As New Dialogs(), form As New AJEBfrmWaterDrop()
                 form.Show()
-                form.cboSurfaceList.Text = "FALL"
+                form.cboSurfaceList.Text = "NATURAL"
                 form.rdo3DPolyline.Checked = True
                 form.btnAddWaterDrops.PerformClick()
             End Using
-            Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(prompt) If(answers.Count > 0, answers.Dequeue(), "")
-            waterDropManager.createNewWaterDropCAD("FALL", "0", jalvotecEnums.waterDropStyle.poly3d)
-            Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
-            Dim drop As Autodesk.AutoCAD.DatabaseServices.Polyline3d = Nothing
-            Using tr = db.TransactionManager.StartTransaction()
-                Dim bt As Autodesk.AutoCAD.DatabaseServices.BlockTable = tr.GetObject(db.BlockTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
-                Dim ms As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord = tr.GetObject(bt(Autodesk.AutoCAD.DatabaseServices.BlockTableRecord.ModelSpace), Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
-                For Each id In ms
-                    Dim ent = TryCast(tr.GetObject(id, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead), Autodesk.AutoCAD.DatabaseServices.Polyline3d)
-                    If ent IsNot Nothing Then drop = ent
-                Next
-            End Using
-            ' From the picked point on the plane straight down the fall line to the surface's edge at x = 1040.
-            Assert.Equal(1012, drop.StartPoint.X, 3)
-            Assert.Equal(98.8, drop.StartPoint.Z, 3)
-            Assert.Equal(1040, drop.EndPoint.X, 3)
-            Assert.Equal(5021, drop.EndPoint.Y, 3)
-            Assert.Equal(96, drop.EndPoint.Z, 3)
-            ' Each vertex lies on the surface where the drop crosses a triangle's edge.
-            Using tr = db.TransactionManager.StartTransaction()
-                For Each vid As Autodesk.AutoCAD.DatabaseServices.ObjectId In drop
-                    Dim v As Autodesk.AutoCAD.DatabaseServices.PolylineVertex3d = tr.GetObject(vid, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
-                    Assert.Equal(100 - (v.Position.X - 1000) / 10, v.Position.Z, 3)
-                Next
-            End Using
-            ' The choices of the form are kept for the next drop.
-            Assert.Equal({"v2", "FALL", "0", "False", "True"}, File.ReadAllLines(ardLibraries.modPublics.zdat.filePaths.commonFolder + "waterDropDefaults.dat").Take(5))
+            Assert.Equal({"v2", "NATURAL", "0", "False", "True"}, File.ReadAllLines(ardLibraries.modPublics.zdat.filePaths.commonFolder + "waterDropDefaults.dat").Take(5))
         Finally
             Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = saved
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_77_KmlPlacesTheModelsStringsAtTheirLatitudeAndLongitude()
+        Dim data = loadDesign({"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "MODEL DESIGN MC01"})
+        Try
+            Dim kml = Path.Combine(data.Folder, "design.kml")
+            ' The projection dialog's first system (GDA94 MGA zone 49) and its KML heading, the file to save, the message.
+            Using g As New Dialogs(Dialogs.Keep, kml)
+                Dim failed = Record.Exception(Sub() BELVETECUtilities.exportLANTERIXModelToKML("DESIGN"))
+                ' The file is then handed to the system's KML viewer, which this machine lacks.
+                Assert.True(failed Is Nothing OrElse TypeOf failed Is System.ComponentModel.Win32Exception, Convert.ToString(failed) & String.Join("|", g.Captions))
+            End Using
+            ' By hand (Krueger's series for zone 49: central meridian 111°, false northing 10 000 km), E 1000 N 5000 is
+            ' 85.535004°S 21.340089°E and E 1060 N 5000 is 85.535540°S 21.340130°E.
+            Dim coordinates = Xml.Linq.XDocument.Load(kml).Descendants().Single(Function(e) e.Name.LocalName = "coordinates").Value.Trim().Split(" "c)
+            Dim lonLat = coordinates.Select(Function(c) c.Split(","c).Take(2).Select(Function(v) Double.Parse(v, Globalization.CultureInfo.InvariantCulture)).ToArray()).ToList()
+            Assert.Equal(2, lonLat.Count)
+            Assert.Equal({21.340089, -85.535004}, lonLat(0).Select(Function(v) Math.Round(v, 6)))
+            Assert.Equal({21.34013, -85.53554}, lonLat(1).Select(Function(v) Math.Round(v, 6)))
+        Finally
             data.Dispose()
         End Try
     End Sub
@@ -298,6 +325,12 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 ' "Next" looks along MC01 at the chainage shown and steps the chainage list on.
                 Assert.Equal("MC01", viewer.ribCboStringList.TextBoxText)
                 Dim before = viewer.ribCboChainage.SelectedIndex
+                ' "Next" is a plain button, no drop-down of the designer's stray "RibbonButton5".
+                Dim shown As Func(Of Control, IEnumerable(Of Control)) = Nothing
+                shown = Function(c) c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(shown(x)))
+                viewer.Ribbon1.ActiveTab = viewer.Ribbon1.Tabs.Single(Function(t) t.Text = "View")
+                Application.DoEvents()
+                Assert.Contains("Next", shown(viewer.Ribbon1).OfType(Of Button).Select(Function(x) x.Text))
                 viewer.ribBtnNext.PerformClick()
                 Assert.Equal(before + 1, viewer.ribCboChainage.SelectedIndex)
                 Dim target = viewer.Model1.ActiveViewport.Camera.Target
