@@ -139,11 +139,11 @@ Public Class cadUtilities
 
     End Function
     Public Shared Function rotateAerialImage(curCadImage As CADImage) As Bitmap
-        ' The file stays open for as long as the returned bitmap is alive. A non-numeric Rotation
-        ' returns the image exactly as loaded.
+        ' The file stays open for as long as the returned bitmap is alive. An image with no
+        ' rotation is returned exactly as loaded.
         Dim tmp As Bitmap = Image.FromFile(curCadImage.Path)
         'form a graphic to use
-        If IsNumeric(curCadImage.Rotation) Then
+        If IsNumeric(curCadImage.Rotation) And curCadImage.Rotation <> 0 Then
             Dim GFX As Graphics = Graphics.FromImage(tmp)
             ' This converts pixels to drawing size. For example, a 2000 px image placed 500 units
             ' wide gives 0.25.

@@ -33,22 +33,22 @@ Partial Public Class frmMain
 
                 'dummy bitmaps to get scale factors
                 Dim lbmD As System.Drawing.Bitmap = System.Drawing.Image.FromFile(frm_Settings.Path)
-                ' For example, a Width of 200 over a 400-pixel image gives 0.5, so the picture is
-                ' drawn 200 * 0.5 = 100 units wide.
+                ' For example, a Width of 200 over a 400-pixel image gives 0.5 units a pixel, so the
+                ' picture is drawn 400 * 0.5 = 200 units wide (the rotated bitmap's pixels likewise).
                 Dim xscale As Double = frm_Settings.Width / lbmD.Width
                 Dim yscale As Double = frm_Settings.Height / lbmD.Height
 
                 lbm = cadUtilities.rotateAerialImage(frm_Settings)
 
-                FadeBitmap(lbm, 70)
+                lbm = FadeBitmap(lbm, 70)
 
                 ' The insertion point is shifted by the same viewer transform as the survey data,
                 ' so the photo lines up with the points.
                 aerialImage = New devDept.Eyeshot.Entities.Picture(whichPlane,
                                                                    New devDept.Geometry.Point3D(frm_Settings.X - viewerSettings.xTransform,
                                                                                                 frm_Settings.Y - viewerSettings.yTransform),
-                                                                   frm_Settings.Width * xscale,
-                                                                   frm_Settings.Height * yscale,
+                                                                   lbm.Width * xscale,
+                                                                   lbm.Height * yscale,
                                                                    BELVETECVisualisation.ConvertToBytes(lbm))
 
                 aerialImage.EntityData = "aerialImage"

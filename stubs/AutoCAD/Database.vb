@@ -311,12 +311,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         ''' <summary>Writes the drawing (committed state) to a text file of this stand-in: one object a line.</summary>
         Public Sub SaveAs(fileName As String, Optional version As Object = Nothing)
             Drawing.Save(Me, fileName)
-            Filename = fileName
+            Me.Filename = fileName
         End Sub
         ''' <summary>Replaces the content of this drawing with the file written by SaveAs.</summary>
         Public Sub ReadDwgFile(fileName As String, share As IO.FileShare, allowCPConversion As Boolean, password As String)
             Drawing.Load(Me, fileName)
-            Filename = fileName
+            Me.Filename = fileName
         End Sub
         Public Event ObjectModified As EventHandler(Of ObjectEventArgs)
         Friend Sub OnObjectModified(o As DBObject)

@@ -1109,7 +1109,8 @@ Namespace devDept.Eyeshot.Control
                     cg.FillRectangle(bg, 0, 0, bmp.Width, bmp.Height)
                     paintCtx = New RenderContextBase(cg, size.Height)
                     Try
-                        For Each en In AllVisibleEntities(False)
+                        ' Pictures are the only filled entities: they go first, so the wireframe shows over them.
+                        For Each en In AllVisibleEntities(False).OrderBy(Function(x) If(TypeOf x Is Picture, 0, 1))
                             Try
                                 DrawEntity(cg, en)
                             Catch ex As Exception

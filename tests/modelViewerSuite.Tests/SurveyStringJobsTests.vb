@@ -383,7 +383,7 @@ Public Class SurveyStringJobsTests
     <Fact>
     Public Sub Job001_12_AerialImagePickedInTheDrawingLiesUnderTheStrings()
         Dim png = Path.Combine(data.Folder, "aerial.png")
-        Using bmp As New Drawing.Bitmap(40, 20)
+        Using bmp As New Drawing.Bitmap(80, 40)
             bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
         End Using
         ' The photo placed in the drawing 40 × 20 units from (0, -5), as the program places images.
@@ -404,9 +404,11 @@ Public Class SurveyStringJobsTests
                 Dim photo = f.Model1.Entities.OfType(Of devDept.Eyeshot.Entities.Picture)().Single(Function(e) Equals(e.EntityData, "aerialImage"))
                 Assert.False(photo.Selectable)
                 Dim box = photo.Vertices
-                ' The raster's size in drawing units.
+                ' The raster's place and size in drawing units (80 × 40 pixels, half a unit each), faded.
+                Assert.Equal({0 - viewerSettings.xTransform, -5 - viewerSettings.yTransform}, {box.Min(Function(v) v.X), box.Min(Function(v) v.Y)})
                 Assert.Equal(40.0, box.Max(Function(v) v.X) - box.Min(Function(v) v.X), 6)
                 Assert.Equal(20.0, box.Max(Function(v) v.Y) - box.Min(Function(v) v.Y), 6)
+                Assert.True(photo.Image.GetPixel(0, 0).A < 255)
             End Using
         Finally
             Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = answer0
