@@ -252,6 +252,44 @@ Public Class CogoPointJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_19_GroupExportsToAPointFileAShapefileAndKml()
+        ' The tree stands at the origin of UTM zone 56 south (500000 E, 10000000 N): longitude 153° (the zone's central
+        ' meridian), latitude 0.
+        AddPoints(500000, 10000000, 10.5, "TREE", 500005, 10000000, 11, "FENCE")
+        Group("Trees", "TREE")
+        Dim csv = Path.Combine(data.Folder, "trees.csv"), shp = Path.Combine(data.Folder, "trees.shp"), kml = Path.Combine(data.Folder, "trees.kml")
+        Using d = Dialogs.Working(Of AJEBfrmCogoTransformationSettings)(Sub(t)
+                                                                            t.cboCategory.Text = "UtmWgs1984"
+                                                                            t.cboSystem.Text = "WGS1984UTMZone56S"
+                                                                            t.btnClose.PerformClick()
+                                                                        End Sub, csv, shp, kml), f As New AJEBfrmCogoPointGroups
+            f.Show()
+            f.cboFileFormat.Text = "PNEZD"
+            f.btnExportCSV1.PerformClick()
+            f.btnExportSHP.PerformClick()
+            f.Button1.PerformClick()
+        End Using
+        Assert.Equal({"1,10000000.000,500000.000,10.500,TREE"}, System.IO.File.ReadAllLines(csv))
+        Dim feature = NetTopologySuite.IO.Esri.Shapefile.ReadAllFeatures(Path.Combine(data.Folder, "trees_Points.shp")).Single()
+        Assert.Equal({500000.0, 10000000.0}, {feature.Geometry.Coordinate.X, feature.Geometry.Coordinate.Y})
+        Assert.Equal({"SURVEY", "Default"}, {feature.Attributes("Layer"), feature.Attributes("Style")})
+        Dim placemark = Text.RegularExpressions.Regex.Match(System.IO.File.ReadAllText(kml), "<name>(\d+)</name>[\s\S]*<coordinates>([^<]+)</coordinates>")
+        Assert.Equal("1", placemark.Groups(1).Value)
+        Dim lonLat = placemark.Groups(2).Value.Split(","c).Select(Function(v) Double.Parse(v, Globalization.CultureInfo.InvariantCulture)).ToArray()
+        Assert.Equal(153, lonLat(0), 6)
+        Assert.Equal(0, lonLat(1), 6)
+        ' The top-level export writes the same point file.
+        Dim again = Path.Combine(data.Folder, "again.csv")
+        Using d As New Dialogs(again), f As New AJEBfrmExportPointGroup
+            f.Show()
+            f.cboPointGroups.Text = "Trees" : f.cboFormat.Text = "PNEZD"
+            ' It then opens the file with the desktop's program for it, which this machine lacks.
+            Assert.IsType(Of System.ComponentModel.Win32Exception)(Record.Exception(Sub() f.btnExportCSV1.PerformClick()))
+        End Using
+        Assert.Equal(System.IO.File.ReadAllLines(csv), System.IO.File.ReadAllLines(again))
+    End Sub
+
+    <Fact>
     Public Sub Job001_20_ImportReadsAPointFileIntoPointsInTheDrawing()
         Dim file = Path.Combine(data.Folder, "survey.csv")
         System.IO.File.WriteAllLines(file, {"P,N,E,Z,D", "1,200,100,10.5,TREE", "2,210,110,11.5,FENCE", "bad,line"})
