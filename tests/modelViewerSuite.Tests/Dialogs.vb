@@ -3,9 +3,9 @@ Imports System.Windows.Forms
 
 ' Test helper: answers the modal windows that a job shows, so that a test never waits for a user. While it is
 ' alive, each modal window is recorded by its caption when it shows and answered on the next tick, once it has
-' settled: a window of the type that Working names is worked by the test's action (its fields filled, its button
-' clicked); a file dialog takes the next queued text as its file name (and the file type of its extension); an
-' input box takes the next queued text (Keep leaves its own) and OK; any other window (a message box, a dialog
+' settled: a window of a type that Working or Also names is worked by the test's action (its fields filled, its
+' button clicked); a file dialog takes the next queued text as its file name (and the file type of its extension);
+' an input box takes the next queued text (Keep leaves its own) and OK; any other window (a message box, a dialog
 ' form) gets Answer.
 Public Class Dialogs
     Implements IDisposable
@@ -13,7 +13,7 @@ Public Class Dialogs
     Private WithEvents ticker As New Timer With {.Interval = 50}
     Private ReadOnly texts As Queue(Of String)
     Private ReadOnly seen As New HashSet(Of Form), worked As New HashSet(Of Form)
-    Private act As Func(Of Form, Boolean)
+    Private ReadOnly acts As New List(Of Func(Of Form, Boolean))
     Public ReadOnly Property Captions As New List(Of String)
     Public Property Answer As DialogResult
     ''' <summary>The queued text that leaves an input box's own text as it is.</summary>
@@ -33,11 +33,17 @@ Public Class Dialogs
 
     ''' <summary>Answers as above, and hands each modal window of type T to work.</summary>
     Public Shared Function Working(Of T As Form)(work As Action(Of T), ParamArray texts As String()) As Dialogs
-        Return New Dialogs(texts) With {.act = Function(f)
-                                                   If Not TypeOf f Is T Then Return False
-                                                   work(DirectCast(f, T))
-                                                   Return True
-                                               End Function}
+        Return New Dialogs(texts).Also(work)
+    End Function
+
+    ''' <summary>Hands each modal window of type T to work too.</summary>
+    Public Function Also(Of T As Form)(work As Action(Of T)) As Dialogs
+        acts.Add(Function(f)
+                     If Not TypeOf f Is T Then Return False
+                     work(DirectCast(f, T))
+                     Return True
+                 End Function)
+        Return Me
     End Function
 
     Private Shared Function All(c As Control) As IEnumerable(Of Control)
@@ -61,7 +67,7 @@ Public Class Dialogs
     End Sub
 
     Private Sub Work(f As Form)
-        If act IsNot Nothing AndAlso act(f) Then Return
+        If acts.Any(Function(a) a(f)) Then Return
         Dim controls = All(f).ToList()
         Dim go = controls.OfType(Of Button).FirstOrDefault(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", "")))
         Dim box = controls.OfType(Of TextBox).FirstOrDefault(Function(t) t.Visible AndAlso Not t.ReadOnly)

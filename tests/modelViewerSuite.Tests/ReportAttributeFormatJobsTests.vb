@@ -24,7 +24,25 @@ Public Class ReportAttributeFormatJobsTests
             group.pointList.AddRange(points)
             BELVETECCogoPointManager.pointGroupList.Add(group)
 
-            Using g As New Dialogs(), form As New AJEBfrmConformanceReport()
+            ' The outputs' dialogs: the column for the labels, the labels' layer and height, and the Excel columns
+            ' (all but Easting and Northing) written to a new workbook.
+            Dim csv = Path.Combine(data.Folder, "report.csv"), xlsx = Path.Combine(data.Folder, "report.xlsx")
+            Dim answers = Dialogs.Working(Of AJEBfrmDGVColSelect)(Sub(f)
+                                                                        f.cboCol.Text = "Elevation Difference"
+                                                                        f.btnSelect.PerformClick()
+                                                                    End Sub, csv, xlsx)
+            answers.Also(Of AJEBfrmTextOutput)(Sub(f)
+                                                   f.cboLayer.Text = "LEVELS" : f.txtHeight.Text = "0.5"
+                                                   f.btnClose.PerformClick()
+                                               End Sub)
+            answers.Also(Of AJEBfrmExcelConnect)(Sub(f)
+                                                     f.btnNewFile.PerformClick()
+                                                     f.dgvData.Rows(1).Cells(0).Value = False
+                                                     f.dgvData.Rows(2).Cells(0).Value = False
+                                                     f.btnCreateUpdate.PerformClick()
+                                                     f.btnClose.PerformClick()
+                                                 End Sub)
+            Using g = answers, form As New AJEBfrmConformanceReport()
                 form.Show()
                 form.lstReports.SelectedItem = "Point to Surface"
                 ' The panel's inputs: point group, surface and alignment.
@@ -37,8 +55,28 @@ Public Class ReportAttributeFormatJobsTests
                 Assert.Equal(2, rows.Count)
                 Assert.Equal({"101", "10.000", "40.000", "100.150", "100.100", "0.050", "10.000", "10.000"}, rows(0).Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))
                 Assert.Equal({"100.600", "-0.100", "60.000", "-5.000"}, rows(1).Cells.Cast(Of DataGridViewCell)().Skip(4).Select(Function(c) CStr(c.Value)))
+                ' The rows go to a table in the drawing at the picked point, to a CSV file, as labels of the chosen
+                ' column at the compared points, and to Excel.
+                Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) "500,600"
+                form.btnOutputTable.PerformClick()
+                form.btnExportCSV.PerformClick()
+                form.btnTextOutput.PerformClick()
+                form.btnExcelConnect.PerformClick()
+            End Using
+            Dim drawing = Path.Combine(data.Folder, "report.dwg")
+            Autodesk.AutoCAD.ApplicationServices.Core.Application.SaveDrawing(drawing)
+            Dim table = File.ReadAllLines(drawing).Single(Function(l) l.Contains("DatabaseServices.Table" & vbTab) AndAlso l.Contains("[500,600,0]"))
+            Assert.Contains("[Point to Surface,,,,,,,],[Point Number,Easting,Northing,Elevation,Surface Elevation,Elevation Difference,Alignment Chainage,Alignment Offset],[101,10.000,40.000,", table)
+            Assert.Equal("102,60.000,55.000,100.500,100.600,-0.100,60.000,-5.000", File.ReadAllLines(csv)(2))
+            Dim labels = File.ReadAllLines(drawing).Where(Function(l) l.Contains("DatabaseServices.DBText" & vbTab) AndAlso l.Contains("_layer=LEVELS")).ToList()
+            Assert.Equal(2, labels.Count)
+            Assert.Contains(labels, Function(l) l.Contains("[10,40,") AndAlso l.Contains("=0.050" & vbTab))
+            Using book As New OfficeOpenXml.ExcelPackage(New FileInfo(xlsx))
+                Dim sheet = book.Workbook.Worksheets("Sheet1")
+                Assert.Equal({102.0, Nothing, Nothing, 100.5, -0.1}, {"A2", "B2", "C2", "D2", "F2"}.Select(Function(a) sheet.Cells(a).Value))
             End Using
         Finally
+            Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
             BELVETECCogoPointManager.pointGroupList.Remove(group)
             For Each p In points : BELVETECCogoPointManager.pointList.Remove(p) : Next
             data.Dispose()
