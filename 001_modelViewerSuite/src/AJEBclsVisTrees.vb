@@ -691,6 +691,8 @@ Public Class AJEBclsVisTrees
     Shared Sub LoadList(myVP As Eyeshot.Control.Design)
         Dim gfPath = zdat.filePaths.datafolder & "VisTrees.txt"
         Dim sigfPath = zdat.filePaths.datafolder & "VisTrees2.txt"
+        ' The list is read again from the file, not added to what it holds (cut-outs toggled off and on).
+        TreeList.Clear()
         If File.Exists(sigfPath) Then
             Try
                 If System.IO.File.Exists(sigfPath) = True Then

@@ -1180,10 +1180,13 @@ Namespace devDept.Eyeshot.Control
                 Dim pic = TryCast(part, Picture)
                 If pic IsNot Nothing AndAlso pic.Image IsNot Nothing Then
                     Dim pts = pic.Vertices.Select(Function(p) toClient(p)).ToArray()
-                    Try
-                        g.DrawImage(pic.Image, {pts(3), pts(2), pts(0)})
-                    Catch ex As Exception
-                    End Try
+                    ' An image seen edge-on has no area on screen: GDI+ would keep its singular transform for the next lines.
+                    If Math.Abs((pts(2).X - pts(3).X) * (pts(0).Y - pts(3).Y) - (pts(2).Y - pts(3).Y) * (pts(0).X - pts(3).X)) >= 1 Then
+                        Try
+                            g.DrawImage(pic.Image, {pts(3), pts(2), pts(0)})
+                        Catch ex As Exception
+                        End Try
+                    End If
                 End If
             Next
         End Sub

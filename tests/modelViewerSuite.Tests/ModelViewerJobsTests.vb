@@ -180,6 +180,11 @@ Public Class ModelViewerJobsTests
                 Assert.Equal(70, label.X, 6)
                 Assert.Equal(99.5, label.Z, 6)
                 Assert.Single(form.eyeVisualisation.ActiveViewport.Labels)
+                ' The view opened fitted to the site, so the label is seen: the surface spans most of the view's width.
+                Dim toScreen = Function(x As Double, y As Double) form.eyeVisualisation.WorldToScreen(New devDept.Geometry.Point3D(x - BELVETECVisLocalMVSettings.XTransform, y - BELVETECVisLocalMVSettings.YTransform, 0))
+                Dim width = form.eyeVisualisation.ClientSize.Width
+                Assert.InRange(toScreen(990, 4990).X, 0, width / 4)
+                Assert.InRange(toScreen(1130, 5040).X, width * 3 / 4, width)
                 AJEBclsVisLabels.LoadList()
                 Assert.Equal(99.5, AJEBclsVisLabels.LabelList.Single(Function(l) l.Type = "Elevation").Z, 6)
             End Using
@@ -246,6 +251,110 @@ Public Class ModelViewerJobsTests
                 Assert.Equal(98.6, ofType(MVSType.Pipe).Min(Function(m) m.Vertices.Min(Function(v) v.Z)), 2)
             End Using
         Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_53_ObjectImportedAtATypedPlaceIsReportedByChainageAndOffset()
+        Dim data As New TempData()
+        Try
+            Using form = data.OpenViewer()
+                If Not BELVETECVisLocalMVSettings.ShowObjects Then DirectCast(Item(form, "Objects", "Objects OFF"), RibbonButton).PerformClick()
+                ' Import Object: the shipped car from the object browser (it opens on the Cars folder), named car1, placed
+                ' at a typed (1030, 5010) and level 100.5.
+                Dim report As New List(Of String)
+                Using d = Dialogs.Working(Of Form)(Sub(f)
+                                                       If TypeOf f Is AJEBfrmVisImportObject Then
+                                                           Dim import = DirectCast(f, AJEBfrmVisImportObject)
+                                                           import.btnBrowse.PerformClick()
+                                                           import.txtBlockName.Text = "car1"
+                                                           import.btnSetPosition.PerformClick()
+                                                           import.btnImportObject.PerformClick()
+                                                       ElseIf TypeOf f Is AJEBfrmObjectFileSelect Then
+                                                           DirectCast(f, AJEBfrmObjectFileSelect).btnOpen.PerformClick()
+                                                       ElseIf TypeOf f Is AJEBfrmPosition Then
+                                                           Dim place = DirectCast(f, AJEBfrmPosition)
+                                                           place.cboHoriozontalReference.Text = "Specify location"
+                                                           place.txtX.Text = "1030" : place.txtY.Text = "5010"
+                                                           place.cboVerticalReference.Text = "Specify elevation"
+                                                           place.txtElevation.Text = "100.5"
+                                                           place.btnApply.PerformClick()
+                                                       ElseIf TypeOf f Is AJEBfrmVisObjectReport Then
+                                                           Dim r = DirectCast(f, AJEBfrmVisObjectReport)
+                                                           r.cboAlignmentList.Text = "MC01"
+                                                           report.AddRange(r.dgvChainageOffsetReport.Rows.Cast(Of DataGridViewRow)().Select(Function(row) String.Join(" ", row.Cells.Cast(Of DataGridViewCell)().Take(3).Select(Function(c) c.Value))))
+                                                           r.Close()
+                                                       Else
+                                                           f.DialogResult = DialogResult.OK
+                                                       End If
+                                                   End Sub)
+                    DirectCast(Item(form, "Objects", "Import Object"), RibbonButton).PerformClick()
+                    DirectCast(Item(form, "Objects", "Objects Report"), RibbonButton).PerformClick()
+                End Using
+                Dim car = Assert.Single(AJEBclsVisObjects.ObjectList)
+                Assert.Equal("car1", car.BlockName)
+                Dim placed = form.eyeVisualisation.Entities.OfType(Of devDept.Eyeshot.Entities.BlockReference)().Single(Function(b) b.BlockName = "car1")
+                Assert.Equal(1030, placed.InsertionPoint.X + BELVETECVisLocalMVSettings.XTransform, 6)
+                Assert.Equal(5010, placed.InsertionPoint.Y + BELVETECVisLocalMVSettings.YTransform, 6)
+                Assert.Equal(100.5, placed.InsertionPoint.Z, 6)
+                ' 30 m along MC01 and 10 m to its left.
+                Assert.Equal({"car.obj 30 -10"}, report)
+            End Using
+        Finally
+            AJEBclsVisObjects.ObjectList.Clear()
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_54_CutOutsAlongTheRoadTakeARandomWidthAndComeBackOnceWhenToggled()
+        Dim data As New TempData()
+        Try
+            Using form = data.OpenViewer()
+                Dim v = form.eyeVisualisation
+                Dim errors As New List(Of String)
+                AddHandler v.ErrorOccurred, Sub(s, e) errors.Add(e.Exception.Message)
+                If Not BELVETECVisLocalMVSettings.ShowTrees Then DirectCast(Item(form, "Objects", "Cut-outs OFF"), RibbonButton).PerformClick()
+                ' Import Cut-out along MC01 between 0 and 100 every 30 m, 5 m aside, the shipped oak, a random width of 2 to 4.
+                Using d = Dialogs.Working(Of Form)(Sub(f)
+                                                       If TypeOf f Is AJEBfrmVisImportTrees Then
+                                                           Dim import = DirectCast(f, AJEBfrmVisImportTrees)
+                                                           import.rdoAlongAlignment.Checked = True
+                                                           import.cboAlignmentList.Text = "MC01"
+                                                           import.txtStart.Text = "0" : import.txtEnd.Text = "100" : import.txtInterval.Text = "30" : import.txtOffset.Text = "-5"
+                                                           import.chkWidthRandomise.Checked = True
+                                                           import.btnImportTrees.PerformClick()
+                                                       ElseIf TypeOf f Is AJEBfrmRandomNumber Then
+                                                           Dim range = DirectCast(f, AJEBfrmRandomNumber)
+                                                           range.txtMinimum.Text = "2" : range.txtMaximum.Text = "4"
+                                                           f.DialogResult = DialogResult.OK
+                                                       Else
+                                                           f.DialogResult = DialogResult.OK
+                                                       End If
+                                                   End Sub)
+                    DirectCast(Item(form, "Objects", "Import Cut-out"), RibbonButton).PerformClick()
+                End Using
+                Dim trees = AJEBclsVisTrees.TreeList.ToList()
+                Assert.Equal(3, trees.Count)
+                Assert.Equal(1030, trees(0).X, 6)
+                Assert.Equal(5, Math.Abs(trees(0).Y - 5000), 6)
+                Assert.All(trees, Sub(t) Assert.InRange(t.Width, 2, 4))
+                Assert.All(trees, Sub(t) Assert.EndsWith("oak.png", t.Filename))
+                Assert.Equal(3, v.Entities.OfType(Of devDept.Eyeshot.Entities.Picture)().Count())
+                ' Off and on again: the saved cut-outs come back once each, and they are drawn without an error.
+                DirectCast(Item(form, "Objects", "Cut-outs ON"), RibbonButton).PerformClick()
+                Assert.Empty(v.Entities.OfType(Of devDept.Eyeshot.Entities.Picture)())
+                DirectCast(Item(form, "Objects", "Cut-outs OFF"), RibbonButton).PerformClick()
+                Assert.Equal(3, AJEBclsVisTrees.TreeList.Count)
+                Assert.Equal(3, v.Entities.OfType(Of devDept.Eyeshot.Entities.Picture)().Count())
+                Using d As New Dialogs(), bmp As New System.Drawing.Bitmap(v.Width, v.Height)
+                    v.DrawToBitmap(bmp, New System.Drawing.Rectangle(0, 0, v.Width, v.Height))
+                End Using
+                Assert.Empty(errors)
+            End Using
+        Finally
+            AJEBclsVisTrees.TreeList.Clear()
             data.Dispose()
         End Try
     End Sub
