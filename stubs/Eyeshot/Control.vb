@@ -604,13 +604,13 @@ Namespace devDept.Eyeshot.Control
             Camera.UpdateLocation()
             Invalidate()
         End Sub
-        ''' <summary>Looks along a direction: keeps the target, turns the camera (its Z axis opposite to the direction)
-        ''' and moves the eye opposite to the direction.</summary>
+        ''' <summary>Views from a direction (from the target towards the eye, as viewType.Top is +Z): keeps the target,
+        ''' turns the camera's Z axis to the direction and puts the eye that way from the target.</summary>
         Public Sub SetView(direction As Vector3D, Optional animate As Boolean = False, Optional frames As Integer = 0, Optional zoomFit As Boolean = False)
             Dim d = CType(direction.Clone(), Vector3D)
             If Not d.Normalize() Then Return
-            Dim axis = Vector3D.Cross(Vector3D.AxisZ, d * -1)
-            Camera.Rotation = If(axis.Length < 0.000000001, New Quaternion(Vector3D.AxisX, If(d.Z < 0, 0, 180)), New Quaternion(axis, Math.Acos(Math.Max(-1, Math.Min(1, -d.Z))) * 180 / Math.PI))
+            Dim axis = Vector3D.Cross(Vector3D.AxisZ, d)
+            Camera.Rotation = If(axis.Length < 0.000000001, New Quaternion(Vector3D.AxisX, If(d.Z > 0, 0, 180)), New Quaternion(axis, Math.Acos(Math.Max(-1, Math.Min(1, d.Z))) * 180 / Math.PI))
             Camera.UpdateLocation()
             Invalidate()
         End Sub

@@ -156,6 +156,55 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_57_LineMarkingSetUpByChainageIsDrawnOnTheRoadAndReported()
+        Dim data As New TempData()
+        Try
+            Using form = data.OpenViewer(RoadOverCrest)
+                ' A broken line style: 3 m lines, 9 m gaps, 0.1 wide.
+                Using d = Dialogs.Working(Of AJEbfrmVisLMStyle)(Sub(f)
+                                                                    f.btnAddNew.PerformClick()
+                                                                    f.txtLineLength.Text = "3"
+                                                                    f.txtGapLength.Text = "9"
+                                                                    f.txtWidth.Text = "0.1"
+                                                                    f.btnSave.PerformClick()
+                                                                End Sub, "Broken")
+                    DirectCast(Item(form, "Line Marking", "Marking Style"), RibbonButton).PerformClick()
+                End Using
+                DirectCast(Item(form, "Line Marking", "Marking Setup"), RibbonButton).PerformClick()
+                Dim setup = Application.OpenForms.OfType(Of AJEBfrmVisLineMarkingSetup)().Single()
+                setup.TabControl1.SelectedTab = setup.TabPage1
+                setup.cboAlignmentList.Text = "MC02"
+                setup.cboSurfaceList.Text = "DESIGN"
+                setup.cboLMStyle.Text = "Broken"
+                setup.txtStartChainage.Text = "10" : setup.txtEndChainage.Text = "70" : setup.txtOffset.Text = "1.75"
+                setup.btnAddRegion.PerformClick()
+                setup.btnApply.PerformClick()
+                ' Dashes from 19 (one gap in) to 70, 1.75 right of the centre line, on the design surface 0.15 up.
+                Dim marking = Meshes(form).Single(Function(m) TypeOf m.EntityData Is MVSBase AndAlso DirectCast(m.EntityData, MVSBase).Type = MVSType.LineMarking)
+                Dim x = marking.Vertices.Select(Function(v) v.X + BELVETECVisLocalMVSettings.XTransform).ToList()
+                Assert.Equal({1019.0, 1070.0}, {Math.Round(x.Min(), 6), Math.Round(x.Max(), 6)})
+                Assert.All(marking.Vertices, Sub(v) Assert.InRange(v.Y + BELVETECVisLocalMVSettings.YTransform, 5018.2 - 0.000001, 5018.3 + 0.000001))
+                Dim first = marking.Vertices.First(Function(v) Math.Abs(v.X + BELVETECVisLocalMVSettings.XTransform - 1019) < 0.000001)
+                Assert.Equal(LANTERIXApi.Surfaces.returnElevation("DESIGN", 1019, first.Y + BELVETECVisLocalMVSettings.YTransform) + 0.15, first.Z, 6)
+                setup.btnSaveTable.PerformClick()
+                ' The report gives the range's length on MC02, and the style's total.
+                Dim byAlignment As Object() = Nothing, total As Object = Nothing
+                Using d = Dialogs.Working(Of AJEBfrmVisLMReport)(Sub(f)
+                                                                     byAlignment = f.dgvLinearAlignmentReport.Rows(0).Cells.Cast(Of DataGridViewCell).Take(3).Select(Function(c) c.Value).ToArray()
+                                                                     total = f.dgvLinearTotalsReport.Rows(0).Cells(1).Value
+                                                                     f.btnSaveTable.PerformClick()
+                                                                 End Sub)
+                    DirectCast(Item(form, "Line Marking", "Marking Report"), RibbonButton).PerformClick()
+                End Using
+                Assert.Equal({"Broken", "60.00", "MC02"}, byAlignment)
+                Assert.Equal("60.00", total)
+            End Using
+        Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_58_LabelAddedAtAPickedPointShowsTheSurfaceElevation()
         Dim data As New TempData()
         Try
@@ -195,6 +244,105 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_49_DriveMovesTheEyeAlongTheRoadAtItsHeightAboveTheSurface()
+        Dim data As New TempData(), frameRate = BELVETECVisAVI.FrameRate
+        Try
+            ' The record settings' frame rate (30 a second) sets the drive's step.
+            BELVETECVisAVI.FrameRate = 30
+            Using form = data.OpenViewer(RoadOverCrest)
+                DirectCast(Item(form, "Analysis", "Drive Through"), RibbonButton).PerformClick()
+                Dim field = Sub(text As String, value As String) DirectCast(Item(form, "Drive", text), Object).TextBoxText = value
+                field("Road: ", "MC02")
+                field("Chainage: ", "20") : field("Speed: ", "60") : field("Eye Height: ", "1.1") : field("Target Height: ", "0.6") : field("Target Distance: ", "50")
+                ' The eye after a number of frames: over the road's centre line at the chainage reached, 1.1 above the
+                ' surface there, looking 50 further along (back along the road when reversed).
+                Dim eyeAfter = Function(frames As Integer, ahead As Integer)
+                                   For i = 1 To frames
+                                       form.driveTimer_Tick(Nothing, Nothing)
+                                   Next
+                                   Dim chainage = form.myDrive.ChainageIndex(form.myDrive.Index - 1)
+                                   Dim camera = form.eyeVisualisation.ActiveViewport.Camera
+                                   Assert.Equal(1000 + chainage, camera.Location.X + BELVETECVisLocalMVSettings.XTransform, 6)
+                                   Assert.Equal(5020, camera.Location.Y + BELVETECVisLocalMVSettings.YTransform, 6)
+                                   Assert.Equal(LANTERIXApi.Surfaces.returnElevation("EXIST", 1000 + chainage, 5020) + 1.1, camera.Location.Z, 6)
+                                   Assert.InRange(camera.Target.X + BELVETECVisLocalMVSettings.XTransform - (1000 + chainage + ahead), -1, 1)
+                                   Return chainage
+                               End Function
+                DirectCast(Item(form, "Drive", "Drive"), RibbonButton).PerformClick()
+                ' At 60 km/h, 30 frames a second, the tenth frame is nine steps of 0.56 on from chainage 20.
+                Assert.Equal(20 + 9 * 60 / 3.6 / 30, eyeAfter(10, 50), 3)
+                DirectCast(Item(form, "Drive", "Stop"), RibbonButton).PerformClick()
+                DirectCast(Item(form, "Drive", "Reverse Direction"), RibbonCheckBox).Checked = True
+                DirectCast(Item(form, "Drive", "Start"), RibbonButton).PerformClick()
+                ' Reversed, it starts at the road's end (125, the last step before it at 124.4) and drives back.
+                Assert.Equal(125 - 9 * 60 / 3.6 / 30, eyeAfter(10, -50), 0)
+                DirectCast(Item(form, "Drive", "Stop"), RibbonButton).PerformClick()
+            End Using
+        Finally
+            BELVETECVisAVI.FrameRate = frameRate
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_50_SightLinesOverTheCrestAreObstructedAndReported()
+        Dim data As New TempData()
+        Try
+            Using form = data.OpenViewer(RoadOverCrest)
+                ' The road's design surface is the primary surface of the scene.
+                Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(Sub(f)
+                                                                          f.cboPrimaryDesign.Text = "DESIGN"
+                                                                          f.btnClose.PerformClick()
+                                                                      End Sub)
+                    DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
+                End Using
+                DirectCast(Item(form, "Analysis", "Sight Distance"), RibbonButton).PerformClick()
+                ' Criteria: 60 m from an eye 1.05 high to a target 0.2 high (the editor's defaults).
+                Using d = Dialogs.Working(Of AJEBfrmVisSightStyle)(Sub(f)
+                                                                       f.btnAddNew.PerformClick()
+                                                                       f.btnSave.PerformClick()
+                                                                   End Sub, "SSD60")
+                    DirectCast(Item(form, "Sight Distance", "Sight Criteria"), RibbonButton).PerformClick()
+                End Using
+                ' A table of checks every 10 m along MC02, eye and target on its centre line on the design surface.
+                Using d = Dialogs.Working(Of AJEBfrmVisSightTable)(Sub(f)
+                                                                       f.btnAddTable.PerformClick()
+                                                                       f.txtSightTableName.Text = "MC02 SSD"
+                                                                       f.cboAssociatedString.Text = "MC02"
+                                                                       For Each p In {f.curSightTable.eyePosition, f.curSightTable.targetPosition}
+                                                                           p.horizontal.positionType = BELVETECEnums.positionReferenceType.fromAlignment
+                                                                           p.horizontal.referenceAlignment = "MC02"
+                                                                           p.vertical.elevationType = BELVETECEnums.elevationReferenceType.fromSurface
+                                                                           p.vertical.referenceSurface = "DESIGN"
+                                                                       Next
+                                                                       f.btnAddRange.PerformClick()
+                                                                       f.btnSaveTable.PerformClick()
+                                                                   End Sub)
+                    DirectCast(Item(form, "Sight Distance", "Manage Tables"), RibbonButton).PerformClick()
+                End Using
+                DirectCast(Item(form, "Sight Distance", "Show Visible Lines"), RibbonCheckBox).Checked = True
+                DirectCast(Item(form, "Sight Distance", "Show Obstructed Lines"), RibbonCheckBox).Checked = True
+                ' Of the 13 checks from 0 to 120, those whose target at +60 lies on the road are valid; the lines from 10
+                ' to 40 pass under the crest at 60, the others see their target.
+                Dim table = AJEBsightTableManager.returnSightTable("MC02 SSD")
+                Assert.Equal(13, table.sightCheck.Count)
+                Assert.Equal({0.0, 10, 20, 30, 40, 50, 60}, table.sightCheck.Where(Function(l) Not l.NotValid).Select(Function(l) l.Chainage))
+                Assert.Equal({10.0, 20, 30, 40}, table.sightCheck.Where(Function(l) l.Obstructed).Select(Function(l) l.Chainage))
+                Assert.Equal(7, form.eyeVisualisation.Entities.OfType(Of devDept.Eyeshot.Entities.LinearPath)().Count(Function(l) DirectCast(l.EntityData, MVSBase).Type = MVSType.SightDistance))
+                ' The report lists each check with its distance and, when obstructed, how far from the eye the surface cuts it.
+                DirectCast(Item(form, "Sight Distance", "Report"), RibbonButton).PerformClick()
+                Dim report = Application.OpenForms.OfType(Of AJEBfrmVisSightDistanceReport)().Single()
+                Dim row = report.DataGridView1.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(0).Value) = "10.00")
+                Assert.Equal({"MC02", "60.00", "True"}, {row.Cells(1).Value, row.Cells(2).Value, row.Cells(3).Value})
+                Assert.InRange(CDbl(row.Cells(4).Value), 40, 50)
+                report.Close()
+            End Using
+        Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_51_CatchmentAnalysisFindsTheLowPointAndAWaterDropRunsDownToIt()
         Dim data As New TempData()
         Try
@@ -227,17 +375,88 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_55_ExtrusionsRaiseTheLayersPolylinesAndALoftSweepsASectionAlongTheRoad()
+        Dim data As New TempData(), documents = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager, drawing = documents.MdiActiveDocument
+        Try
+            ' The drawing: a closed outline on layer WALLS at its top level 103, and a 2 x 1 section.
+            Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
+            documents.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
+            Dim section As New Autodesk.AutoCAD.DatabaseServices.Polyline()
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim lt As Autodesk.AutoCAD.DatabaseServices.LayerTable = tr.GetObject(db.LayerTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite)
+                Dim layer As New Autodesk.AutoCAD.DatabaseServices.LayerTableRecord With {.Name = "WALLS"}
+                lt.Add(layer)
+                tr.AddNewlyCreatedDBObject(layer, True)
+                Dim ms As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord = tr.GetObject(db.CurrentSpaceId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite)
+                Dim wall As New Autodesk.AutoCAD.DatabaseServices.Polyline() With {.Layer = "WALLS", .Elevation = 103, .Closed = True}
+                For Each v In {New Autodesk.AutoCAD.Geometry.Point2d(1020, 5000), New Autodesk.AutoCAD.Geometry.Point2d(1040, 5000), New Autodesk.AutoCAD.Geometry.Point2d(1040, 5010), New Autodesk.AutoCAD.Geometry.Point2d(1020, 5010)}
+                    wall.AddVertexAt(wall.NumberOfVertices, v, 0, 0, 0)
+                Next
+                For Each v In {New Autodesk.AutoCAD.Geometry.Point2d(10, 10), New Autodesk.AutoCAD.Geometry.Point2d(12, 10), New Autodesk.AutoCAD.Geometry.Point2d(12, 11), New Autodesk.AutoCAD.Geometry.Point2d(10, 11)}
+                    section.AddVertexAt(section.NumberOfVertices, v, 0, 0, 0)
+                Next
+                For Each e In {wall, section}
+                    ms.AppendEntity(e)
+                    tr.AddNewlyCreatedDBObject(e, True)
+                Next
+                tr.Commit()
+            End Using
+            Using form = data.OpenViewer(RoadOverCrest)
+                ' An extrusion group of the layer, based on the surface EXIST.
+                Using d = Dialogs.Working(Of AJEBfrmVisExtrusions)(Sub(f)
+                                                                       f.btnAddGroup.PerformClick()
+                                                                       f.cboLayerList.Text = "WALLS"
+                                                                       f.curGroup.elevationPosition.vertical.elevationType = BELVETECEnums.elevationReferenceType.fromSurface
+                                                                       f.curGroup.elevationPosition.vertical.referenceSurface = "EXIST"
+                                                                       f.btnClose.PerformClick()
+                                                                   End Sub)
+                    DirectCast(Item(form, "Objects", "Extrusions"), RibbonButton).PerformClick()
+                End Using
+                Dim ofType = Function(t As MVSType) Meshes(form).Where(Function(m) TypeOf m.EntityData Is MVSBase AndAlso DirectCast(m.EntityData, MVSBase).Type = t).ToList()
+                ' The wall stands from the surface (99.36 at the outline's lowest corner) to 103, the top at 103.025.
+                Dim extrusions = ofType(MVSType.Extrusions)
+                Assert.Equal(2, extrusions.Count)
+                Assert.Equal(LANTERIXApi.Surfaces.returnElevation("EXIST", 1020, 5000), extrusions.Min(Function(m) m.Vertices.Min(Function(v) v.Z)), 6)
+                Assert.Equal(103.025, extrusions.Max(Function(m) m.Vertices.Max(Function(v) v.Z)), 6)
+                ' A loft of the section along MC02's centre line, its base point (11, 10) on the line.
+                Dim picks As New Queue(Of String)({section.Handle.ToString(), "11,10"})
+                Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) picks.Dequeue()
+                Using d = Dialogs.Working(Of AJEBfrmLoftManager)(Sub(f)
+                                                                     f.btnAddGroup.PerformClick()
+                                                                     f.cboString.Text = "MC02"
+                                                                     f.btnPickPoly.PerformClick()
+                                                                     f.btnPickBasePoint.PerformClick()
+                                                                     f.btnClose.PerformClick()
+                                                                 End Sub)
+                    DirectCast(Item(form, "Objects", "Lofts"), RibbonButton).PerformClick()
+                End Using
+                ' Rings of four corners at the road's three vertices, 1 high over its levels (100 at the start, 102.3 on the crest).
+                Dim loft = ofType(MVSType.Loft).Single()
+                Assert.Equal(12, loft.Vertices.Length)
+                Assert.Equal(101, loft.Vertices.Where(Function(v) Math.Abs(v.X + BELVETECVisLocalMVSettings.XTransform - 1000) < 0.001).Max(Function(v) v.Z), 6)
+                Assert.Equal(103.3, loft.Vertices.Max(Function(v) v.Z), 6)
+            End Using
+        Finally
+            documents.MdiActiveDocument = drawing
+            Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_56_PipeNetworksShowTheProjectsPipesAndPitsAtTheirLevels()
         Dim data As New TempData()
         Try
             Using form = data.OpenViewer(Drains)
+                Dim networks As String() = Nothing
                 Using d = Dialogs.Working(Of AJEBfrmVisPipePitDisplay)(Sub(display)
-                                                                           Assert.Equal({"Network1"}, display.lstNetworks.Items.Cast(Of String)())
+                                                                           networks = display.lstNetworks.Items.Cast(Of String)().ToArray()
                                                                            display.rdoGlobalDisplayOn.Checked = True
                                                                            display.btnClose.PerformClick()
                                                                        End Sub)
                     DirectCast(Item(form, "Objects", "Pipe Networks"), RibbonButton).PerformClick()
                 End Using
+                Assert.Equal({"Network1"}, networks)
                 Dim ofType = Function(t As MVSType) Meshes(form).Where(Function(m) TypeOf m.EntityData Is MVSBase AndAlso DirectCast(m.EntityData, MVSBase).Type = t).ToList()
                 Assert.Equal(2, ofType(MVSType.Pipe).Count)
                 ' Two upstream pits and the outlet pit, each a box from its sump to its rim.
