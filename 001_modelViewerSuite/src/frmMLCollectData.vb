@@ -24,7 +24,8 @@ Public Class frmMLCollectData
     End Sub
 
     Private Sub btnSubmit_Click(sender As Object, e As EventArgs) Handles btnSubmit.Click
-
+        mlDataCollection.saveTemplateData(dgvTemplates)
+        mlDataCollection.createMLAlignmentFile(dgvAlignments, projectGUID)
     End Sub
 
     Private Sub dgvTemplates_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgvTemplates.CellValueChanged

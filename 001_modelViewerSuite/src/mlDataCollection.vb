@@ -16,6 +16,9 @@ Public Class mlDataCollection
     Public Shared alignmentsThatControlEB As New List(Of String)
     Public Shared alignmentsThatControlFP As New List(Of String)
     Public Shared alignmentsThatControlSawCut As New List(Of String)
+    ''' <summary>Where the upload's fixed address goes: empty for its own server, else the scheme and host of an FTP
+    ''' receiver on this machine (the setting ML_UPLOAD_ADDRESS, for example ftp://127.0.0.1:2121).</summary>
+    Public Shared UploadAddress As String = Environment.GetEnvironmentVariable("ML_UPLOAD_ADDRESS")
 
     Public Shared Sub updateDGVDisplay(curTemplateDGV As DataGridView, curAlignmentDGV As DataGridView)
         For Each curRow As DataGridViewRow In curTemplateDGV.Rows
@@ -247,7 +250,9 @@ Public Class mlDataCollection
         writeTSVFile(outputFile, output)
         System.Threading.Thread.Sleep(2000)
         ' The remote name is the same as the local one: <projectGUID>_mlAlignmentData.tsv.
-        FtpUploadFile(outputFile, "ftp://mluser@ftp.example/htdocs/MLAlignments/" & projectGUID & "_mlAlignmentData.tsv", "mluser", "<FTP_PASSWORD>")
+        Dim uploadUri As String = "ftp://mluser@ftp.example/htdocs/MLAlignments/" & projectGUID & "_mlAlignmentData.tsv"
+        If Not String.IsNullOrEmpty(UploadAddress) Then uploadUri = UploadAddress.TrimEnd("/"c) & New Uri(uploadUri).AbsolutePath
+        FtpUploadFile(outputFile, uploadUri, "mluser", "<FTP_PASSWORD>")
     End Sub
 
 

@@ -28,9 +28,9 @@ Namespace Host
         ''' <summary>Host-called Public Shared methods: "Class.*" = every one of the class, else one method.</summary>
         Public Shared ReadOnly Methods As String() = ("BELVETECStringTheoryLoader.* BELVETECStringTheoryCommands.* BELVETECViewerSession.* " &
             "StringerAttributeManager.* formManager.* BELVETECUtilities.exportLANTERIXModelToKML BELVETECUtilities.HecRasOutput " &
-            "BELVETECUtilities.rebuildBELVETECSurfaceFromFile BELVETECUtilities.convertC3DSurfaceToLANTERIX jalvotecSurfaceUtilities.HecRasOutput " &
-            "waterDropManager.createNewWaterDropCAD waterDropManager.updateFinalWaterDrop mlDataCollection.createMLAlignmentFile " &
-            "mlDataCollection.saveTemplateData BELVETECCogoPointUtilities.redrawPoints BELVETECCogoPointUtilities.deleteCOGOPointsObjects " &
+            "BELVETECUtilities.rebuildBELVETECSurfaceFromFile BELVETECUtilities.convertC3DSurfaceToLANTERIX " &
+            "waterDropManager.createNewWaterDropCAD waterDropManager.updateFinalWaterDrop " &
+            "BELVETECCogoPointUtilities.redrawPoints BELVETECCogoPointUtilities.deleteCOGOPointsObjects " &
             "BELVETECCogoPointUtilities.deleteOrphanedCOGOPoints cogoPointDrawManager.updateAllPoints " &
             "BELVETECCogoPointManager.initialiseCOGOPoints BELVETECCogoPointManager.removeCogoPointHandlers").Split(" "c)
 

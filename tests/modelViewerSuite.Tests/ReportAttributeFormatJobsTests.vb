@@ -288,27 +288,39 @@ Public Class ReportAttributeFormatJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job001_82_TemplateLabelsAreSavedAndLabelTheRoadWhenTheFormOpensAgain()
+    Public Sub Job001_82_SubmittedLabelsAreSavedUploadedAndLabelTheRoadWhenTheFormOpensAgain()
         Dim data As New TempData()
+        ' The upload goes to an FTP receiver on this machine.
+        Dim receiver As New FtpReceiver.Server(0, Path.Combine(data.Folder, "received"))
+        mlDataCollection.UploadAddress = receiver.Address
         Try
             data.LoadDesign("ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "ALIGNMENT KB01 2 0", "V 0 5 10", "V 100 5 11",
                             "ALIGNMENT GR-100 1 0", "V 0 9 10", "V 100 9 11", "TEMPLATE URB", "C C.L. 0 0", "C EB 3.5 -0.03",
                             "TEMPLATE RUR", "C C.L. 0 0", "USETEMPLATE MC01 URB")
-            Using form As New frmMLCollectData()
+            File.WriteAllText(ardLibraries.modPublics.zdat.filePaths.commonFolder & "country.txt", "Australia")
+            Using d As New Dialogs(), form As New frmMLCollectData()
                 form.Show()
                 Assert.Equal({"URB", "RUR"}, form.dgvTemplates.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)))
                 ' A grading string ("GR-...") is no road to label.
                 Assert.Equal({"MC01", "KB01"}, form.dgvAlignments.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)))
                 Assert.Equal("None of these options", form.dgvAlignments.Rows(0).Cells(1).Value)
                 form.dgvTemplates.Rows(0).Cells(1).Value = "Urban"
-                mlDataCollection.saveTemplateData(form.dgvTemplates)
+                form.dgvAlignments.Rows(1).Cells(1).Value = "Road edge or kerb control"
+                form.btnSubmit.PerformClick()
+                Assert.Empty(d.Captions)
             End Using
+            ' Each labelled road a line: country, name, start chainage, northing, easting, length in km, label letter.
+            Dim tsv = Directory.GetFiles(ardLibraries.modPublics.zdat.filePaths.datafolder, "*_mlAlignmentData.tsv").Single()
+            Assert.Equal({"Australia|MC01|0|0|0|0|A|", "Australia|KB01|0|5|0|0|C|"}, File.ReadAllLines(tsv).Select(Function(l) l.Replace(vbTab, "|")))
+            Assert.Equal(File.ReadAllBytes(tsv), File.ReadAllBytes(Path.Combine(receiver.Folder, "htdocs", "MLAlignments", Path.GetFileName(tsv))))
             Using form As New frmMLCollectData()
                 form.Show()
                 Assert.Equal({"Urban", "None of these options"}, form.dgvTemplates.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(1).Value)))
                 Assert.Equal("Urban road string", form.dgvAlignments.Rows(0).Cells(1).Value)
             End Using
         Finally
+            mlDataCollection.UploadAddress = Nothing
+            receiver.Dispose()
             data.Dispose()
         End Try
     End Sub
