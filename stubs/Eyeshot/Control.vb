@@ -1148,8 +1148,9 @@ Namespace devDept.Eyeshot.Control
             End Try
         End Sub
         ''' <summary>Runs the entity's drawing hooks for the display mode (MoveTo while animating), then draws its plain wireframe,
-        ''' text and picture through the model-view transformation the hooks left (block references draw their block's entities).</summary>
-        Private Sub DrawEntity(g As System.Drawing.Graphics, en As Entity)
+        ''' text and picture through the model-view transformation the hooks left (block references draw their block's entities).
+        ''' A temporary entity (temp) is drawn in its own colour alone: it takes none from a layer or parent.</summary>
+        Private Sub DrawEntity(g As System.Drawing.Graphics, en As Entity, Optional temp As Boolean = False)
             Dim vp = ActiveViewport
             paintCtx.ModelView = New Transformation()
             Dim dp As DrawParams = If(vp.DisplayMode = displayType.Rendered, New RenderParams(), New DrawParams())
@@ -1161,7 +1162,7 @@ Namespace devDept.Eyeshot.Control
             Dim parts As IEnumerable(Of Entity) = If(TypeOf en Is BlockReference, CType(en, BlockReference).GetEntities(Blocks), {en})
             Dim toClient = Function(p As Point3D) vp.ToClient(If(moved, mv.Apply(p), p))
             For Each part In parts
-                Dim c = If(en.Selected, SelectionColor, If(part IsNot en AndAlso part.ColorMethod = colorMethodType.byParent, en.GetColor(Layers), part.GetColor(Layers)))
+                Dim c = If(en.Selected, SelectionColor, If(temp, part.Color, If(part IsNot en AndAlso part.ColorMethod = colorMethodType.byParent, en.GetColor(Layers), part.GetColor(Layers))))
                 Using pen As New Pen(c, Math.Max(1.0F, part.LineWeight))
                     For Each s In part.WireSegments()
                         Dim a = toClient(s(0)), b = toClient(s(1))
@@ -1192,7 +1193,7 @@ Namespace devDept.Eyeshot.Control
         End Sub
         ''' <summary>Called after the scene is painted; subclasses draw their own overlay here.</summary>
         Protected Overridable Sub DrawOverlay(data As DrawSceneParams)
-            For Each en In TempEntities.ToList() : DrawEntity(data.RenderContext.G, en) : Next
+            For Each en In TempEntities.ToList() : DrawEntity(data.RenderContext.G, en, True) : Next
         End Sub
         ''' <summary>Draws text at a screen position (Y up from the bottom), with a filled background.</summary>
         Public Sub DrawText(x As Integer, y As Integer, text As String, font As Font, textColor As Color, fillColor As Color, align As ContentAlignment)

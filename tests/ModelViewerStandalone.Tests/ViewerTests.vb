@@ -245,6 +245,12 @@ Public Class ViewerTests
             Assert.Equal(Color.Red.ToArgb(), stroke.Color.ToArgb())
             Assert.True(stroke.Points.Count >= 3)
             Assert.Equal({20.0, 60.0}, {Math.Round(stroke.Points.First().X), Math.Round(stroke.Points.Last().X)})
+            ' The stroke is drawn in its colour over the black surface.
+            Using shot As New Bitmap(f.MainDesign.Width, f.MainDesign.Height)
+                f.MainDesign.DrawToBitmap(shot, New Rectangle(0, 0, shot.Width, shot.Height))
+                Dim at = ScreenOf(f, New Point3D(40, 30, 13))
+                Assert.Contains(Color.Red.ToArgb(), From x In Enumerable.Range(at.X - 3, 7) From y In Enumerable.Range(at.Y - 3, 7) Select shot.GetPixel(x, y).ToArgb())
+            End Using
             Press(f, "toggleInkVisibility")
             Assert.False(stroke.isVisible)
         End Using
