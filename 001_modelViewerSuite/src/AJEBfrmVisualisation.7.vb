@@ -495,7 +495,6 @@ Partial Public Class AJEBfrmVisualisation
                             stopAnimation()
 
                             BELVETECTimers.stopDriveTimer()
-                            DriveRunning = False
                             BELVETECTimers.stopChainageTimer()
 
 
@@ -533,6 +532,8 @@ Partial Public Class AJEBfrmVisualisation
                             Catch ex As Exception
 
                             End Try
+                            ' The drive stops once its button reads "Start" again.
+                            DriveRunning = False
 
                             Dim response As String
 

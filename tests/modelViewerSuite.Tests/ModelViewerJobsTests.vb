@@ -102,6 +102,9 @@ Public Class ModelViewerJobsTests
                 Assert.True(count > 0)
                 Assert.True(avi.Length > count * frameSize)
                 Assert.Empty(Directory.GetFiles(frames))
+                ' The drive has stopped, and its button offers to start it again.
+                Assert.False(form.DriveRunning)
+                Assert.Equal("Start", form.Ribbon1.Tabs.First(Function(t) t.Text = "Drive").Panels(0).Items(13).Text)
             End Using
         Finally
             data.Dispose()
