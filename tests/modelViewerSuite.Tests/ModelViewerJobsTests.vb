@@ -160,7 +160,7 @@ Public Class ModelViewerJobsTests
 
     <Fact>
     Public Sub Job001_57_LineMarkingSetUpByChainageIsDrawnOnTheRoadAndReported()
-        Dim data As New TempData()
+        Dim data As New TempData(), documents = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager, drawing = documents.MdiActiveDocument
         Try
             Using form = data.OpenViewer(RoadOverCrest)
                 ' A broken line style: 3 m lines, 9 m gaps, 0.1 wide.
@@ -201,8 +201,27 @@ Public Class ModelViewerJobsTests
                 End Using
                 Assert.Equal({"Broken", "60.00", "MC02"}, byAlignment)
                 Assert.Equal("60.00", total)
+                ' CAD Output draws each dash in a new drawing, outline and fill, on the layer chosen for the style.
+                Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
+                documents.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
+                Using d = Dialogs.Working(Of AJEBfrmVisCADOutput)(Sub(f)
+                                                                      f.chkLineMarking.Checked = True
+                                                                      f.chkSightDistance.Checked = False
+                                                                      f.chkObjects.Checked = False
+                                                                      f.dgvLMTable.Rows(0).Cells(2).Value = "0"
+                                                                      f.btnOutput.PerformClick()
+                                                                  End Sub)
+                    DirectCast(Item(form, "Line Marking", "CAD Output"), RibbonButton).PerformClick()
+                End Using
+                Using tr = db.TransactionManager.StartTransaction()
+                    Dim ms As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord = tr.GetObject(db.CurrentSpaceId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+                    Dim drawn = ms.Cast(Of Autodesk.AutoCAD.DatabaseServices.ObjectId)().Select(Function(id) DirectCast(tr.GetObject(id, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead), Autodesk.AutoCAD.DatabaseServices.Entity)).Where(Function(e) TypeOf e Is Autodesk.AutoCAD.DatabaseServices.Hatch).ToList()
+                    Assert.Equal(5, drawn.Count)
+                    Assert.All(drawn, Sub(e) Assert.Equal("0", e.Layer))
+                End Using
             End Using
         Finally
+            documents.MdiActiveDocument = drawing
             data.Dispose()
         End Try
     End Sub
