@@ -214,7 +214,8 @@ Public Class AJEBclsModelStyle
                         white = True
                     End If
 
-                    MaterialGroupDic.Add(materialGroup, ijk)
+                    ' The map gives the group's place in MaterialGroups, which keeps groups of earlier loads.
+                    MaterialGroupDic.Add(materialGroup, MaterialGroups.IndexOf(newMaterialGroup))
                     ijk = ijk + 1
 
                 Catch ex As Exception
@@ -350,10 +351,11 @@ Public Class AJEBclsModelStyle
                     If materialGroup = "White" Then
                         white = True
                     End If
-                    ' The index counts only groups that loaded without error, in file order, and
-                    ' skips NONE. A name repeated in the file makes Add throw after the group is
-                    ' already listed. The error is logged and the index is not advanced.
-                    MaterialGroupDic.Add(materialGroup, ijk)
+                    ' The map gives the group's place in MaterialGroups, which keeps groups of earlier
+                    ' loads (a group added or removed since then moves the others in the file). A name
+                    ' repeated in the file makes Add throw after the group is already listed; the error
+                    ' is logged.
+                    MaterialGroupDic.Add(materialGroup, MaterialGroups.IndexOf(newMaterialGroup))
                     ijk = ijk + 1
                 Catch ex As Exception
                     BELVETECVisLocalMVSettings.errorsFound = True
@@ -370,7 +372,7 @@ Public Class AJEBclsModelStyle
         ' After a viewport load a White group always exists. If the file had none, a default White
         ' group is added at the next free index.
         If Not white Then
-            AddWhiteMaterial(myVP, ijk)
+            AddWhiteMaterial(myVP, MaterialGroups.Count)
         End If
 
     End Sub

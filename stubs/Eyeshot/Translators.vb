@@ -535,7 +535,7 @@ Namespace devDept.Eyeshot.Translators
             Dim pairs As New List(Of KeyValuePair(Of Integer, String))
             For i = 0 To lines.Length - 2 Step 2
                 Dim code As Integer
-                If Not Integer.TryParse(lines(i).Trim(), code) Then Throw New InvalidDataException(Path.GetFileName(r.FileName) & " is not an ASCII DXF file (line " & (i + 1) & ").")
+                If Not Integer.TryParse(lines(i).Trim(), code) Then Throw New InvalidDataException(Path.GetFileName(r.FileName) & " is not an ASCII DXF file (line " & (i + 1) & "): the Eyeshot stand-in reads drawings as ASCII DXF only.")
                 pairs.Add(New KeyValuePair(Of Integer, String)(code, lines(i + 1).Trim()))
             Next
             Dim ci = CultureInfo.InvariantCulture, section = "", res As New List(Of Entity), faces As New Dictionary(Of String, List(Of Point3D))

@@ -250,6 +250,8 @@ Namespace LANTERIXApi
                 If d.triangles.Count = 0 Then d.triangulate()
             Next
             FileName = path : ModelsRequireRebuild = False
+            ' The platform keeps its surfaces' files in the data folder's dtm folder (the plug-in writes beside them).
+            Directory.CreateDirectory(ardLibraries.modPublics.zdat.filePaths.datafolder & "dtm")
             For Each s In Strings.Values
                 For Each t In s.DesignData.OfType(Of ardLibraries.BELVETECStringTemplate)()
                     t.startChainage = s.StartChainage : t.endChainage = s.EndChainage

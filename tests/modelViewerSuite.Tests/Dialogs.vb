@@ -58,6 +58,8 @@ Public Class Dialogs
         For Each f In open
             If seen.Add(f) Then
                 Captions.Add(f.Text)
+                ' A dialog kept and shown again at once (no tick between, as a colour dialog picked twice) is answered again.
+                AddHandler f.VisibleChanged, Sub(s, a) If Not f.Visible Then seen.Remove(f) : worked.Remove(f)
                 Continue For
             End If
             If Not worked.Add(f) Then Continue For

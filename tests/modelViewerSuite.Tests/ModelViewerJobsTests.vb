@@ -53,6 +53,67 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_43_ToggleDisplayShowsTheChosenSurfacesInTheirAnalysisColoursAndKeepsTheChoice()
+        Dim data As New TempData()
+        Try
+            Using form = data.OpenViewer(RoadOverCrest.Concat({"SURFACE POND", "S 1020 5030 99", "S 1040 5030 99", "S 1030 5038 99"}).ToArray())
+                ' Primary DESIGN shown by its heights in a two-colour scheme made on the way, base EXIST, pond added.
+                Dim analysisCell = GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
+                    Sub(td)
+                        td.cboPrimaryDesign.Text = "DESIGN"
+                        td.cboPrimaryDesignStyles.Text = "Surface Analysis"
+                        td.cboBaseSurface.Text = "EXIST"
+                        Dim pond = td.dgvSurfaceList.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(2).Value) = "POND")
+                        pond.Cells(0).Value = True
+                        Dim design = td.dgvSurfaceAnalysis.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(0).Value) = "DESIGN")
+                        analysisCell.Invoke(td.dgvSurfaceAnalysis, {New DataGridViewCellEventArgs(1, design.Index)})
+                        td.btnClose.PerformClick()
+                    End Sub).Also(Of BELVETECAnalysisSetup)(
+                    Sub(setup)
+                        setup.btnEditColourSchemes.PerformClick()
+                        setup.txtNumberOfRanges.Text = "2"
+                        setup.btnComputeRanges.PerformClick()
+                        setup.btnApply.PerformClick()
+                    End Sub).Also(Of frmColourSchemes)(
+                    Sub(schemes)
+                        schemes.cboName.Text = "Heights"
+                        schemes.ColorDialog1.Color = Drawing.Color.Blue
+                        schemes.btnAddColour.PerformClick()
+                        schemes.ColorDialog1.Color = Drawing.Color.Red
+                        schemes.btnAddColour.PerformClick()
+                        schemes.btnOK.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
+                End Using
+                ' DESIGN's 99.8 .. 102.3 in two bands: the low half blue, the crest red.
+                Dim surfaceOf = Function(m As devDept.Eyeshot.Entities.Mesh) If(TryCast(m.EntityData, MVSBase)?.Name, "")
+                Dim designMesh = Meshes(form).Single(Function(m) surfaceOf(m) = "DESIGN")
+                Dim colours = designMesh.Triangles.Cast(Of devDept.Geometry.ColorSmoothTriangle)().ToList()
+                Dim top = colours.OrderBy(Function(t) -{t.V1, t.V2, t.V3}.Sum(Function(v) designMesh.Vertices(v).Z)).First()
+                Assert.Equal({Drawing.Color.Blue.ToArgb(), Drawing.Color.Red.ToArgb()}.OrderBy(Function(c) c), colours.Select(Function(t) t.Color.ToArgb()).Distinct().OrderBy(Function(c) c))
+                Assert.Equal(Drawing.Color.Red.ToArgb(), top.Color.ToArgb())
+                ' The pond is pasted into the base surface: its corner (1030, 5038) stands at its own level 99.
+                Dim local = Function(x As Double, y As Double) New devDept.Geometry.Point3D(x - BELVETECVisLocalMVSettings.XTransform, y - BELVETECVisLocalMVSettings.YTransform, 99)
+                Assert.Contains(Meshes(form).SelectMany(Function(m) m.Vertices), Function(v) v.DistanceTo(local(1030, 5038)) < 0.001)
+                ' The choice is saved: the next opening shows it again.
+                Dim shown As String = Nothing
+                Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
+                    Sub(td)
+                        shown = td.cboPrimaryDesign.Text & "/" & td.cboPrimaryDesignStyles.Text & "/" & td.cboBaseSurface.Text & "/" &
+                                String.Join(",", td.dgvSurfaceList.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CBool(r.Cells(0).Value)).Select(Function(r) r.Cells(2).Value))
+                        td.btnClose.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
+                End Using
+                Assert.Equal("DESIGN/Surface Analysis/EXIST/POND", shown)
+            End Using
+        Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_44_ExaggerationScalesTheSurfaceHeights()
         Dim data As New TempData()
         Try
@@ -65,6 +126,236 @@ Public Class ModelViewerJobsTests
             End Using
         Finally
             BELVETECVisLocalMVSettings.Exaggeration = 1
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_46_MaterialGroupAndQuickCodeStyleDressTheDesignAndAPickedTriangleTakesAnotherGroup()
+        Dim data As New TempData()
+        Try
+            ' The design's points carry its template codes (right edge R2, centre line C.L., left edge L2).
+            Dim coded = RoadOverCrest.Select(Function(l) If(l.StartsWith("S "), l & " " & {"R2", "C.L.", "L2"}(CInt((CDbl(l.Split(" "c)(2)) - 5013) / 7)), l)).ToArray()
+            Using form = data.OpenViewer(coded)
+                ' Two material groups, each given the shipped texture by dragging it onto its row.
+                Dim drop = GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Using d = Dialogs.Working(Of AJEBfrmVisMaterialGroup)(
+                    Sub(groups)
+                        For Each name In {"Pavement", "Kerb"}
+                            groups.Button2.PerformClick()
+                            Dim cell = groups.dgvMaterialGroups.GetCellDisplayRectangle(0, groups.dgvMaterialGroups.RowCount - 1, False)
+                            Dim at = groups.dgvMaterialGroups.PointToScreen(New Drawing.Point(cell.X + 5, cell.Y + 5))
+                            drop.Invoke(groups.dgvMaterialGroups, {New DragEventArgs(New DataObject(DataFormats.StringFormat, groups.listView1.Items(0).Text), 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+                        Next
+                        groups.BtnSave.PerformClick()
+                    End Sub, "Pavement", "Kerb")
+                    DirectCast(Item(form, "Home", "Material Groups"), RibbonButton).PerformClick()
+                End Using
+                Dim saved As String = Nothing
+                Using d = Dialogs.Working(Of AJEBfrmVisMaterialGroup)(
+                    Sub(groups)
+                        saved = String.Join(",", groups.dgvMaterialGroups.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value & ":" & r.Cells(2).ToolTipText))
+                        groups.btnClose.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "Home", "Material Groups"), RibbonButton).PerformClick()
+                End Using
+                Assert.Equal("Pavement:White.jpg,Kerb:White.jpg", saved)
+                ' A design style from the quick codes of the design's code combinations, then chosen for the design.
+                Dim combos As String = Nothing
+                Using d = Dialogs.Working(Of AJEBfrmVisModelStyleEditor)(
+                    Sub(styles)
+                        styles.btnAddNew.PerformClick()
+                        styles.cboModels.Text = "DESIGN"
+                        styles.Button3.PerformClick()
+                        combos = String.Join(";", styles.dgvCodeSetup.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value & "," & r.Cells(1).Value & "," & r.Cells(2).Value & "=" & r.Cells(3).Value))
+                        styles.Button6.PerformClick()
+                    End Sub, "Urban").Also(Of AJEBfmVisQuickCodeSetup)(Sub(quick) quick.Button1.PerformClick())
+                    DirectCast(Item(form, "Home", "Design Styles"), RibbonButton).PerformClick()
+                End Using
+                ' L2 and R2 are code 2 on either side; a triangle on the centre line is pavement.
+                Assert.Equal("2,C.L.,C.L.=Pavement;2,2,C.L.=Pavement", combos)
+                Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
+                    Sub(td)
+                        td.cboPrimaryDesign.Text = "DESIGN"
+                        td.cboPrimaryDesignStyles.Text = "Urban"
+                        td.btnClose.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
+                End Using
+                Dim designMaterials = Function() Meshes(form).Where(Function(m) TypeOf m.EntityData Is MVSBase AndAlso CType(m.EntityData, MVSBase).Name = "DESIGN").Select(Function(m) m.MaterialName).ToList()
+                Assert.Equal({"Pavement"}, designMaterials())
+                ' Assign Material Group on a triangle picked with the right button: its combination becomes kerb.
+                Dim view = form.eyeVisualisation
+                Dim picked = view.ActiveViewport.WorldToScreen(New devDept.Geometry.Point3D(1050 - BELVETECVisLocalMVSettings.XTransform, 5018 - BELVETECVisLocalMVSettings.YTransform, 100))
+                GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New MouseEventArgs(MouseButtons.Right, 1, CInt(picked.X), CInt(view.ClientSize.Height - picked.Y), 0)})
+                Dim title As String = Nothing
+                Using d = Dialogs.Working(Of AJEBfrmVisAssignTriangleMaterial)(
+                    Sub(assign)
+                        title = assign.Text
+                        assign.cboMaterialGroups.Text = "Kerb"
+                        assign.Button1.PerformClick()
+                    End Sub)
+                    form.ToolStripMenuItem7.PerformClick()
+                End Using
+                Assert.EndsWith("(2,C.L.,C.L.)", title)
+                Assert.Contains("Kerb", designMaterials())
+            End Using
+        Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_46_ViewerSettingsAreSavedAndGiveTheViewItsBackground()
+        Dim data As New TempData()
+        Try
+            Using form = data.OpenViewer()
+                Using d = Dialogs.Working(Of AJEBfrmVisSettings)(
+                    Sub(settings)
+                        settings.rdoColourBackground.Checked = True
+                        settings.btnTopColour.BackColor = Drawing.Color.FromArgb(10, 120, 200)
+                        settings.btnBottomColour.BackColor = Drawing.Color.FromArgb(200, 220, 240)
+                        settings.txtExageration.Value = 2
+                        settings.BtnSave.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "Home", "Viewer Settings"), RibbonButton).PerformClick()
+                End Using
+                Assert.Equal(Drawing.Color.FromArgb(10, 120, 200).ToArgb(), form.eyeVisualisation.ActiveViewport.Background.TopColor.ToArgb())
+                Assert.Equal(Drawing.Color.FromArgb(200, 220, 240).ToArgb(), form.eyeVisualisation.ActiveViewport.Background.BottomColor.ToArgb())
+                ' Saved: the dialog shows them again.
+                Dim shown As String = Nothing
+                Using d = Dialogs.Working(Of AJEBfrmVisSettings)(
+                    Sub(settings)
+                        shown = settings.rdoColourBackground.Checked & "/" & settings.txtExageration.Value
+                        settings.btnClose.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "Home", "Viewer Settings"), RibbonButton).PerformClick()
+                End Using
+                Assert.Equal("True/2", shown)
+            End Using
+        Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_47_DxfOverlayIsImportedOnItsLayersListedUnloadedAndLoadedAgain()
+        Dim data As New TempData()
+        Try
+            Using form = data.OpenViewer()
+                ' A user's ASCII DXF: the road's edge lines on ROADS (red), a kerb polyline on KERBS (blue), at the site.
+                Dim dxf = Path.Combine(data.Folder, "overlay.dxf")
+                File.WriteAllText(dxf, String.Join(vbLf, {"0", "SECTION", "2", "TABLES", "0", "TABLE", "2", "LAYER", "70", "2",
+                    "0", "LAYER", "2", "ROADS", "70", "0", "62", "1", "6", "CONTINUOUS", "0", "LAYER", "2", "KERBS", "70", "0", "62", "5", "6", "CONTINUOUS",
+                    "0", "ENDTAB", "0", "ENDSEC", "0", "SECTION", "2", "ENTITIES",
+                    "0", "LINE", "8", "ROADS", "10", "1000", "20", "5000", "30", "100", "11", "1060", "21", "5000", "31", "100.6",
+                    "0", "LINE", "8", "ROADS", "10", "1060", "20", "5000", "30", "100.6", "11", "1120", "21", "5030", "31", "101.2",
+                    "0", "LWPOLYLINE", "8", "KERBS", "90", "3", "70", "0", "38", "100.5", "10", "1000", "20", "5004", "10", "1060", "20", "5004", "10", "1118", "20", "5033.5",
+                    "0", "ENDSEC", "0", "EOF"}) & vbLf)
+                Dim cad = Function() form.eyeVisualisation.Entities.Where(Function(e) TypeOf e.EntityData Is MVSBase AndAlso CType(e.EntityData, MVSBase).Type = MVSType.Cad).ToList()
+                Dim settle = Sub()
+                                 For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
+                             End Sub
+                Using d As New Dialogs(dxf)
+                    DirectCast(Item(form, "CAD", "Import CAD"), RibbonButton).PerformClick()
+                    settle()
+                End Using
+                Assert.Equal("CAD import complete.", form.ToolStripStatusLabel1.Text)
+                Assert.Equal({"KERBS", "ROADS", "ROADS"}, cad().Select(Function(e) e.LayerName).OrderBy(Function(n) n))
+                Assert.Equal(Drawing.Color.Red.ToArgb(), form.eyeVisualisation.Layers("ROADS").Color.ToArgb())
+                Dim start = cad().First(Function(e) e.LayerName = "ROADS").Vertices(0)
+                Assert.Equal({1000 - BELVETECVisLocalMVSettings.XTransform, 5000 - BELVETECVisLocalMVSettings.YTransform, 100.0}, {start.X, start.Y, start.Z})
+                ' Listed in Manage CAD, then unloaded and loaded again from the saved list.
+                Dim listed As String = Nothing
+                Using d = Dialogs.Working(Of AJEBfrmVisManageCAD)(
+                    Sub(manage)
+                        listed = String.Join(";", manage.dgvCADList.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value & "/" & r.Cells(1).Value))
+                        manage.btnClose.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "CAD", "Manage CAD"), RibbonButton).PerformClick()
+                    settle()
+                End Using
+                Assert.Equal(dxf & "/True", listed)
+                DirectCast(Item(form, "CAD", "Unload CAD"), RibbonButton).PerformClick()
+                Assert.Empty(cad())
+                DirectCast(Item(form, "CAD", "Load CAD"), RibbonButton).PerformClick()
+                settle()
+                Assert.Equal(3, cad().Count)
+            End Using
+        Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_48_SurveyTabShowsTheGroupsPointsStringsLabelsAndAnObjectAtEachPointOfACode()
+        Dim data As New TempData()
+        Dim previous = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
+        Try
+            ' The host example's sample survey: its drawing holds the five KB points of string KERB-L, group "Survey".
+            Dim root = AppDomain.CurrentDomain.BaseDirectory
+            While Not File.Exists(Path.Combine(root, "ModelViewer.slnx")) : root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar)) : End While
+            Dim sample = Path.Combine(root, "tests", "Host.Tests", "sample")
+            For Each f In Directory.GetFiles(Path.Combine(sample, "data"))
+                File.Copy(f, ardLibraries.modPublics.zdat.filePaths.datafolder & Path.GetFileName(f))
+            Next
+            For Each f In Directory.GetFiles(Path.Combine(sample, "data", "Common"))
+                File.Copy(f, ardLibraries.modPublics.zdat.filePaths.commonFolder & Path.GetFileName(f))
+            Next
+            Autodesk.AutoCAD.ApplicationServices.Core.Application.OpenDrawing(Path.Combine(sample, "sample.dwgtxt"))
+            BELVETECCogoPointManager.checkDataFolder(True)
+            Using form = data.OpenViewer()
+                ' A label style left on its default font, made in Label Styles and typed into the Survey tab.
+                Dim font As String = Nothing
+                Using d = Dialogs.Working(Of AJEBfrmVisLabelStyle)(
+                    Sub(styles)
+                        styles.btnAddNew.PerformClick()
+                        font = styles.cboFont.Text
+                        styles.btnSave.PerformClick()
+                    End Sub, "Points")
+                    DirectCast(Item(form, "Labels", "Label Styles"), RibbonButton).PerformClick()
+                End Using
+                Assert.Equal("Segoe UI", font)
+                DirectCast(Item(form, "Survey", "Label Style:"), RibbonComboBox).TextBoxText = "Points"
+                DirectCast(Item(form, "Survey", "Point Group:"), RibbonComboBox).TextBoxText = "Survey"
+                For Each check In {"Show Points", "Show Survey Strings", "Show Labels"}
+                    DirectCast(Item(form, "Survey", check), RibbonCheckBox).Checked = True
+                Next
+                Dim survey = Function(type As MVSType) form.eyeVisualisation.Entities.Where(Function(e) TypeOf e.EntityData Is MVSBase AndAlso CType(e.EntityData, MVSBase).Type = type).ToList()
+                Dim labels = Function() form.eyeVisualisation.ActiveViewport.Labels.Where(Function(l) CStr(l.LabelData) = "SurveyPoint").Select(Function(l) CType(l, devDept.Eyeshot.Control.Labels.LeaderAndText).Text.Replace(vbCrLf, "/")).ToList()
+                Dim group = BELVETECCogoPointManager.returnPointGroup("Survey").pointList
+                Assert.Equal(group.Count, survey(MVSType.SurveyPoint).Count)
+                Assert.Contains(survey(MVSType.SurveyLine), Function(l) l.Vertices.Length = 5)
+                Assert.Equal(group.Count, labels().Count)
+                Assert.Contains("1/100.000/KB", labels())
+                DirectCast(Item(form, "Survey", "Show Point Number"), RibbonCheckBox).Checked = False
+                Assert.Contains("100.000/KB", labels())
+                Assert.DoesNotContain("1/100.000/KB", labels())
+                ' Point Objects: code KB shows the user's 3D object, placed at each KB point.
+                Dim objects = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation/Objects/Cars/"
+                Directory.CreateDirectory(objects)
+                File.WriteAllLines(objects & "post.obj", {"v 0 0 0", "v 0.2 0 0", "v 0.2 0.2 0", "v 0 0 1", "f 1 2 3", "f 1 3 4"})
+                Using d = Dialogs.Working(Of AJEBfrmPointGroupObjectTable)(
+                    Sub(table)
+                        table.btnAddCodeEntry.PerformClick()
+                        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(table.dgvCodeList, {New DataGridViewCellEventArgs(3, 0)})
+                        table.btnClose.PerformClick()
+                    End Sub, "KB").Also(Of AJEBfrmObjectFileSelect)(
+                    Sub(pick)
+                        pick.lstFiles.SelectedIndex = 0
+                        pick.btnOpen.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "Survey", "Point Objects"), RibbonButton).PerformClick()
+                End Using
+                DirectCast(Item(form, "Survey", "Show Objects"), RibbonCheckBox).Checked = True
+                Dim placed = form.eyeVisualisation.Entities.OfType(Of devDept.Eyeshot.Entities.BlockReference)().Select(Function(b) (b.Transformation(0, 3), b.Transformation(1, 3))).ToList()
+                Dim points = group.Where(Function(p) p.firstCode = "KB").Select(Function(p) (Math.Round(p.pointDetails.X - BELVETECVisLocalMVSettings.XTransform, 3), Math.Round(p.pointDetails.Y - BELVETECVisLocalMVSettings.YTransform, 3)))
+                Assert.Equal(points.OrderBy(Function(p) p.Item1), placed.Select(Function(p) (Math.Round(p.Item1, 3), Math.Round(p.Item2, 3))).OrderBy(Function(p) p.Item1))
+            End Using
+        Finally
+            If previous IsNot Nothing Then Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = previous
+            BELVETECCogoPointManager.pointList.Clear()
+            BELVETECCogoPointManager.pointGroupList.Clear()
             data.Dispose()
         End Try
     End Sub
@@ -231,7 +522,8 @@ Public Class ModelViewerJobsTests
         Dim data As New TempData()
         Try
             Using form = data.OpenViewer()
-                DirectCast(Item(form, "Labels", "Labels OFF"), RibbonButton).PerformClick()
+                ' A new drawing shows its labels (the toggle display, now set up in full, keeps the setting).
+                Assert.Equal("Labels ON", DirectCast(form.Ribbon1.Tabs.First(Function(t) t.Text = "Labels").Panels(1).Items(1), RibbonButton).Text)
                 Assert.True(BELVETECVisLocalMVSettings.ShowLabels)
                 Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) "1060,5010"
                 ' A label style as the Label Styles form saves it.

@@ -10,7 +10,13 @@ Public Module ShippedCommon
             Dim target = common & f.Substring(shipped.Length + 1)
             If Not File.Exists(target) Then Directory.CreateDirectory(Path.GetDirectoryName(target)) : File.Copy(f, target)
         Next
-        ' The ribbon's icon folder is fixed from the common folder set when its class is first used (in another test).
+        ' The ribbon's icon folder, the viewer's style folders and settings file are fixed from the common folder set
+        ' when their classes are first used (in another test); the style folders as the viewer's "Run Global" sets them.
         modelViewerSuite.BELVETECVisRibbon.ImagePath = common & "Visualisation/Ribbon/"
+        modelViewerSuite.AJEBclsModelStyle.MaterialGroupsPath = common & "Visualisation\MaterialGroups.xml"
+        modelViewerSuite.AJEBclsModelStyle.StylesPath = common & "Visualisation\Styles\"
+        modelViewerSuite.AJEBclsModelStyle.TexturesPath = common & "Visualisation/Textures/"
+        modelViewerSuite.AJEBclsModelStyle.DefaultsPath = common & "Visualisation\"
+        modelViewerSuite.BELVETECVisSettings.SettingsPath = common & "Visualisation\Settings.xml"
     End Sub
 End Module
