@@ -166,6 +166,8 @@ Public Class BELVETECSubString
                     vm.SetTransform(worldPoint.X, worldPoint.Y, side.Raw.y) : worldPoint.X -= vm.XTransform : worldPoint.Y -= vm.YTransform
                     worldPoint.Z = side.Raw.y
                     worldPoint.chainage = curSection.Chainage
+                    ' The point carries its breakline's code (a set-out point takes it).
+                    worldPoint.code = side.Code
                     Dim id As String = side.Code & "|" & curRegion.ID & "|" & True & "|" & side.IsOuter
                     Dim curLine As BELVETECSubBreakline = Nothing
                     If Not lines.TryGetValue(id, curLine) Then

@@ -1447,8 +1447,8 @@ Public Class StringerAttributeManager
                     Continue For
                 End If
 
-                ' Get the XData attached to the entity.
-                Dim rb As ResultBuffer = entity.XData
+                ' Get the entity's XData of the table's application (a point's block carries the point's own first).
+                Dim rb As ResultBuffer = entity.GetXDataForApplication(tableName)
                 If rb Is Nothing Then
                     tr.Commit()
                     Continue For

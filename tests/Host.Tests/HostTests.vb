@@ -11,8 +11,8 @@ Imports System.Windows.Forms
 
 Public Class HostTests
 
-    <Fact>
-    Public Sub Host_RunsEntryPointsOnTheSampleAndListsTheRest()
+    ''' <summary>A copy of the sample in a temporary folder of the test's own.</summary>
+    Private Shared Function CopySample() As String
         Dim dir = Path.Combine(Path.GetTempPath(), "host-test-" & Guid.NewGuid().ToString("N"))
         Dim sample = Path.Combine(AppContext.BaseDirectory, "sample")
         For Each f In Directory.GetFiles(sample, "*", SearchOption.AllDirectories)
@@ -20,6 +20,12 @@ Public Class HostTests
             Directory.CreateDirectory(Path.GetDirectoryName(target))
             File.Copy(f, target)
         Next
+        Return dir
+    End Function
+
+    <Fact>
+    Public Sub Host_RunsEntryPointsOnTheSampleAndListsTheRest()
+        Dim dir = CopySample()
         Dim out As New Text.StringBuilder()
         Dim typed As New Queue(Of String)
         Dim shell As New Host.Shell With {.Output = Sub(s) out.Append(s), .ReadLine = Function(m) If(typed.Count > 0, typed.Dequeue(), Nothing)}
@@ -58,6 +64,156 @@ Public Class HostTests
             Assert.Single(saved, Function(l) l.Contains("BlockReference") AndAlso l.Contains("_Position=[1150,5045,100]") AndAlso l.Contains("AJEBCSDCOGOPOINT"))
         Finally
             Console.SetOut(console0)
+            For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                f.Dispose()
+            Next
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    ''' <summary>A control of a plug-in form, by its name.</summary>
+    Private Shared Function Find(Of T As Control)(f As Form, name As String) As T
+        Return DirectCast(f.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>001-69 COGO Point Setout as a user runs it on the sample: road MC02 given a base layer in the road-design
+    ''' program (a line of the test's own copy of the project), the subgrade manager opened from the host on a new sub
+    ''' model, and Setout with a code set made in its own code set editor (001-40).</summary>
+    <Fact>
+    Public Sub Host_SubgradeSetoutMakesACodedPointAtEachLayerCorner()
+        Dim dir = CopySample()
+        File.AppendAllLines(Path.Combine(dir, "sample.project"), {"LAYER MC02 L2 R2 0.3 BASE"})
+        Dim out As New Text.StringBuilder()
+        Dim console0 = Console.Out
+        Try
+            Dim shell As New Host.Shell With {.Output = Sub(s) out.Append(s)}
+            shell.Open(Path.Combine(dir, "sample.dwgtxt"), Path.Combine(dir, "sample.project"))
+            Dim before = modelViewerSuite.BELVETECCogoPointManager.pointList.Count
+            ' Create Sub Model keeps its defaults (the total model on NATURAL); Setout keeps code SUB with the suffix.
+            Using d = Dialogs.Working(Of Form)(
+                    Sub(f)
+                        Select Case f.GetType().Name
+                            Case "AJEBfrmSubExportCogoPoints"
+                                Find(Of Button)(f, "btnEditCodeStyleTables").PerformClick()
+                                Find(Of Button)(f, "btnCreatePoint").PerformClick()
+                            Case "AJEBfrmCodeSetTable"
+                                Find(Of Button)(f, "btnAdd").PerformClick()
+                                Find(Of TextBox)(f, "txtName").Text = "Subgrade"
+                                Find(Of ComboBox)(f, "cboDefaultFormat").SelectedIndex = 0
+                                Find(Of Button)(f, "btnClose").PerformClick()
+                            Case Else
+                                f.DialogResult = DialogResult.OK
+                        End Select
+                    End Sub)
+                Assert.True(shell.Run("AJEBfrmSubgradeEditor"))
+                Dim viewer = Application.OpenForms.OfType(Of modelViewerSuite.AJEBfrmSubgradeEditor)().Single()
+                Dim items = Find(Of Ribbon)(viewer, "Ribbon1").Tabs.SelectMany(Function(t) t.Panels).SelectMany(Function(p) p.Items).ToList()
+                items.First(Function(i) i.Text = "Create Sub Model").PerformClick()
+                items.First(Function(i) i.Text = "COGO Point Setout").PerformClick()
+                Assert.Equal({"Create Sub Model", "Create Cogo Points", " Code Sets"}, d.Captions)
+            End Using
+            ' A point at each of the layer's bottom corners at MC02's five sections, 0.3 under L2 and R2 (3.5 m either
+            ' side at -3 %): at chainage 0, 100 - 0.105 - 0.3.
+            Dim made = modelViewerSuite.BELVETECCogoPointManager.pointList.Skip(before).Select(Function(p) p.pointDetails).ToList()
+            Assert.Equal(10, made.Count)
+            Assert.Equal({"SUB-L2", "SUB-R2"}, made.Select(Function(p) p.code).Distinct().OrderBy(Function(c) c))
+            Dim corner = made.Single(Function(p) p.code = "SUB-L2" AndAlso Math.Abs(p.X - 1000) < 0.001)
+            Assert.Equal({5023.5, 99.595}, {Math.Round(corner.Y, 3), Math.Round(corner.Z, 3)})
+        Finally
+            Console.SetOut(console0)
+            For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                f.Dispose()
+            Next
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    ''' <summary>001-79 / 001-81 as a user runs them: the attribute database set up (001-80) in one host session on a
+    ''' copy of the sample, then a new host session on the same drawing, and the attribute jobs typed there.</summary>
+    <Fact>
+    Public Sub Host_AttributeJobsRunInANewSessionOnTheSetUpDrawing()
+        Dim dir = CopySample()
+        Dim out As New Text.StringBuilder()
+        Dim console0 = Console.Out
+        Dim drawing = Path.Combine(dir, "sample.dwgtxt"), project = Path.Combine(dir, "sample.project")
+        Try
+            Dim first As New Host.Shell With {.Output = Sub(s) out.Append(s)}
+            first.Open(drawing, project)
+            ' 001-80: table Kerbs made in the schema editor, codes KB* mapped to it, then the project settings' OK (the
+            ' input boxes answered with the table's and the map's names).
+            Using typist As New Dialogs("Kerbs", "Kerb codes")
+                Using editor As New modelViewerSuite.frmStringerSchemaEditor()
+                    editor.Show()
+                    Find(Of Button)(editor, "btnAddTable").PerformClick()
+                    Find(Of DataGridView)(editor, "dgvColumns").Rows.Add("Type", "TEXT", "", "barrier", "None")
+                    Find(Of Button)(editor, "btnSaveTable").PerformClick()
+                End Using
+                Using codeMap As New modelViewerSuite.frmStringerAttributesObjectCodeMap(ardLibraries.modPublics.zdat.filePaths.commonFolder & "Connect\CogoPointObjectMapping.json")
+                    codeMap.Show()
+                    Find(Of Button)(codeMap, "btnAddTable").PerformClick()
+                    Find(Of DataGridView)(codeMap, "dgvCodeMap").Rows.Add("KB*", "Kerbs")
+                    Find(Of Button)(codeMap, "btnOK").PerformClick()
+                End Using
+                Using settings As New modelViewerSuite.frmStringerAttributesProjectSettings()
+                    settings.Show()
+                    Find(Of Button)(settings, "btnOK").PerformClick()
+                End Using
+            End Using
+            first.Save()
+
+            ' A new session: the plug-in as a new host process starts it, with no data folder read and no attribute
+            ' project yet; opening the drawing has it load them.
+            modelViewerSuite.BELVETECCogoPointManager.currentDataFolder = ""
+            modelViewerSuite.StringerAttributeManager.ProjectSettings = Nothing
+            Dim shell As New Host.Shell With {.Output = Sub(s) out.Append(s)}
+            shell.Open(drawing, project)
+            Dim backup = Path.Combine(dir, "backup.db")
+            shell.Run("StringerAttributeManager.BackupDatabase """ & backup & """")
+            Assert.True(File.Exists(backup), out.ToString())
+
+            ' 001-79: the table viewer lists the five kerb points' records; point 1's type is edited in its grid.
+            Assert.True(shell.Run("frmStringerAttributesTableViewer"))
+            Using viewer = Application.OpenForms.OfType(Of modelViewerSuite.frmStringerAttributesTableViewer)().Single()
+                Assert.Equal("Kerbs", Find(Of ComboBox)(viewer, "cboTables").Text)
+                Dim rows = Find(Of DataGridView)(viewer, "dgvTable").Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).ToList()
+                Assert.Equal({"1", "2", "3", "4", "5"}, rows.Select(Function(r) CStr(r.Cells("PointNumber").Value)).OrderBy(Function(n) n))
+                Assert.All(rows, Sub(r) Assert.Equal("barrier", CStr(r.Cells("Type").Value)))
+                rows.Single(Function(r) CStr(r.Cells("PointNumber").Value) = "1").Cells("Type").Value = "flush"
+            End Using
+
+            ' 001-81: the records go to the points' blocks as XData; an edit there comes back to the database.
+            shell.Run("StringerAttributeManager.SyncToXData")
+            Dim point1 = modelViewerSuite.BELVETECCogoPointManager.pointList.Single(Function(p) p.pointNumber = 1)
+            Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim block = DirectCast(tr.GetObject(point1.objectIDBlock, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite), Autodesk.AutoCAD.DatabaseServices.Entity)
+                Dim values = block.GetXDataForApplication("Kerbs")?.AsArray().Select(Function(v) CStr(v.Value)).ToList()
+                Assert.True(values IsNot Nothing, out.ToString())
+                Assert.Equal("flush", values(values.IndexOf("Type") + 1))
+                values(values.IndexOf("Type") + 1) = "mountable"
+                block.XData = New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(values.Select(Function(v, i) New Autodesk.AutoCAD.DatabaseServices.TypedValue(If(i = 0, 1001, 1000), v)).ToArray())
+                tr.Commit()
+            End Using
+            shell.Run("StringerAttributeManager.SyncFromXData")
+            Dim shp = Path.Combine(dir, "export.shp")
+            Using g As New Dialogs()
+                shell.Run("StringerAttributeManager.ExportSHPByTable """ & shp & """")
+            End Using
+            Dim feature = NetTopologySuite.IO.Esri.Shapefile.ReadAllFeatures(Path.Combine(dir, "export_Kerbs_Points.shp")).Single(Function(f) f.Geometry.Coordinate.X = 1000)
+            Assert.Equal(5004.0, feature.Geometry.Coordinate.Y)
+            Assert.Equal({"mountable", "Kerbs"}, {CStr(feature.Attributes("Type")), CStr(feature.Attributes("DBTable"))})
+
+            ' The backup restored: a table's CSV export and the points' own properties have the set-up's values again.
+            shell.Run("StringerAttributeManager.RestoreDatabase """ & backup & """")
+            Dim csv = Path.Combine(dir, "kerbs.csv")
+            shell.Run("StringerAttributeManager.ExportAttributesToCSV Kerbs """ & csv & """")
+            Dim lines = File.ReadAllLines(csv), type = lines(0).Split(","c).ToList().IndexOf("Type")
+            Assert.Equal(Enumerable.Repeat("barrier", 5), lines.Skip(1).Select(Function(l) l.Split(","c)(type)))
+            shell.Run("StringerAttributeManager.UpdateAllCogoPointProperties")
+            Assert.Equal("barrier", point1.style.returnPropertyValue("Type"))
+        Finally
+            Console.SetOut(console0)
+            modelViewerSuite.StringerAttributeManager.ProjectSettings = Nothing
             For Each f In Application.OpenForms.Cast(Of Form)().ToList()
                 f.Dispose()
             Next

@@ -8,6 +8,7 @@ Imports devDept.Serialization
 Imports devDept.Eyeshot.Translators
 
 ' 001-78 .. 001-85: conformance report, attribute database, other features and the Model Review file format.
+' 001-79 and 001-81's host commands run in a new host session after the set-up: tests/Host.Tests.
 Public Class ReportAttributeFormatJobsTests
 
     <Fact>
@@ -145,81 +146,6 @@ Public Class ReportAttributeFormatJobsTests
                 edit.btnSave.PerformClick()
             End Using
             Assert.Equal("gum", StringerAttributeManager.GetRecordsWhere("Trees", "Height", "= 12.5").Single()("Species").AsString)
-        Finally
-            EndAttributes(data)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub Job001_79_TableViewerShowsThePointsRecordAndSavesAnEdit()
-        Dim data As New TempData()
-        Try
-            SetUpAttributes()
-            Using viewer As New frmStringerAttributesTableViewer()
-                viewer.Show()
-                Assert.Equal("Trees", viewer.cboTables.Text)
-                Dim row = viewer.dgvTable.Rows.Cast(Of DataGridViewRow)().Single(Function(r) Not r.IsNewRow)
-                Assert.Equal({"7", "TREE1", "gum"}, {CStr(row.Cells("PointNumber").Value), CStr(row.Cells("Code").Value), CStr(row.Cells("Species").Value)})
-                row.Cells("Species").Value = "red gum"
-            End Using
-            Assert.Equal("7", StringerAttributeManager.GetRecordsWhere("Trees", "Species", "= red gum").Single()("PointNumber").AsString)
-        Finally
-            EndAttributes(data)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub Job001_81_BackupExportAndRestoreTheAttributeDatabase()
-        Dim data As New TempData()
-        Try
-            Dim tree = SetUpAttributes()
-            Dim backup = Path.Combine(data.Folder, "backup.db"), csv = Path.Combine(data.Folder, "trees.csv")
-            StringerAttributeManager.BackupDatabase(backup)
-            StringerAttributeManager.UpdateAttributeField(tree.GUID, "Trees", "Species", "box")
-            StringerAttributeManager.ExportAttributesToCSV("Trees", csv)
-            Dim lines = File.ReadAllLines(csv)
-            Dim header = lines(0).Split(","c).ToList()
-            Assert.Equal("box", lines(1).Split(","c)(header.IndexOf("Species")))
-            Assert.Equal("7", lines(1).Split(","c)(header.IndexOf("PointNumber")))
-            Using g As New Dialogs()
-                StringerAttributeManager.ExportSHPByTable(Path.Combine(data.Folder, "export.shp"))
-                Assert.Single(g.Captions)
-            End Using
-            Dim feature = NetTopologySuite.IO.Esri.Shapefile.ReadAllFeatures(Path.Combine(data.Folder, "export_Trees_Points.shp")).Single()
-            Assert.Equal({10.0, 20.0}, {feature.Geometry.Coordinate.X, feature.Geometry.Coordinate.Y})
-            Assert.Equal({"box", "Trees"}, {CStr(feature.Attributes("Species")), CStr(feature.Attributes("DBTable"))})
-            StringerAttributeManager.RestoreDatabase(backup)
-            Assert.Equal("gum", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()("Species").AsString)
-            ' The point's own properties take the record's values.
-            StringerAttributeManager.UpdateAllCogoPointProperties()
-            Assert.Equal("gum", tree.style.returnPropertyValue("Species"))
-        Finally
-            EndAttributes(data)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub Job001_81_XDataCarriesTheRecordToTheDrawingAndAnEditBack()
-        Dim data As New TempData()
-        Try
-            Dim tree = SetUpAttributes()
-            Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
-            Dim marker As New Autodesk.AutoCAD.DatabaseServices.DBPoint(New Autodesk.AutoCAD.Geometry.Point3d(10, 20, 5))
-            Using tr = db.TransactionManager.StartTransaction()
-                Dim ms As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord = tr.GetObject(db.CurrentSpaceId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite)
-                tree.objectIDBlock = ms.AppendEntity(marker)
-                tr.AddNewlyCreatedDBObject(marker, True)
-                tr.Commit()
-            End Using
-            StringerAttributeManager.SyncToXData()
-            Dim values = marker.XData.AsArray().Select(Function(v) CStr(v.Value)).ToList()
-            Assert.Equal("Trees", values(0))
-            Assert.Equal("gum", values(values.IndexOf("Species") + 1))
-            ' The drawing's copy is edited, then read back into the database.
-            values(values.IndexOf("Species") + 1) = "ironbark"
-            marker.XData = New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(values.Select(Function(v, i) New Autodesk.AutoCAD.DatabaseServices.TypedValue(If(i = 0, 1001, 1000), v)).ToArray())
-            StringerAttributeManager.SyncFromXData()
-            Assert.Equal("ironbark", StringerAttributeManager.GetRecordsWhere("Trees", "Code", "= TREE1").Single()("Species").AsString)
         Finally
             EndAttributes(data)
         End Try
