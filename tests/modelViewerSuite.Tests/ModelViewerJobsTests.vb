@@ -131,6 +131,139 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_45_ImageFromTheDrawingIsDrapedOnTheBaseSurfaceAtItsPlaceAndSize()
+        Dim data As New TempData()
+        Dim drawings = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager, previous = drawings.MdiActiveDocument
+        Try
+            drawings.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(New Autodesk.AutoCAD.DatabaseServices.Database(True, True))
+            Using form = data.OpenViewer()
+                ' The user's aerial photo, placed in the drawing over part of the site.
+                Dim png = Path.Combine(data.Folder, "aerial.png")
+                Using bmp As New Drawing.Bitmap(100, 40)
+                    bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+                End Using
+                AJEBCADUtilities.insertImage(New devDept.Geometry.Point2D(1000, 4995), 100, 40, png)
+                Dim image As Autodesk.AutoCAD.DatabaseServices.RasterImage = Nothing
+                Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+                Using tr = db.TransactionManager.StartTransaction()
+                    Dim ms As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord = tr.GetObject(db.CurrentSpaceId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+                    image = ms.Cast(Of Autodesk.AutoCAD.DatabaseServices.ObjectId)().Select(Function(id) tr.GetObject(id, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)).OfType(Of Autodesk.AutoCAD.DatabaseServices.RasterImage)().Last()
+                End Using
+                ' Base style "Image from Drawing" opens the drape dialog; "Select an Image" is answered with the image.
+                Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) image.Handle.ToString()
+                Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
+                    Sub(td)
+                        td.cboBaseSurfaceStyles.Text = "Image from Drawing (Aerial Photo)"
+                        td.btnClose.PerformClick()
+                    End Sub).Also(Of AJEBfrmVisDrapeImage)(
+                    Sub(drape)
+                        drape.btnPickImage.PerformClick()
+                        drape.btnClose.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
+                End Using
+                ' The base surface wears the photo: each corner's texture place is its place in the image.
+                Dim base = Meshes(form).Single(Function(m) m.MaterialName = "AerialPhoto")
+                Dim at = image.Position
+                For t = 0 To base.Triangles.Length - 1
+                    Dim corners = {base.Triangles(t).V1, base.Triangles(t).V2, base.Triangles(t).V3}
+                    For k = 0 To 2
+                        Dim v = base.Vertices(corners(k)), uv = base.TextureCoords(3 * t + k)
+                        Assert.Equal((v.X + BELVETECVisLocalMVSettings.XTransform - at.X) / image.Width, uv.X, 4)
+                        Assert.Equal((v.Y + BELVETECVisLocalMVSettings.YTransform - at.Y) / image.Height, uv.Y, 4)
+                    Next
+                Next
+                Assert.Equal(png, BELVETECVisLocalMVSettings.baseSurface.imagePath)
+            End Using
+        Finally
+            Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
+            drawings.MdiActiveDocument = previous
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_45_SatelliteSurfaceOfASiteSizedAreaTakesItsElevationsFromTheWebService()
+        Dim data As New TempData()
+        Dim drawings = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager, previous = drawings.MdiActiveDocument
+        Try
+            ' The user's drawing, saved in the project's folder: the satellite photo is saved beside it.
+            drawings.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(New Autodesk.AutoCAD.DatabaseServices.Database(True, True))
+            drawings.MdiActiveDocument.Database.SaveAs(Path.Combine(data.Folder, "site.dwgtxt"))
+            ' The elevation service's grid (metres over longitude/latitude) around the site, whose coordinates are UTM zone 55N.
+            Dim utm = New DotSpatial.Projections.ProjectedSystems().GetCategory("UtmWgs1984").GetProjection("WGS1984UTMZone55N")
+            Dim wgs = DotSpatial.Projections.KnownCoordinateSystems.Geographic.World.WGS1984
+            Dim lngLat = Function(x As Double, y As Double) As Double()
+                             Dim xy = {x, y}
+                             DotSpatial.Projections.Reproject.ReprojectPoints(xy, {0.0}, utm, wgs, 0, 1)
+                             Return xy
+                         End Function
+            Dim corner = lngLat(990, 5040)
+            Dim ci = Globalization.CultureInfo.InvariantCulture
+            Dim grid = Path.Combine(data.Folder, "site.asc")
+            File.WriteAllLines(grid, {"ncols 4", "nrows 4", "xllcorner " & (corner(0) - 0.02).ToString(ci), "yllcorner " & (corner(1) - 0.02).ToString(ci), "cellsize 0.01",
+                                      "50 60 70 80", "51 61 71 81", "52 62 72 82", "53 63 73 83"})
+            Dim port As Integer
+            Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            probe.Start() : port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port : probe.Stop()
+            Using server As New WebServices.Server(port, grid), form = data.OpenViewer()
+                ' The viewer's settings send the web services to this machine; the user gives an elevations key of theirs.
+                ardLibraries.XMLHelper.Write_XML_Value(BELVETECVisSettings.SettingsPath, "/Settings", "WebServicesAddress", server.Address)
+                Using d = Dialogs.Working(Of AJEBfrmVisSettings)(
+                    Sub(settings)
+                        settings.txtGoogleElevationsKey.Text = "a-key-of-the-user"
+                        settings.BtnSave.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "Home", "Viewer Settings"), RibbonButton).PerformClick()
+                End Using
+                ' Satellite surface: the site's projection, placed at EXIST's corner; an area dragged on the map, named SITE.
+                Dim click = GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Dim base As String = Nothing
+                Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
+                    Sub(td)
+                        td.btnSatelliteImage.PerformClick()
+                        base = td.cboBaseSurface.Text & "/" & td.cboBaseSurfaceStyles.Text
+                        td.btnClose.PerformClick()
+                    End Sub, "SITE").Also(Of AJEBfrmVisSatelliteSetup)(
+                    Sub(setup)
+                        setup.cboCategory.Text = "UtmWgs1984"
+                        setup.cboSystem.Text = "WGS1984UTMZone55N"
+                        setup.rdoReferenceSurface.Checked = True
+                        setup.cboSurfaces.Text = "EXIST"
+                        setup.btnConfirm.PerformClick()
+                    End Sub).Also(Of AJEBfrmVisSatelliteSurface)(
+                    Sub(satellite)
+                        satellite.ToolStripButton2.PerformClick()
+                        click.Invoke(satellite.GMapControl1, {New MouseEventArgs(MouseButtons.Left, 1, 20, 20, 0)})
+                        click.Invoke(satellite.GMapControl1, {New MouseEventArgs(MouseButtons.Left, 1, 220, 170, 0)})
+                        satellite.ToolStripButton1.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
+                End Using
+                Assert.Equal("SAT-SITE/Image from Satellite (Aerial Photo)", base)
+                ' 200 x 150 pixels at the map's zoom are some 60 x 45 m: a 10 m grid of points over the site.
+                Dim points = ardLibraries.modPublics.zdat.mysurface.surfaces.Single(Function(e) e.name = "SAT-SITE").surface.points
+                Assert.InRange(points.Count, 20, 100)
+                Assert.InRange(points.Max(Function(p) p.X) - points.Min(Function(p) p.X), 40, 100)
+                Dim elevations As New WebServices.ElevationGrid(grid)
+                For Each p In points
+                    Dim ll = lngLat(p.X, p.Y)
+                    Assert.Equal(elevations.Elevation(ll(1), ll(0)), p.Z, 3)
+                Next
+                ' The map's view, of blank placeholder tiles, is saved beside the drawing with its world file.
+                Dim photo = Directory.GetFiles(data.Folder, "VisSatellite_*.jpg").Single()
+                Using img = System.Drawing.Image.FromFile(photo)
+                    Assert.True(img.Width > 200 AndAlso img.Height > 150)
+                End Using
+                Assert.True(File.Exists(Path.ChangeExtension(photo, ".jgw")))
+            End Using
+        Finally
+            drawings.MdiActiveDocument = previous
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_46_MaterialGroupAndQuickCodeStyleDressTheDesignAndAPickedTriangleTakesAnotherGroup()
         Dim data As New TempData()
         Try
