@@ -203,10 +203,13 @@ Public Class ModelViewerJobsTests
             Dim grid = Path.Combine(data.Folder, "site.asc")
             File.WriteAllLines(grid, {"ncols 4", "nrows 4", "xllcorner " & (corner(0) - 0.02).ToString(ci), "yllcorner " & (corner(1) - 0.02).ToString(ci), "cellsize 0.01",
                                       "50 60 70 80", "51 61 71 81", "52 62 72 82", "53 63 73 83"})
+            ' The place search's list: the site office at the site's north-west corner.
+            Dim places = Path.Combine(data.Folder, "places.txt")
+            File.WriteAllText(places, "Site Office " & corner(1).ToString("R", ci) & " " & corner(0).ToString("R", ci))
             Dim port As Integer
             Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
             probe.Start() : port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port : probe.Stop()
-            Using server As New WebServices.Server(port, grid), form = data.OpenViewer()
+            Using server As New WebServices.Server(port, grid, places), form = data.OpenViewer()
                 ' The viewer's settings send the web services to this machine; the user gives an elevations key of theirs.
                 ardLibraries.XMLHelper.Write_XML_Value(BELVETECVisSettings.SettingsPath, "/Settings", "WebServicesAddress", server.Address)
                 Using d = Dialogs.Working(Of AJEBfrmVisSettings)(
@@ -218,7 +221,7 @@ Public Class ModelViewerJobsTests
                 End Using
                 ' Satellite surface: the site's projection, placed at EXIST's corner; an area dragged on the map, named SITE.
                 Dim click = GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                Dim base As String = Nothing
+                Dim base As String = Nothing, found As GMap.NET.PointLatLng
                 Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
                     Sub(td)
                         td.btnSatelliteImage.PerformClick()
@@ -233,6 +236,14 @@ Public Class ModelViewerJobsTests
                         setup.btnConfirm.PerformClick()
                     End Sub).Also(Of AJEBfrmVisSatelliteSurface)(
                     Sub(satellite)
+                        ' The place search finds the site office; the map centres on it.
+                        satellite.ToolStripTextBox1.Text = "site office"
+                        satellite.ToolStripButton4.PerformClick()
+                        Dim wait = Diagnostics.Stopwatch.StartNew()
+                        While Math.Abs(satellite.GMapControl1.Position.Lat - corner(1)) > 0.000001 AndAlso wait.ElapsedMilliseconds < 10000
+                            Application.DoEvents() : Threading.Thread.Sleep(20)
+                        End While
+                        found = satellite.GMapControl1.Position
                         satellite.ToolStripButton2.PerformClick()
                         click.Invoke(satellite.GMapControl1, {New MouseEventArgs(MouseButtons.Left, 1, 20, 20, 0)})
                         click.Invoke(satellite.GMapControl1, {New MouseEventArgs(MouseButtons.Left, 1, 220, 170, 0)})
@@ -241,6 +252,7 @@ Public Class ModelViewerJobsTests
                     DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
                 End Using
                 Assert.Equal("SAT-SITE/Image from Satellite (Aerial Photo)", base)
+                Assert.Equal({corner(1), corner(0)}, {found.Lat, found.Lng})
                 ' 200 x 150 pixels at the map's zoom are some 60 x 45 m: a 10 m grid of points over the site.
                 Dim points = ardLibraries.modPublics.zdat.mysurface.surfaces.Single(Function(e) e.name = "SAT-SITE").surface.points
                 Assert.InRange(points.Count, 20, 100)
