@@ -234,6 +234,11 @@ Friend Class BELVETECPointCloudFormat
             XMLHelper.Write_XML_Value(zfile, "/Settings", "zShift", modelViewerSuite.BELVETECVisPointCloud.zShift)
             XMLHelper.Write_XML_Value(zfile, "/Settings", "surfaceFilter", modelViewerSuite.BELVETECVisPointCloud.surfaceFilter)
             XMLHelper.Write_XML_Value(zfile, "/Settings", "surfaceFilterName", modelViewerSuite.BELVETECVisPointCloud.surfaceFilterName)
+            ' The ground filter values too, which LoadfromFile reads before it turns to the text tab.
+            XMLHelper.Write_XML_Value(zfile, "/Settings", "ClothIterations", modelViewerSuite.BELVETECVisPointCloud.iterations)
+            XMLHelper.Write_XML_Value(zfile, "/Settings", "ClothResolution", modelViewerSuite.BELVETECVisPointCloud.clothResolution)
+            XMLHelper.Write_XML_Value(zfile, "/Settings", "ApplyFilter", modelViewerSuite.BELVETECVisPointCloud.extractGroundData)
+            XMLHelper.Write_XML_Value(zfile, "/Settings", "FilterType", CInt(modelViewerSuite.BELVETECVisPointCloud.groundFilterType))
             XMLHelper.Write_XML_Value(zfile, "/Settings", "Delimited", Me.Delimited)
             XMLHelper.Write_XML_Value(zfile, "/Settings", "ErrorContinue", Me.ErrorContinue)
             XMLHelper.Write_XML_Value(zfile, "/Settings", "PointCloudLimit", Me.PointCloudLimit)

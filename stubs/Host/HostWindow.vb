@@ -77,6 +77,8 @@ Namespace Host
                 Environment.Exit(2)
             End If
             Application.EnableVisualStyles()
+            ' The machine's programs that the plug-in starts (cmd.exe and the programs run through it) are the stand-ins beside the host.
+            Environment.SetEnvironmentVariable("PATH", AppDomain.CurrentDomain.BaseDirectory & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
             Dim w As New HostWindow()
             ' An exception from a plug-in form's event is reported in the output pane; the host goes on.
             AddHandler Application.ThreadException, Sub(s, e) w.Shell.Report("A form's event", e.Exception)

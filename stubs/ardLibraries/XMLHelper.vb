@@ -31,6 +31,8 @@ Namespace ardLibraries
                 node = child
             Next
             node.InnerText = If(value Is Nothing, "", Convert.ToString(value, Globalization.CultureInfo.CurrentCulture))
+            ' A value of blanks (a space delimiter) is marked to be kept as written; unmarked, reading drops it.
+            If node.InnerText <> "" AndAlso node.InnerText.Trim() = "" Then CType(node, XmlElement).SetAttribute("xml:space", "preserve")
             Dim dir = Path.GetDirectoryName(Path.GetFullPath(fileName))
             Directory.CreateDirectory(dir)
             doc.Save(fileName)

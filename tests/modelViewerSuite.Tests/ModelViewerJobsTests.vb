@@ -1038,6 +1038,70 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_59_TextCloudBuildsAGroundSurfaceWithoutItsRoofExportsAndIsSetUpAgainOnReopening()
+        Dim data As New TempData()
+        ' cmd.exe and the cloth filter program it runs for the ground are the stand-ins beside the tests, found on the PATH
+        ' (Mono would take a cmd.exe in the current folder by its bare name, which the program's own folder lacks).
+        Dim path0 = Environment.GetEnvironmentVariable("PATH"), folder0 = Environment.CurrentDirectory
+        Environment.SetEnvironmentVariable("PATH", AppDomain.CurrentDomain.BaseDirectory & Path.PathSeparator & path0)
+        Environment.CurrentDirectory = data.Folder
+        Try
+            ' Points every 4 m over 100 x 28 m rising 1 in 100 eastwards, 16 of them on a roof 6 m up; a header line.
+            Dim cloud = Path.Combine(data.Folder, "cloud.xyz"), las = Path.Combine(data.Folder, "cloud.las")
+            Dim lines As New List(Of String) From {"X Y Z"}
+            For x = 1000 To 1096 Step 4
+                For y = 4998 To 5026 Step 4
+                    Dim roof = If(x >= 1040 AndAlso x <= 1052 AndAlso y >= 5006 AndAlso y <= 5018, 6, 0)
+                    lines.Add(x & " " & y & " " & (100 + 0.01 * (x - 1000) + roof).ToString(Globalization.CultureInfo.InvariantCulture))
+                Next
+            Next
+            File.WriteAllLines(cloud, lines)
+            ' Setup: the text cloud added with its file dialog, columns X, Y, Z, space-delimited, imported.
+            Dim firstSetup = Sub(display As AJEBfrmVisToggleDisplay)
+                                 display.tabPointCloud.SelectedIndex = 1
+                                 display.btnAddPCFile.PerformClick()
+                                 display.cboCol1.Text = "X" : display.cboCol2.Text = "Y" : display.cboCol3.Text = "Z" : display.cboCol4.Text = " "
+                                 display.rdoPCSpace.Checked = True
+                                 display.btnImportPC.PerformClick()
+                             End Sub
+            Using form = data.OpenViewer()
+                Using d = Dialogs.Working(firstSetup, cloud, Dialogs.Keep, las)
+                    DirectCast(Item(form, "Point Clouds", "Setup"), RibbonButton).PerformClick()
+                    Assert.Equal(200, BELVETECVisualisation.currentPointCloud.PointArray.Length \ 3)
+                    ' Create Surface: the cloth filter keeps the ground (the name offered kept), Export: a LAS file.
+                    DirectCast(Item(form, "Point Clouds", "Create Surface"), RibbonButton).PerformClick()
+                    DirectCast(Item(form, "Point Clouds", "Export"), RibbonButton).PerformClick()
+                End Using
+                Dim surfaces = ardLibraries.modPublics.zdat.mysurface
+                Dim ground = surfaces.getSurfaceByNo(surfaces.findSurface("PC-GroundDTM")).points
+                Assert.Equal(184, ground.Count)
+                Assert.InRange(ground.Max(Function(q) q.Z), 100.95, 100.97)
+                Dim read As New devDept.Eyeshot.Translators.ReadLAS(las, devDept.Eyeshot.Translators.ReadLAS.formatType.Pdrf0_pointcloud)
+                read.DoWork()
+                Assert.Equal(600, DirectCast(read.Entities(0), devDept.Eyeshot.Entities.FastPointCloud).PointArray.Length)
+                form.Close()
+            End Using
+            ' Opened again, Setup shows the text cloud as it was imported: Import loads it once more.
+            Using form = data.OpenViewer()
+                Dim shown As String = Nothing
+                Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(Sub(display)
+                                                                          shown = display.tabPointCloud.SelectedTab.Text & ": " & String.Join(", ", display.lstPCDataSource.Items.Cast(Of String)())
+                                                                          display.btnImportPC.PerformClick()
+                                                                      End Sub)
+                    DirectCast(Item(form, "Point Clouds", "Setup"), RibbonButton).PerformClick()
+                End Using
+                Assert.Equal("ASCII File: " & cloud, shown)
+                Assert.Equal(200, form.eyeVisualisation.Entities.OfType(Of MyFastPointCloud)().Single().PointArray.Length \ 3)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path0)
+            Environment.CurrentDirectory = folder0
+            BELVETECVisualisation.currentPointCloud = Nothing
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_52_HecRasExportWritesTheSurfaceAsAGeoTiffGrid()
         Dim data As New TempData()
         Try
