@@ -1304,6 +1304,7 @@ Public Class BELVETECVisRibbon
 
             exportToIFC.ToolTip = "Export the current Model Viewer scene to an .IFC file."
             AddHandler exportToIFC.Click, AddressOf myForm.exportIFC
+            solidsPanel1.Items.Add(exportToIFC)
 
             BrepTab.Panels.Add(brepPanel1)
             BrepTab.Panels.Add(solidsPanel1)
@@ -1412,6 +1413,7 @@ Public Class BELVETECVisRibbon
             OutputTabPanel4.Items.Add(outputLineReport_1)
             OutputTabPanel4.Items.Add(outputSightReport_1)
             OutputTabPanel1.Items.Add(exportModel)
+            OutputTabPanel1.Items.Add(outputOBJ)
 
             OutputTabPanel1.Items.Add(screenshot)
             OutputTabPanel1.Items.Add(recordVideo)

@@ -159,10 +159,15 @@ Namespace devDept.Serialization
                 If TypeOf e.EntityData Is String OrElse e.EntityData.GetType().IsPrimitive Then
                     d.DataText = Convert.ToString(e.EntityData, Globalization.CultureInfo.InvariantCulture)
                 Else
-                    Using ms As New MemoryStream()
-                        Model.Serialize(ms, e.EntityData)
-                        d.Data = ms.ToArray()
-                    End Using
+                    Try
+                        Using ms As New MemoryStream()
+                            Model.Serialize(ms, e.EntityData)
+                            d.Data = ms.ToArray()
+                        End Using
+                    Catch ex As InvalidOperationException
+                        ' Data of a type the model holds no contract for (a plain FileSerializer's) is left out; the geometry is kept.
+                        d.DataType = Nothing
+                    End Try
                 End If
             End If
             Return d

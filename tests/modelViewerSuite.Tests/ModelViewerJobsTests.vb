@@ -1102,6 +1102,40 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_60_SolidsOfTheRoadsLayersAreCachedAndExportedToIfc()
+        Dim data As New TempData()
+        Try
+            ' MC02 with a 0.3 m base and a 0.2 m subbase under its lanes, sections every 20 m (a loft takes four or more).
+            Using form = data.OpenViewer(RoadOverCrest.Concat({"LAYER MC02 L2 R2 0.3 BASE", "LAYER MC02 L2 R2 0.2 SUBBASE", "SECTIONS MC02 0 20 40 60 80 100 120"}).ToArray())
+                Dim brepPanel = form.Ribbon1.Tabs.First(Function(t) t.Text = "Solids").Panels(0)
+                DirectCast(brepPanel.Items(0), RibbonComboBox).TextBoxText = "TotalModel"
+                ' Show BRep, as a mesh.
+                DirectCast(brepPanel.Items(1), RibbonCheckBox).Checked = True
+                DirectCast(brepPanel.Items(3), RibbonCheckBox).Checked = True
+                DirectCast(Item(form, "Solids", "Build BRep Model"), RibbonButton).PerformClick()
+                Assert.Equal({"MC02|L2|R2|1|BASE", "MC02|L2|R2|2|SUBBASE"}, form.eyeVisualisation.Entities.Select(Function(en) en.LayerName).Where(Function(l) l.StartsWith("MC02|")).Distinct())
+                ' Export IFC (Solids tab) reloads the solids from the cache written when they were built, then writes them.
+                Dim ifc = Path.Combine(data.Folder, "road.ifc")
+                Using d = Dialogs.Working(Of AJEBfrmIFCExport)(Sub(export)
+                                                                   export.txtFilePath.Text = ifc
+                                                                   export.btnExport.PerformClick()
+                                                                   export.Close()
+                                                               End Sub)
+                    DirectCast(Item(form, "Solids", "Export IFC"), RibbonButton).PerformClick()
+                End Using
+                Dim text = File.ReadAllText(ifc)
+                Assert.Contains("IFCBUILDINGELEMENTPROXY('", text)
+                Assert.Contains("'MC02|L2|R2|2|SUBBASE'", text)
+                ' The base's underside on the centre line at the road's start, 0.3 m below 100, in world coordinates.
+                Assert.Contains("(1000.0,5020.0,99.7)", text)
+                Assert.True(form.Ribbon1.Tabs.First(Function(t) t.Text = "Outputs").Panels.Any(Function(p) p.Items.Any(Function(x) x.Text = "Export IFC")))
+            End Using
+        Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_52_HecRasExportWritesTheSurfaceAsAGeoTiffGrid()
         Dim data As New TempData()
         Try
