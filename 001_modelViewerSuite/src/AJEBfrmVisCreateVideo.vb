@@ -14,9 +14,9 @@ Public Class AJEBfrmVisCreateVideo
     Friend txtInterval As New TextBox With {.Text = "30"}
     Friend chkDisplayName As New CheckBox With {.Text = "Display name", .AutoSize = True}
     Friend chkDrawTarget As New CheckBox With {.Text = "Draw target", .AutoSize = True}
-    Friend dgvSnapshots As New DataGridView With {.Dock = DockStyle.Fill}
+    Friend dgvSnapshots As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False}
     Friend WithEvents Timer1 As New Timer With {.Interval = 40}
-    Private WithEvents btnAddView, btnSave, btnPlay, btnRecord, btnStop As Button
+    Private WithEvents btnAddView, btnSave, btnPlay, btnRecord, btnStop, btnSettings As Button
     Private recording As Boolean = False
 
     Public Sub New()
@@ -39,7 +39,8 @@ Public Class AJEBfrmVisCreateVideo
         btnPlay = New Button With {.Text = "Play"}
         btnRecord = New Button With {.Text = "Record"}
         btnStop = New Button With {.Text = "Stop"}
-        bar.Controls.AddRange({btnAddView, btnSave, btnPlay, btnRecord, btnStop})
+        btnSettings = New Button With {.Text = "Settings"}
+        bar.Controls.AddRange({btnAddView, btnSave, btnPlay, btnRecord, btnStop, btnSettings})
         Controls.Add(dgvSnapshots)
         Controls.Add(bar)
         Dim videoFolder As String = ardLibraries.modPublics.zdat.filePaths.datafolder & "Videos\"
@@ -76,6 +77,15 @@ Public Class AJEBfrmVisCreateVideo
 
     Private Sub btnStop_Click(sender As Object, e As EventArgs) Handles btnStop.Click
         finishPath()
+    End Sub
+
+    ''' <summary>
+    ''' The record settings (save and temporary folders, frame rate, watermark) that CreateAVI reads.
+    ''' </summary>
+    Private Sub btnSettings_Click(sender As Object, e As EventArgs) Handles btnSettings.Click
+        Dim settings As New AJEBfrmVisRecord
+        settings.Init()
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModalDialog(settings)
     End Sub
 
     Private Sub startPath(record As Boolean)

@@ -177,7 +177,7 @@ Partial Public Class AJEBfrmVisualisation
 
                 End If
 
-                bmp.Save(filedlg.FileName)
+                bmp.Save(filedlg.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
             Else
                 'If file name was not saved -> no bmp file has been saved
             End If

@@ -1044,6 +1044,8 @@ Public Class BELVETECVisAVI
     End Function
 
     Public Shared Sub DrawWatermark(ByVal watermark_bm As Bitmap, ByVal result_bm As Bitmap, ByVal x As Integer, ByVal y As Integer)
+        ' A palette image (an indexed PNG) takes no SetPixel: its colours are copied to a full-colour one first.
+        If (watermark_bm.PixelFormat And Imaging.PixelFormat.Indexed) <> 0 Then watermark_bm = New Bitmap(watermark_bm)
         For pixelY As Integer = 0 To watermark_bm.Height - 1
             For pixelX As Integer = 0 To watermark_bm.Width - 1
                 Dim p As Color = watermark_bm.GetPixel(pixelX, pixelY)

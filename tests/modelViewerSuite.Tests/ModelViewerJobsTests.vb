@@ -548,20 +548,81 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job001_61_ScreenshotIsSavedAsAnImage()
+    Public Sub Job001_61_ScreenshotIsSavedAsABitmapWithItsWatermark()
         Dim data As New TempData()
         Try
             Using form = data.OpenViewer()
-                Dim shot = Path.Combine(data.Folder, "shot.bmp")
+                ' The record settings' watermark: a red palette PNG at full strength.
+                Dim logo = Path.Combine(data.Folder, "logo.png"), shot = Path.Combine(data.Folder, "shot.bmp")
+                Using red As New System.Drawing.Bitmap(40, 20, System.Drawing.Imaging.PixelFormat.Format8bppIndexed)
+                    Dim palette = red.Palette
+                    palette.Entries(0) = System.Drawing.Color.Red
+                    red.Palette = palette
+                    red.Save(logo, System.Drawing.Imaging.ImageFormat.Png)
+                End Using
+                Dim settings = ardLibraries.modPublics.zdat.filePaths.commonFolder & "Visualisation\VideoSettings.xml"
+                ardLibraries.XMLHelper.Write_XML_Value(settings, "/Settings", "AddWaterMark", True)
+                ardLibraries.XMLHelper.Write_XML_Value(settings, "/Settings", "WaterMarkFile", logo)
+                ardLibraries.XMLHelper.Write_XML_Value(settings, "/Settings", "WaterMarkTransparency", 100)
                 form.SaveFileDialog1.FileName = shot
-                Using d As New Dialogs(Dialogs.Keep, shot)
+                ' Yes to the watermark, the offered scale, the file.
+                Using d As New Dialogs(DialogResult.Yes, Dialogs.Keep, shot)
                     DirectCast(Item(form, "Outputs", "Screenshot"), RibbonButton).PerformClick()
                 End Using
-                Using img = System.Drawing.Image.FromFile(shot)
+                Assert.Equal("BM", Text.Encoding.ASCII.GetString(File.ReadAllBytes(shot), 0, 2))
+                Using img As New System.Drawing.Bitmap(shot)
                     Assert.Equal(form.eyeVisualisation.Width, img.Width)
+                    ' The white background in the bottom-right corner turns pink under the watermark.
+                    Dim corner = img.GetPixel(img.Width - 10, img.Height - 10)
+                    Assert.True(corner.R > corner.G + 20, corner.ToString())
                 End Using
             End Using
         Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job001_61_RecordedVideoFliesBetweenTheViewsIntoAnAvi()
+        Dim data As New TempData()
+        Try
+            Using form = data.OpenViewer()
+                DirectCast(Item(form, "Outputs", "Record Video"), RibbonButton).PerformClick()
+                Dim manager = Application.OpenForms.OfType(Of AJEBfrmVisCreateVideo)().Single()
+                Dim button = Function(text As String) manager.Controls.OfType(Of FlowLayoutPanel)().First().Controls.OfType(Of Button)().First(Function(b) b.Text = text)
+                ' Settings: the video's name and save folder, a temporary folder, no pause between frames.
+                Dim videos = Directory.CreateDirectory(Path.Combine(data.Folder, "videos")).FullName, frames = Directory.CreateDirectory(Path.Combine(data.Folder, "frames")).FullName
+                Using d = Dialogs.Working(Of AJEBfrmVisRecord)(Sub(record)
+                                                                   record.txtVideoName.Text = "flyover"
+                                                                   record.lblSaveFolder.Text = videos : record.lblTempFolder.Text = frames
+                                                                   record.txtCaptureInterval.Text = "0"
+                                                                   record.Button1.PerformClick()
+                                                               End Sub)
+                    button("Settings").PerformClick()
+                End Using
+                ' Two views 140 m apart without a pause, then Record at a frame every 50 m.
+                manager.txtInterval.Text = "0"
+                For Each x In {0.0, 140.0}
+                    BELVETECVisAVI.setCameraLocation(form.eyeVisualisation, New devDept.Geometry.Point3D(x, -100, 50), New devDept.Geometry.Point3D(70, -30, 100), True)
+                    button("Add View").PerformClick()
+                Next
+                manager.txtInterval.Text = "50"
+                button("Record").PerformClick()
+                ' The path runs from the first view to the second and no further (no leg to a blank row's origin).
+                Assert.InRange(BELVETECVisAVI.VideoPoints.Count, 2, 5)
+                Assert.All(BELVETECVisAVI.VideoPoints, Sub(p) Assert.Equal(-100, p.Location.Y, 6))
+                Using d As New Dialogs()
+                    Dim sw = Diagnostics.Stopwatch.StartNew()
+                    While manager.Timer1.Enabled AndAlso sw.ElapsedMilliseconds < 60000
+                        Application.DoEvents()
+                    End While
+                End Using
+                Dim avi = Path.Combine(videos, "flyover.avi")
+                Assert.Equal("RIFF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(avi), 0, 4))
+                manager.Close()
+            End Using
+        Finally
+            BELVETECVisAVI.Name = ""
             data.Dispose()
         End Try
     End Sub
