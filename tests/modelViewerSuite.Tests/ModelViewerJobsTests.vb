@@ -382,6 +382,59 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_63_AreasReportGivesTheDesignsPavementArea()
+        Dim data As New TempData()
+        Try
+            Dim coded = RoadOverCrest.Select(Function(l) If(l.StartsWith("S "), l & " " & {"R2", "C.L.", "L2"}(CInt((CDbl(l.Split(" "c)(2)) - 5013) / 7)), l)).ToArray()
+            Using form = data.OpenViewer(coded)
+                ' A material group Pavement with the shipped texture, a quick code design style for the design, shown.
+                Dim drop = GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Using d = Dialogs.Working(Of AJEBfrmVisMaterialGroup)(
+                    Sub(groups)
+                        groups.Button2.PerformClick()
+                        Dim cell = groups.dgvMaterialGroups.GetCellDisplayRectangle(0, 0, False)
+                        Dim at = groups.dgvMaterialGroups.PointToScreen(New Drawing.Point(cell.X + 5, cell.Y + 5))
+                        drop.Invoke(groups.dgvMaterialGroups, {New DragEventArgs(New DataObject(DataFormats.StringFormat, groups.listView1.Items(0).Text), 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+                        groups.BtnSave.PerformClick()
+                    End Sub, "Pavement")
+                    DirectCast(Item(form, "Home", "Material Groups"), RibbonButton).PerformClick()
+                End Using
+                Using d = Dialogs.Working(Of AJEBfrmVisModelStyleEditor)(
+                    Sub(styles)
+                        styles.btnAddNew.PerformClick()
+                        styles.cboModels.Text = "DESIGN"
+                        styles.Button3.PerformClick()
+                        styles.Button6.PerformClick()
+                    End Sub, "Urban").Also(Of AJEBfmVisQuickCodeSetup)(Sub(quick) quick.Button1.PerformClick())
+                    DirectCast(Item(form, "Home", "Design Styles"), RibbonButton).PerformClick()
+                End Using
+                Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
+                    Sub(td)
+                        td.cboPrimaryDesign.Text = "DESIGN"
+                        td.cboPrimaryDesignStyles.Text = "Urban"
+                        td.btnClose.PerformClick()
+                    End Sub)
+                    DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
+                End Using
+                Dim rows As New List(Of Object())
+                Using d = Dialogs.Working(Of AJEBfrmVisMaterialReport)(
+                    Sub(report)
+                        rows.AddRange(report.dgvMaterialsReport.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) c.Value).ToArray()))
+                        report.Close()
+                    End Sub)
+                    DirectCast(Item(form, "Outputs", "Areas Report"), RibbonButton).PerformClick()
+                End Using
+                ' The design is 125 m long and 14 m wide, all pavement; its sloping faces are a little larger.
+                Dim pavement = rows.Single(Function(r) CStr(r(0)) = "Pavement")
+                Assert.Equal(1750, CDbl(pavement(1)), 1)
+                Assert.InRange(CDbl(pavement(2)), 1750, 1760)
+            End Using
+        Finally
+            data.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job001_46_ViewerSettingsAreSavedAndGiveTheViewItsBackground()
         Dim data As New TempData()
         Try
