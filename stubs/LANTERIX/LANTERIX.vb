@@ -773,7 +773,14 @@ Namespace LANTERIXApi
             If Handler IsNot Nothing Then Handler(command, args) : Return Nothing
             Dim t = If(formName = "", Nothing, AppDomain.CurrentDomain.GetAssemblies().Where(Function(a) Not a.IsDynamic).SelectMany(AddressOf TypesOf) _
                 .FirstOrDefault(Function(x) x.Name = formName AndAlso GetType(Form).IsAssignableFrom(x)))
-            If t Is Nothing Then Throw New NotSupportedException("The LANTERIX stand-in has no window for " & command)
+            If t Is Nothing AndAlso formName <> "" Then Throw New NotSupportedException("The LANTERIX stand-in has no window for " & command)
+            If t Is Nothing Then
+                ' The host's own windows (vertical geometry editor, plots, model builder): a plain window naming the command.
+                Dim w As New Form With {.Text = String.Join(" ", {command}.Concat(args.Select(Function(a) CStr(a)))), .Width = 420, .Height = 120}
+                w.Controls.Add(New Label With {.Text = "The host platform's window (a plain stand-in).", .Dock = DockStyle.Fill})
+                w.Show()
+                Return Nothing
+            End If
             Dim f = DirectCast(Activator.CreateInstance(t, args), Form)
             f.Show()
             Return f

@@ -72,20 +72,27 @@ Public Class ModelViewerOutputJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job001_65_PickedRoadGoesToTheHostAndSectionDesignStaysBehindTheLicence()
+    Public Sub Job001_65_PickedRoadOpensTheHostsWindowsOnItAndSectionDesignStaysBehindTheLicence()
         Using data As New TempData()
-            Dim calls As New List(Of String)
-            LANTERIXApi.OpenLANTERIXCommand.Handler = Sub(c, a) calls.Add(c & " " & String.Join(" ", a))
+            Dim before = Application.OpenForms.Cast(Of Form)().ToList()
             Try
-                Using form = data.OpenViewer()
+                ' MC01 with a template setting over its length.
+                Using form = data.OpenViewer("TEMPLATE T1", "C C.L. 0 0", "C E1 3.5 -0.03", "SETTING MC01 Dat01 0 120 T1")
                     RightClick(form, 1030, 5002)
                     Assert.Equal("MC01", form.SelAlignmentName)
                     Assert.InRange(form.SelChainage, 29.5, 30.5)
                     form.ContextMenuStrip1.Close()
+                    ' The host's own windows open on the road: vertical geometry editor, plots, model builder.
                     For Each menuItem In {form.ToolStripMenuItem1, form.ToolStripMenuItem5, form.ToolStripMenuItem6, form.ModelBuilderToolStripMenuItem}
                         menuItem.PerformClick()
                     Next
-                    Assert.Equal({"openVGE MC01", "openLongSectionPlot MC01", "openCrossSectionPlot MC01", "openModelBuilder "}, calls)
+                    Dim opened = Function() Application.OpenForms.Cast(Of Form)().Except(before).Where(Function(f) f IsNot form).ToList()
+                    Assert.Equal({"openVGE MC01", "openLongSectionPlot MC01", "openCrossSectionPlot MC01", "openModelBuilder"}, opened().Select(Function(f) f.Text))
+                    ' Design Data lists the road's setting; Volume Report opens the sectional volumes on it.
+                    form.ToolStripMenuItem2.PerformClick()
+                    Assert.Equal("Dat01 0 - 120: T1", opened().OfType(Of MIROVANBfrmVisDesignDataEdit)().Single().flexPanel.Rows(0).Cells(0).Value)
+                    form.ToolStripMenuItem4.PerformClick()
+                    Assert.Single(opened().OfType(Of AJEBfrmSectionalStringVolumes)())
                     ' Section design and design data edits are refused without a licence: no form opens.
                     form.ToolStripMenuItem8.PerformClick()
                     form.InsertSectionToolStripMenuItem1.PerformClick()
@@ -93,7 +100,9 @@ Public Class ModelViewerOutputJobsTests
                     Assert.Empty(Application.OpenForms.OfType(Of AJEBfrmCrossSectionDesign)())
                 End Using
             Finally
-                LANTERIXApi.OpenLANTERIXCommand.Handler = Nothing
+                For Each f In Application.OpenForms.Cast(Of Form)().Except(before).ToList()
+                    f.Dispose()
+                Next
             End Try
         End Using
     End Sub
