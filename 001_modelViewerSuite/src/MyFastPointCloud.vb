@@ -25,6 +25,16 @@ Public Class MyFastPointCloud
         End Get
     End Property
 
+    ''' <summary>
+    ''' Polygon selection takes the cloud's points that show inside the polygon, not the cloud as a whole.
+    ''' </summary>
+    Protected Overrides Function InsideOrCrossingScreenPolygon(data As devDept.Eyeshot.Control.ScreenPolygonParams) As Boolean
+        For i As Integer = 0 To PointArray.Length \ 3 - 1
+            If data.Contains(New devDept.Geometry.Point3D(PointArray(3 * i), PointArray(3 * i + 1), PointArray(3 * i + 2))) Then SelectedPoints.Add(i)
+        Next
+        Return False
+    End Function
+
     Public Sub Unselect()
         SelectedPoints.Clear()
         Selected = False

@@ -443,6 +443,24 @@ Namespace devDept.Eyeshot.Control
         End Sub
     End Class
 
+    ''' <summary>A polygon drawn on the screen for polygon selection (client points), with the view that projects the scene.</summary>
+    Public Class ScreenPolygonParams
+        Public ReadOnly Property ScreenPolygon As Point()
+        Public ReadOnly Property Viewport As Viewport
+        Public Sub New(polygon As Point(), vp As Viewport)
+            ScreenPolygon = polygon : Viewport = vp
+        End Sub
+        ''' <summary>Whether a world point shows inside the polygon (even-odd rule).</summary>
+        Public Function Contains(p As Point3D) As Boolean
+            Dim c = Viewport.ToClient(p), inside = False
+            For i = 0 To ScreenPolygon.Length - 1
+                Dim a = ScreenPolygon(i), b = ScreenPolygon((i + ScreenPolygon.Length - 1) Mod ScreenPolygon.Length)
+                If (a.Y > c.Y) <> (b.Y > c.Y) AndAlso c.X < (b.X - a.X) * (c.Y - a.Y) / (b.Y - a.Y) + a.X Then inside = Not inside
+            Next
+            Return inside
+        End Function
+    End Class
+
     ''' <summary>One view of the scene: camera, display mode, labels and the plan-view projection (pixels per unit around the camera target).</summary>
     Public Class Viewport
         Friend Owner As Workspace
@@ -975,8 +993,16 @@ Namespace devDept.Eyeshot.Control
         End Sub
 
         ' ---- mouse navigation and selection ----
+        Private ReadOnly polygonPick As New List(Of Point)
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             MyBase.OnMouseDown(e)
+            If e.Button = MouseButtons.Right AndAlso polygonPick.Count > 0 Then
+                ' A right click closes the selection polygon: what lies in it is selected.
+                Dim data As New ScreenPolygonParams(polygonPick.ToArray(), ActiveViewport)
+                polygonPick.Clear()
+                If data.ScreenPolygon.Length >= 3 Then SelectEntities(Enumerable.Range(0, Entities.Count).Where(Function(i) Entities(i).Visible AndAlso Entities(i).Selectable AndAlso Entities(i).InsideOrCrossingScreenPolygon(data)).ToList(), ModifierKeys = Keys.Control)
+                Return
+            End If
             If e.Button = MouseButtons.Middle OrElse e.Button = MouseButtons.Right Then
                 panFrom = e.Location
                 RaiseEvent CameraMoveBegin(Me, New CameraMoveEventArgs(ActiveViewport))
@@ -992,6 +1018,8 @@ Namespace devDept.Eyeshot.Control
                         dragStart = e.Location : dragNow = e.Location
                     Case actionType.SelectByPick, actionType.SelectVisibleByPick, actionType.Selection
                         PickAt(e.Location)
+                    Case actionType.SelectByPolygon, actionType.SelectVisibleByPolygon
+                        polygonPick.Add(e.Location)
                 End Select
             End If
         End Sub

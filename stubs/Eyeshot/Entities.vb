@@ -161,6 +161,10 @@ Namespace devDept.Eyeshot.Entities
             Dim v = Vertices
             Return Enumerable.Range(0, Math.Max(0, v.Length - 1)).Select(Function(i) New Point3D() {v(i), v(i + 1)})
         End Function
+        ''' <summary>Whether polygon selection takes the entity: a vertex of it inside the polygon drawn on the screen.</summary>
+        Protected Friend Overridable Function InsideOrCrossingScreenPolygon(data As devDept.Eyeshot.Control.ScreenPolygonParams) As Boolean
+            Return Vertices.Any(Function(p) p IsNot Nothing AndAlso data.Contains(p))
+        End Function
     End Class
 
     Public Class Point

@@ -1183,7 +1183,7 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job001_59_TextCloudBuildsAGroundSurfaceWithoutItsRoofExportsAndIsSetUpAgainOnReopening()
+    Public Sub Job001_59_TextCloudLosesItsSelectedPointsBuildsAGroundSurfaceWithoutItsRoofAndIsSetUpAgain()
         Dim data As New TempData()
         ' cmd.exe and the cloth filter program it runs for the ground are the stand-ins beside the tests, found on the PATH
         ' (Mono would take a cmd.exe in the current folder by its bare name, which the program's own folder lacks).
@@ -1213,17 +1213,28 @@ Public Class ModelViewerJobsTests
                 Using d = Dialogs.Working(firstSetup, cloud, Dialogs.Keep, las)
                     DirectCast(Item(form, "Point Clouds", "Setup"), RibbonButton).PerformClick()
                     Assert.Equal(200, BELVETECVisualisation.currentPointCloud.PointArray.Length \ 3)
+                    ' Select: a polygon clicked around the west column of points (x = 1000), closed with a right click; Delete.
+                    DirectCast(Item(form, "Point Clouds", "Select"), RibbonButton).PerformClick()
+                    Dim mouseDown = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    For Each corner In {New devDept.Geometry.Point2D(997, 4995), New devDept.Geometry.Point2D(1002, 4995), New devDept.Geometry.Point2D(1002, 5029), New devDept.Geometry.Point2D(997, 5029)}
+                        Dim s = form.eyeVisualisation.WorldToScreen(New devDept.Geometry.Point3D(corner.X - BELVETECVisLocalMVSettings.XTransform, corner.Y - BELVETECVisLocalMVSettings.YTransform, 0))
+                        mouseDown.Invoke(form.eyeVisualisation, {New MouseEventArgs(MouseButtons.Left, 1, CInt(s.X), CInt(form.eyeVisualisation.ClientSize.Height - s.Y), 0)})
+                    Next
+                    mouseDown.Invoke(form.eyeVisualisation, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+                    DirectCast(Item(form, "Point Clouds", "Delete"), RibbonButton).PerformClick()
+                    Assert.Equal(192, BELVETECVisualisation.currentPointCloud.PointArray.Length \ 3)
                     ' Create Surface: the cloth filter keeps the ground (the name offered kept), Export: a LAS file.
                     DirectCast(Item(form, "Point Clouds", "Create Surface"), RibbonButton).PerformClick()
                     DirectCast(Item(form, "Point Clouds", "Export"), RibbonButton).PerformClick()
                 End Using
                 Dim surfaces = ardLibraries.modPublics.zdat.mysurface
                 Dim ground = surfaces.getSurfaceByNo(surfaces.findSurface("PC-GroundDTM")).points
-                Assert.Equal(184, ground.Count)
+                Assert.Equal(176, ground.Count)
                 Assert.InRange(ground.Max(Function(q) q.Z), 100.95, 100.97)
+                Assert.InRange(ground.Min(Function(q) q.X), 1003.9, 1004.1)
                 Dim read As New devDept.Eyeshot.Translators.ReadLAS(las, devDept.Eyeshot.Translators.ReadLAS.formatType.Pdrf0_pointcloud)
                 read.DoWork()
-                Assert.Equal(600, DirectCast(read.Entities(0), devDept.Eyeshot.Entities.FastPointCloud).PointArray.Length)
+                Assert.Equal(576, DirectCast(read.Entities(0), devDept.Eyeshot.Entities.FastPointCloud).PointArray.Length)
                 form.Close()
             End Using
             ' Opened again, Setup shows the text cloud as it was imported: Import loads it once more.
