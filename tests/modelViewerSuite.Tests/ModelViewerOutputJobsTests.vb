@@ -31,7 +31,7 @@ Public Class ModelViewerOutputJobsTests
     End Function
 
     <Fact>
-    Public Sub Job001_64_ViewerObjectIsWrittenToTheDrawingAsItsBlock()
+    Public Sub Job001_64_ViewerObjectAndLineMarkingAreWrittenToTheDrawingOnTheirLayers()
         Using data As New TempData()
             Dim common = ardLibraries.modPublics.zdat.filePaths.commonFolder
             ' The user's CAD block for the object (a drawing file of the CAD stand-in) in the install's block folder.
@@ -40,7 +40,7 @@ Public Class ModelViewerOutputJobsTests
             blockDb.SaveAs(common & "Visualisation\Blocks\tree.dwg")
             Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
             Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
-            AJEBCADUtilities.createLayers(New List(Of String) From {"TREES"})
+            AJEBCADUtilities.createLayers(New List(Of String) From {"TREES", "MARKING"})
             Using form = data.OpenViewer()
                 ' A tree placed in the scene at (1050, 5020) from its STL file, as the object import does (the only object).
                 AJEBclsVisObjects.ObjectList.Clear()
@@ -51,12 +51,32 @@ Public Class ModelViewerOutputJobsTests
                 tree3d.position.horizontal.pointLocation.Y = 5020
                 tree3d.position.vertical.elevation = 100
                 AJEBclsVisObjects.CreateBlockReference(tree3d, form.eyeVisualisation, False, False, False, False)
-                ' Outputs "CAD Output": objects ticked, the tree row on layer TREES with block "tree", Output.
+                ' Line marking on MC01: a style of 3 m dashes with 9 m gaps from chainage 10 to 70.
+                Using d = Dialogs.Working(Of AJEbfrmVisLMStyle)(Sub(f)
+                                                                    f.btnAddNew.PerformClick()
+                                                                    f.txtLineLength.Text = "3" : f.txtGapLength.Text = "9" : f.txtWidth.Text = "0.1"
+                                                                    f.btnSave.PerformClick()
+                                                                End Sub, "Broken")
+                    DirectCast(Item(form, "Line Marking", "Marking Style"), RibbonButton).PerformClick()
+                End Using
+                DirectCast(Item(form, "Line Marking", "Marking Setup"), RibbonButton).PerformClick()
+                Using setup = Application.OpenForms.OfType(Of AJEBfrmVisLineMarkingSetup)().Single()
+                    setup.TabControl1.SelectedTab = setup.TabPage1
+                    setup.cboAlignmentList.Text = "MC01" : setup.cboSurfaceList.Text = "EXIST" : setup.cboLMStyle.Text = "Broken"
+                    setup.txtStartChainage.Text = "10" : setup.txtEndChainage.Text = "70" : setup.txtOffset.Text = "1.75"
+                    setup.btnAddRegion.PerformClick()
+                    setup.btnApply.PerformClick()
+                    setup.btnSaveTable.PerformClick()
+                End Using
+                ' Outputs "CAD Output": objects and line marking ticked, the tree on TREES as block "tree", the dashes on MARKING.
                 Using m = Dialogs.Working(Of AJEBfrmVisCADOutput)(Sub(f)
                                                                       f.chkObjects.Checked = True
+                                                                      f.chkLineMarking.Checked = True
+                                                                      f.chkSightDistance.Checked = False
                                                                       Dim row = f.dgvObjTable.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(1).Value) = "tree.stl")
                                                                       row.Cells(2).Value = "TREES"
                                                                       row.Cells(3).Value = "tree"
+                                                                      f.dgvLMTable.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(1).Value) = "Broken").Cells(2).Value = "MARKING"
                                                                       f.btnOutput.PerformClick()
                                                                   End Sub)
                     DirectCast(Item(form, "Outputs", "CAD Output"), RibbonButton).PerformClick()
@@ -67,6 +87,10 @@ Public Class ModelViewerOutputJobsTests
                 Assert.Equal("TREES", tree.Layer)
                 Assert.Equal(1050, tree.Position.X, 6)
                 Assert.Equal(5020, tree.Position.Y, 6)
+                ' Five dashes (19 to 70), each filled on MARKING.
+                Dim dashes = Drawn(Of Autodesk.AutoCAD.DatabaseServices.Hatch)()
+                Assert.Equal(5, dashes.Count)
+                Assert.All(dashes, Sub(h) Assert.Equal("MARKING", h.Layer))
             End Using
         End Using
     End Sub
