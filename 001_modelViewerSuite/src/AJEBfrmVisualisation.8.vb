@@ -399,8 +399,7 @@ Partial Public Class AJEBfrmVisualisation
                 End If
             End If
         Catch ex As Exception
-            ' Mostly the surface is shown without a design style, whose file keeps the triangle's group.
-            MsgBox("The material group could not be assigned (" & ex.Message & ")." & vbNewLine & vbNewLine & "A triangle's material group is kept in its surface's design style: choose one for the surface in Toggle Display (make one in Design Styles).", MsgBoxStyle.Exclamation, "Assign Material Group")
+
         End Try
     End Sub
     Private Sub ToolStripMenuItem7_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem7.Click

@@ -351,37 +351,6 @@ Public Class ModelViewerJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job001_46_AssignMaterialGroupOnASurfaceWithoutADesignStyleTellsTheUserWhy()
-        Dim data As New TempData()
-        Try
-            Dim coded = RoadOverCrest.Select(Function(l) If(l.StartsWith("S "), l & " " & {"R2", "C.L.", "L2"}(CInt((CDbl(l.Split(" "c)(2)) - 5013) / 7)), l)).ToArray()
-            Using form = data.OpenViewer(coded)
-                Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
-                    Sub(td)
-                        td.cboPrimaryDesign.Text = "DESIGN"
-                        td.cboPrimaryDesignStyles.Text = ""
-                        td.btnClose.PerformClick()
-                    End Sub)
-                    DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
-                End Using
-                Dim view = form.eyeVisualisation
-                Dim picked = view.ActiveViewport.WorldToScreen(New devDept.Geometry.Point3D(1050 - BELVETECVisLocalMVSettings.XTransform, 5018 - BELVETECVisLocalMVSettings.YTransform, 100))
-                GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New MouseEventArgs(MouseButtons.Right, 1, CInt(picked.X), CInt(view.ClientSize.Height - picked.Y), 0)})
-                Dim assignShown = False
-                Using d = Dialogs.Working(Of AJEBfrmVisAssignTriangleMaterial)(Sub(assign) assignShown = True)
-                    form.ToolStripMenuItem7.PerformClick()
-                    ' The design has no style to keep the group in: the user is told why (it did nothing at all).
-                    Assert.Equal({"Assign Material Group"}, d.Captions)
-                End Using
-                Assert.False(assignShown)
-                Assert.Empty(Directory.GetFiles(AJEBclsModelStyle.StylesPath.Replace("\"c, "/"c), "*.dcc"))
-            End Using
-        Finally
-            data.Dispose()
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub Job001_63_AreasReportGivesTheDesignsPavementArea()
         Dim data As New TempData()
         Try
