@@ -23,6 +23,14 @@ Public Class HostTests
         Return dir
     End Function
 
+    ''' <summary>Closes the windows a test left open and deletes its copy of the sample.</summary>
+    Private Shared Sub CloseFormsAndDelete(dir As String)
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+        Directory.Delete(dir, True)
+    End Sub
+
     <Fact>
     Public Sub Host_RunsEntryPointsOnTheSampleAndListsTheRest()
         Dim dir = CopySample()
@@ -64,10 +72,7 @@ Public Class HostTests
             Assert.Single(saved, Function(l) l.Contains("BlockReference") AndAlso l.Contains("_Position=[1150,5045,100]") AndAlso l.Contains("AJEBCSDCOGOPOINT"))
         Finally
             Console.SetOut(console0)
-            For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-                f.Dispose()
-            Next
-            Directory.Delete(dir, True)
+            CloseFormsAndDelete(dir)
         End Try
     End Sub
 
@@ -121,10 +126,7 @@ Public Class HostTests
             Assert.Equal({5023.5, 99.595}, {Math.Round(corner.Y, 3), Math.Round(corner.Z, 3)})
         Finally
             Console.SetOut(console0)
-            For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-                f.Dispose()
-            Next
-            Directory.Delete(dir, True)
+            CloseFormsAndDelete(dir)
         End Try
     End Sub
 
@@ -214,10 +216,7 @@ Public Class HostTests
         Finally
             Console.SetOut(console0)
             modelViewerSuite.StringerAttributeManager.ProjectSettings = Nothing
-            For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-                f.Dispose()
-            Next
-            Directory.Delete(dir, True)
+            CloseFormsAndDelete(dir)
         End Try
     End Sub
 

@@ -45,19 +45,25 @@ Public Class CogoPointMaintenanceJobsTests
         data.Dispose()
     End Sub
 
-    <Fact>
-    Public Sub Job001_41_DraggingAPointSymbolMovesTheCogoPointAndItsGripOffersTheEditCommand()
+    ''' <summary>The point symbol block SURVEYPT, drawn of the entities given, in the active drawing.</summary>
+    Private Shared Sub AddSymbolBlock(ParamArray parts As Entity())
         Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
         Using tr = db.TransactionManager.StartTransaction()
             Dim bt As BlockTable = tr.GetObject(db.BlockTableId, OpenMode.ForWrite)
             Dim symbol As New BlockTableRecord With {.Name = "SURVEYPT"}
             bt.Add(symbol)
             tr.AddNewlyCreatedDBObject(symbol, True)
-            Dim c As New Autodesk.AutoCAD.DatabaseServices.Circle(New Autodesk.AutoCAD.Geometry.Point3d(0, 0, 0), New Autodesk.AutoCAD.Geometry.Vector3d(0, 0, 1), 0.5)
-            symbol.AppendEntity(c)
-            tr.AddNewlyCreatedDBObject(c, True)
+            For Each part In parts
+                symbol.AppendEntity(part)
+                tr.AddNewlyCreatedDBObject(part, True)
+            Next
             tr.Commit()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job001_41_DraggingAPointSymbolMovesTheCogoPointAndItsGripOffersTheEditCommand()
+        AddSymbolBlock(New Autodesk.AutoCAD.DatabaseServices.Circle(New Autodesk.AutoCAD.Geometry.Point3d(0, 0, 0), New Autodesk.AutoCAD.Geometry.Vector3d(0, 0, 1), 0.5))
         Dim style As New BELVETECCogoPointStyle With {.styleName = "Default", .blockName = "SURVEYPT", .layerName = "SURVEY"}
         BELVETECCogoPointStyleManager.cogoPointStyles.Add(style)
         BELVETECCogoPointManager.pointList.Clear()
@@ -93,14 +99,7 @@ Public Class CogoPointMaintenanceJobsTests
 
     <Fact>
     Public Sub Job001_40_PointStyleEditorAddsAStyleOnALayerWithAPickedBlockAndSavesIt()
-        Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database
-        Using tr = db.TransactionManager.StartTransaction()
-            Dim bt As BlockTable = tr.GetObject(db.BlockTableId, OpenMode.ForWrite)
-            Dim symbol As New BlockTableRecord With {.Name = "SURVEYPT"}
-            bt.Add(symbol)
-            tr.AddNewlyCreatedDBObject(symbol, True)
-            tr.Commit()
-        End Using
+        AddSymbolBlock()
         ' The user adds a style, names it, picks its layer and, from the drawing, the block SURVEYPT.
         Using d = Dialogs.Working(Of AJEBfrmSelectBlock)(Sub(s) s.btnOK.PerformClick()), f As New AJEBfrmPointStyle
             f.Show()

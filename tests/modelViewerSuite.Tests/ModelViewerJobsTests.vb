@@ -11,12 +11,10 @@ Public Class ModelViewerJobsTests
         "TEMPLATE T2", "C L2 -3.5 -0.03", "C C.L. 0 0", "C R2 3.5 -0.03", "USETEMPLATE MC02 T2",
         "SURFACE DESIGN", "S 1000 5013 99.8", "S 1000 5027 99.8", "S 1060 5013 102.1", "S 1060 5027 102.1", "S 1125 5013 100.3", "S 1125 5027 100.3",
         "S 1000 5020 100", "S 1060 5020 102.3", "S 1125 5020 100.5"}
+    ' The same, its design's points carrying the template codes (right edge R2, centre line C.L., left edge L2).
+    Private Shared ReadOnly CodedRoadOverCrest As String() = RoadOverCrest.Select(Function(l) If(l.StartsWith("S "), l & " " & {"R2", "C.L.", "L2"}(CInt((CDbl(l.Split(" "c)(2)) - 5013) / 7)), l)).ToArray()
     Private Shared ReadOnly Drains As String() = {"PIT SW1 1 1100 5028 101.2 99.5 GULLY 100", "PIT SW1 2 1060 5028 100.6 99.1 GULLY 60",
         "PIT SW1 3 1030 5034 99.1 98.4 HEADWALL", "PIPE SW1 1 1 2 99.6 99.3 0.45 RCP", "PIPE SW1 2 2 3 99.2 98.6 0.6 RCP"}
-
-    Private Shared Function Item(form As AJEBfrmVisualisation, tab As String, text As String) As RibbonItem
-        Return form.Ribbon1.Tabs.First(Function(t) t.Text = tab).Panels.SelectMany(Function(p) p.Items).First(Function(x) x.Text = text)
-    End Function
 
     Private Shared Function Meshes(form As AJEBfrmVisualisation) As List(Of devDept.Eyeshot.Entities.Mesh)
         Return form.eyeVisualisation.Entities.OfType(Of devDept.Eyeshot.Entities.Mesh)().ToList()
@@ -30,8 +28,7 @@ Public Class ModelViewerJobsTests
 
     <Fact>
     Public Sub Job001_42_ViewerLoadsTheDesignsSurfaceAndRefreshRebuildsIt()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             Using form = data.OpenViewer()
                 ' Shown -> LoadModelViewer: the ribbon is built and the existing surface is meshed into the scene.
                 Assert.Equal("Home", form.Ribbon1.Tabs(0).Text)
@@ -47,15 +44,12 @@ Public Class ModelViewerJobsTests
                 Assert.Equal("Refresh complete.", form.ToolStripStatusLabel1.Text)
                 form.Close()
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_43_ToggleDisplayShowsTheChosenSurfacesInTheirAnalysisColoursAndKeepsTheChoice()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             Using form = data.OpenViewer(RoadOverCrest.Concat({"SURFACE POND", "S 1020 5030 99", "S 1040 5030 99", "S 1030 5038 99"}).ToArray())
                 ' Primary DESIGN shown by its heights in a two-colour scheme made on the way, base EXIST, pond added.
                 Dim analysisCell = GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
@@ -108,9 +102,7 @@ Public Class ModelViewerJobsTests
                 End Using
                 Assert.Equal("DESIGN/Surface Analysis/EXIST/POND", shown)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -275,13 +267,35 @@ Public Class ModelViewerJobsTests
         End Try
     End Sub
 
+    ''' <summary>Design Styles: a new style "Urban" for the design from its quick codes; Toggle Display: the primary design
+    ''' DESIGN shown in it. Gives the style's code combinations and their groups.</summary>
+    Private Shared Function ShowDesignInAQuickCodeStyle(form As AJEBfrmVisualisation) As String
+        Dim combos As String = Nothing
+        Using d = Dialogs.Working(Of AJEBfrmVisModelStyleEditor)(
+            Sub(styles)
+                styles.btnAddNew.PerformClick()
+                styles.cboModels.Text = "DESIGN"
+                styles.Button3.PerformClick()
+                combos = String.Join(";", styles.dgvCodeSetup.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value & "," & r.Cells(1).Value & "," & r.Cells(2).Value & "=" & r.Cells(3).Value))
+                styles.Button6.PerformClick()
+            End Sub, "Urban").Also(Of AJEBfmVisQuickCodeSetup)(Sub(quick) quick.Button1.PerformClick())
+            DirectCast(Item(form, "Home", "Design Styles"), RibbonButton).PerformClick()
+        End Using
+        Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
+            Sub(td)
+                td.cboPrimaryDesign.Text = "DESIGN"
+                td.cboPrimaryDesignStyles.Text = "Urban"
+                td.btnClose.PerformClick()
+            End Sub)
+            DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
+        End Using
+        Return combos
+    End Function
+
     <Fact>
     Public Sub Job001_46_MaterialGroupAndQuickCodeStyleDressTheDesignAndAPickedTriangleTakesAnotherGroup()
-        Dim data As New TempData()
-        Try
-            ' The design's points carry its template codes (right edge R2, centre line C.L., left edge L2).
-            Dim coded = RoadOverCrest.Select(Function(l) If(l.StartsWith("S "), l & " " & {"R2", "C.L.", "L2"}(CInt((CDbl(l.Split(" "c)(2)) - 5013) / 7)), l)).ToArray()
-            Using form = data.OpenViewer(coded)
+        Using data As New TempData()
+            Using form = data.OpenViewer(CodedRoadOverCrest)
                 ' Two material groups, each given the shipped texture by dragging it onto its row.
                 Dim drop = GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Using d = Dialogs.Working(Of AJEBfrmVisMaterialGroup)(
@@ -306,27 +320,9 @@ Public Class ModelViewerJobsTests
                 End Using
                 Assert.Equal("Pavement:White.jpg,Kerb:White.jpg", saved)
                 ' A design style from the quick codes of the design's code combinations, then chosen for the design.
-                Dim combos As String = Nothing
-                Using d = Dialogs.Working(Of AJEBfrmVisModelStyleEditor)(
-                    Sub(styles)
-                        styles.btnAddNew.PerformClick()
-                        styles.cboModels.Text = "DESIGN"
-                        styles.Button3.PerformClick()
-                        combos = String.Join(";", styles.dgvCodeSetup.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value & "," & r.Cells(1).Value & "," & r.Cells(2).Value & "=" & r.Cells(3).Value))
-                        styles.Button6.PerformClick()
-                    End Sub, "Urban").Also(Of AJEBfmVisQuickCodeSetup)(Sub(quick) quick.Button1.PerformClick())
-                    DirectCast(Item(form, "Home", "Design Styles"), RibbonButton).PerformClick()
-                End Using
+                Dim combos = ShowDesignInAQuickCodeStyle(form)
                 ' L2 and R2 are code 2 on either side; a triangle on the centre line is pavement.
                 Assert.Equal("2,C.L.,C.L.=Pavement;2,2,C.L.=Pavement", combos)
-                Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
-                    Sub(td)
-                        td.cboPrimaryDesign.Text = "DESIGN"
-                        td.cboPrimaryDesignStyles.Text = "Urban"
-                        td.btnClose.PerformClick()
-                    End Sub)
-                    DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
-                End Using
                 Dim designMaterials = Function() Meshes(form).Where(Function(m) TypeOf m.EntityData Is MVSBase AndAlso CType(m.EntityData, MVSBase).Name = "DESIGN").Select(Function(m) m.MaterialName).ToList()
                 Assert.Equal({"Pavement"}, designMaterials())
                 ' Assign Material Group on a triangle picked with the right button: its combination becomes kerb.
@@ -345,17 +341,13 @@ Public Class ModelViewerJobsTests
                 Assert.EndsWith("(2,C.L.,C.L.)", title)
                 Assert.Contains("Kerb", designMaterials())
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_63_AreasReportGivesTheDesignsPavementArea()
-        Dim data As New TempData()
-        Try
-            Dim coded = RoadOverCrest.Select(Function(l) If(l.StartsWith("S "), l & " " & {"R2", "C.L.", "L2"}(CInt((CDbl(l.Split(" "c)(2)) - 5013) / 7)), l)).ToArray()
-            Using form = data.OpenViewer(coded)
+        Using data As New TempData()
+            Using form = data.OpenViewer(CodedRoadOverCrest)
                 ' A material group Pavement with the shipped texture, a quick code design style for the design, shown.
                 Dim drop = GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Using d = Dialogs.Working(Of AJEBfrmVisMaterialGroup)(
@@ -368,23 +360,7 @@ Public Class ModelViewerJobsTests
                     End Sub, "Pavement")
                     DirectCast(Item(form, "Home", "Material Groups"), RibbonButton).PerformClick()
                 End Using
-                Using d = Dialogs.Working(Of AJEBfrmVisModelStyleEditor)(
-                    Sub(styles)
-                        styles.btnAddNew.PerformClick()
-                        styles.cboModels.Text = "DESIGN"
-                        styles.Button3.PerformClick()
-                        styles.Button6.PerformClick()
-                    End Sub, "Urban").Also(Of AJEBfmVisQuickCodeSetup)(Sub(quick) quick.Button1.PerformClick())
-                    DirectCast(Item(form, "Home", "Design Styles"), RibbonButton).PerformClick()
-                End Using
-                Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
-                    Sub(td)
-                        td.cboPrimaryDesign.Text = "DESIGN"
-                        td.cboPrimaryDesignStyles.Text = "Urban"
-                        td.btnClose.PerformClick()
-                    End Sub)
-                    DirectCast(Item(form, "Home", "Toggle Display"), RibbonButton).PerformClick()
-                End Using
+                ShowDesignInAQuickCodeStyle(form)
                 Dim rows As New List(Of Object())
                 Using d = Dialogs.Working(Of AJEBfrmVisMaterialReport)(
                     Sub(report)
@@ -398,15 +374,12 @@ Public Class ModelViewerJobsTests
                 Assert.Equal(1750, CDbl(pavement(1)), 1)
                 Assert.InRange(CDbl(pavement(2)), 1750, 1760)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_46_ViewerSettingsAreSavedAndGiveTheViewItsBackground()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             Using form = data.OpenViewer()
                 Using d = Dialogs.Working(Of AJEBfrmVisSettings)(
                     Sub(settings)
@@ -431,15 +404,12 @@ Public Class ModelViewerJobsTests
                 End Using
                 Assert.Equal("True/2", shown)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_47_DxfOverlayIsImportedOnItsLayersListedUnloadedAndLoadedAgain()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             Using form = data.OpenViewer()
                 ' A user's ASCII DXF: the road's edge lines on ROADS (red), a kerb polyline on KERBS (blue), at the site.
                 Dim dxf = Path.Combine(data.Folder, "overlay.dxf")
@@ -480,9 +450,7 @@ Public Class ModelViewerJobsTests
                 settle()
                 Assert.Equal(3, cad().Count)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -560,8 +528,7 @@ Public Class ModelViewerJobsTests
 
     <Fact>
     Public Sub Job001_49_RecordedDriveIsSavedAsAnAviVideo()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             Using form = data.OpenViewer()
                 Dim frames = Directory.CreateDirectory(Path.Combine(data.Folder, "frames")).FullName
                 Dim videos = Directory.CreateDirectory(Path.Combine(data.Folder, "videos")).FullName
@@ -595,15 +562,12 @@ Public Class ModelViewerJobsTests
                 Assert.False(form.DriveRunning)
                 Assert.Equal("Start", form.Ribbon1.Tabs.First(Function(t) t.Text = "Drive").Panels(0).Items(13).Text)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_61_ScreenshotIsSavedAsABitmapWithItsWatermark()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             Using form = data.OpenViewer()
                 ' The record settings' watermark: a red palette PNG at full strength.
                 Dim logo = Path.Combine(data.Folder, "logo.png"), shot = Path.Combine(data.Folder, "shot.bmp")
@@ -630,9 +594,7 @@ Public Class ModelViewerJobsTests
                     Assert.True(corner.R > corner.G + 20, corner.ToString())
                 End Using
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -682,8 +644,7 @@ Public Class ModelViewerJobsTests
 
     <Fact>
     Public Sub Job001_62_SceneExportsToObjStlAndModelReviewAndReadsBack()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             Using form = data.OpenViewer()
                 Dim triangles = Meshes(form).Sum(Function(m) m.Triangles.Length)
                 Dim obj = Path.Combine(data.Folder, "scene.obj"), stl = Path.Combine(data.Folder, "scene.stl"), mvr = Path.Combine(data.Folder, "scene.mvr")
@@ -703,9 +664,7 @@ Public Class ModelViewerJobsTests
                 readMvr.DoWork()
                 Assert.Equal(triangles, readMvr.Entities.OfType(Of devDept.Eyeshot.Entities.Mesh)().Sum(Function(m) m.Triangles.Length))
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -859,8 +818,7 @@ Public Class ModelViewerJobsTests
 
     <Fact>
     Public Sub Job001_50_SightLinesOverTheCrestAreObstructedAndReported()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             Using form = data.OpenViewer(RoadOverCrest)
                 ' The road's design surface is the primary surface of the scene.
                 Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(Sub(f)
@@ -910,15 +868,12 @@ Public Class ModelViewerJobsTests
                 Assert.InRange(CDbl(row.Cells(4).Value), 40, 50)
                 report.Close()
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_51_CatchmentAnalysisFindsTheLowPointAndAWaterDropRunsDownToIt()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             Using form = data.OpenViewer()
                 DirectCast(Item(form, "Analysis", "Catchment Analysis"), RibbonButton).PerformClick()
                 Dim catchment = Application.OpenForms.OfType(Of AJEBfrmCatchmentAnalysis)().Single()
@@ -942,9 +897,7 @@ Public Class ModelViewerJobsTests
                 Assert.Equal(4990, path.Vertices.Last().Y + BELVETECVisLocalMVSettings.YTransform, 3)
                 Assert.Equal(99.01, path.Vertices.Last().Z, 6)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -1018,8 +971,7 @@ Public Class ModelViewerJobsTests
 
     <Fact>
     Public Sub Job001_56_PipeNetworksShowTheProjectsPipesAndPitsAtTheirLevels()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             Using form = data.OpenViewer(Drains)
                 Dim networks As String() = Nothing
                 Using d = Dialogs.Working(Of AJEBfrmVisPipePitDisplay)(Sub(display)
@@ -1042,9 +994,7 @@ Public Class ModelViewerJobsTests
                 ' The 0.6 m pipe into the outlet sits on its invert of 98.6.
                 Assert.Equal(98.6, ofType(MVSType.Pipe).Min(Function(m) m.Vertices.Min(Function(v) v.Z)), 2)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -1228,8 +1178,7 @@ Public Class ModelViewerJobsTests
 
     <Fact>
     Public Sub Job001_60_SolidsOfTheRoadsLayersAreCachedAndExportedToIfc()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             ' MC02 with a 0.3 m base and a 0.2 m subbase under its lanes, sections every 20 m (a loft takes four or more).
             Using form = data.OpenViewer(RoadOverCrest.Concat({"LAYER MC02 L2 R2 0.3 BASE", "LAYER MC02 L2 R2 0.2 SUBBASE", "SECTIONS MC02 0 20 40 60 80 100 120"}).ToArray())
                 Dim brepPanel = form.Ribbon1.Tabs.First(Function(t) t.Text = "Solids").Panels(0)
@@ -1255,15 +1204,12 @@ Public Class ModelViewerJobsTests
                 Assert.Contains("(1000.0,5020.0,99.7)", text)
                 Assert.True(form.Ribbon1.Tabs.First(Function(t) t.Text = "Outputs").Panels.Any(Function(p) p.Items.Any(Function(x) x.Text = "Export IFC")))
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_52_HecRasExportWritesTheSurfaceAsAGeoTiffGrid()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             Using form = data.OpenViewer()
                 Dim tif = Path.Combine(data.Folder, "exist.tif")
                 Using d = Dialogs.Working(Of AJEBfrmSurfaceSelect)(Sub(pick)
@@ -1278,9 +1224,7 @@ Public Class ModelViewerJobsTests
                     Assert.Equal(10, t.GetField(BitMiracle.LibTiff.Classic.TiffTag.IMAGELENGTH)(0).ToInt())
                 End Using
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class

@@ -16,10 +16,6 @@ Public Class ModelViewerOutputJobsTests
         GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {args})
     End Sub
 
-    Private Shared Function Item(form As AJEBfrmVisualisation, tab As String, text As String) As RibbonItem
-        Return form.Ribbon1.Tabs.First(Function(t) t.Text = tab).Panels.SelectMany(Function(p) p.Items).First(Function(x) x.Text = text)
-    End Function
-
     ' The drawing's model-space entities of type E.
     Private Shared Function Drawn(Of E As Autodesk.AutoCAD.DatabaseServices.Entity)() As List(Of E)
         Dim db = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database

@@ -253,8 +253,7 @@ Public Class ReportAttributeFormatJobsTests
 
     <Fact>
     Public Sub Job001_83_DesignDataEditorListsTheRoadsSettingsAndBuildsTheTemplateEditor()
-        Dim data As New TempData()
-        Try
+        Using data As New TempData()
             data.LoadDesign("ALIGNMENT MC01 1 0", "V 0 0 10", "V 100 0 11", "SETTING MC01 Dat01 0 60 T1", "SETTING MC01 Var068 40 100 2.5 KERB")
             ' The platform opens the editor on the road (its openDesignDataForm), as the host example does.
             LANTERIXApi.OpenLANTERIXCommand.openDesignDataForm("MC01")
@@ -264,9 +263,7 @@ Public Class ReportAttributeFormatJobsTests
                 Assert.Equal(1, form.findTabNum("Dat01"))
                 Assert.Equal("Templates", form.GroupBox3.Text)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>

@@ -31,8 +31,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_72_SectionalVolumesOfTheDesignStringMatchTheHandComputation()
-        Dim data = loadDesign(kerbDesign)
-        Try
+        Using data = loadDesign(kerbDesign)
             Using g As New Dialogs(), form As New AJEBfrmSectionalVolumes()
                 form.Show()
                 form.cboStringName.Text = "MC01"
@@ -43,9 +42,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(80.2, CDbl(form.txtTotalFill.Text), 3)
                 Assert.Equal(4.01, CDbl(form.txtSectionFillArea.Text), 3)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -54,9 +51,8 @@ Public Class SubgradeVolumeSurfaceJobsTests
         ' by hand each section cuts a triangle 5 m × 1 m / 2 = 2.5 m² and fills the same, plus at each edge the
         ' sliver of the default 10000 % resolve slope to the ground (1 m × 0.01 m / 2 = 0.005 m²): 2.505 m² each,
         ' and 20 m of road cut 50.1 m³ and fill 50.1 m³.
-        Dim data = loadDesign(tinyDesign.Concat({"SURFACE DES", "S 995 4995 98", "S 1025 4995 98", "S 1025 5005 100", "S 995 5005 100",
-                                                 "ALIGNMENT MC02 1 0", "V 1000 5000 100", "V 1010 5000 100", "V 1020 5005 100"}).ToArray())
-        Try
+        Using data = loadDesign(tinyDesign.Concat({"SURFACE DES", "S 995 4995 98", "S 1025 4995 98", "S 1025 5005 100", "S 995 5005 100",
+                                                   "ALIGNMENT MC02 1 0", "V 1000 5000 100", "V 1010 5000 100", "V 1020 5005 100"}).ToArray())
             Using g As New Dialogs(), form As New AJEBfrmSurfaceSectionalVolumes()
                 form.Show()
                 form.cboStringName.Text = "MC01"
@@ -80,15 +76,12 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 form.btnRecalculate.PerformClick()
                 Assert.Equal({"0.000", "0.000"}, {form.txtTotalCut.Text, form.txtTotalFill.Text})
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_71_StringSectionalVolumesOfTheRoadMatchTheHandComputation()
-        Dim data = loadDesign(kerbDesign)
-        Try
+        Using data = loadDesign(kerbDesign)
             Using g As New Dialogs(), form As New AJEBfrmSectionalStringVolumes()
                 form.Show()
                 form.btnRecalculate.PerformClick()
@@ -100,9 +93,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(80.2, CDbl(form.txtTotalFill.Text), 3)
                 Assert.Equal(80.2, CDbl(form.txtNetVolume.Text), 3)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     ' The host opens the subgrade manager on a new session; the user creates a sub model (the dialog's defaults, OK).
@@ -116,8 +107,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_66_SubgradeManagerCreatesASubModelAndShowsItsRegions()
-        Dim data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
-        Try
+        Using data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
             Using g As New Dialogs(), viewer = openSubgradeManager()
                 Assert.Equal({"Create Sub Model"}, g.Captions)
                 Dim created = BELVETECSubModelManager.GetSubModel("Sub Model 1")
@@ -133,15 +123,12 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal({"Create Sub Model", "Model Properties"}, g.Captions)
                 Assert.Same(created, BELVETECViewerSession.curSubModel)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_70_ExternalUpdateRebuildsTheSubModelsSurfaceAfterADesignChange()
-        Dim data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
-        Try
+        Using data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
             Dim saved As New BELVETECSubModel("Sub Model 1", "TotalModel", "", "Default") With {.IsDynamic = True}
             BELVETECSubModelsIO.Write(ardLibraries.modPublics.zdat.filePaths.datafolder & "subModels.dat", New List(Of BELVETECSubModel) From {saved})
             Dim lowestLevel = Function()
@@ -156,9 +143,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             data.LoadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.5 BASE"}).ToArray())
             BELVETECViewerSession.UpdateSubModel("Sub Model 1")
             Assert.Equal(99.5, lowestLevel(), 3)
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     Private Shared Function surfacePoints(name As String) As List(Of ardLibraries.BELVETECGeom.point)
@@ -169,8 +154,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_74_TickedCivil3DSurfaceIsCopiedAsAHostSurface()
-        Dim data = loadDesign(tinyDesign.Concat({"SURFACE TOPO CIVIL3D", "S 990 4990 98", "S 1030 4990 99", "S 1030 5010 101", "S 990 5010 100", "S 1010 5000 102"}).ToArray())
-        Try
+        Using data = loadDesign(tinyDesign.Concat({"SURFACE TOPO CIVIL3D", "S 990 4990 98", "S 1030 4990 99", "S 1030 5010 101", "S 990 5010 100", "S 1010 5000 102"}).ToArray())
             Using g As New Dialogs(), form As New AJEBfrmConvertC3DToCSDSurface()
                 form.Show()
                 ' Only the Civil 3D surface is offered, ticked.
@@ -183,9 +167,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Assert.False(ardLibraries.modPublics.zdat.mysurface.isCivil3D(copy))
             Dim key = Function(p As ardLibraries.BELVETECGeom.point) String.Format("{0:F3} {1:F3} {2:F3}", p.X, p.Y, p.Z)
             Assert.Equal(surfacePoints("TOPO").Select(key).Distinct().OrderBy(Function(k) k), surfacePoints("CSD-TOPO").Select(key).Distinct().OrderBy(Function(k) k))
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     ' The host example's existing surface NATURAL: four corners and one point inside.
@@ -193,8 +175,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_75_ModifiedSurfaceKeepsItsPointsAndIsExtendedBeyondItsOutline()
-        Dim data = loadDesign(natural)
-        Try
+        Using data = loadDesign(natural)
             Using g As New Dialogs(), form As New AJEBfrmSimplifySurface()
                 form.Show()
                 form.lstSurfaces.SelectedItem = "NATURAL"
@@ -211,9 +192,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Assert.Equal({"980.000 4980.000 99.500", "990.000 4990.000 99.500", "980.000 5055.000 100.100", "990.000 5045.000 100.100",
                           "1060.000 5017.000 100.400", "1130.000 4990.000 100.800", "1130.000 5045.000 101.600", "1140.000 4980.000 100.800",
                           "1140.000 5055.000 101.600"}, surfacePoints("MOD-NATURAL").Select(key).Distinct().OrderBy(Function(k) k.Length).ThenBy(Function(k) k))
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -262,8 +241,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_77_KmlPlacesTheModelsStringsAtTheirLatitudeAndLongitude()
-        Dim data = loadDesign({"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "MODEL DESIGN MC01"})
-        Try
+        Using data = loadDesign({"ALIGNMENT MC01 1 0", "V 1000 5000 100", "V 1060 5000 100.6", "MODEL DESIGN MC01"})
             Dim kml = Path.Combine(data.Folder, "design.kml")
             ' The projection dialog's first system (GDA94 MGA zone 49) and its KML heading, the file to save, the message.
             Using g As New Dialogs(Dialogs.Keep, kml)
@@ -278,9 +256,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Assert.Equal(2, lonLat.Count)
             Assert.Equal({21.340089, -85.535004}, lonLat(0).Select(Function(v) Math.Round(v, 6)))
             Assert.Equal({21.34013, -85.53554}, lonLat(1).Select(Function(v) Math.Round(v, 6)))
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -315,8 +291,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_67_DisplayTogglesHideLayersAndNextStepsAlongTheString()
-        Dim data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
-        Try
+        Using data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
             Using g As New Dialogs(), viewer = openSubgradeManager()
                 viewer.ribChkShowSectionalBreaklines.PerformClick()
                 Assert.False(viewer.Model1.Layers("sectionalBreakline").Visible)
@@ -339,9 +314,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(5000, target.Y + BELVETECViewerSession.curViewerManager.YTransform, 3)
                 Assert.Equal(100, target.Z, 3)
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     Private Shared Function modelSpace(Of T As Autodesk.AutoCAD.DatabaseServices.Entity)() As List(Of T)
@@ -360,8 +333,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
 
     <Fact>
     Public Sub Job001_68_ResetToBottomDatumKeepsOnlyTheLayersBottomInTheSubgradeSurface()
-        Dim data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
-        Try
+        Using data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
             Using g As New Dialogs(), viewer = openSubgradeManager()
                 Dim subString = BELVETECViewerSession.curSubModel.SubStringList.Single()
                 g.Answer = DialogResult.Yes
@@ -373,15 +345,12 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 ' The sub model's surface now lies on the bottom of the 0.3 m layer under the road at level 100.
                 Assert.All(surfacePoints("SUB-Sub Model 1"), Sub(p) Assert.Equal(99.7, p.Z, 3))
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job001_69_OutputPolylinesDrawsEachIncludedBreaklineOnTheStylesLayer()
-        Dim data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
-        Try
+        Using data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE"}).ToArray())
             Using d = Dialogs.Working(Of AJEBfrmSubgradePolylineLayerExport)(
                     Sub(f)
                         f.txtPrefix.Text = "SUB" : f.txtSeperator.Text = "-" : f.txtSuffix.Text = ""
@@ -399,9 +368,7 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.All(lines, Sub(p) Assert.Equal(99.7, p.StartPoint.Z, 3))
                 Assert.All(lines, Sub(p) Assert.Equal(99.7, p.EndPoint.Z, 3))
             End Using
-        Finally
-            data.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class

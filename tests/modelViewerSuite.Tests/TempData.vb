@@ -49,3 +49,11 @@ Public Class TempData
     End Sub
 
 End Class
+
+''' <summary>The Model Viewer's ribbon as the viewer tests press it.</summary>
+Module ViewerRibbon
+    ''' <summary>The item of a ribbon tab by its text.</summary>
+    Function Item(form As modelViewerSuite.AJEBfrmVisualisation, tab As String, text As String) As Windows.Forms.RibbonItem
+        Return form.Ribbon1.Tabs.First(Function(t) t.Text = tab).Panels.SelectMany(Function(p) p.Items).First(Function(x) x.Text = text)
+    End Function
+End Module
