@@ -1486,6 +1486,8 @@ Public Class BELVETECSubRegion
     End Function
 
     Private Function TranslatePolygon(polygon As NetTopologySuite.Geometries.Polygon, baseX As Double) As NetTopologySuite.Geometries.Polygon
+        ' A section without extents (a surface comparison) gives no polygon, so no region is drawn.
+        If polygon Is Nothing Then Return Nothing
 
         Dim newCoords As New List(Of NetTopologySuite.Geometries.Coordinate)
         For Each coord As NetTopologySuite.Geometries.Coordinate In polygon.Coordinates

@@ -1375,6 +1375,8 @@ Public Class Form1
                     ' Update the entity in the collection
                     MainDesign.Entities(i) = scaledEntity
                 Next
+                ' The tree's items hold the entities' MVSBase objects, which the clones replaced.
+                groupTree.ShowTreeView()
 
                 ' Get current target of the camera
                 Dim oldTarget As Point3D = MainDesign.Camera.Target

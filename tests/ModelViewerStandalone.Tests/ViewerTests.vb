@@ -118,11 +118,16 @@ Public Class ViewerTests
     Public Sub Job002_11_UntickingAGroupHidesItsObjects()
         Using f = Open(ModelFile())
             Press(f, "btnObjects")
-            Dim group = f.treeObjectGroup.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Lanterix String")
-            Dim onBox As New Drawing.Point(group.Bounds.Left - 10, group.Bounds.Top + 2)
-            Item(f, "groupTree").OnNodeMouseClick(f.treeObjectGroup, New TreeNodeMouseClickEventArgs(group, MouseButtons.Left, 1, onBox.X, onBox.Y))
+            Dim untick = Sub(n As TreeNode) Item(f, "groupTree").OnNodeMouseClick(f.treeObjectGroup, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, n.Bounds.Left - 10, n.Bounds.Top + 2))
+            untick(f.treeObjectGroup.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Lanterix String"))
             Assert.False(f.MainDesign.Entities.OfType(Of LinearPath).Single().Visible)
             Assert.True(SurfaceOf(f).Visible)
+            ' An exaggeration change replaces each entity by a scaled clone: an item's untick still hides its entity.
+            Pick(f, "txtExaggeration", "5.0")
+            Dim surfaceItem = f.treeObjectGroup.Nodes.Find("Surface 1", True).Single()
+            surfaceItem.Parent.Expand()
+            untick(surfaceItem)
+            Assert.False(SurfaceOf(f).Visible)
         End Using
     End Sub
 

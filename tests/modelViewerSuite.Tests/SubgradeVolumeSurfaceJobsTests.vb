@@ -46,6 +46,24 @@ Public Class SubgradeVolumeSurfaceJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_72_SurfaceComparisonWithShowSubgradeMatchesTheHandComputation()
+        ' The road with a subgrade layer, Show Subgrade left ticked, compared as surfaces: design plane DES against
+        ' EG, by hand 2.505 m² cut and fill a section and 50.1 m³ each over 20 m (as 001-73 below).
+        Using data = loadDesign(tinyDesign.Concat({"LAYER MC01 E1 E2 0.3 BASE", "SURFACE DES", "S 995 4995 98", "S 1025 4995 98", "S 1025 5005 100", "S 995 5005 100"}).ToArray())
+            Using g As New Dialogs(), form As New AJEBfrmSectionalVolumes()
+                form.Show()
+                form.cboStringName.Text = "MC01"
+                form.cboBaseSurface.Text = "EG"
+                form.cboSectionalCalculationMethod.Text = "Surface Comparison"
+                form.cboDesign.Text = "DES"
+                form.btnRecalculate.PerformClick()
+                Assert.Equal("True|DES|0", form.chkShowSubgrade.Checked & "|" & form.cboDesign.Text & "|" & form.cboChainage.Text & String.Join("|", g.Captions))
+                Assert.Equal({2.505, 2.505, 50.1, 50.1}, {form.txtSectionCutArea, form.txtSectionFillArea, form.txtTotalCut, form.txtTotalFill}.Select(Function(t) CDbl(t.Text)))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job001_73_SurfaceSectionalVolumesMatchTheHandComputation()
         ' A design plane that rises across the road from 98 (right, 5 m) to 100 (left, 5 m) over a flat ground at 99:
         ' by hand each section cuts a triangle 5 m × 1 m / 2 = 2.5 m² and fills the same, plus at each edge the
