@@ -238,7 +238,7 @@ Public Class AJEBBREPModel
                                     Dim cId As String = getID(sectionElement.thisLayerData)
                                     Dim nid As String = getID(sectionElement.nextLayerData)
 
-                                    If cId = x.Key Then
+                                    If cId = x.Key And sectionElement.thisChainageValue = x.Value.data(i).chainage Then
                                         sectionElement.nextLayerData.chainage = sectionElement.nextChainageValue
                                         x.Value.data.Add(sectionElement.nextLayerData)
                                     End If

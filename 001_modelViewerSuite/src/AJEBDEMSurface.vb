@@ -434,7 +434,7 @@ Public Class AJEBDEMSurface
             ' String concatenation is used, so spacing 0.5 is written as "-0.5".
             writer.WriteLine("-" & _spacing) ' E
             writer.WriteLine(_minX) ' C
-            writer.WriteLine(_maxY) ' F
+            writer.WriteLine(_minY + (_rows - 1) * _spacing) ' F
 
         End Using
 

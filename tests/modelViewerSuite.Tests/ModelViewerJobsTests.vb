@@ -1187,7 +1187,7 @@ Public Class ModelViewerJobsTests
                 DirectCast(brepPanel.Items(1), RibbonCheckBox).Checked = True
                 DirectCast(brepPanel.Items(3), RibbonCheckBox).Checked = True
                 DirectCast(Item(form, "Solids", "Build BRep Model"), RibbonButton).PerformClick()
-                Assert.Equal({"MC02|L2|R2|1|BASE", "MC02|L2|R2|2|SUBBASE"}, form.eyeVisualisation.Entities.Select(Function(en) en.LayerName).Where(Function(l) l.StartsWith("MC02|")).Distinct())
+                Assert.Equal({"MC02|L2|R2|1|BASE", "MC02|L2|R2|2|SUBBASE"}, form.eyeVisualisation.Entities.Select(Function(en) en.LayerName).Where(Function(l) l.StartsWith("MC02|")))
                 ' Export IFC (Solids tab) reloads the solids from the cache written when they were built, then writes them.
                 Dim ifc = Path.Combine(data.Folder, "road.ifc")
                 Using d = Dialogs.Working(Of AJEBfrmIFCExport)(Sub(export)
@@ -1223,6 +1223,8 @@ Public Class ModelViewerJobsTests
                     Assert.Equal(28, t.GetField(BitMiracle.LibTiff.Classic.TiffTag.IMAGEWIDTH)(0).ToInt())
                     Assert.Equal(10, t.GetField(BitMiracle.LibTiff.Classic.TiffTag.IMAGELENGTH)(0).ToInt())
                 End Using
+                ' The world file puts the top row where it was sampled: 9 rows of 5 m north of the surface's lowest Y.
+                Assert.Equal({"5", "0.0000000000", "0.0000000000", "-5", "990", "5035"}, File.ReadAllLines(Path.ChangeExtension(tif, "tfw")))
             End Using
         End Using
     End Sub

@@ -30,14 +30,13 @@ Public Class ModelViewerOutputJobsTests
     Public Sub Job001_64_ViewerObjectAndLineMarkingAreWrittenToTheDrawingOnTheirLayers()
         Using data As New TempData()
             Dim common = ardLibraries.modPublics.zdat.filePaths.commonFolder
-            ' The user's CAD block for the object (a drawing file of the CAD stand-in) in the install's block folder.
-            Directory.CreateDirectory(common & "Visualisation\Blocks")
-            Dim blockDb As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
-            blockDb.SaveAs(common & "Visualisation\Blocks\tree.dwg")
             Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
             Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
             AJEBCADUtilities.createLayers(New List(Of String) From {"TREES", "MARKING"})
             Using form = data.OpenViewer()
+                ' The user's CAD block for the object (a drawing file of the CAD stand-in) in the shipped block folder.
+                Dim blockDb As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
+                blockDb.SaveAs(common & "Visualisation\Blocks\tree.dwg")
                 ' A tree placed in the scene at (1050, 5020) from its STL file, as the object import does (the only object).
                 AJEBclsVisObjects.ObjectList.Clear()
                 Dim stl = Path.Combine(data.Folder, "tree.stl")
