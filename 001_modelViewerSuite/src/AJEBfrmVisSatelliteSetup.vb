@@ -392,7 +392,7 @@ Public Class AJEBfrmVisSatelliteSetup
 
             End Try
 
-            refZ = BELVETECUtilities.returnElevation(cboSurfaces.Text, refX, refY)
+            refZ = BELVETECVisualisation.returnPreExaggeratedZ(BELVETECUtilities.returnElevation(cboSurfaces.Text, refX, refY))
 
             Dim calclat As Double
             Dim calcLng As Double

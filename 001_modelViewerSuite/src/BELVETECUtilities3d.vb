@@ -15,6 +15,10 @@ Partial Public Class BELVETECUtilities
         Dim addPoint = Sub(lp1 As devDept.Geometry.Segment3D, lp2 As devDept.Geometry.Segment3D)
                            Dim hitPt As devDept.Geometry.Point3D = Nothing
                            Dim hitPt2 As devDept.Geometry.Point3D = Nothing
+                           ' Where the checking edge passes through the base mesh, the two meshes meet.
+                           For Each hit In baseMesh.FindClosestTriangle(Nothing, lp2)
+                               pointList.Add(hit.IntersectionPoint)
+                           Next
                        End Sub
 
 
@@ -213,9 +217,9 @@ Partial Public Class BELVETECUtilities
                         Dim hitSegment As triHitSegments
                         triHitLookup.TryGetValue(item.triIndex, hitSegment)
                         ' Hits are grouped by check triangle index. The first hit becomes p1 and
-                        ' each later hit replaces p2, so with three hits on one triangle only the
-                        ' first and last are kept.
-                        hitSegment.p2 = item.hitPoint
+                        ' each later hit elsewhere replaces p2 (a corner is hit by both its edges),
+                        ' so with three hits on one triangle only the first and last are kept.
+                        If item.hitPoint.DistanceTo(hitSegment.p1) > 0.0001 Then hitSegment.p2 = item.hitPoint
                     Else
                         Dim hitSegment As New triHitSegments
                         hitSegment.p1 = item.hitPoint

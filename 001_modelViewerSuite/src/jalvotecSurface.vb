@@ -714,7 +714,7 @@ Public Class katoSurface
                     If extentsEnvelope IsNot Nothing Then
                         If extentsEnvelope.Contains(exteriorPoly.EnvelopeInternal) = False Then
                             addTri = False
-                            If extentsEnvelope.Covers(exteriorPoly.EnvelopeInternal) Then
+                            If extentsEnvelope.Intersects(exteriorPoly.EnvelopeInternal) Then
                                 addTri = True
                             End If
                         End If

@@ -639,17 +639,19 @@ Namespace devDept.Eyeshot.Entities
         ''' <summary>The triangles the segment crosses (Moller-Trumbore), nearest to P0 first.</summary>
         Public Function FindClosestTriangle(data As Object, seg As Segment3D) As IList(Of HitTriangle)
             Dim hits As New List(Of HitTriangle), d = Vector3D.Subtract(seg.P1, seg.P0)
+            ' A hit on a triangle's edge or at the segment's end counts (within round-off), as for Segment2D.Intersection.
+            Const eps = 0.000000001
             For i = 0 To Triangles.Length - 1
                 Dim v = TriangleVertices(i)
                 Dim e1 = Vector3D.Subtract(v(1), v(0)), e2 = Vector3D.Subtract(v(2), v(0))
                 Dim p = Vector3D.Cross(d, e2), det = Vector3D.Dot(e1, p)
                 If Math.Abs(det) < 1.0E-15 Then Continue For
                 Dim s = Vector3D.Subtract(seg.P0, v(0)), u = Vector3D.Dot(s, p) / det
-                If u < 0 OrElse u > 1 Then Continue For
+                If u < -eps OrElse u > 1 + eps Then Continue For
                 Dim q = Vector3D.Cross(s, e1), w = Vector3D.Dot(d, q) / det
-                If w < 0 OrElse u + w > 1 Then Continue For
+                If w < -eps OrElse u + w > 1 + eps Then Continue For
                 Dim t = Vector3D.Dot(e2, q) / det
-                If t < 0 OrElse t > 1 Then Continue For
+                If t < -eps OrElse t > 1 + eps Then Continue For
                 hits.Add(New HitTriangle(seg.PointAt(t), i, t * d.Length))
             Next
             Return hits.OrderBy(Function(h) h.Distance).ToList()

@@ -211,7 +211,10 @@ Public Class ModelViewerJobsTests
                     End Sub)
                     DirectCast(Item(form, "Home", "Viewer Settings"), RibbonButton).PerformClick()
                 End Using
-                ' Satellite surface: the site's projection, placed at EXIST's corner; an area dragged on the map, named SITE.
+                ' At exaggeration 3, satellite surface: the site's projection, its level from EXIST at a picked point (99.5 at
+                ' 1060,5010); an area dragged on the map, named SITE.
+                DirectCast(Item(form, "Home", "Exaggeration"), RibbonComboBox).TextBoxText = "3"
+                Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Function(m) "1060,5010"
                 Dim click = GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Dim base As String = Nothing, found As GMap.NET.PointLatLng
                 Using d = Dialogs.Working(Of AJEBfrmVisToggleDisplay)(
@@ -225,6 +228,7 @@ Public Class ModelViewerJobsTests
                         setup.cboSystem.Text = "WGS1984UTMZone55N"
                         setup.rdoReferenceSurface.Checked = True
                         setup.cboSurfaces.Text = "EXIST"
+                        setup.btnPickPoint.PerformClick()
                         setup.btnConfirm.PerformClick()
                     End Sub).Also(Of AJEBfrmVisSatelliteSurface)(
                     Sub(satellite)
@@ -250,9 +254,10 @@ Public Class ModelViewerJobsTests
                 Assert.InRange(points.Count, 20, 100)
                 Assert.InRange(points.Max(Function(p) p.X) - points.Min(Function(p) p.X), 40, 100)
                 Dim elevations As New WebServices.ElevationGrid(grid)
+                Dim picked = lngLat(1060, 5010), shift = 99.5 - elevations.Elevation(picked(1), picked(0))
                 For Each p In points
                     Dim ll = lngLat(p.X, p.Y)
-                    Assert.Equal(elevations.Elevation(ll(1), ll(0)), p.Z, 3)
+                    Assert.Equal(elevations.Elevation(ll(1), ll(0)) + shift, p.Z, 3)
                 Next
                 ' The map's view, of blank placeholder tiles, is saved beside the drawing with its world file.
                 Dim photo = Directory.GetFiles(data.Folder, "VisSatellite_*.jpg").Single()
@@ -262,6 +267,8 @@ Public Class ModelViewerJobsTests
                 Assert.True(File.Exists(Path.ChangeExtension(photo, ".jgw")))
             End Using
         Finally
+            BELVETECVisLocalMVSettings.Exaggeration = 1
+            Autodesk.AutoCAD.EditorInput.Editor.PromptAnswer = Nothing
             drawings.MdiActiveDocument = previous
             data.Dispose()
         End Try

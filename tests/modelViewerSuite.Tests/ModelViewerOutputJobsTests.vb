@@ -129,14 +129,15 @@ Public Class ModelViewerOutputJobsTests
     <Fact>
     Public Sub Job001_63_SurfaceIntersectDrawsWhereTwoSurfacesMeet()
         Using data As New TempData()
-            ' A flat surface at 100 and one rising 1 in 100 eastwards through 100 at x = 1060: they meet on x = 1060.
+            ' A surveyed ground NATURAL and a tilted pad TOP over part of it, their triangles crossing each other's: they meet
+            ' on a bent line from TOP's south edge (y = 4998) to its east edge (x = 1110).
             Dim db As New Autodesk.AutoCAD.DatabaseServices.Database(True, True)
             Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = New Autodesk.AutoCAD.ApplicationServices.Document(db)
-            Using form = data.OpenViewer("SURFACE FLAT", "S 1000 4995 100", "S 1120 4995 100", "S 1120 5035 100", "S 1000 5035 100",
-                                   "SURFACE TILT", "S 1000 4995 99.4", "S 1120 4995 100.6", "S 1120 5035 100.6", "S 1000 5035 99.4")
+            Using form = data.OpenViewer("SURFACE NATURAL", "S 990 4990 99.5", "S 1130 4990 100.8", "S 1130 5045 101.6", "S 990 5045 100.1", "S 1060 5017 100.4", "S 1030 5035 99.0",
+                                   "SURFACE TOP", "S 1040 4998 100.2", "S 1110 4998 100.2", "S 1110 5042 101.5", "S 1040 5042 101.3", "S 1075 5020 100.6")
                 Using m = Dialogs.Working(Of AJEBfrmVisOutputMeshIntersect)(Sub(f)
-                                                                                f.cboSurface1.Text = "FLAT"
-                                                                                f.cboSurface2.Text = "TILT"
+                                                                                f.cboSurface1.Text = "NATURAL"
+                                                                                f.cboSurface2.Text = "TOP"
                                                                                 f.chkCreate2D.Checked = True
                                                                                 f.cboLayerList2.Text = "MEET2D"
                                                                                 f.chkCreate3D.Checked = True
@@ -146,17 +147,17 @@ Public Class ModelViewerOutputJobsTests
                     DirectCast(Item(form, "Outputs", "Surface Intersect"), RibbonButton).PerformClick()
                     Assert.Equal({"Surface Intersect"}, m.Captions)
                 End Using
-                Dim lines2d = Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline)()
-                Dim lines3d = Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline3d)()
-                ' One line along x = 1060 across the surfaces: in plan on MEET2D, at its level 100 on MEET3D.
-                Dim plan = Assert.Single(lines2d)
-                Dim level = Assert.Single(lines3d)
+                ' One line, in plan on MEET2D and at its level on MEET3D, each of whose corners lies where the surfaces are level.
+                Dim plan = Assert.Single(Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline)())
+                Dim level = Assert.Single(Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline3d)())
                 Assert.Equal({"MEET2D", "MEET3D"}, {plan.Layer, level.Layer})
-                For Each p In {plan.StartPoint, plan.EndPoint, level.StartPoint, level.EndPoint}
-                    Assert.Equal(1060, p.X, 6)
+                Dim surfaces = ardLibraries.modPublics.zdat.mysurface
+                For i = 0 To CInt(plan.EndParam)
+                    Dim p = plan.GetPointAtParameter(i)
+                    Assert.Equal(surfaces.getHeight(surfaces.findSurface("NATURAL"), p.X, p.Y), surfaces.getHeight(surfaces.findSurface("TOP"), p.X, p.Y), 6)
                 Next
-                Assert.Equal({4995.0, 5035.0}, {plan.StartPoint.Y, plan.EndPoint.Y}.OrderBy(Function(y) y).Select(Function(y) Math.Round(y, 6)))
-                Assert.Equal({100.0, 100.0}, {level.StartPoint.Z, level.EndPoint.Z}.Select(Function(z) Math.Round(z, 6)))
+                Dim ends = {plan.StartPoint, plan.EndPoint}.OrderBy(Function(p) p.Y).ToArray()
+                Assert.Equal({4998.0, 1110.0}, {Math.Round(ends(0).Y, 6), Math.Round(ends(1).X, 6)})
             End Using
         End Using
     End Sub
@@ -191,6 +192,9 @@ Public Class ModelViewerOutputJobsTests
                 Assert.Equal({100.0}, pts.Where(Function(q) Not onPatch(q)).Select(Function(q) Math.Round(q.Z, 6)).Distinct())
                 Assert.Contains(pts, Function(q) Math.Abs(q.X - 1000) < 0.001 AndAlso Math.Abs(q.Y - 4995) < 0.001)
                 Assert.Equal(101, surfaces.getHeight(pasted, 1060, 5015), 6)
+                ' Its triangles cover FLAT's 120 x 40 m once.
+                Dim tris = surfaces.getSurfaceByNo(pasted).triangles
+                Assert.Equal(4800, tris.Sum(Function(t) Math.Abs((pts(t.V2).X - pts(t.V1).X) * (pts(t.V3).Y - pts(t.V1).Y) - (pts(t.V3).X - pts(t.V1).X) * (pts(t.V2).Y - pts(t.V1).Y)) / 2), 3)
             End Using
         End Using
     End Sub
