@@ -1653,8 +1653,9 @@ skipLine:
         Next
 
         ' Positions are updated before attributes, groups and survey strings are refreshed, and
-        ' the points file is written last.
+        ' the points file is written last. The blocks are moved onto the new positions.
         BELVETECCogoPointManager.updatePointPositions()
+        BELVETECCogoPointManager.updateCOGOPointScaleAndPosition()
         BELVETECCogoPointManager.updatePointAttributes()
         For Each curPointGroup In BELVETECCogoPointManager.pointGroupList
 

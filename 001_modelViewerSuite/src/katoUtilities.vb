@@ -515,9 +515,10 @@ Public Class waterDropManager
     Public Shared Sub createNewWaterDropCAD(ByVal surfaceName As String, ByVal layerName As String, ByVal style As jalvotecEnums.waterDropStyle)
         Dim completed As Boolean = False
         Dim curSurface As katoSurface = Nothing
-        ' The drops of the drawing (and the file they are written back to) come first, and the
-        ' drops' layer is made when the drawing lacks it.
+        ' The drops of the drawing (and the file they are written back to) come first, redrawn as
+        ' the form does (read erases them), and the drops' layer is made when the drawing lacks it.
         read()
+        updateWaterDrops()
         If Not AJEBCADUtilities.layerExist(layerName) Then AJEBCADUtilities.createLayer(layerName)
         While completed = False
             init()

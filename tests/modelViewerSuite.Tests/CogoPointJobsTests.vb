@@ -178,6 +178,14 @@ Public Class CogoPointJobsTests
         End Using
         Assert.Equal(50.5, CDbl(pts(0).pointDetails.Z), 6)
         Assert.Equal(60.25, CDbl(pts(1).pointDetails.Z), 6)
+        ' The blocks move with the data, so a new session (which takes each point from its block) and Update COGO Points keep the levels.
+        BELVETECCogoPointManager.pointList.Clear()
+        BELVETECCogoPointManager.readPoints(ardLibraries.modPublics.zdat.filePaths.datafolder & "cogoPoints.dat", Nothing, False)
+        BELVETECCogoPointManager.initialiseCOGOPoints()
+        BELVETECCogoPointUtilities.redrawPoints(New List(Of BELVETECCogoPoint)(BELVETECCogoPointManager.pointList))
+        Assert.Contains(BELVETECCogoPointManager.pointList, Function(p) p.pointDetails.X = 100 AndAlso CDbl(p.pointDetails.Z) = 60.25)
+        Assert.Contains(DrawingPoints(), Function(p) p.X = 0 AndAlso p.Z = 50.5)
+        Assert.Contains(DrawingPoints(), Function(p) p.X = 100 AndAlso p.Z = 60.25)
     End Sub
 
     <Fact>

@@ -243,6 +243,11 @@ Public Class SubgradeVolumeSurfaceJobsTests
             Assert.All(vertices, Sub(v) Assert.InRange(v.Z, 99.5, 101.6))
             ' The drop is kept in the data folder's list for the next update.
             Assert.Equal({"V1", "1", "True"}, File.ReadAllLines(ardLibraries.modPublics.zdat.filePaths.datafolder & "waterDrops.dat").Take(3))
+            ' A second call keeps the first drop in the drawing beside the new one.
+            answers.Enqueue("1125,4995") : answers.Enqueue("")
+            waterDropManager.createNewWaterDropCAD("NATURAL", "WD", jalvotecEnums.waterDropStyle.poly3d)
+            Assert.Equal(2, modelSpace(Of Autodesk.AutoCAD.DatabaseServices.Polyline3d)().Where(Function(p) p.Layer = "WD" AndAlso Not p.IsErased).Count())
+            Assert.Equal({"V1", "2"}, File.ReadAllLines(ardLibraries.modPublics.zdat.filePaths.datafolder & "waterDrops.dat").Take(2))
             ' The form keeps its choices for the next drop.
             Using g As New Dialogs(), form As New AJEBfrmWaterDrop()
                 form.Show()
