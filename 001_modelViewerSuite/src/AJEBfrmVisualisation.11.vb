@@ -236,6 +236,13 @@ Private Sub eyeVisualisation_WorkCompleted(sender As Object, e As devDept.WorkCo
         End If
         fixHTMLfilePath = ""
 
+        ' A LAS export first moved every entity to world coordinates (translateEntitiesToOriginal): they go back.
+        If TypeOf e.WorkUnit Is devDept.Eyeshot.Translators.WriteLAS Then
+            For Each curEntity As Entity In eyeVisualisation.Entities
+                curEntity.Translate(-BELVETECVisLocalMVSettings.XTransform, -BELVETECVisLocalMVSettings.YTransform, 0)
+            Next
+        End If
+
         If BELVETECVisCADManager.cadDataLoadedInMV Then
             loadCADFiles()
         End If

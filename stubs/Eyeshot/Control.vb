@@ -994,10 +994,13 @@ Namespace devDept.Eyeshot.Control
 
         ' ---- mouse navigation and selection ----
         Private ReadOnly polygonPick As New List(Of Point)
+        Private polygonClosed As Boolean
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             MyBase.OnMouseDown(e)
-            If e.Button = MouseButtons.Right AndAlso polygonPick.Count > 0 Then
-                ' A right click closes the selection polygon: what lies in it is selected.
+            polygonClosed = e.Button = MouseButtons.Right AndAlso polygonPick.Count > 0
+            If polygonClosed Then
+                ' A right click closes the selection polygon: what lies in it is selected. The view keeps that click
+                ' (OnMouseClick), so the form's own right-click handling does not also take it.
                 Dim data As New ScreenPolygonParams(polygonPick.ToArray(), ActiveViewport)
                 polygonPick.Clear()
                 If data.ScreenPolygon.Length >= 3 Then SelectEntities(Enumerable.Range(0, Entities.Count).Where(Function(i) Entities(i).Visible AndAlso Entities(i).Selectable AndAlso Entities(i).InsideOrCrossingScreenPolygon(data)).ToList(), ModifierKeys = Keys.Control)
@@ -1022,6 +1025,10 @@ Namespace devDept.Eyeshot.Control
                         polygonPick.Add(e.Location)
                 End Select
             End If
+        End Sub
+        Protected Overrides Sub OnMouseClick(e As MouseEventArgs)
+            If polygonClosed Then polygonClosed = False : Return
+            MyBase.OnMouseClick(e)
         End Sub
         ''' <summary>A click's pick: a selectable label under the cursor is picked before the entities, so the selection
         ''' changes with no entity added (the caller asks GetLabelUnderMouseCursor for the label); else the entity under it.</summary>

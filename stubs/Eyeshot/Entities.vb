@@ -409,7 +409,8 @@ Namespace devDept.Eyeshot.Entities
         End Function
     End Class
 
-    ''' <summary>An image placed on a plane: the four corners are its vertices.</summary>
+    ''' <summary>An image placed on a plane: the four corners are its vertices, worked out from the plane (its origin is the
+    ''' first corner), so the picture stands where its plane is when the plane's origin is moved.</summary>
     Public Class Picture
         Inherits Entity
         Public Property Plane As Plane
@@ -423,7 +424,7 @@ Namespace devDept.Eyeshot.Entities
         Public Property MinifyingFunction As textureFilteringFunctionType
         ''' <summary>The image on the plane's axes with its first corner at the world point origin.</summary>
         Public Sub New(pl As Plane, origin As Point3D, width As Double, height As Double, image As Object)
-            Plane = pl : Me.Width = width : Me.Height = height
+            Me.Width = width : Me.Height = height
             If TypeOf image Is Bitmap Then
                 Me.Image = CType(image, Bitmap)
             ElseIf TypeOf image Is Byte() Then
@@ -431,9 +432,16 @@ Namespace devDept.Eyeshot.Entities
                     Me.Image = New Bitmap(ms)
                 End Using
             End If
-            Dim o = CType(origin.Clone(), Point3D)
-            Vertices = {o, o + pl.AxisX * width, o + pl.AxisX * width + pl.AxisY * height, o + pl.AxisY * height}
+            Plane = New Plane(CType(origin.Clone(), Point3D), pl.AxisX, pl.AxisY)
         End Sub
+        Public Overrides Property Vertices As Point3D()
+            Get
+                If Plane Is Nothing Then Return New Point3D() {}
+                Return {Plane.PointAt(0, 0), Plane.PointAt(Width, 0), Plane.PointAt(Width, Height), Plane.PointAt(0, Height)}
+            End Get
+            Set(value As Point3D())
+            End Set
+        End Property
         Public Sub New(pl As Plane, width As Double, height As Double, image As Object)
             Me.New(pl, pl.Origin, width, height, image)
         End Sub
@@ -443,8 +451,9 @@ Namespace devDept.Eyeshot.Entities
             DrawEdge = another.DrawEdge : Lighted = another.Lighted
         End Sub
         Public Overrides Sub TransformBy(t As Transformation)
-            MyBase.TransformBy(t)
+            Width *= t.ApplyVector(Plane.AxisX).Length : Height *= t.ApplyVector(Plane.AxisY).Length
             Plane.TransformBy(t)
+            UpdateBoundingBox()
         End Sub
         Public Overrides Function Clone() As Object
             Dim p = CType(MyBase.Clone(), Picture)

@@ -1096,7 +1096,8 @@ Public Class ModelViewerJobsTests
                 Assert.Empty(v.Entities.OfType(Of devDept.Eyeshot.Entities.Picture)())
                 DirectCast(Item(form, "Objects", "Cut-outs OFF"), RibbonButton).PerformClick()
                 Assert.Equal(3, AJEBclsVisTrees.TreeList.Count)
-                Assert.Equal(3, v.Entities.OfType(Of devDept.Eyeshot.Entities.Picture)().Count())
+                ' Each stands on the ground (about 100), not at 0: the picture follows its plane's origin.
+                Assert.All(v.Entities.OfType(Of devDept.Eyeshot.Entities.Picture)(), Sub(p) Assert.InRange(p.Vertices.Min(Function(q) q.Z), 99, 102))
                 Using d As New Dialogs(), bmp As New System.Drawing.Bitmap(v.Width, v.Height)
                     v.DrawToBitmap(bmp, New System.Drawing.Rectangle(0, 0, v.Width, v.Height))
                 End Using
@@ -1136,22 +1137,28 @@ Public Class ModelViewerJobsTests
                                  display.btnImportPC.PerformClick()
                              End Sub
             Using form = data.OpenViewer()
-                Using d = Dialogs.Working(firstSetup, cloud, Dialogs.Keep, las)
+                Using d = Dialogs.Working(firstSetup, cloud, las, las, Dialogs.Keep)
                     DirectCast(Item(form, "Point Clouds", "Setup"), RibbonButton).PerformClick()
                     Assert.Equal(200, BELVETECVisualisation.currentPointCloud.PointArray.Length \ 3)
-                    ' Select: a polygon clicked around the west column of points (x = 1000), closed with a right click; Delete.
+                    ' Select: a polygon clicked around the west column of points (x = 1000), closed with a right click (the view
+                    ' keeps that click: the viewer's context menu stays shut); Delete.
                     DirectCast(Item(form, "Point Clouds", "Select"), RibbonButton).PerformClick()
-                    Dim mouseDown = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    Dim mouse = Sub(name As String, e As MouseEventArgs) GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.eyeVisualisation, {e})
                     For Each corner In {New devDept.Geometry.Point2D(997, 4995), New devDept.Geometry.Point2D(1002, 4995), New devDept.Geometry.Point2D(1002, 5029), New devDept.Geometry.Point2D(997, 5029)}
                         Dim s = form.eyeVisualisation.WorldToScreen(New devDept.Geometry.Point3D(corner.X - BELVETECVisLocalMVSettings.XTransform, corner.Y - BELVETECVisLocalMVSettings.YTransform, 0))
-                        mouseDown.Invoke(form.eyeVisualisation, {New MouseEventArgs(MouseButtons.Left, 1, CInt(s.X), CInt(form.eyeVisualisation.ClientSize.Height - s.Y), 0)})
+                        mouse("OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, CInt(s.X), CInt(form.eyeVisualisation.ClientSize.Height - s.Y), 0))
                     Next
-                    mouseDown.Invoke(form.eyeVisualisation, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+                    mouse("OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+                    mouse("OnMouseClick", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+                    Assert.False(form.ContextMenuStrip1.Visible)
                     DirectCast(Item(form, "Point Clouds", "Delete"), RibbonButton).PerformClick()
                     Assert.Equal(192, BELVETECVisualisation.currentPointCloud.PointArray.Length \ 3)
-                    ' Create Surface: the cloth filter keeps the ground (the name offered kept), Export: a LAS file.
-                    DirectCast(Item(form, "Point Clouds", "Create Surface"), RibbonButton).PerformClick()
+                    ' Export (a LAS file) twice: the cloud goes back each time; then Create Surface: the cloth filter keeps the
+                    ' ground (the name offered kept).
                     DirectCast(Item(form, "Point Clouds", "Export"), RibbonButton).PerformClick()
+                    DirectCast(Item(form, "Point Clouds", "Export"), RibbonButton).PerformClick()
+                    Application.DoEvents()
+                    DirectCast(Item(form, "Point Clouds", "Create Surface"), RibbonButton).PerformClick()
                 End Using
                 Dim surfaces = ardLibraries.modPublics.zdat.mysurface
                 Dim ground = surfaces.getSurfaceByNo(surfaces.findSurface("PC-GroundDTM")).points
