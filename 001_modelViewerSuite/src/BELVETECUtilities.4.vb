@@ -432,6 +432,8 @@ Partial Public Class BELVETECUtilities
                                     ByVal Spacing As Double, _
                                     ByVal pointList As List(Of ardLibraries.BELVETECGeom.point), _
                                     ByVal TIF_Filename As String)
+        ' As the other host calls do, the viewer's settings are read first, so that the X/Y transforms below are current.
+        BELVETECVisLocalMVSettings.read(zdat.filePaths.datafolder & "modelViewer.dat")
         ' Grid origin is the top-left corner (min X, max Y). Rows step downward in Y from here,
         ' and columns step rightward in X.
         Dim minPt As Point2D = New Point2D(minPoint.X, maxPoint.Y)

@@ -21,9 +21,23 @@ Namespace Host
             Autodesk.AutoCAD.Windows.Window.Host = Me
             AddHandler commandLine.KeyDown, AddressOf OnKey
             AddHandler Shown, Sub() commandLine.Focus()
+            AddHandler EnabledChanged, AddressOf KeepCommandLine
         End Sub
 
-        ''' <summary>Enter: the line answers the prompt that waits, else it runs as a command.</summary>
+        ''' <summary>A plug-in's modal dialog or message box disables the other windows (under Mono the native window
+        ''' too, so that a line typed for the command line reaches the box, and Mono's message box throws on an "i" it
+        ''' has no Ignore button for, which ended the host): the window is enabled again at once, so that its command
+        ''' line takes what is typed while the dialog waits.</summary>
+        Private Sub KeepCommandLine(sender As Object, e As EventArgs)
+            If Enabled OrElse IsDisposed OrElse Not IsHandleCreated Then Return
+            Dim native = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")?.GetMethod("EnableWindow", BindingFlags.NonPublic Or BindingFlags.Static)
+            BeginInvoke(New Action(Sub()
+                                       Enabled = True
+                                       native?.Invoke(Nothing, {Handle, True})
+                                   End Sub))
+        End Sub
+
+        ''' <summary>Enter: the line answers the prompt that waits, is refused while a plug-in's dialog waits, else it runs as a command.</summary>
         Private Sub OnKey(sender As Object, e As KeyEventArgs)
             If e.KeyCode <> Keys.Enter Then Return
             e.SuppressKeyPress = True
@@ -32,6 +46,8 @@ Namespace Host
             Shell.Say("> " & line)
             If waiting Then
                 answer = line : waiting = False
+            ElseIf Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal AndAlso f.Visible) Then
+                Shell.Say("*Refused: a dialog box waits; answer it first*")
             ElseIf line.Trim().Equals("exit", StringComparison.OrdinalIgnoreCase) Then
                 Close()
             Else
@@ -44,17 +60,14 @@ Namespace Host
             Shell.Write(message)
             If Not message.EndsWith(" ") Then Shell.Write(" ")
             waiting = True : answer = Nothing
-            ' Behind a modal dialog of the plug-in the window is disabled (under Mono its native window too): it is
-            ' enabled while the prompt waits, so that its command line takes the answer.
-            Dim behindDialog = Not Enabled
-            Dim native = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")?.GetMethod("EnableWindow", BindingFlags.NonPublic Or BindingFlags.Static)
-            If behindDialog Then Enabled = True : native?.Invoke(Nothing, {Handle, True}) : commandLine.Focus()
+            ' As a CAD host does, the prompt gives the command line the keys: else the first line typed goes to the
+            ' plug-in's window that asked (a drop-down item's form that hid itself, a dialog) and is lost.
+            commandLine.Focus()
             While waiting AndAlso Not IsDisposed AndAlso Visible
                 Application.DoEvents()
                 Threading.Thread.Sleep(15)
             End While
             waiting = False
-            If behindDialog AndAlso Not IsDisposed Then native?.Invoke(Nothing, {Handle, False}) : Enabled = False
             Return answer
         End Function
 

@@ -254,11 +254,13 @@ Namespace Host
         End Function
 
         ''' <summary>A typed argument as the parameter's type: text, numbers, booleans, enums, points "x,y[,z]",
-        ''' a COGO point by number or GUID, a point group by name.</summary>
+        ''' a COGO point by number or GUID, a point group by name; for a list (which the call fills or reads), any
+        ''' word gives a new empty list, as the platform passes its own.</summary>
         Private Function ConvertArg(a As Object, t As Type) As Object
             If t.IsByRef Then t = t.GetElementType()
             Dim s = TryCast(a, String)
             If s Is Nothing OrElse t Is GetType(Object) OrElse t Is GetType(String) Then Return a
+            If t.IsGenericType AndAlso t.GetGenericTypeDefinition() Is GetType(List(Of )) Then Return Activator.CreateInstance(t)
             If s.Equals("nothing", StringComparison.OrdinalIgnoreCase) AndAlso Not t.IsValueType Then Return Nothing
             If t.IsEnum Then Return [Enum].Parse(t, s, True)
             Dim manager = FindType("BELVETECCogoPointManager")
@@ -316,7 +318,7 @@ Namespace Host
             For Each f In Forms
                 sb.AppendLine("  " & f & If(f = "AJEBfrmSubgradeEditor", " [LANTERIX model]", "") & mark(f))
             Next
-            sb.AppendLine("Class.Method [arguments] (text, numbers, True/False, enum names, x,y,z points, COGO point numbers, point group names, Nothing; missing ones are asked for):")
+            sb.AppendLine("Class.Method [arguments] (text, numbers, True/False, enum names, x,y,z points, COGO point numbers, point group names, Nothing, any word for a list (a new empty one); missing ones are asked for):")
             For Each m In Methods
                 Dim cls = m.Substring(0, m.IndexOf("."c)), t = FindType(cls)
                 If t Is Nothing Then sb.AppendLine("  " & m & mark(cls)) : Continue For

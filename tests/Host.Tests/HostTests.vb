@@ -76,6 +76,84 @@ Public Class HostTests
         End Try
     End Sub
 
+    ''' <summary>The host's window as a user types at it: a line typed while a plug-in's message box waits is refused
+    ''' and the host goes on; a prompt gives the command line the keys, wherever they were.</summary>
+    <Fact>
+    Public Sub Host_ALineTypedWhileAMessageBoxWaitsIsRefusedAndAPromptTakesTheKeys()
+        Dim dir = CopySample()
+        Dim console0 = Console.Out
+        Try
+            Dim w As New Host.HostWindow()
+            w.Shell.Open(Path.Combine(dir, "sample.dwgtxt"), Path.Combine(dir, "sample.project"))
+            w.Show()
+            Dim boxes = w.Controls.OfType(Of TextBox)().ToList()
+            Dim commandLine = boxes.Single(Function(t) Not t.Multiline), pane = boxes.Single(Function(t) t.Multiline)
+            Dim type = Sub(line As String)
+                           commandLine.Text = line
+                           GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(commandLine, {New KeyEventArgs(Keys.Enter)})
+                       End Sub
+            ' 001-81's check on the sample (no attribute database) shows a message box; "exit" typed then is refused.
+            Dim typable As Boolean
+            Using d = Dialogs.Working(Of Form)(Sub(box)
+                                                   typable = w.Enabled
+                                                   type("exit")
+                                                   box.DialogResult = DialogResult.OK
+                                               End Sub)
+                w.Shell.Run("StringerAttributeManager.IsDatabaseSetup")
+                Assert.Equal({"Database Not Setup"}, d.Captions)
+            End Using
+            Assert.True(typable)
+            Assert.Contains("> exit" & vbCrLf & "*Refused: a dialog box waits; answer it first*", pane.Text)
+            Assert.True(w.Visible)
+            ' A missing argument is asked for while the keys are in the output pane: the command line has them.
+            pane.Focus()
+            Dim focused As Boolean
+            Using t As New Timer With {.Interval = 100}
+                AddHandler t.Tick, Sub()
+                                       t.Stop()
+                                       focused = commandLine.Focused
+                                       type("")
+                                   End Sub
+                t.Start()
+                w.Shell.Run("BELVETECUtilities.rebuildBELVETECSurfaceFromFile")
+            End Using
+            Assert.True(focused)
+            Assert.EndsWith("*Cancel*" & vbCrLf, pane.Text)
+        Finally
+            Console.SetOut(console0)
+            CloseFormsAndDelete(dir)
+        End Try
+    End Sub
+
+    ''' <summary>001-77 HEC-RAS GeoTIFF typed at the host in a new session: the lists that the call fills are the host's
+    ''' own, and the viewer's offsets come from the data folder's modelViewer.dat (1000, 5027).</summary>
+    <Fact>
+    Public Sub Job001_77_HecRasOutputTypedAtTheHostGivesNaturalsLevelsInPlace()
+        Dim dir = CopySample()
+        Dim out As New Text.StringBuilder()
+        Dim console0 = Console.Out
+        Try
+            modelViewerSuite.BELVETECVisLocalMVSettings.XTransform = -9999 : modelViewerSuite.BELVETECVisLocalMVSettings.YTransform = 0
+            Dim shell As New Host.Shell With {.Output = Sub(s) out.Append(s)}
+            shell.Open(Path.Combine(dir, "sample.dwgtxt"), Path.Combine(dir, "sample.project"))
+            Dim tif = Path.Combine(dir, "natural.tif")
+            Assert.True(shell.Run("BELVETECUtilities.HecRasOutput NATURAL """" - 0,0 10,10 5 - """ & tif & """"))
+            ' The viewer's (0, 10) is (1000, 5037). NATURAL's triangle (990,4990,99.5) (990,5045,100.1) (1030,5035,99)
+            ' holds z = 99.5 - 0.024773 (x - 990) + 0.010909 (y - 4990): 99.765 there, 99.5866 at (1005, 5032).
+            Assert.Equal({"5", "0.0000000000", "0.0000000000", "-5", "1000", "5037"}, File.ReadAllLines(Path.ChangeExtension(tif, "tfw")))
+            Using image = BitMiracle.LibTiff.Classic.Tiff.Open(tif, "r")
+                Dim row(7) As Byte
+                image.ReadScanline(row, 0)
+                Assert.Equal(99.765, BitConverter.ToSingle(row, 0), 3)
+                image.ReadScanline(row, 1)
+                Assert.Equal(99.5866, BitConverter.ToSingle(row, 4), 3)
+            End Using
+        Finally
+            Console.SetOut(console0)
+            CloseFormsAndDelete(dir)
+        End Try
+    End Sub
+
     ''' <summary>A control of a plug-in form, by its name.</summary>
     Private Shared Function Find(Of T As Control)(f As Form, name As String) As T
         Return DirectCast(f.Controls.Find(name, True)(0), T)
