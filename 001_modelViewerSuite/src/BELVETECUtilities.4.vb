@@ -504,10 +504,11 @@ Partial Public Class BELVETECUtilities
         Try
 
             Dim Z As Integer, c As Integer
-            For Z = 1 To numRows - 1
-                ptY = ptY - Spacing
-                For c = 1 To numColumns - 1
-                    ptX = ptX + Spacing
+            ' Every other cell of the grid, row by row from the top-left, cell (0, 0) being set above.
+            For Z = 0 To numRows - 1
+                ptY = minPt.Y - Z * Spacing
+                For c = If(Z = 0, 1, 0) To numColumns - 1
+                    ptX = minPt.X + c * Spacing
                     Dim Elev As Double = returnElevationStacked(PrimarySurface, BaseSurface, adiSurface, ptX, ptY, c3dExists)
                     If Elev = -9998 Then Elev = curPointListArray(Z, c)
                     pointList.Add(New ardLibraries.BELVETECGeom.point(ptX + BELVETECVisLocalMVSettings.XTransform, ptY + BELVETECVisLocalMVSettings.YTransform, Elev))

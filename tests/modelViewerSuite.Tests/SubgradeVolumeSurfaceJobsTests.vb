@@ -304,6 +304,9 @@ Public Class SubgradeVolumeSurfaceJobsTests
                 Assert.Equal(110, level(0, 0), 3)
                 Assert.Equal(109, level(1, 1), 3)
                 Assert.Equal(109, level(2, 3), 3)
+                ' The top row and the left column are levels too, not a border of zeros.
+                Assert.Equal(112, level(0, 2), 3)
+                Assert.Equal(104, level(3, 0), 3)
             End Using
             Assert.All(points, Sub(p) Assert.Equal(100 + (p.X - 1000) / 10 + (p.Y - 4990) / 5, p.Z, 3))
         Finally
