@@ -211,7 +211,7 @@ Public Class AJEBfrmCodeSetConverter
     Private Sub btnAddNew_Click(sender As Object, e As EventArgs) Handles btnAddNew.Click
         Dim t1 As String = InputBox("Enter Conversion Table Name:")
         dgvCodeConversion.Rows.Clear()
-        cboConversionFile.Text = t1
+        cboConversionFile.SelectedIndex = cboConversionFile.Items.Add(t1)
         saveFile(False)
         LoadConversionTables()
         ' LoadConversionTables rebuilt the items, so the name is selected again, which reloads the

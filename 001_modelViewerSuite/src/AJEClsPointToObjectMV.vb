@@ -514,7 +514,7 @@ Friend Class BELVETECQuadrantBearing
         ' Extract degrees, minutes, and seconds from the decimal DMS format (ddd.mmss)
         Dim degrees As Integer = CInt(Math.Floor(decimalDMS))
         ' Example: 45.3030 gives 45°, 30' and 30", so 45 + 0.5 + 0.008333 = 45.508333.
-        Dim minutes As Integer = CInt(Math.Floor((decimalDMS - degrees) * 100))
+        Dim minutes As Integer = CInt(Math.Floor(Math.Round((decimalDMS - degrees) * 100, 6)))
         Dim seconds As Double = ((decimalDMS - degrees) * 100 - minutes) * 100
 
         ' Convert to decimal degrees

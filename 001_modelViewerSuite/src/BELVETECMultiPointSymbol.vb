@@ -672,7 +672,7 @@ Public Class BELVETECMultiPointSymbol
     End Sub
     ''' <summary>
     ''' An .msf file is plain lines. A V2 file starts with "MSF|&lt;version&gt;", then name,
-    ''' group GUID, layer, type and entry count. Each entry then has six lines: count, block,
+    ''' group name, layer, type and entry count. Each entry then has six lines: count, block,
     ''' layer, format, XY property, Z property.
     ''' </summary>
     Public Shared MSF_HEADER_PREFIX As String = "MSF|"
@@ -710,7 +710,7 @@ Public Class BELVETECMultiPointSymbol
             ' ReadLine returns Nothing past the end of the file, so a short file leaves the
             ' remaining fields Nothing. Guid and UseDrawingScale aren't stored, so a loaded
             ' set has Guid Nothing and UseDrawingScale False.
-            result._pointGroupGUID = sr.ReadLine()
+            result._pointGroupGUID = BELVETECCogoPointManager.returnPointGroup(sr.ReadLine())?.GUID
             result._layerName = sr.ReadLine()
             result._type = sr.ReadLine()
 

@@ -114,13 +114,14 @@ Public Class CogoPointJobsTests
         Using g As New Dialogs(), f As New AJEBfrmQuadrantBearing
             f.Show()
             f.txtEasting.Text = "1000" : f.txtNorthing.Text = "5000" : f.txtElevation.Text = "12.5"
-            f.cboQuadrant.Text = "South East" : f.txtBearing.Text = "30" : f.txtDistance.Text = "100" : f.txtCode.Text = "TREE"
+            ' S 45°30' E (ddd.mmss), 100 m.
+            f.cboQuadrant.Text = "South East" : f.txtBearing.Text = "45.30" : f.txtDistance.Text = "100" : f.txtCode.Text = "TREE"
             f.btnCreatePoint.PerformClick()
             Dim pt = BELVETECCogoPointManager.pointList.Last()
-            Assert.Equal(1000 + 100 * Math.Sin(Math.PI / 6), pt.pointDetails.X, 6)
-            Assert.Equal(5000 - 100 * Math.Cos(Math.PI / 6), pt.pointDetails.Y, 6)
+            Assert.Equal(1000 + 100 * Math.Sin(45.5 * Math.PI / 180), pt.pointDetails.X, 6)
+            Assert.Equal(5000 - 100 * Math.Cos(45.5 * Math.PI / 180), pt.pointDetails.Y, 6)
             Assert.Equal(f.txtEasting.Text, CStr(pt.pointDetails.X))
-            Assert.Contains(DrawingPoints(), Function(p) Math.Abs(p.X - 1050) < 0.000001 AndAlso Math.Abs(p.Z - 12.5) < 0.000001)
+            Assert.Contains(DrawingPoints(), Function(p) Math.Abs(p.X - pt.pointDetails.X) < 0.000001 AndAlso Math.Abs(p.Z - 12.5) < 0.000001)
             Assert.Empty(g.Captions)
         End Using
     End Sub

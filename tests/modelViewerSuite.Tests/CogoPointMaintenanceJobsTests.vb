@@ -217,7 +217,8 @@ Public Class CogoPointMaintenanceJobsTests
         Next
         BELVETECCogoPointManager.pointGroupList.Add(New BELVETECCogoPointGroup("Trees") With {.includeAllPoints = True})
         ' The user adds a symbol "Trees", picks the group, adds a block row (one parameter, XY scale from the diameter) and creates.
-        Using t As New Dialogs("Trees"), f As New AJEBfrmMultiPointSymbol
+        Dim msf = Path.Combine(data.Folder, "Trees.msf")
+        Using t As New Dialogs("Trees", msf, msf), f As New AJEBfrmMultiPointSymbol
             f.Show()
             f.btnAddNew.PerformClick()
             f.cboPointGroups.Text = "Trees"
@@ -227,6 +228,10 @@ Public Class CogoPointMaintenanceJobsTests
             row.Cells(3).Value = "Tree"
             row.Cells(4).Value = "Diameter"
             f.btnCreateUpdate.PerformClick()
+            ' Saved to an .msf and added from it again, the symbol keeps its group.
+            f.btnSave.PerformClick()
+            f.btnLoad.PerformClick()
+            Assert.Equal(BELVETECCogoPointManager.pointGroupList.Single().GUID, AJEBMultiPointSymbolManager.getMultiSymbol("Trees").PointGroupGUID)
             f.btnClose.PerformClick()
         End Using
         Dim db = Core.Application.DocumentManager.MdiActiveDocument.Database

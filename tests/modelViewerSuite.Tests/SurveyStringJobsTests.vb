@@ -288,6 +288,29 @@ Public Class SurveyStringJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job001_09_ConversionTableAddedInTheEditorRecodesThePoints()
+        ShippedCommon.Fill()
+        Dim f = OpenManager()
+        ' Add New "Kerbs", a row KB -> KERB, Save; then Replace Codes with that table.
+        Using d = Dialogs.Working(Of AJEBfrmCodeSetConverter)(Sub(x)
+                                                                  x.btnAddNew.PerformClick()
+                                                                  x.dgvCodeConversion.Rows.Add("KB", "KERB")
+                                                                  x.btnSaveTable.PerformClick()
+                                                                  x.Close()
+                                                              End Sub, "Kerbs")
+            f.ribBtnCodeConvertEditor.PerformClick()
+        End Using
+        Using d = New Dialogs(DialogResult.Yes).Also(Of AJEBfrmSelectCodeSetConverterFile)(Sub(x)
+                                                                                             x.cboConversionFile.Text = "Kerbs"
+                                                                                             x.btnSelect.PerformClick()
+                                                                                         End Sub)
+            f.ribBtnReplaceCodes.PerformClick()
+        End Using
+        Assert.Equal("KERB", BELVETECCogoPointManager.returnPoint(1).pointDetails.code)
+        Assert.Equal("EB", BELVETECCogoPointManager.returnPoint(6).pointDetails.code)
+    End Sub
+
+    <Fact>
     Public Sub Job001_14_HostCodeEditorListsThePickedGroupsPoints()
         Using g As New Dialogs()
             BELVETECStringTheoryLoader.loadCodeEditor()
