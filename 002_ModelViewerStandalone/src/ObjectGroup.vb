@@ -283,6 +283,7 @@ Public Class ObjectGroup
             Next
         End If
 
+        mainForm.MainDesign.Invalidate() ' Mono's Refresh reaches only the form's own children, not the nested view
         mainForm.Refresh()
     End Sub
 

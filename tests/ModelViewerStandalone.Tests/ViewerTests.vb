@@ -119,8 +119,11 @@ Public Class ViewerTests
         Using f = Open(ModelFile())
             Press(f, "btnObjects")
             Dim untick = Sub(n As TreeNode) Item(f, "groupTree").OnNodeMouseClick(f.treeObjectGroup, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, n.Bounds.Left - 10, n.Bounds.Top + 2))
+            Dim repainted = False
+            AddHandler f.MainDesign.Invalidated, Sub() repainted = True
             untick(f.treeObjectGroup.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Lanterix String"))
             Assert.False(f.MainDesign.Entities.OfType(Of LinearPath).Single().Visible)
+            Assert.True(repainted)
             Assert.True(SurfaceOf(f).Visible)
             ' An exaggeration change replaces each entity by a scaled clone: an item's untick still hides its entity.
             Pick(f, "txtExaggeration", "5.0")
