@@ -351,13 +351,13 @@ Partial Public Class BELVETECUtilities
                 ' wider gaps.
                 If curSeg.seg.Length >= tolerance Then _tolerance = 0.001
                 If endpointDist.Length < 0.001 Then
-                    ' The start is moved onto the chain end's X and Y and takes this segment's P1
-                    ' Z, so the joined segment is moved in place.
-                    curSeg.seg.P0 = New Point3D(endPoint.X, endPoint.Y, curSeg.seg.P1.Z)
+                    ' The start is moved onto the chain end's X and Y and keeps its own Z (the level
+                    ' where the segments meet), so the joined segment is moved in place.
+                    curSeg.seg.P0 = New Point3D(endPoint.X, endPoint.Y, curSeg.seg.P0.Z)
                     found = True
                     Return curSeg
                 ElseIf endpointDist.Length < _tolerance Then
-                    curSeg.seg.P0 = New Point3D(endPoint.X, endPoint.Y, curSeg.seg.P1.Z)
+                    curSeg.seg.P0 = New Point3D(endPoint.X, endPoint.Y, curSeg.seg.P0.Z)
                     found = True
                     Return curSeg
                 ElseIf p1Dist.Length < 0.001 Then
@@ -365,7 +365,7 @@ Partial Public Class BELVETECUtilities
                     Dim temp2 As Point3D = curSeg.seg.P0
                     curSeg.seg.P0 = temp
                     curSeg.seg.P1 = temp2
-                    curSeg.seg.P0 = New Point3D(endPoint.X, endPoint.Y, curSeg.seg.P1.Z)
+                    curSeg.seg.P0 = New Point3D(endPoint.X, endPoint.Y, curSeg.seg.P0.Z)
                     found = True
                     Return curSeg
                 ElseIf p1Dist.Length < _tolerance Then
@@ -373,7 +373,7 @@ Partial Public Class BELVETECUtilities
                     Dim temp2 As Point3D = curSeg.seg.P0
                     curSeg.seg.P0 = temp
                     curSeg.seg.P1 = temp2
-                    curSeg.seg.P0 = New Point3D(endPoint.X, endPoint.Y, curSeg.seg.P1.Z)
+                    curSeg.seg.P0 = New Point3D(endPoint.X, endPoint.Y, curSeg.seg.P0.Z)
                     found = True
                     Return curSeg
                 End If

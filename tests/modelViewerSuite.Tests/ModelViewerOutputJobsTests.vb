@@ -147,7 +147,8 @@ Public Class ModelViewerOutputJobsTests
                     DirectCast(Item(form, "Outputs", "Surface Intersect"), RibbonButton).PerformClick()
                     Assert.Equal({"Surface Intersect"}, m.Captions)
                 End Using
-                ' One line, in plan on MEET2D and at its level on MEET3D, each of whose corners lies where the surfaces are level.
+                ' One line, in plan on MEET2D and at its level on MEET3D, each of whose corners lies where the surfaces are level
+                ' (the 3D line's at that level).
                 Dim plan = Assert.Single(Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline)())
                 Dim level = Assert.Single(Drawn(Of Autodesk.AutoCAD.DatabaseServices.Polyline3d)())
                 Assert.Equal({"MEET2D", "MEET3D"}, {plan.Layer, level.Layer})
@@ -155,6 +156,7 @@ Public Class ModelViewerOutputJobsTests
                 For i = 0 To CInt(plan.EndParam)
                     Dim p = plan.GetPointAtParameter(i)
                     Assert.Equal(surfaces.getHeight(surfaces.findSurface("NATURAL"), p.X, p.Y), surfaces.getHeight(surfaces.findSurface("TOP"), p.X, p.Y), 6)
+                    Assert.Equal(surfaces.getHeight(surfaces.findSurface("NATURAL"), p.X, p.Y), level.GetPointAtParameter(i).Z, 6)
                 Next
                 Dim ends = {plan.StartPoint, plan.EndPoint}.OrderBy(Function(p) p.Y).ToArray()
                 Assert.Equal({4998.0, 1110.0}, {Math.Round(ends(0).Y, 6), Math.Round(ends(1).X, 6)})
