@@ -23,8 +23,12 @@ Public Class HostTests
         Return dir
     End Function
 
-    ''' <summary>Closes the windows a test left open and deletes its copy of the sample.</summary>
+    ''' <summary>The console's writer before a shell sent it to its pane.</summary>
+    Private Shared ReadOnly console0 As TextWriter = Console.Out
+
+    ''' <summary>Gives the console its writer back, closes the windows a test left open and deletes its copy of the sample.</summary>
     Private Shared Sub CloseFormsAndDelete(dir As String)
+        Console.SetOut(console0)
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
             f.Dispose()
         Next
@@ -37,7 +41,6 @@ Public Class HostTests
         Dim out As New Text.StringBuilder()
         Dim typed As New Queue(Of String)
         Dim shell As New Host.Shell With {.Output = Sub(s) out.Append(s), .ReadLine = Function(m) If(typed.Count > 0, typed.Dequeue(), Nothing)}
-        Dim console0 = Console.Out
         Try
             shell.Open(Path.Combine(dir, "sample.dwgtxt"), Path.Combine(dir, "sample.project"))
             Assert.Equal(5, LANTERIXApi.LanterixProject.Strings("KERB-L").X.Count)
@@ -71,7 +74,6 @@ Public Class HostTests
             Dim saved = File.ReadAllLines(Path.Combine(dir, "sample.dwgtxt"))
             Assert.Single(saved, Function(l) l.Contains("BlockReference") AndAlso l.Contains("_Position=[1150,5045,100]") AndAlso l.Contains("AJEBCSDCOGOPOINT"))
         Finally
-            Console.SetOut(console0)
             CloseFormsAndDelete(dir)
         End Try
     End Sub
@@ -81,7 +83,6 @@ Public Class HostTests
     <Fact>
     Public Sub Host_ALineTypedWhileAMessageBoxWaitsIsRefusedAndAPromptTakesTheKeys()
         Dim dir = CopySample()
-        Dim console0 = Console.Out
         Try
             Dim w As New Host.HostWindow()
             w.Shell.Open(Path.Combine(dir, "sample.dwgtxt"), Path.Combine(dir, "sample.project"))
@@ -120,7 +121,6 @@ Public Class HostTests
             Assert.True(focused)
             Assert.EndsWith("*Cancel*" & vbCrLf, pane.Text)
         Finally
-            Console.SetOut(console0)
             CloseFormsAndDelete(dir)
         End Try
     End Sub
@@ -131,7 +131,6 @@ Public Class HostTests
     Public Sub Job001_77_HecRasOutputTypedAtTheHostGivesNaturalsLevelsInPlace()
         Dim dir = CopySample()
         Dim out As New Text.StringBuilder()
-        Dim console0 = Console.Out
         Try
             modelViewerSuite.BELVETECVisLocalMVSettings.XTransform = -9999 : modelViewerSuite.BELVETECVisLocalMVSettings.YTransform = 0
             Dim shell As New Host.Shell With {.Output = Sub(s) out.Append(s)}
@@ -149,7 +148,6 @@ Public Class HostTests
                 Assert.Equal(99.5866, BitConverter.ToSingle(row, 4), 3)
             End Using
         Finally
-            Console.SetOut(console0)
             CloseFormsAndDelete(dir)
         End Try
     End Sub
@@ -167,7 +165,6 @@ Public Class HostTests
         Dim dir = CopySample()
         File.AppendAllLines(Path.Combine(dir, "sample.project"), {"LAYER MC02 L2 R2 0.3 BASE"})
         Dim out As New Text.StringBuilder()
-        Dim console0 = Console.Out
         Try
             Dim shell As New Host.Shell With {.Output = Sub(s) out.Append(s)}
             shell.Open(Path.Combine(dir, "sample.dwgtxt"), Path.Combine(dir, "sample.project"))
@@ -203,7 +200,6 @@ Public Class HostTests
             Dim corner = made.Single(Function(p) p.code = "SUB-L2" AndAlso Math.Abs(p.X - 1000) < 0.001)
             Assert.Equal({5023.5, 99.595}, {Math.Round(corner.Y, 3), Math.Round(corner.Z, 3)})
         Finally
-            Console.SetOut(console0)
             CloseFormsAndDelete(dir)
         End Try
     End Sub
@@ -214,7 +210,6 @@ Public Class HostTests
     Public Sub Host_AttributeJobsRunInANewSessionOnTheSetUpDrawing()
         Dim dir = CopySample()
         Dim out As New Text.StringBuilder()
-        Dim console0 = Console.Out
         Dim drawing = Path.Combine(dir, "sample.dwgtxt"), project = Path.Combine(dir, "sample.project")
         Try
             Dim first As New Host.Shell With {.Output = Sub(s) out.Append(s)}
@@ -292,7 +287,6 @@ Public Class HostTests
             shell.Run("StringerAttributeManager.UpdateAllCogoPointProperties")
             Assert.Equal("barrier", point1.style.returnPropertyValue("Type"))
         Finally
-            Console.SetOut(console0)
             modelViewerSuite.StringerAttributeManager.ProjectSettings = Nothing
             CloseFormsAndDelete(dir)
         End Try

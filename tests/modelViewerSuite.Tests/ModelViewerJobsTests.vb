@@ -679,16 +679,7 @@ Public Class ModelViewerJobsTests
         Dim data As New TempData(), documents = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager, drawing = documents.MdiActiveDocument
         Try
             Using form = data.OpenViewer(RoadOverCrest)
-                ' A broken line style: 3 m lines, 9 m gaps, 0.1 wide.
-                Using d = Dialogs.Working(Of AJEbfrmVisLMStyle)(Sub(f)
-                                                                    f.btnAddNew.PerformClick()
-                                                                    f.txtLineLength.Text = "3"
-                                                                    f.txtGapLength.Text = "9"
-                                                                    f.txtWidth.Text = "0.1"
-                                                                    f.btnSave.PerformClick()
-                                                                End Sub, "Broken")
-                    DirectCast(Item(form, "Line Marking", "Marking Style"), RibbonButton).PerformClick()
-                End Using
+                AddBrokenMarkingStyle(form)
                 DirectCast(Item(form, "Line Marking", "Marking Setup"), RibbonButton).PerformClick()
                 Dim setup = Application.OpenForms.OfType(Of AJEBfrmVisLineMarkingSetup)().Single()
                 setup.TabControl1.SelectedTab = setup.TabPage1

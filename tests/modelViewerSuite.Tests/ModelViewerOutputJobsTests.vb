@@ -47,13 +47,7 @@ Public Class ModelViewerOutputJobsTests
                 tree3d.position.vertical.elevation = 100
                 AJEBclsVisObjects.CreateBlockReference(tree3d, form.eyeVisualisation, False, False, False, False)
                 ' Line marking on MC01: a style of 3 m dashes with 9 m gaps from chainage 10 to 70.
-                Using d = Dialogs.Working(Of AJEbfrmVisLMStyle)(Sub(f)
-                                                                    f.btnAddNew.PerformClick()
-                                                                    f.txtLineLength.Text = "3" : f.txtGapLength.Text = "9" : f.txtWidth.Text = "0.1"
-                                                                    f.btnSave.PerformClick()
-                                                                End Sub, "Broken")
-                    DirectCast(Item(form, "Line Marking", "Marking Style"), RibbonButton).PerformClick()
-                End Using
+                AddBrokenMarkingStyle(form)
                 DirectCast(Item(form, "Line Marking", "Marking Setup"), RibbonButton).PerformClick()
                 Using setup = Application.OpenForms.OfType(Of AJEBfrmVisLineMarkingSetup)().Single()
                     setup.TabControl1.SelectedTab = setup.TabPage1

@@ -56,4 +56,15 @@ Module ViewerRibbon
     Function Item(form As modelViewerSuite.AJEBfrmVisualisation, tab As String, text As String) As Windows.Forms.RibbonItem
         Return form.Ribbon1.Tabs.First(Function(t) t.Text = tab).Panels.SelectMany(Function(p) p.Items).First(Function(x) x.Text = text)
     End Function
+
+    ''' <summary>Line Marking > Marking Style: a new style "Broken" of 3 m lines with 9 m gaps, 0.1 wide.</summary>
+    Sub AddBrokenMarkingStyle(form As modelViewerSuite.AJEBfrmVisualisation)
+        Using d = Dialogs.Working(Of modelViewerSuite.AJEbfrmVisLMStyle)(Sub(f)
+                                                                              f.btnAddNew.PerformClick()
+                                                                              f.txtLineLength.Text = "3" : f.txtGapLength.Text = "9" : f.txtWidth.Text = "0.1"
+                                                                              f.btnSave.PerformClick()
+                                                                          End Sub, "Broken")
+            DirectCast(Item(form, "Line Marking", "Marking Style"), Windows.Forms.RibbonButton).PerformClick()
+        End Using
+    End Sub
 End Module
